@@ -1,0 +1,5 @@
+Partial Public Class FormOptions
+    Inherits System.Windows.Forms.Form
+
+
+End Class

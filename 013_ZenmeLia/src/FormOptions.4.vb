@@ -1,0 +1,4 @@
+Partial Public Class FormOptions
+    Inherits System.Windows.Forms.Form
+
+End Class

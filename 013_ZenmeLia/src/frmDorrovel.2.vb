@@ -1,0 +1,7 @@
+Partial Public Class frmDorrovel
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+#End Region
+
+End Class

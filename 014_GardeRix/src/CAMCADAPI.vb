@@ -1,0 +1,1218 @@
+Module CAMCADAPI
+
+#Region "BEGIN OF CAMCAD API CONSTANTS"
+
+    Public Const CC_CG_CONSTANTS = 0
+    Public Const CC_CG_RETURN_CODES = 1
+    Public Const CC_CG_GRAPHIC_CLASSES = 2
+    Public Const CC_CG_INSERT_TYPES = 3
+    Public Const CC_CG_BLOCK_TYPES = 4
+    Public Const CC_CG_SHAPES = 5
+    Public Const CC_CG_LAYER_TYPES = 6
+    Public Const CC_CG_CAD_SYSTEMS = 7
+    Public Const CC_CG_UNITS = 8
+    Public Const CC_CG_GEOMETRY_TYPES = 9
+
+    Public Const CC_RC_SUCCESS = 0
+    Public Const CC_RC_GENERAL_ERROR = -1
+    Public Const CC_RC_NO_ACTIVE_DOCUMENT = -2
+    Public Const CC_RC_ITEM_NOT_FOUND = -3
+    Public Const CC_RC_ILLEGAL_POSITION = -4
+    Public Const CC_RC_NO_ATTRIBUTES = -5
+    Public Const CC_RC_WRONG_TYPE = -6
+    Public Const CC_RC_NOTHING_SELECTED = -7
+    Public Const CC_RC_INDEX_OUT_OF_RANGE = -8
+    Public Const CC_RC_EMPTY_ARRAY = -9
+    Public Const CC_RC_NO_LICENSE = -10
+    Public Const CC_RC_UNINITIALIZED_VARIABLES = -11
+    Public Const CC_RC_NOT_ALLOWED = -12
+    Public Const CC_RC_VALUE_OUT_OF_RANGE = -13
+    Public Const CC_RC_HOLE_IN_ARRAY = -14
+
+    Public Const CC_GC_NORMAL = 0
+    Public Const CC_GC_ANALYSIS = 1
+    Public Const CC_GC_ANTI_ETCH = 2
+    Public Const CC_GC_BOARD_GEOMETRY = 3
+    Public Const CC_GC_DRAWING = 4
+    Public Const CC_GC_DRC = 5
+    Public Const CC_GC_ETCH = 6
+    Public Const CC_GC_MANUFACTURING = 7
+    Public Const CC_GC_ROUTE_KEEP_IN = 8
+    Public Const CC_GC_ROUTE_KEEP_OUT = 9
+    Public Const CC_GC_PLACE_KEEP_IN = 10
+    Public Const CC_GC_PLACE_KEEP_OUT = 11
+    Public Const CC_GC_VIA_KEEP_IN = 12
+    Public Const CC_GC_VIA_KEEP_OUT = 13
+    Public Const CC_GC_ALL_KEEP_IN = 14
+    Public Const CC_GC_ALL_KEEP_OUT = 15
+    Public Const CC_GC_PRIMARY_BOARD_OUTLINE = 16
+    Public Const CC_GC_PRIMARY_COMP_OUTLINE = 17
+    Public Const CC_GC_PRIMARY_PANEL_OUTLINE = 18
+    Public Const CC_GC_MILLING_PATH = 19
+    Public Const CC_GC_UNROUTE = 20
+    Public Const CC_GC_TRACE_FANOUT = 21
+    Public Const CC_GC_PANEL_CUTOUT = 22
+    Public Const CC_GC_BOARD_CUTOUT = 23
+    Public Const CC_GC_TESTPOINT_KEEP_OUT = 24
+    Public Const CC_GC_TESTPOINT_KEEP_IN = 25
+    Public Const CC_GC_COMP_BOUNDARY = 26
+    Public Const CC_GC_PLACE_REGION = 27
+    Public Const CC_GC_DFT_OUTLINE = 28
+
+    Public Const CC_GC_UNKNOWN = 0
+    Public Const CC_GC_VIA = 1
+    Public Const CC_GC_PIN = 2
+    Public Const CC_GC_PCB_COMP = 3
+    Public Const CC_GC_MECH_COMP = 4
+    Public Const CC_GC_GENERIC_COMP = 5
+    Public Const CC_GC_PCB = 6
+    Public Const CC_GC_FIDUCIAL = 7
+    Public Const CC_GC_TOOLING = 8
+    Public Const CC_GC_TESTPOINT = 9
+    Public Const CC_GC_FREE_PAD = 10
+    Public Const CC_GC_LOGIC_SYMBOL = 11
+    Public Const CC_GC_PORT_INSTANCE = 12
+
+    Public Const CC_GC_DRILL_HOLE = 13
+    Public Const CC_GC_MECH_PIN = 14
+    Public Const CC_GC_TEST_PROBE = 15
+    Public Const CC_GC_DRILL_SYMBOL = 16
+    Public Const CC_GC_CENTROID = 17
+    Public Const CC_GC_CLEAR_PAD = 18
+    Public Const CC_GC_RELIEF_PAD = 19
+    Public Const CC_GC_GENERIC_OBSTACLE = 20
+    Public Const CC_GC_DRC_MARKER = 21
+    Public Const CC_GC_TESTPOINT_ACCESS = 22
+    Public Const CC_GC_TEST_PAD = 23
+    Public Const CC_GC_JUNCTION_POINT = 24
+    Public Const CC_GC_GLUE_POINT = 25
+    Public Const CC_GC_REJECT_MARK = 26
+    Public Const CC_GC_PACKAGE = 27
+
+    Public Const CC_BT_UNKNOWN = 0
+    Public Const CC_BT_PCB_DESIGN = 1
+    Public Const CC_BT_PAD_SHAPE = 2
+    Public Const CC_BT_NOT_USED = 3
+    Public Const CC_BT_PAD_STACK = 4
+    Public Const CC_BT_PCB_COMP = 5
+    Public Const CC_BT_MECH_COMP = 6
+    Public Const CC_BT_GEN_COMP = 7
+    Public Const CC_BT_PCB_PANEL = 8
+    Public Const CC_BT_DRAWING = 9
+    Public Const CC_BT_FIDUCIAL = 10
+    Public Const CC_BT_TOOLING = 11
+    Public Const CC_BT_TESTPOINT = 12
+    Public Const CC_BT_DIMENSION = 13
+    Public Const CC_BT_LIBRARY = 14
+    Public Const CC_BT_LOCAL_INSERT = 15
+    Public Const CC_BT_TOOL_GRAPHIC = 16
+    Public Const CC_BT_SCHEMATIC_PAGE = 17
+    Public Const CC_BT_SCHEMATIC_SYMBOL = 18
+    Public Const CC_BT_GATE_PORT = 19
+    Public Const CC_BT_DRILL_HOLE = 20
+    Public Const CC_BT_REDLINING = 21
+    Public Const CC_BT_TEST_PROBE = 22
+    Public Const CC_BT_CENTROID = 23
+    Public Const CC_BT_DRC_MAKER = 24
+    Public Const CC_BT_GEOMETRY_LIBRARY = 25
+    Public Const CC_BT_TEST_PAD = 26
+    Public Const CC_BT_TEST_ACCESS_POINT = 26
+    Public Const CC_BT_JUNCTION_POINT = 27
+    Public Const CC_BT_GLUE_POINT = 28
+    Public Const CC_BT_REJECT_MARK = 29
+
+    Public Const CC_ST_UNDEFINED = 0
+    Public Const CC_ST_ROUND = 1
+    Public Const CC_ST_SQUARE = 2
+    Public Const CC_ST_RECTANGLE = 3
+    Public Const CC_ST_TARGET = 4
+    Public Const CC_ST_THERMAL = 5
+    Public Const CC_ST_COMPLEX = 6
+    Public Const CC_ST_DONUT = 7
+    Public Const CC_ST_OCTAGON = 8
+    Public Const CC_ST_OBLONG = 9
+    Public Const CC_ST_BLANK = 10
+
+    Public Const CC_LT_UNKNOWN_GRAPHIC = 0
+    Public Const CC_LT_SIGNAL_TOP = 1
+    Public Const CC_LT_SIGNAL_BOTTOM = 2
+    Public Const CC_LT_SIGNAL_INNER = 3
+    Public Const CC_LT_SIGNAL_ALL = 4
+    Public Const CC_LT_DIELECTRIC = 5
+    Public Const CC_LT_PAD_TOP = 6
+    Public Const CC_LT_PAD_BOTTOM = 7
+    Public Const CC_LT_PAD_INNER = 8
+    Public Const CC_LT_PAD_ALL = 9
+    Public Const CC_LT_PAD_THERMAL = 10
+    Public Const CC_LT_PASTE_TOP = 11
+    Public Const CC_LT_PASTE_BOTTOM = 12
+    Public Const CC_LT_SOLDERMASK_TOP = 13
+    Public Const CC_LT_SOLDERMASK_BOTTOM = 14
+    Public Const CC_LT_SILKSCREEN_TOP = 15
+    Public Const CC_LT_SILKSCREEN_BOTTOM = 16
+    Public Const CC_LT_POWER_NEGATIVE = 17
+    Public Const CC_LT_POWER_POSITIVE = 18
+    Public Const CC_LT_SPLIT_PLANE = 19
+    Public Const CC_LT_GENERIC_SIGNAL = 20
+    Public Const CC_LT_SOLDERMASK_ALL = 21
+    Public Const CC_LT_PASTEMASK_ALL = 22
+    Public Const CC_LT_REDLINE = 23
+    Public Const CC_LT_DRILL = 24
+    Public Const CC_LT_GENERIC_TOP = 25
+    Public Const CC_LT_GENERIC_BOTTOM = 26
+    Public Const CC_LT_GENERIC_ALL = 27
+    Public Const CC_LT_BOARD_OUTLINE = 28
+    Public Const CC_LT_PAD_OUTER = 29
+    Public Const CC_LT_SIGNAL_OUTER = 30
+    Public Const CC_LT_DRC_MARKER = 31
+    Public Const CC_LT_PLANE_CLEARANCE = 32
+    Public Const CC_LT_COMP_OUTLINE = 33
+    Public Const CC_LT_PANEL_OUTLINE = 34
+    Public Const CC_LT_COMP_DFT_TOP = 35
+    Public Const CC_LT_COMP_DFT_BOTTOM = 36
+    Public Const CC_LT_DRC_MARGINAL = 37
+    Public Const CC_LT_DRC_ACCEPTABLE = 38
+    Public Const CC_LT_FLUX_TOP = 39
+    Public Const CC_LT_FLUX_BOTTOM = 40
+    Public Const CC_LT_PKG_PIN_LEG_TOP = 41
+    Public Const CC_LT_PKG_PIN_LEG_BOT = 42
+    Public Const CC_LT_PKG_PIN_FOOT_TOP = 43
+    Public Const CC_LT_PKG_PIN_FOOT_BOT = 44
+    Public Const CC_LT_STENCIL_TOP = 45
+    Public Const CC_LT_STENCIL_BOTTOM = 46
+    Public Const CC_LT_CENTROID_TOP = 47
+    Public Const CC_LT_CENTROID_BOTTOM = 48
+    Public Const CC_LT_PKG_BODY_TOP = 49
+    Public Const CC_LT_PKG_BODY_BOT = 50
+    Public Const CC_LT_DFT_TOP = 51
+    Public Const CC_LT_DFT_BOTTOM = 52
+
+    Public Const MAX_LAYTYPE = 53
+
+    Public Const CC_CAD_UNKNOWN = 0
+    Public Const CC_CAD_AUTOCAD_DXF = 1
+    Public Const CC_CAD_HPGL = 2
+    Public Const CC_CAD_GERBER = 3
+    Public Const CC_CAD_APERTURE = 4
+    Public Const CC_CAD_UNICAM = 5
+    Public Const CC_CAD_CADSTAR_CDI = 6
+    Public Const CC_CAD_PADS_PCB = 7
+    Public Const CC_CAD_PDIF_PCB = 8
+    Public Const CC_CAD_PDIF_SCH = 9
+    Public Const CC_CAD_PROTEL_PCB = 10
+    Public Const CC_CAD_TANGO_PCB = 11
+    Public Const CC_CAD_MENTOR_BOARDSTATION = 12
+    Public Const CC_CAD_PROTEL_SCH = 13
+    Public Const CC_CAD_PADS_SCH = 14
+    Public Const CC_CAD_EXCELLON = 15
+    Public Const CC_CAD_IGES_V3 = 16
+    Public Const CC_CAD_IPC_350_356 = 17
+    Public Const CC_CAD_EDIF = 18
+    Public Const CC_CAD_VB_ASCII = 19
+    Public Const CC_CAD_CADENCE_IPF = 20
+    Public Const CC_CAD_GENCAD = 21
+    Public Const CC_CAD_BARCO = 22
+    Public Const CC_CAD_ORRCAD_PCB = 23
+    Public Const CC_CAD_CASE_PLOT = 24
+    Public Const CC_CAD_CADENCE_ALLEGRO = 25
+    Public Const CC_CAD_MENTOR_NEUTRAL = 26
+    Public Const CC_CAD_BOM = 27
+    Public Const CC_CAD_HP3070 = 28
+    Public Const CC_CAD_Redac_CADIF = 29
+    Public Const CC_CAD_ACCEL_EDA = 30
+    Public Const CC_CAD_VB_EIF = 31
+    Public Const CC_CAD_QUAD_PCB = 32
+    Public Const CC_CAD_HYPERLYNX = 33
+    Public Const CC_CAD_CCM = 34
+    Public Const CC_CAD_THEDA = 35
+    Public Const CC_CAD_HP_EGS = 36
+    Public Const CC_CAD_AUTOCAD_ADI = 37
+    Public Const CC_CAD_SCICARDS_CII = 38
+    Public Const CC_CAD_IDF_V2_0 = 39
+    Public Const CC_CAD_RDC_DB_FRAME = 40
+    Public Const CC_CAD_CR3000 = 41
+    Public Const CC_CAD_CCT_DESIGN = 42
+    Public Const CC_CAD_ODB_RTN = 43
+    Public Const CC_CAD_HP5DX = 44
+    Public Const CC_CAD_GENCAM = 45
+    Public Const CC_CAD_UNICAD_BNR = 46
+    Public Const CC_CAD_TAKAYA = 47
+    Public Const CC_CAD_ODBPlusPlus = 48
+    Public Const CC_CAD_DMIS = 49
+    Public Const CC_CAD_HUGHES_1 = 50
+    Public Const CC_CAD_VIEWDRAW = 51
+    Public Const CC_CAD_FABMASTER = 52
+    Public Const CC_CAD_TRI_MDA = 53
+    Public Const CC_CAD_BV3000 = 54
+    Public Const CC_CAD_KOGNSBERG = 55
+    Public Const CC_CAD_TERADYNE_AOI = 56
+    Public Const CC_CAD_DDE_SUPERMAX = 57
+    Public Const CC_CAD_XML_SVG = 58
+    Public Const CC_CAD_MXT = 59
+    Public Const CC_CAD_CR5000 = 60
+    Public Const CC_CAD_FABMASTER_NAIL = 61
+    Public Const ULTIBOARD = 62
+    Public Const CC_CAD_CALAY_PRISMA = 63
+    Public Const CC_CAD_UNIDAT = 64
+    Public Const CC_CAD_SOLRAZO = 66
+
+    Public Const CC_UOM_INCHES = 0
+    Public Const CC_UOM_MILS = 1
+    Public Const CC_UOM_MM = 2
+    Public Const CC_UOM_HP_Plotter = 3
+    Public Const CC_UOM_NANOMETER = 4
+
+    Public Const CC_GT_UNKNOWN = 0
+    Public Const CC_GT_PCB_DESIGN = 1
+    Public Const CC_GT_PAD_SHAPE = 2
+    Public Const CC_GT_NOT_USED = 3
+    Public Const CC_GT_PAD_STACK = 4
+    Public Const CC_GT_PCB_COMP = 5
+    Public Const CC_GT_MECH_COMP = 6
+    Public Const CC_GT_GEN_COMP = 7
+    Public Const CC_GT_PCB_PANEL = 8
+    Public Const CC_GT_DRAWING = 9
+    Public Const CC_GT_FIDUCIAL = 10
+    Public Const CC_GT_TOOLING = 11
+    Public Const CC_GT_TESTING = 12
+    Public Const CC_GT_DIMENSION = 13
+    Public Const CC_GT_LIBRARY = 14
+    Public Const CC_GT_LOCAL_INSERT = 15
+    Public Const CC_GT_TOOL_GRAPHIC = 16
+    Public Const CC_GT_SCHEMATIC_PAGE = 17
+    Public Const CC_GT_SCHEMATIC_SYMBOL = 18
+    Public Const CC_GT_GATE_PORT = 19
+    Public Const CC_GT_DRILL_HOLE = 20
+    Public Const CC_GT_REDLINING = 21
+    Public Const CC_GT_TEST_PROBE = 22
+    Public Const CC_GT_CENTROID = 24
+    Public Const CC_GT_DRC_MARKER = 25
+    Public Const CC_GT_GEOMETRY_LIBRARY = 26
+    Public Const CC_GT_TEST_PAD = 27
+    Public Const CC_GT_TEST_ACCESS_POINT = 28
+    Public Const CC_GT_JUNCTION_POINT = 29
+    Public Const CC_GT_GLUE_POINT = 30
+    Public Const CC_GT_REJECT_MARK = 31
+
+    '------------------------------------------------------------------------------
+    '------------------------------------------------------------------------------
+    Public Const CC_ID_ADD_ARC_CENTERRADIUSSTARTDELTA = 32835
+    Public Const CC_ID_ADD_ARC_COUNTER_CENTERRADIUSSTARTDELTA = 32856
+    Public Const CC_ID_ADD_ARC_STARTENDCENTER = 32837
+    Public Const CC_ID_ADD_ARC_STARTENDRADIUS = 32836
+    Public Const CC_ID_ADD_BLOB = 33425
+    Public Const CC_ID_ADD_CIRCLE = 32832
+    Public Const CC_ID_ADD_DRCMARKER = 33331
+    Public Const CC_ID_ADD_FILE = 32825
+    Public Const CC_ID_ADD_GEOMETRY = 32853
+    Public Const CC_ID_ADD_LAYER = 32826
+    Public Const CC_ID_ADD_LINE_POLYLINE = 32834
+    Public Const CC_ID_ADD_LINE_SEGMENT = 32833
+    Public Const CC_ID_ADD_LINE = 32831
+    Public Const CC_ID_ADD_POINT = 33297
+    Public Const CC_ID_ADD_TA_DEFAULTS = 33474
+    Public Const CC_ID_ADD_TA_PLACE_AUTO = 33477
+    Public Const CC_ID_ADD_TA_PLACE_BOTH = 33479
+    Public Const CC_ID_ADD_TA_PLACE_BOTTOM = 33478
+    Public Const CC_ID_ADD_TA_PLACE_TOP = 33476
+    Public Const CC_ID_ADD_TA_PLACEAUTO = 33475
+    Public Const CC_ID_ADD_TEXT = 32852
+    Public Const CC_ID_ADD_VERTEX = 32908
+    Public Const CC_ID_ADMIN_PASSWORD = 32919
+    Public Const CC_ID_ARRANGE_TOOLBARS = 33370
+    Public Const CC_ID_ASSIGN_ATTRIB = 33183
+    Public Const CC_ID_ATT_AUTOMATED = 33264
+    Public Const CC_ID_ATTRIB_LISTS = 32934
+    Public Const CC_ID_ATTRIBUTE_ASSIGNMENT = 33263
+    Public Const CC_ID_AUTO_BOARD_ORIGIN_BL = 33325
+    Public Const CC_ID_AUTO_BOARD_ORIGIN_BR = 33326
+    Public Const CC_ID_AUTO_BOARD_ORIGIN_TL = 33327
+    Public Const CC_ID_AUTO_BOARD_ORIGIN_TR = 33328
+    Public Const CC_ID_AUTO_BOARD_ORIGIN = 33207
+    Public Const CC_ID_AUTOJOIN_PAN_HEAD = 33436
+    Public Const CC_ID_AUTOJOIN_PAN_TAIL = 33437
+    Public Const CC_ID_AUTOMATED_ATTRIB_ASSIGNMENT = 33265
+    Public Const CC_ID_BASIC = 33214
+    Public Const CC_ID_BG_BMP_COORDS = 33317
+    Public Const CC_ID_BG_BMP_FILE = 33318
+    Public Const CC_ID_BG_BMP_SHOW = 33320
+    Public Const CC_ID_BOM_CLEAR_COLOR = 33496
+    Public Const CC_ID_BOM_COLOR_COMP = 33495
+    Public Const CC_ID_BOM_SET_COMPONENTS_UNLOADED = 33498
+    Public Const CC_ID_BOM_SET_LOADED = 33497
+    Public Const CC_ID_BOTTOMVIEW = 33244
+    Public Const CC_ID_BUILD_HIERARCHY = 32936
+    Public Const CC_ID_CAMCAD_COM = 33446
+    Public Const CC_ID_CHANGE_LAYER = 33275
+    Public Const CC_ID_CHECK_VALUE_ATTRIBS = 33533
+    Public Const CC_ID_CLEAN_GERBER = 33551
+    Public Const CC_ID_CLEAN_POLY = 33099
+    Public Const CC_ID_CLEAR_SELECTED = 32877
+    Public Const CC_ID_CLIPBOARD = 32879
+    Public Const CC_ID_CMD_DEBUGADDWATCH = 32824
+    Public Const CC_ID_CMD_DEBUGBREAK = 32821
+    Public Const CC_ID_CMD_DEBUGBROWSE = 32825
+    Public Const CC_ID_CMD_DEBUGCLEARALLBREAKS = 32822
+    Public Const CC_ID_CMD_DEBUGQUICKWATCH = 32823
+    Public Const CC_ID_CMD_DEBUGSETNEXT = 32826
+    Public Const CC_ID_CMD_DEBUGSHOWNEXT = 32827
+    Public Const CC_ID_CMD_DEBUGSTEPINTO = 32817
+    Public Const CC_ID_CMD_DEBUGSTEPOUT = 32819
+    Public Const CC_ID_CMD_DEBUGSTEPOVER = 32818
+    Public Const CC_ID_CMD_DEBUGSTEPTO = 32820
+    Public Const CC_ID_CMD_EDITAGAIN = 32792
+    Public Const CC_ID_CMD_EDITCOPY = 32783
+    Public Const CC_ID_CMD_EDITCUT = 32782
+    Public Const CC_ID_CMD_EDITDELETE = 32785
+    Public Const CC_ID_CMD_EDITFIND = 32790
+    Public Const CC_ID_CMD_EDITINDENT = 32787
+    Public Const CC_ID_CMD_EDITOUTDENT = 32788
+    Public Const CC_ID_CMD_EDITPASTE = 32784
+    Public Const CC_ID_CMD_EDITPROPERTIES = 32795
+    Public Const CC_ID_CMD_EDITREDO = 32781
+    Public Const CC_ID_CMD_EDITREFERENCES = 32794
+    Public Const CC_ID_CMD_EDITREPLACE = 32791
+    Public Const CC_ID_CMD_EDITSELECTALL = 32786
+    Public Const CC_ID_CMD_EDITTABASSPACES = 32789
+    Public Const CC_ID_CMD_EDITUNDO = 32780
+    Public Const CC_ID_CMD_EDITUSERDIALOG = 32793
+    Public Const CC_ID_CMD_EXIT = 33285
+    Public Const CC_ID_CMD_FILECLOSE = 32774
+    Public Const CC_ID_CMD_FILENEW = 32769
+    Public Const CC_ID_CMD_FILENEWCLASSMODULE = 32772
+    Public Const CC_ID_CMD_FILENEWCODEMODULE = 32770
+    Public Const CC_ID_CMD_FILENEWOBJECTMODULE = 32771
+    Public Const CC_ID_CMD_FILEOPEN = 32773
+    Public Const CC_ID_CMD_FILEPRINT = 32778
+    Public Const CC_ID_CMD_FILEPRINTSETUP = 32779
+    Public Const CC_ID_CMD_FILESAVE = 32775
+    Public Const CC_ID_CMD_FILESAVEALL = 32777
+    Public Const CC_ID_CMD_FILESAVEAS = 32776
+    Public Const CC_ID_CMD_HELPABOUT = 32843
+    Public Const CC_ID_CMD_HELPAPP = 32840
+    Public Const CC_ID_CMD_HELPLANGUAGE = 32841
+    Public Const CC_ID_CMD_HELPTOPIC = 32842
+    Public Const CC_ID_CMD_MACROEND = 32816
+    Public Const CC_ID_CMD_MACROPAUSE = 32815
+    Public Const CC_ID_CMD_MACRORUN = 32814
+    Public Const CC_ID_CMD_SHEETCLOSEALL = 32829
+    Public Const CC_ID_CMD_SHEETOPENUSES = 32828
+    Public Const CC_ID_CMD_VIEWALWAYSSPLIT = 32804
+    Public Const CC_ID_CMD_VIEWEDITBUTTONS = 32803
+    Public Const CC_ID_CMD_VIEWFONT = 32805
+    Public Const CC_ID_CMD_VIEWIMMEDIATE = 32797
+    Public Const CC_ID_CMD_VIEWLOADED = 32800
+    Public Const CC_ID_CMD_VIEWMACRO = 32796
+    Public Const CC_ID_CMD_VIEWSTACK = 32799
+    Public Const CC_ID_CMD_VIEWSTATUSBAR = 32802
+    Public Const CC_ID_CMD_VIEWTABWIDTH1 = 32806
+    Public Const CC_ID_CMD_VIEWTABWIDTH2 = 32807
+    Public Const CC_ID_CMD_VIEWTABWIDTH3 = 32808
+    Public Const CC_ID_CMD_VIEWTABWIDTH4 = 32809
+    Public Const CC_ID_CMD_VIEWTABWIDTH5 = 32810
+    Public Const CC_ID_CMD_VIEWTABWIDTH6 = 32811
+    Public Const CC_ID_CMD_VIEWTABWIDTH7 = 32812
+    Public Const CC_ID_CMD_VIEWTABWIDTH8 = 32813
+    Public Const CC_ID_CMD_VIEWTOOLBAR = 32801
+    Public Const CC_ID_CMD_VIEWWATCH = 32798
+    Public Const CC_ID_COLOR_BY_ATTRIBUTE = 33548
+    Public Const CC_ID_COLORSETS_BOTTOM = 33248
+    Public Const CC_ID_COLORSETS_BOTTOMVIEW = 33236
+    Public Const CC_ID_COLORSETS_CUSTOM = 33445
+    Public Const CC_ID_COLORSETS_CUSTOM1 = 33247
+    Public Const CC_ID_COLORSETS_CUSTOM2 = 33245
+    Public Const CC_ID_COLORSETS_CUSTOM3 = 33246
+    Public Const CC_ID_COLORSETS_CUSTOM4 = 33257
+    Public Const CC_ID_COLORSETS_CUSTOM5 = 33258
+    Public Const CC_ID_COLORSETS_CUSTOMVIEW1 = 33237
+    Public Const CC_ID_COLORSETS_CUTOMVIEW = 33239
+    Public Const CC_ID_COLORSETS_CUTOMVIEW2 = 33238
+    Public Const CC_ID_COLORSETS_NORMAL = 33250
+    Public Const CC_ID_COLORSETS_NORMALVIEW = 33234
+    Public Const CC_ID_COLORSETS_TOP = 33249
+    Public Const CC_ID_COLORSETS_TOPVIEW = 33235
+    Public Const CC_ID_COMP_PIN_ATTRIBS = 33208
+    Public Const CC_ID_COMP_PIN_EDITOR = 33151
+    Public Const CC_ID_COMP_VALUE_ATTRIBS = 33532
+    Public Const CC_ID_CONVERT_FLASHES_TO_POLYS = 33552
+    Public Const CC_ID_CONVERT_PADSTACKS_TO_PINS_VIAS = 33515
+    Public Const CC_ID_CONVERT_POLYS_TO_FLASHES = 33543
+    Public Const CC_ID_CONVERT_SELECTED_TO_FLASH = 33540
+    Public Const CC_ID_COPPER_POUR = 32924
+    Public Const CC_ID_COPY_SELECTED = 32874
+    Public Const CC_ID_DEBUG_EASY_OUTLINE = 33153
+    Public Const CC_ID_DEBUG = 33415
+    Public Const CC_ID_DELETE_DOC_GRAPHIC = 33107
+    Public Const CC_ID_DELETE_SEGMENT = 32910
+    Public Const CC_ID_DELETE_TRACES = 33096
+    Public Const CC_ID_DELETE_VERTEX = 32909
+    Public Const CC_ID_DERIVE_NETLIST = 33057
+    Public Const CC_ID_DFM_LOAD_ATTRIBS = 33534
+    Public Const CC_ID_DFM_REPORTING = 33337
+    Public Const CC_ID_DFM_RUNNER = 33517
+    Public Const CC_ID_DFM1 = 33334
+    Public Const CC_ID_DFM2 = 33335
+    Public Const CC_ID_DFM3 = 33336
+    Public Const CC_ID_DFM4 = 33337
+    Public Const CC_ID_DFM5 = 33338
+
+    Public Const CC_ID_DFT_TESTPROBE_REFPLACEMENT = 33462
+    Public Const CC_ID_DFTANALYSIS_ACCESSANALYSIS = 33597
+    Public Const CC_ID_DFT_TESTPROBE_SEQUENCE = 33460
+    Public Const CC_ID_DFTANALYSIS_FIXTUREREUSE = 33685
+    Public Const CC_ID_DFTANALYSIS_PROBEPLACEMENT = 33598
+    Public Const CC_ID_DFTANALYSIS_PROBESTYLESMATRIX = 33678
+    Public Const CC_ID_DFTANALYSIS_PROBETOPROBEVIOLATIONCHECK = 33657
+
+    Public Const CC_ID_DftExportDrills = 33583
+    Public Const CC_ID_DftExportNailAssignments = 33580
+    Public Const CC_ID_DftExportWiringList = 33584
+    Public Const CC_ID_DftFixtureInserts = 33582
+    Public Const CC_ID_DftImportTesterProgram = 33581
+    Public Const CC_ID_DftOptions = 33585
+    Public Const CC_ID_DftTestPlan = 33579
+    Public Const CC_ID_DftValidatePcb = 33578
+
+    Public Const CC_ID_DONE_EDITING = 33092
+    Public Const CC_ID_DRC_LIST = 33329
+    Public Const CC_ID_DUMP_UNDO = 32898
+    Public Const CC_ID_EDIT_A_BLOCK = 33091
+    Public Const CC_ID_EDIT_BULGE = 32937
+    Public Const CC_ID_EDIT_COPYSELECTED = 32873
+    Public Const CC_ID_EDIT_DELETESELECTED = 32863
+    Public Const CC_ID_EDIT_EDIT_ENTITY = 33034
+    Public Const CC_ID_EDIT_EDITENTITY = 32822
+    Public Const CC_ID_EDIT_ENTITY = 33027
+    Public Const CC_ID_EDIT_FINDNEXT = 32819
+    Public Const CC_ID_EDIT_MARKENTITY = 32820
+    Public Const CC_ID_EDIT_MARKRECT = 32899
+    Public Const CC_ID_EDIT_MOVE_ENTITY = 33042
+    Public Const CC_ID_EDIT_POLYS_DOESPOLYSELFINTERSECT = 33469
+    Public Const CC_ID_EDIT_REFERENCES = 33283
+    Public Const CC_ID_EDIT_REVERSEMARKED = 32900
+    Public Const CC_ID_EDIT_ROTATESELECTED = 33304
+    Public Const CC_ID_EDIT_SELECTED_BLOCK = 33090
+    Public Const CC_ID_EDIT_UNMARKENTITY = 32821
+    Public Const CC_ID_EMPTY = 33333
+    Public Const CC_ID_EXECUTE_LAST_COMMAND = 33139
+    Public Const CC_ID_EXPLODE_ALL = 33116
+    Public Const CC_ID_EXPLODE_BLOCKS = 32920
+    Public Const CC_ID_EXPLODE_POLYLINES = 32922
+    Public Const CC_ID_FILE_EXPORT = 32774
+    Public Const CC_ID_FILE_IMPORT = 32771
+    Public Const CC_ID_FILE_NEW = 57600
+    Public Const CC_ID_FILE_SAVEDATAFILE = 32772
+    Public Const CC_ID_FILL_CROSS = 33111
+    Public Const CC_ID_FILL_DIAGONAL_CROSS = 33114
+    Public Const CC_ID_FILL_DIAGONAL1 = 33112
+    Public Const CC_ID_FILL_DIAGONAL2 = 33113
+    Public Const CC_ID_FILL_HORIZONTAL = 33109
+    Public Const CC_ID_FILL_SOLID = 33115
+    Public Const CC_ID_FILL_VERTICAL = 33110
+    Public Const CC_ID_FILTER_CENTER = 33299
+    Public Const CC_ID_FILTER_ENDPOINT = 33294
+    Public Const CC_ID_FILTER_ENTITY = 33295
+    Public Const CC_ID_FILTER_INSERTS = 33293
+    Public Const CC_ID_FILTER_LINES = 33292
+    Public Const CC_ID_FILTER_POINTS = 33302
+    Public Const CC_ID_FILTER = 33287
+    Public Const CC_ID_FILTERTYPES_ALL = 33404
+    Public Const CC_ID_FILTERTYPES_PINS = 33405
+    Public Const CC_ID_FIT_PAGE_TO_IMAGE = 33309
+    Public Const CC_ID_GENERATE_BLOCK = 33021
+    Public Const CC_ID_GENERATE_BOM_GRAPHIC = 33422
+    Public Const CC_ID_GENERATE_COMP_CENTROID = 33202
+    Public Const CC_ID_GENERATE_GLUEPOINT = 33520
+
+    Public Const CC_ID_GENERATE_PADSTACK = 33418
+
+    Public Const CC_ID_GENERATE_PINLOC = 33152
+    Public Const CC_ID_GENERATE_PINNUM = 33553
+    Public Const CC_ID_GENERATE_SMD_COMP = 33201
+    Public Const CC_ID_GENERATE_SOLDERMASK_ATTRIBUTE = 33330
+    Public Const CC_ID_GERBER_AUTO_EXCHANGE_COMPONENTS = 33055
+    Public Const CC_ID_GERBER_AUTO_EXCHANGE_VIAS = 33053
+    Public Const CC_ID_GERBER_CREATE_PADSTACKS = 33051
+    Public Const CC_ID_GERBER_DEFINE_COMPONENTS = 33052
+    Public Const CC_ID_GERBER_INTERACTIVE_EXCHANGE_COMPONENTS = 33056
+    Public Const CC_ID_GERBER_INTERACTIVE_EXCHANGE_VIAS = 33054
+    Public Const CC_ID_GERBER_NETLIST_COMPARE = 33507
+    Public Const CC_ID_HELP_PRODUCT = 33105
+    Public Const CC_ID_HIDE_REMOVE_ALL = 33427
+    Public Const CC_ID_HIDE_TOP_LEVEL = 33538
+    Public Const CC_ID_HIGHLIGHT_COMPPIN = 33011
+    Public Const CC_ID_HIGHLIGHT_NET = 33010
+    Public Const CC_ID_HIGLIGHT_SELECTED_NET = 33016
+    Public Const CC_ID_IMPORT_GEOMETRIES = 33410
+    Public Const CC_ID_IT_ALL = 33075
+    Public Const CC_ID_IT_APERTURE = 33573
+    Public Const CC_ID_IT_CENTROID = 33272
+    Public Const CC_ID_IT_CLEARPAD = 33522
+    Public Const CC_ID_IT_DEVICE = 33576
+    Public Const CC_ID_IT_DRCMARKER = 33525
+    Public Const CC_ID_IT_DRILLHOLE = 33269
+    Public Const CC_ID_IT_DRILLSYMBOL = 33521
+    Public Const CC_ID_IT_FIDUCIAL = 33071
+    Public Const CC_ID_IT_FREEPAD = 33074
+    Public Const CC_ID_IT_GATE = 33267
+    Public Const CC_ID_IT_GENERICCOMP = 33069
+    Public Const CC_ID_IT_GLUEPOINT = 33528
+    Public Const CC_ID_IT_GROUND = 33570
+    Public Const CC_ID_IT_HIERARCHICALSYMBOL = 33566
+    Public Const CC_ID_IT_LANDPATTERN = 33574
+    Public Const CC_ID_IT_MECANICALPIN = 33270
+    Public Const CC_ID_IT_MECHANICALPIN = 33274
+    Public Const CC_ID_IT_MECHCOMP = 33068
+    Public Const CC_ID_IT_NONE = 33076
+    Public Const CC_ID_IT_OBSTACLE = 33524
+    Public Const CC_ID_IT_PACKAGE_PIN = 33549
+    Public Const CC_ID_IT_PACKAGE = 33546
+
+    Public Const CC_ID_IT_PAD = 33575
+    Public Const CC_ID_IT_PANELINSERT = 33271
+    Public Const CC_ID_IT_PCB = 33070
+    Public Const CC_ID_IT_PCBCOMP = 33067
+    Public Const CC_ID_IT_PIN = 33066
+    Public Const CC_ID_IT_PORTINSTANCE = 33268
+    Public Const CC_ID_IT_REJECT_MARKER = 33547
+
+    Public Const CC_ID_IT_RELIEFPAD = 33523
+    Public Const CC_ID_IT_RIPPER = 33569
+    Public Const CC_ID_IT_SCHEM_JUNCTION = 33527
+    Public Const CC_ID_IT_SHEETCONNECTOR = 33572
+    Public Const CC_ID_IT_TERMINATOR = 33571
+    Public Const CC_ID_IT_TEST_ACCESS = 33420
+    Public Const CC_ID_IT_TESTPAD = 33526
+    Public Const CC_ID_IT_TESTPOINT = 33266
+    Public Const CC_ID_IT_TESTPROBE = 33083
+    Public Const CC_ID_IT_TIEDOT = 33568
+    Public Const CC_ID_IT_TOOLING = 33072
+    Public Const CC_ID_IT_UNKNOWN = 33064
+    Public Const CC_ID_IT_VIA = 33065
+    Public Const CC_ID_IT_XOUT = 33557
+    Public Const CC_ID_JOIN_AUTOJOIN = 33261
+    Public Const CC_ID_JOIN_CHAMFER = 33174
+    Public Const CC_ID_JOIN_EXTEND = 33172
+    Public Const CC_ID_JOIN_FILLET = 33173
+    Public Const CC_ID_JOIN_SNAP = 33171
+    Public Const CC_ID_KEYWORD_MAP_EDITOR = 1011
+    Public Const CC_ID_LAYER_MANIPULATION = 33307
+    Public Const CC_ID_LAYER_OFFSET_AUTO = 33550
+    Public Const CC_ID_LAYER_OFFSET = 33519
+    Public Const CC_ID_LAYER_STACK = 33210
+    Public Const CC_ID_LAYER_STACKUP = 33537
+    Public Const CC_ID_LAYERGROUPS_CREATE = 33211
+    Public Const CC_ID_LAYERGROUPS_EDIT = 33212
+    Public Const CC_ID_LAYERTYPES = 33233
+    Public Const CC_ID_LINK_COMPS = 33562
+    Public Const CC_ID_LINK_CONFIG = 33564
+    Public Const CC_ID_LINK_NETS = 33563
+    Public Const CC_ID_LINK_POLYS = 33087
+    Public Const CC_ID_LIST_NAMED_VIEWS = 33452
+    Public Const CC_ID_LOAD_DATAFILE = 32773
+    Public Const CC_ID_LOAD_FONT = 32929
+    Public Const CC_ID_LOAD_MENU_TEXT = 32926
+    Public Const CC_ID_LOAD_TOOLBAR_FILE = 33368
+    Public Const CC_ID_LOADPROJECTFILE = 33281
+    Public Const CC_ID_LOCAL_LIBRARY = 33419
+    Public Const CC_ID_MACROS = 33282
+    Public Const CC_ID_MAN_GRID = 33545
+    Public Const CC_ID_MAN_REFDES = 33316
+    Public Const CC_ID_MARK_CROSSCHECK = 32904
+    Public Const CC_ID_MARK_UNUSED_LAYERS = 33097
+    Public Const CC_ID_MERGE_FILES = 33154
+    Public Const CC_ID_MERGE_POLY = 33023
+    Public Const CC_ID_MOVE_ATTRIB = 33466
+    Public Const CC_ID_MOVE_FILE = 33424
+    Public Const CC_ID_MOVE_FILES = 33423
+    Public Const CC_ID_MOVE_SEGMENT = 32907
+    Public Const CC_ID_MOVE_VERTEX = 32906
+    Public Const CC_ID_NAMED_VIEWS = 33314
+    Public Const CC_ID_NAMED_ZOOM = 33313
+    Public Const CC_ID_NETLIST_EXPLODE_NCPINS = 33513
+    Public Const CC_ID_NETLIST_LOAD = 33453
+    Public Const CC_ID_NETLIST_MERGE_NCPINS = 33514
+    Public Const CC_ID_NETLIST_REMOVE = 33457
+    Public Const CC_ID_NETLIST_REPAIR = 33456
+    Public Const CC_ID_NETLIST_SAVE = 33454
+    Public Const CC_ID_NEXT_TEXT = 32903
+    Public Const CC_ID_OGP_FIELD_OF_VIEW = 33121
+    Public Const CC_ID_OGP_INTERACTIVE_CENTROID = 33554
+    Public Const CC_ID_OGP_INTERACTIVE_EDGE = 33141
+    Public Const CC_ID_OGP_INTERACTIVE_LIGHTS = 33143
+    Public Const CC_ID_OGP_INTERACTIVE_TOL = 33144
+    Public Const CC_ID_OGP_INTERACTIVE = 33120
+    Public Const CC_ID_OGP_LOAD_DEFAULTS = 33117
+    Public Const CC_ID_OGP_REVERSE_DIRECTION = 33204
+    Public Const CC_ID_OGP_SET_POINT_TYPE = 33138
+    Public Const CC_ID_OGP_SHOW_DIRECTION = 33203
+    Public Const CC_ID_OPTIMIZE_PADSTACK = 33512
+    Public Const CC_ID_ORIGINAL_COLORS = 33277
+    Public Const CC_ID_OUTLINE_SELECTED = 33458
+    Public Const CC_ID_PAN_COORDINATE = 33100
+    Public Const CC_ID_PAN_INSERT = 33539
+    Public Const CC_ID_PAN_REFERENCE = 33101
+    Public Const CC_ID_PAN_TO_TEXT = 32876
+    Public Const CC_ID_PAN = 32875
+    Public Const CC_ID_PANEL = 33197
+    Public Const CC_ID_PICK_COORD = 33471
+    Public Const CC_ID_POLY_FAST_OUTLINE = 33136
+    Public Const CC_ID_POLY_FIX_FREE_VOIDS = 33493
+    Public Const CC_ID_POLY_OUTLINE = 33135
+    Public Const CC_ID_POLY_REMOVEHATCH = 33506
+    Public Const CC_ID_POLY_SHRINK = 33134
+    Public Const CC_ID_POLY_SIMPLE_OUTLINE = 33137
+    Public Const CC_ID_POLY_VECTOR_FILL = 33133
+    Public Const CC_ID_POLYLINE_CLOSE_FILL = 32870
+    Public Const CC_ID_POLYLINE_CLOSE = 32867
+    Public Const CC_ID_POLYLINE_END_HERE = 32869
+    Public Const CC_ID_POLYLINE_END = 32866
+    Public Const CC_ID_POPUP_CANCEL = 32868
+    Public Const CC_ID_PURGE_MARKED_LAYERS = 33098
+    Public Const CC_ID_PURGE_UNUSED_BLOCKS = 33310
+    Public Const CC_ID_PURGE_UNUSED_LAYERS = 33429
+    Public Const CC_ID_QUERY_CLEAR_SELECTED = 33039
+    Public Const CC_ID_QUERY_FINDNEXT = 33031
+    Public Const CC_ID_QUERY_MARK_CROSSCHECK = 33038
+    Public Const CC_ID_QUERY_MARKENTITY = 33036
+    Public Const CC_ID_QUERY_MARKRECT = 33037
+    Public Const CC_ID_QUERY_MEASURE = 32917
+    Public Const CC_ID_QUERY_QUERY_ENTITY = 33035
+    Public Const CC_ID_QUERY_REVERSEMARKED = 33040
+    Public Const CC_ID_QUERY_STEP_INTO = 33032
+    Public Const CC_ID_QUERY_STEP_OUT_OF = 33033
+    Public Const CC_ID_QUERY = 32823
+    Public Const CC_ID_REDLINE_LARGE = 33187
+    Public Const CC_ID_REDLINE_MEDIUM = 33185
+    Public Const CC_ID_REDLINE_SMALL = 33184
+    Public Const CC_ID_REDO = 32865
+    Public Const CC_ID_REFRESH_INHERITANCE = 33024
+    Public Const CC_ID_REGEN = 33278
+    Public Const CC_ID_REMOVE_NETNAMES = 33448
+    Public Const CC_ID_REPAIR_NETLIST = 33455
+    Public Const CC_ID_REPLACE_GEOMETRIES = 33412
+    Public Const CC_ID_REPLACE_GEOMETRY = 33413
+    Public Const CC_ID_REPORTS_APERTURE = 33224
+    Public Const CC_ID_REPORTS_SPREADSHEET = 33213
+    Public Const CC_ID_REPORTS_TOOLLIST = 33225
+    Public Const CC_ID_RESEQUENCE = 33190
+    Public Const CC_ID_RESOLVE_BREAKOUT_PAD = 33438
+    Public Const CC_ID_RESTRUCTURE_FILES = 33026
+    Public Const CC_ID_RL_ARC = 33160
+    Public Const CC_ID_RL_BOX = 33158
+    Public Const CC_ID_RL_CIRCLE = 33159
+    Public Const CC_ID_RL_CLOUD = 33161
+    Public Const CC_ID_RL_CROSS_OUT = 33165
+    Public Const CC_ID_RL_LEADED = 33155
+    Public Const CC_ID_RL_LEADER = 33164
+    Public Const CC_ID_RL_LINE = 33157
+    Public Const CC_ID_RL_NOTE = 33156
+    Public Const CC_ID_RL_SKETCH = 33162
+    Public Const CC_ID_RL_STICKY = 33163
+    Public Const CC_ID_ROTATE_FILES = 33311
+    Public Const CC_ID_ROTATE_SELECTED = 33305
+    Public Const CC_ID_RSI_COM = 33447
+    Public Const CC_ID_RUN_MACRO = 33286
+    Public Const CC_ID_SAVE_DATAFILE_AS = 33473
+    Public Const CC_ID_SAVE_DATAFILE = 33472
+    Public Const CC_ID_SAVE_MENU_TEXT = 32925
+    Public Const CC_ID_SAVE_TOOLBAR_FILE = 33369
+    Public Const CC_ID_SAVE_VIEW = 33315
+    Public Const CC_ID_SAVEPROJECTFILE = 33280
+    Public Const CC_ID_SCHEMATIC_LINK = 33561
+    Public Const CC_ID_SCHEMATIC_NAV = 33565
+    Public Const CC_ID_SELECT_NETS = 33025
+    Public Const CC_ID_SELF_INTERSECT = 33470
+    Public Const CC_ID_SEQ_ASSIGN_HEAD = 33193
+    Public Const CC_ID_SEQ_BEHIND_HEAD = 33194
+    Public Const CC_ID_SEQ_HEAD = 33191
+    Public Const CC_ID_SEQ_SHOW_ARROWS = 33195
+    Public Const CC_ID_SEQ_SHOW_NUMBERS = 33196
+    Public Const CC_ID_SEQ_TAIL = 33192
+    Public Const CC_ID_SET_ORIGINAL_COLORS = 33535
+    Public Const CC_ID_SET_PROJECT_PATH = 33340
+    Public Const CC_ID_SETTINGS_CHANGEADMINPASSWORD = 32918
+    Public Const CC_ID_SETTINGS_CHANGEORIGINPOSITION = 32824
+    Public Const CC_ID_SETTINGS_LOADFONTFILE = 32928
+    Public Const CC_ID_SETTINGS_LOADGLOBALSETTINGS = 32817
+    Public Const CC_ID_SETTINGS_LOADLOCALSETTINGS = 32816
+    Public Const CC_ID_SETTINGS_SAVESETTINGS = 32818
+    Public Const CC_ID_SHOW_ALL = 33004
+    Public Const CC_ID_SHOW_ALLKEEPIN = 32996
+    Public Const CC_ID_SHOW_ALLKEEPOUT = 33001
+    Public Const CC_ID_SHOW_ANALYSIS = 32985
+    Public Const CC_ID_SHOW_ANTI_ETCH = 32986
+    Public Const CC_ID_SHOW_AP_FILLS = 33199
+    Public Const CC_ID_SHOW_ATTRIBUTES = 33008
+    Public Const CC_ID_SHOW_BOARD_GEOM = 32987
+    Public Const CC_ID_SHOW_BOARDCUTOUT = 33231
+    Public Const CC_ID_SHOW_BOARDOUTLINE = 32997
+    Public Const CC_ID_SHOW_COMPONENTBOUNDARY = 33502
+    Public Const CC_ID_SHOW_COMPOUTLINE = 32998
+    Public Const CC_ID_SHOW_CROSSHAIRS = 32887
+    Public Const CC_ID_SHOW_DRAWING = 32988
+    Public Const CC_ID_SHOW_DRC = 32989
+    Public Const CC_ID_SHOW_ETCH = 32990
+    Public Const CC_ID_SHOW_FILLS = 32952
+    Public Const CC_ID_SHOW_GRID = 32886
+    Public Const CC_ID_SHOW_MANUFACTURING = 32991
+    Public Const CC_ID_SHOW_MILLING = 33022
+    Public Const CC_ID_SHOW_NONE = 33006
+    Public Const CC_ID_SHOW_NORMAL = 33003
+    Public Const CC_ID_SHOW_ORIGIN = 32888
+    Public Const CC_ID_SHOW_PACKAGEOUTLINE = 33505
+    Public Const CC_ID_SHOW_PANELCUTOUT = 33230
+    Public Const CC_ID_SHOW_PANELOUTLINE = 32999
+    Public Const CC_ID_SHOW_PINNETS_BOTTOM = 33433
+    Public Const CC_ID_SHOW_PINNETS_TOP = 33432
+    Public Const CC_ID_SHOW_PINNETS = 33150
+    Public Const CC_ID_SHOW_PINNR_BOTTOM = 33431
+    Public Const CC_ID_SHOW_PINNR_TOP = 33430
+    Public Const CC_ID_SHOW_PINNR = 33147
+    Public Const CC_ID_SHOW_PLACEKEEPIN = 32993
+    Public Const CC_ID_SHOW_PLACEKEEPOUT = 33000
+    Public Const CC_ID_SHOW_PLACEMENTREGION = 33503
+    Public Const CC_ID_SHOW_ROUTKEEPIN = 32968
+    Public Const CC_ID_SHOW_ROUTKEEPOUT = 32992
+    Public Const CC_ID_SHOW_TESTPOINTKEEPIN = 33501
+    Public Const CC_ID_SHOW_TESTPOINTKEEPOUT = 33500
+    Public Const CC_ID_SHOW_TRACEFANOUT = 33085
+    Public Const CC_ID_SHOW_UNROUTE = 33084
+    Public Const CC_ID_SHOW_VIAKEEPIN = 32994
+    Public Const CC_ID_SHOW_VIAKEEPOUT = 32995
+    Public Const CC_ID_SM_PREP = 33531
+    Public Const CC_ID_SM_PROCESS_NEGATIVE = 33544
+    Public Const CC_ID_SM_PROCESS = 33530
+    Public Const CC_ID_SNAP_TO_GRID = 32889
+
+    Public Const CC_ID_SOLDERMASK_ANALYZER = 33516
+
+    Public Const CC_ID_SOLDERMASK_ATTRIB_TO_GRAPHIC = 33371
+    Public Const CC_ID_SOLDERMASK_GERBER = 33408
+    Public Const CC_ID_SOLDERMASK_GRAPHIC_TO_ATTRIB = 33372
+
+
+    Public Const CC_ID_STEP_INTO = 33029
+    Public Const CC_ID_STEP_OUT_OF = 33030
+    Public Const CC_ID_SWAP_GEOMETRIES = 33411
+    Public Const CC_ID_SYSTEM_SETTINGS = 32806
+    Public Const CC_ID_TA_INHERIT_FROM_FEATURE = 33510
+    Public Const CC_ID_TA_PLACE_OFFSET_BOTH = 33488
+    Public Const CC_ID_TA_PLACE_OFFSET_BOTTOM = 33487
+    Public Const CC_ID_TA_PLACE_OFFSET_TOP = 33486
+    Public Const CC_ID_TA_PLACE_OFFSETS = 33509
+    Public Const CC_ID_TA_PLACETESTOFFSETS = 33483
+    Public Const CC_ID_TA_SHOW_TEST_OFFSETS_BOTTOM = 33491
+    Public Const CC_ID_TA_SHOW_TEST_OFFSETS_TOP = 33490
+    Public Const CC_ID_TA_SHOWTESTOFFSETS = 33482
+    Public Const CC_ID_TB_CUSTOMIZE = 33332
+    Public Const CC_ID_TEMP_ENTITYINFO = 32871
+    Public Const CC_ID_TEST_PROBE_PLACEMENT = 33421
+    Public Const CC_ID_TESTABILITY_ANALYZER = 33205
+    Public Const CC_ID_TESTABILITY_OUTLINEGENERATOR = 33499
+    Public Const CC_ID_TESTABILITY_REPORT = 33367
+    Public Const CC_ID_TESTPREFERENCE_ASSIGNMENT = 33262
+    Public Const CC_ID_TESTPROBE_AUTOPLACE = 33216
+    Public Const CC_ID_TESTPROBE_DELETEALL = 33222
+    Public Const CC_ID_TESTPROBE_MANUALPLACEMENTBOTTOM = 33219
+    Public Const CC_ID_TESTPROBE_MANUALPLACEMENTTOP = 33218
+    Public Const CC_ID_TESTPROBE_NETLIST = 33223
+    Public Const CC_ID_TESTPROBE_PANTOTESTPROBE = 33221
+    Public Const CC_ID_TESTPROBE_REFERENCEPREFIX = 33220
+    Public Const CC_ID_TOOLS_APERTURELIST = 32789
+    Public Const CC_ID_TOOLS_BLOCKLIST = 32790
+    Public Const CC_ID_TOOLS_DEFINE = 33217
+    Public Const CC_ID_TOOLS_FILELIST = 32792
+    Public Const CC_ID_TOOLS_GEOMETRYLIST = 32796
+    Public Const CC_ID_TOOLS_GERBERIN_DEFINEPADSTACKS = 33051
+    Public Const CC_ID_TOOLS_HIGHLIGHTNET = 33009
+    Public Const CC_ID_TOOLS_LAYERLIST = 32791
+    Public Const CC_ID_TOOLS_LAYERTYPES = 33232
+    Public Const CC_ID_TOOLS_LIBRARY_BROWSE = 33049
+    Public Const CC_ID_TOOLS_LIBRARY_EXCHANGE = 33050
+    Public Const CC_ID_TOOLS_LIBRARY_LOAD = 33048
+    Public Const CC_ID_TOOLS_LIBRARY_SAVE = 33047
+    Public Const CC_ID_TOOLS_PANELIZATION_PANELIZE = 33063
+    Public Const CC_ID_TOOLS_PCB_AUTOBOARDORIGIN = 33206
+    Public Const CC_ID_TOOLS_PCB_FINDPANCOMPONENT = 33059
+    Public Const CC_ID_TOOLS_PCB_FINDPANCOORDINATE = 33061
+    Public Const CC_ID_TOOLS_PCB_FINDPANPIN = 33060
+    Public Const CC_ID_TOOLS_PCB_QUERYCOMPONENTS = 33058
+    Public Const CC_ID_TOOLS_PCB_SHOWLAYERSTACKING = 33062
+    Public Const CC_ID_TOOLS_PCB_VERIFYDESIGNDATA = 33449
+    Public Const CC_ID_TOOLS_TOOLLIST = 33018
+    Public Const CC_ID_TOPVIEW = 33243
+    Public Const CC_ID_TYPE_PIN_EDITOR = 33414
+    Public Const CC_ID_UNCONNECTED_PINS_GLOBAL_NET = 33375
+    Public Const CC_ID_UNCONNECTED_PINS_SINGLE_PIN = 33374
+    Public Const CC_ID_UNDO = 32864
+    Public Const CC_ID_UNLINK_POLY = 33089
+    Public Const CC_ID_UNLINK_POLYS = 33088
+    Public Const CC_ID_VERIFY_DESIGN_DATA = 33450
+    Public Const CC_ID_VIEW_ADDTOOLBAR = -6138
+    Public Const CC_ID_VIEW_COPYTOCLIPBOARD = 32878
+    Public Const CC_ID_VIEW_CURRENTSETTINGS = -6139
+    Public Const CC_ID_VIEW_CUSTOM2TOOLBAR = 33407
+    Public Const CC_ID_VIEW_CUSTOMIZE = 32854
+    Public Const CC_ID_VIEW_CUSTOMTOOLBAR = 33227
+    Public Const CC_ID_VIEW_EDITTOOLBAR = -6136
+    Public Const CC_ID_VIEW_FILTERTOOLBAR = 33296
+    Public Const CC_ID_VIEW_GC_TOOLBAR = 33079
+    Public Const CC_ID_VIEW_GEOMTOOLBAR = 33095
+    Public Const CC_ID_VIEW_IT_TOOLBAR = 33078
+    Public Const CC_ID_VIEW_JOINTOOLBAR = 33175
+    Public Const CC_ID_VIEW_NEGATIVEVIEW = 32861
+    Public Const CC_ID_VIEW_OGPTOOLBAR = 33122
+    Public Const CC_ID_VIEW_PCBTOOLBAR = 33012
+    Public Const CC_ID_VIEW_POLYTOOLBAR = 32916
+    Public Const CC_ID_VIEW_QUERYTOOLBAR = 33041
+    Public Const CC_ID_VIEW_REDLINETOOLBAR = 33170
+    Public Const CC_ID_VIEW_REDRAW = 32803
+    Public Const CC_ID_VIEW_SEQUENCETOOLBAR = 33198
+    Public Const CC_ID_VIEW_SEQUENCETOOLBARID_VIEW_SEQUENCETOOLBAR = 33240
+    Public Const CC_ID_VIEW_SHOW_ALLKEEPIN = 32978
+    Public Const CC_ID_VIEW_SHOW_ANALYSIS = 32954
+    Public Const CC_ID_VIEW_SHOW_ANTI_ETCH = 32956
+    Public Const CC_ID_VIEW_SHOW_BOARD_GEOM = 32958
+    Public Const CC_ID_VIEW_SHOW_BOARDOUTLINE = 32980
+    Public Const CC_ID_VIEW_SHOW_COMPOUTLINE = 32982
+    Public Const CC_ID_VIEW_SHOW_DRAWING = 32960
+    Public Const CC_ID_VIEW_SHOW_DRC = 32962
+    Public Const CC_ID_VIEW_SHOW_ETCH = 32964
+    Public Const CC_ID_VIEW_SHOW_MANUFACTURING = 32966
+    Public Const CC_ID_VIEW_SHOW_PANELOUTLINE = 32984
+    Public Const CC_ID_VIEW_SHOW_PLACEKEEPIN = 32972
+    Public Const CC_ID_VIEW_SHOW_ROUTKEEPOUT = 32970
+    Public Const CC_ID_VIEW_SHOW_VIAKEEPIN = 32974
+    Public Const CC_ID_VIEW_SHOW_VIAKEEPOUT = 32976
+    Public Const CC_ID_VIEW_SHOWATTRIBUTES = 33007
+    Public Const CC_ID_VIEW_SHOWCLASSES_ALLKEEPIN = 32977
+    Public Const CC_ID_VIEW_SHOWCLASSES_ANALYSIS = 32953
+    Public Const CC_ID_VIEW_SHOWCLASSES_ANTIETCH = 32955
+    Public Const CC_ID_VIEW_SHOWCLASSES_BOARDGEOMETRY = 32957
+    Public Const CC_ID_VIEW_SHOWCLASSES_BOARDOUTLINE = 32979
+    Public Const CC_ID_VIEW_SHOWCLASSES_COMPONENTOUTLINE = 32981
+    Public Const CC_ID_VIEW_SHOWCLASSES_DRAWING = 32959
+    Public Const CC_ID_VIEW_SHOWCLASSES_DRC = 32961
+    Public Const CC_ID_VIEW_SHOWCLASSES_ETCH = 32963
+    Public Const CC_ID_VIEW_SHOWCLASSES_HIDEALLGRAPHICCLASSES = 33005
+    Public Const CC_ID_VIEW_SHOWCLASSES_MANUFACTURINGA = 32965
+    Public Const CC_ID_VIEW_SHOWCLASSES_PANELOUTLINE = 32983
+    Public Const CC_ID_VIEW_SHOWCLASSES_PLACEKEEPIN = 32971
+    Public Const CC_ID_VIEW_SHOWCLASSES_ROUTEKEEPIN = 32967
+    Public Const CC_ID_VIEW_SHOWCLASSES_ROUTEKEEPOUT = 32969
+    Public Const CC_ID_VIEW_SHOWCLASSES_VIAKEEPIN = 32973
+    Public Const CC_ID_VIEW_SHOWCLASSES_VIAKEEPOUT = 32975
+    Public Const CC_ID_VIEW_SHOWTOOLBAR = 32938
+    Public Const CC_ID_VIEW_SNAPTOOLBAR = -6137
+    Public Const CC_ID_VIEW_TESTACCESSOFFSETTOOLBAR = 33481
+    Public Const CC_ID_VIEW_VIEWTOOLBAR = 33242
+    Public Const CC_ID_VIEW_VIEWTOOLBARID_VIEW_SEQUENCETOOLBAR = 33241
+    Public Const CC_ID_VIEWS_BOARDVIEW = 33256
+    Public Const CC_ID_VIEWS_PANELVIEW = 33255
+    Public Const CC_ID_WHATSNEW = 32813
+    Public Const CC_ID_WORLDVIEW = 33284
+    Public Const CC_ID_WRITE_BMP = 32880
+    Public Const CC_ID_XXX = 33541
+    Public Const CC_ID_ZOOM_ZOOM11 = 32801
+    Public Const CC_ID_ZOOM_ZOOMEXTENTS = 32800
+    Public Const CC_ID_ZOOM_ZOOMIN = 32775
+    Public Const CC_ID_ZOOM_ZOOMOUT = 32776
+    Public Const CC_ID_ZOOM_ZOOMWINDOW = 32799
+    Public Const CC_ID_ZOOMIN_HOTKEY = 33416
+    Public Const CC_IDC_DUPLICATE = 32919
+    Public Const CC_IDC_LAYER_OFFSET = 33518
+    Public Const CC_IDC_LIBNAME = 32920
+    Public Const CC_IDC_NICKNAME = 32919
+    Public Const CC_IDC_NEW = 32918
+    Public Const CC_IDS_FILES = 61453
+    Public Const CC_IDS_GAUGE_EXPORT = 61451
+    Public Const CC_IDS_GAUGE_IMPORT = 61448
+    Public Const CC_IDS_POSITION_X = 61447
+    Public Const CC_IDS_POSITION_Y = 61450
+    Public Const CC_IDS_POSITION = 61447
+    Public Const CC_IDS_SCALE = 61452
+    Public Const CC_IDS_UNITS = 61449
+    Public Const CC_ID_DEVICE_TYPER = 674
+    Public Const CC_ID_SCHEMATIC_LINK_2 = 619
+    '--------------------------------------------------------------------
+    Public Const CC_LIC_CPRINT = 0
+    Public Const CC_LIC_Query = 1
+    Public Const CC_LIC_PEDIT = 3
+    Public Const CC_LIC_APILevel1 = 4
+    Public Const CC_LIC_APILevel2 = 5
+    Public Const CC_LIC_APILevel3 = 6
+    Public Const CC_LIC_APILevel4 = 7
+    Public Const CC_LIC_Redlining = 8
+    Public Const CC_LIC_SOLRAZOWrite = 84
+
+    Public Const CC_LIC_ACCEL_PCAD200xLayoutRead = 11
+    Public Const CC_LIC_AttributeBOMRead = 17
+    Public Const CC_LIC_Attribute_BOMWrite = 65
+    Public Const CC_LIC_CADENCEAllegroExtractRead = 12
+    Public Const CC_LIC_DDELayoutRead = 26
+    Public Const CC_LIC_DesignForTest = 9
+    Public Const CC_LIC_EDIF_V200_400Read = 30
+    Public Const CC_LIC_FABMASTER_FATFRead = 33
+    Public Const CC_LIC_FABMASTER_NAILRead = 34
+    Public Const CC_LIC_GENCADRead = 35
+    Public Const CC_LIC_GenCAMV_15_Read = 36
+    Public Const CC_LIC_IPC350_356_356ARead = 43
+    Public Const CC_LIC_MentorNeutralFileRead = 45
+    Public Const CC_LIC_MentorBoardStationV8Read = 46
+    Public Const CC_LIC_ODB_PlusPlusRead = 47
+    Public Const CC_LIC_OrcadLayoutPlusRead = 48
+    Public Const CC_LIC_PADSLayoutRead = 49
+    Public Const CC_LIC_PCAD_PDIFLayout = 50
+    Public Const CC_LIC_PCAD_PDIFSchematicRead = 51
+    Public Const CC_LIC_ProtelPCB_ASCIIRead = 53
+    Public Const CC_LIC_ProtelPFWSchematicRead = 52
+    Public Const CC_LIC_RedacCADIFLayoutRead = 19
+    Public Const CC_LIC_ScicardsEncoreLayoutRead = 23
+    Public Const CC_LIC_THEDA_LayoutPanelRead = 54
+    Public Const CC_LIC_UNIDAT_Read = 29
+    Public Const CC_LIC_VB_ASCIILayoutRead = 57
+    Public Const CC_LIC_VERIBEST_EIFLayoutRead = 31
+    Public Const CC_LIC_VIEWDRAWRead = 58
+    Public Const CC_LIC_ZukenCR5000BoardDesignerRead = 25
+    Public Const CC_LIC_ZukenPWS_CR3000_CR5000LayoutRead = 24
+    '--------------------------------------------------------------------
+    Public Const CC_CDA_REFDES = 0
+    Public Const CC_CDA_SIDE = 1
+    Public Const CC_CDA_LAYER = 2
+    Public Const CC_CDA_ATTRIB1 = 3
+    Public Const CC_CDA_ATTRIB1_VALUE = 4
+
+    Public Const CC_NDA_NET = 0
+
+    Public Const CC_CPDA_NET = 0
+    Public Const CC_CPDA_REFDES = 1
+    Public Const CC_CPDA_PIN = 2
+    Public Const CC_CPDA_SIDE = 3
+    Public Const CC_CPDA_LOCATION = 4
+
+    Public Const CC_NVDA_NET = 0
+    Public Const CC_NVDA_REFDES = 1
+    Public Const CC_NVDA_SIDE = 2
+    Public Const CC_NVDA_LAYER = 3
+    Public Const CC_NVDA_LOCATION = 4
+
+#End Region ' END OF CAMCAD API CONSTANTS
+
+    '-----------------------------------------------------------------------------------------
+    '### Returns the string for the corresponding Return value.
+    Public Function CCGetAPIReturnString(ByRef iReturnCode As Integer) As String
+        Try
+            Select Case iReturnCode
+                Case CC_RC_SUCCESS
+                    Return "Successful"
+                Case CC_RC_GENERAL_ERROR
+                    Return "General Error"
+                Case CC_RC_NO_ACTIVE_DOCUMENT
+                    Return "No Active Document"
+                Case CC_RC_ITEM_NOT_FOUND
+                    Return "Item Not Found"
+                Case CC_RC_ILLEGAL_POSITION
+                    Return "Illegal Position"
+                Case CC_RC_NO_ATTRIBUTES
+                    Return "No Attributes"
+                Case CC_RC_WRONG_TYPE
+                    Return "Wrong Type"
+                Case CC_RC_NOTHING_SELECTED
+                    Return "Nothing Selected"
+                Case CC_RC_INDEX_OUT_OF_RANGE
+                    Return "Out Of Range"
+                Case CC_RC_EMPTY_ARRAY
+                    Return "Empty Array"
+                Case CC_RC_NO_LICENSE
+                    Return "No License"
+                Case CC_RC_UNINITIALIZED_VARIABLES
+                    Return "Uninitialized Variables"
+                Case CC_RC_NOT_ALLOWED
+                    Return "Not Allowed"
+                Case CC_RC_VALUE_OUT_OF_RANGE
+                    Return "Value Out Of Range"
+                Case CC_RC_HOLE_IN_ARRAY
+                    Return "Hole In Array"
+                Case Else
+                    Return "Undocumented Return Value"
+            End Select
+        Catch
+            Call MessageBox.Show("Error: Get API Return String" & Chr(10) & "Error#: " & Err.Number & " - " & ErrorToString(Err.Number), "CAM CAD API" _
+                , MessageBoxButtons.OK)
+        End Try
+
+        Return ""
+    End Function
+
+    '-----------------------------------------------------------------------------------------
+    '### Use License [] from command line to activate licensing
+    Public Function CCLicenseActivation(ByRef bDFTEnabled As Boolean) As Boolean
+        Dim sCommand, sLicFunctionCode, sLicFunctionLevel As String
+        Dim iNumOfFunctions, iLevel, iCtr As Integer
+        Dim sLicHexAlphas As String
+        Dim sLicHex As String = ""
+        Dim bResult As Short
+        CCLicenseActivation = False
+        Try
+
+            CCLicenseActivation = True
+            bDFTEnabled = False
+            sCommand = Command.Substring(Command.IndexOf("["c) + 1, Math.Min((Command.IndexOf("]"c) + 1) - (Command.IndexOf("["c) + 1), Command.Length - (Command.IndexOf("["c) + 1)))
+
+            If sCommand = "" Then
+                CCLicenseActivation = False
+                Exit Function
+            End If
+
+            Dim DorrovelGuid As New Guid("C3DB3A2D-0B71-11D2-BA40-0080ADB36DBB")
+
+            objCAMCAD = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(DorrovelGuid)), CAMCAD.Application)
+
+            If sCommand.StartsWith("FF") Then
+                'DEBUG
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 0, 126750) 'read gerber
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 1, 687525) 'Query
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 4, 894930) 'api L1
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 5, 2242317) 'api L2
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 6, 2630967) 'api L3
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 7, 2750100) 'api L4
+                CCLicenseActivation = False
+                Exit Function
+            ElseIf sCommand.StartsWith("FE") Then
+                'DEBUG
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 0, 126750) 'read gerber
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 1, 687525) 'Query
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 3, 507000) 'delete views and libraries
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 8, 2548842) 'create bom output
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 4, 894930) 'api L1
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 5, 2242317) 'api L2
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 17, 3371541) 'Attribute BOM READ function
+                bResult = objCAMCAD.OEMLicense("Dorrovel", CC_LIC_Attribute_BOMWrite, 8275557) 'Attribute BOM Write function 
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 6, 2630967) 'api L3
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 7, 2750100) 'api L4
+                bResult = objCAMCAD.OEMLicense("Dorrovel", CC_LIC_SOLRAZOWrite, 16262898) 'Write SOLRAZO
+                gbDeveloper = False
+            ElseIf sCommand.StartsWith("FC") Then
+                'SUCCESS
+                'ACTIVATES EVERYTHING EXCEPT DFT READY
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 0, 126750) 'read gerber
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 1, 687525) 'Query
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 3, 507000) 'delete views and libraries
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 8, 2548842) 'create bom output
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 4, 894930) 'api L1
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 5, 2242317) 'api L2
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 17, 3371541) 'Attribute BOM READ function
+                bResult = objCAMCAD.OEMLicense("Dorrovel", CC_LIC_Attribute_BOMWrite, 8275557) 'Attribute BOM Write function 
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 6, 2630967) 'api L3
+                bResult = objCAMCAD.OEMLicense("Dorrovel", 7, 2750100) 'api L4
+                bResult = objCAMCAD.OEMLicense("Dorrovel", CC_LIC_SOLRAZOWrite, 16262898) 'Write SOLRAZO
+                gbDeveloper = True
+
+                iNumOfFunctions = CInt(sCommand.Length / 2 - 1)
+                For iCtr = 1 To iNumOfFunctions
+                    sLicFunctionLevel = "&H" & sCommand.Substring(iCtr * 2, Math.Min(2, sCommand.Length - (iCtr * 2)))
+                    iLevel = CInt(255 - Val(sLicFunctionLevel))
+                    Select Case iLevel
+                        Case 9 'DFT ready
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 9, 2915265)
+                            bDFTEnabled = True
+
+                        Case 11 'Accel PCAD 200xLayout Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", CC_LIC_ACCEL_PCAD200xLayoutRead, 1161516)
+
+
+                        Case 12 'CADENCE Allegro Extract Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", CC_LIC_CADENCEAllegroExtractRead, 1747590)
+
+
+                        Case 26 'DDE Layout Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 26, 9324159)
+
+
+                        Case 30 'EDIF V200 400
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 30, 10881459)
+
+                        Case 33 'Fabmaster FAT format Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 33, 9589749)
+
+                        Case 34 'Fabmaster FAB format READ
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 34, 9978651)
+
+
+                        Case 35 'GENCAD Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 35, 10195368)
+
+                        Case 36 'GenCAM Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 36, 9798210)
+
+                        Case 46 'Mentor Board Station V8 Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 46, 4847235)
+
+                        Case 45 'Mentor Neutral File Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 45, 4728105)
+
+                        Case 48 'Orcad Layout PLus Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 48, 5012334)
+
+                        Case 49 'PADS LayoutRead
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 49, 5204421)
+
+                        Case 50 'PCAD_PDIF Layout Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 50, 6404859)
+
+                        Case 51 'PCAD PDIF Schematic Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 51, 6990360)
+
+                        Case 53 'Protel PCB ASCII Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 53, 6759357)
+
+                        Case 52 'Protel PFW Schematic Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 52, 6568098)
+
+                        Case 19 'RedacCADIF Layout Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 19, 3579720)
+
+                        Case 54 'THEDA Layout Panel Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 54, 7270743)
+
+                        Case 57 'VB ASCII Layout Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 57, 5857329)
+
+                        Case 31 'Veribest EIF Layout Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 31, 11000400)
+
+                        Case 58 'Viewdraw Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 58, 5676975)
+
+                        Case 25 'Zuken Card 5 Board Designer Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 25, 8738145)
+
+                        Case 24 'ZukenPWS CR3000 CR5000 Layout READ
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 24, 9160602)
+
+                        Case 43 'IPC350 356 356A Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 43, 12429180)
+
+                        Case 29 'UNIDAT Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 29, 11082633)
+
+                        Case 47 'ODB++
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 47, 4646064)
+
+                        Case 23 'Scicards Encore Read
+                            bResult = objCAMCAD.OEMLicense("Dorrovel", 23, 8969268)
+                    End Select
+
+                Next 'For iCtr = 1 To iNumOfFunctions
+            End If
+
+        Catch
+            Call MessageBox.Show("Error: CAMCAD License Activation" & Chr(10) & "Error#: " & Err.Number & " - " & ErrorToString(Err.Number), "CAM CAD API", MessageBoxButtons.OK)
+            CCLicenseActivation = True
+        End Try
+    End Function '---------------------------------------------------------------------
+
+
+
+End Module

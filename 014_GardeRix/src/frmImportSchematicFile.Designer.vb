@@ -1,0 +1,122 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmImportSchematicFile
+#Region "Windows Form Designer generated code "
+	<System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
+		MyBase.New()
+		'This call is required by the Windows Form Designer.
+		InitializeComponent()
+	End Sub
+    Private visualControls() As String = New String() {"components", "ToolTipMain", "cmdImportSchematic", "cmdWebHelp", "rtbImportSchematicFile", "cmdClose", "Label1"}
+	'Required by the Windows Form Designer
+	Private components As System.ComponentModel.IContainer
+	Public ToolTipMain As System.Windows.Forms.ToolTip
+	Public WithEvents cmdImportSchematic As System.Windows.Forms.Button
+	Public WithEvents cmdWebHelp As System.Windows.Forms.Button
+	Public WithEvents rtbImportSchematicFile As System.Windows.Forms.RichTextBox
+	Public WithEvents cmdClose As System.Windows.Forms.Button
+	Public WithEvents Label1 As System.Windows.Forms.Label
+	'NOTE: The following procedure is required by the Windows Form Designer
+	'It can be modified using the Windows Form Designer.
+	'Do not modify it using the code editor.
+	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmImportSchematicFile))
+        Me.ToolTipMain = New System.Windows.Forms.ToolTip(Me.components)
+        Me.cmdImportSchematic = New System.Windows.Forms.Button()
+        Me.cmdWebHelp = New System.Windows.Forms.Button()
+        Me.rtbImportSchematicFile = New System.Windows.Forms.RichTextBox()
+        Me.cmdClose = New System.Windows.Forms.Button()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.SuspendLayout()
+        '
+        'cmdImportSchematic
+        '
+        Me.cmdImportSchematic.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdImportSchematic.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdImportSchematic.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdImportSchematic.Location = New System.Drawing.Point(37, 422)
+        Me.cmdImportSchematic.Name = "cmdImportSchematic"
+        Me.cmdImportSchematic.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdImportSchematic.Size = New System.Drawing.Size(94, 25)
+        Me.cmdImportSchematic.TabIndex = 3
+        Me.cmdImportSchematic.Text = "&Import Schematic"
+        Me.cmdImportSchematic.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdImportSchematic.UseVisualStyleBackColor = False
+        '
+        'cmdWebHelp
+        '
+        Me.cmdWebHelp.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdWebHelp.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdWebHelp.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdWebHelp.Location = New System.Drawing.Point(37, 464)
+        Me.cmdWebHelp.Name = "cmdWebHelp"
+        Me.cmdWebHelp.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdWebHelp.Size = New System.Drawing.Size(94, 25)
+        Me.cmdWebHelp.TabIndex = 2
+        Me.cmdWebHelp.Text = "&CAMCAD Help"
+        Me.cmdWebHelp.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdWebHelp.UseVisualStyleBackColor = False
+        '
+        'rtbImportSchematicFile
+        '
+        Me.rtbImportSchematicFile.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.rtbImportSchematicFile.Enabled = True
+        Me.rtbImportSchematicFile.Location = New System.Drawing.Point(11, 23)
+        Me.rtbImportSchematicFile.Name = "rtbImportSchematicFile"
+        Me.rtbImportSchematicFile.Rtf = resources.GetString("rtbImportSchematicFile.TextRTF")
+        Me.rtbImportSchematicFile.ScrollBars = System.Windows.Forms.RichTextBoxScrollBars.Vertical
+        Me.rtbImportSchematicFile.Size = New System.Drawing.Size(149, 390)
+        Me.rtbImportSchematicFile.TabIndex = 1
+        '
+        'cmdClose
+        '
+        Me.cmdClose.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdClose.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cmdClose.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdClose.Location = New System.Drawing.Point(37, 505)
+        Me.cmdClose.Name = "cmdClose"
+        Me.cmdClose.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cmdClose.Size = New System.Drawing.Size(94, 25)
+        Me.cmdClose.TabIndex = 0
+        Me.cmdClose.Text = "&Close"
+        Me.cmdClose.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdClose.UseVisualStyleBackColor = False
+        '
+        'Label1
+        '
+        Me.Label1.BackColor = System.Drawing.SystemColors.Control
+        Me.Label1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.Label1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label1.Location = New System.Drawing.Point(12, 2)
+        Me.Label1.Name = "Label1"
+        Me.Label1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label1.Size = New System.Drawing.Size(104, 18)
+        Me.Label1.TabIndex = 4
+        Me.Label1.Text = "Instructions:"
+        '
+        'frmImportSchematicFile
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.SystemColors.Control
+        Me.ClientSize = New System.Drawing.Size(165, 544)
+        Me.Controls.Add(Me.cmdImportSchematic)
+        Me.Controls.Add(Me.cmdWebHelp)
+        Me.Controls.Add(Me.rtbImportSchematicFile)
+        Me.Controls.Add(Me.cmdClose)
+        Me.Controls.Add(Me.Label1)
+        Me.Cursor = System.Windows.Forms.Cursors.Default
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("frmImportSchematicFile.Icon"), System.Drawing.Icon)
+        Me.Location = New System.Drawing.Point(3, 46)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmImportSchematicFile"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.ShowInTaskbar = False
+        Me.Text = "Import Schematic File"
+        Me.ResumeLayout(False)
+
+    End Sub
+#End Region 
+End Class

@@ -1,0 +1,11 @@
+namespace GarviRia
+{
+    /// <summary>
+    /// Display modes: Standard or Measurement.
+    /// </summary>
+    public enum DisplaySetting
+    {
+        Standard,
+        Measurement
+    }
+}

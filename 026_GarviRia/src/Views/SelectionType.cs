@@ -1,0 +1,14 @@
+namespace GarviRia.Views
+{
+    #region Annotations SelectionType Enum
+
+    /// <summary>
+    /// Annotation selection state: BLANK or ACTIVE.
+    /// </summary>
+    public enum SelectionType
+    {
+        BLANK,
+        ACTIVE
+    }
+    #endregion
+}
