@@ -50,6 +50,27 @@ Partial Public Class clsProberController
         CannotOpenFile = 30
         InvalidPosition = 31
         PastLimit = 32
+        MotorAccuracyLimited = 33
+        ' Names the callers use for the codes above.
+        Good = MessageOk
+        None = MessageOk
+        NoError = MessageOk
+        Success = MessageOk
+        gcErrOK = MessageOk
+        ErrSuccess = MessageOk
+        Complete = MessageOk
+        ecNoError = MessageOk
+        ePassed = MessageOk
+        PortNotOpen = USBIO
+        NonErrMove = CommandOk
+        NO_MOVE_REQUIRED = CommandOk
+        WarnEmptyCommand = CommandOk
+        Failure = CommandFailed
+        FAILED = CommandFailed
+        eFailed = CommandFailed
+        WarningZUpPreventedAxisMove = CommandAccuracy
+        OUT_OF_RANGE = InvalidPosition
+        MotorLimits = CommandStopped
     End Enum
     ''' <summary>
     ''' Runs a named file stored on the controller's card. The message is built by hand with

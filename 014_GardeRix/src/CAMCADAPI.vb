@@ -999,6 +999,25 @@ Module CAMCADAPI
 
 #End Region ' END OF CAMCAD API CONSTANTS
 
+    ''' <summary>
+    ''' CAMCAD menu command numbers sent through IssueCommand by the view buttons and pin offsetting.
+    ''' </summary>
+    Public Enum CAMCADCommands
+        cmdViewBoard = 32800
+        cmdViewZoomIn = 33416
+        cmdViewZoomOut = 32776
+        cmdViewZoomWindow = 32799
+        cmdAutoFixtureBreakDirections = 33431
+    End Enum
+
+    ''' <summary>
+    ''' CAMCAD command numbers of the layer steps.
+    ''' </summary>
+    Public Class CCAPIObject
+        Public Const iCmdLayerEditDlg As Integer = 33432
+        Public Const iCmdLayerSetEntityDisplay As Integer = 33433
+    End Class
+
     '-----------------------------------------------------------------------------------------
     '### Returns the string for the corresponding Return value.
     Public Function CCGetAPIReturnString(ByRef iReturnCode As Integer) As String
@@ -1067,7 +1086,7 @@ Module CAMCADAPI
 
             Dim DorrovelGuid As New Guid("C3DB3A2D-0B71-11D2-BA40-0080ADB36DBB")
 
-            objCAMCAD = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(DorrovelGuid)), CAMCAD.Application)
+            objCAMCAD = New CAMCAD.Application
 
             If sCommand.StartsWith("FF") Then
                 'DEBUG

@@ -90,9 +90,9 @@ Friend Class frmComponentValues
     Private Sub cmdWebHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdWebHelp.Click
         Try
             IE.Visible = True
-            ' Entry 7 of gsaELDENIAWebLinks must hold an absolute URI string, otherwise the Uri
+            ' Entry 7 of gsaRSIWebLinks must hold an absolute URI string, otherwise the Uri
             ' constructor throws and the catch reports the generic message.
-            IE.Navigate(New Uri(gsaELDENIAWebLinks(7)))
+            IE.Navigate(New Uri(gsaRSIWebLinks(7)))
 
         Catch ex As Exception
             DisplayError("SOLRAZO Assist", "Web Help Click")

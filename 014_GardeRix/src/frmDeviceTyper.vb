@@ -4,6 +4,14 @@ Friend Class frmDeviceTyper
     Private visualControls() As String = New String() {"components", "ToolTipMain", "cmdWebHelp", "rtbDeviceTyper", "cmdClose", "Label1"}
 
     ''' <summary>
+    ''' The CAMCAD command that places its main window, and the window mode that restores it.
+    ''' </summary>
+    Private Const IssueCommandSizeMainWindow As Integer = 33434
+    Private Enum displayMode
+        Restore = 9
+    End Enum
+
+    ''' <summary>
     ''' Returns a new form on every call; no instance is cached or shared.
     ''' </summary>
     Public Shared Function CreateInstance() As frmDeviceTyper

@@ -13,6 +13,42 @@ Imports VB = Microsoft.VisualBasic
 ''' </summary>
 Friend Class frmMain
 	Inherits System.Windows.Forms.Form
+    ''' <summary>
+    ''' The wizard steps handed to SetMode.
+    ''' </summary>
+    Private Enum eMode
+        modeWaiting
+        modeCADFileLoaded
+        modeBoardCleaned
+        modeLayersSet
+        modeDeviceTyper
+        modevbComponentValues
+        modeViewLayers
+        modeViewDeviceTypes
+        modeSetupTestPoints
+        modeBoardExported
+        modeExportFilesSaved
+        modeBoardPanelized
+        modeAlignMarksSet
+        modeSOLRAZOCreated
+    End Enum
+    ''' <summary>
+    ''' CAMCAD command numbers sent before a step's dialog opens.
+    ''' </summary>
+    Private Enum eCommandCodes
+        eCmdcomponentValues = 1011
+        eCmdwriteSOLRAZO = 33430
+    End Enum
+    ''' <summary>
+    ''' How ShowMainWindow and ShowActiveDocument show CAMCAD's window.
+    ''' </summary>
+    Private Enum eShowOptions
+        eHide = 0
+        eShowNormal = 1
+    End Enum
+    Private Enum eAPIResponse
+        eOK = CC_RC_SUCCESS
+    End Enum
 	Dim visualControls() As String = New String() {"components", "ToolTipMain", "_picYellow_1", "_picStatus_12", "cmdSetLayers", "_picBlank_0", "_picYellow_0", "_picGreen_0", "cmdSelectAlignPoints", "_picStatus_11", "_picStatus_9", "_picStatus_7", "_picStatus_6", "_picStatus_5", "_picStatus_4", "_picStatus_3", "_picStatus_2", "_picStatus_1", "cmdLaunchDeviceTyper", "_picStatus_0", "cmdExit", "cmdSaveCCFile", "cmdExportSOLRAZO", "cmdPanelizeBoard", "cmdCleanDisplay", "cmdPinOffsetting", "cmdSetupTestPoints", "cmdImportCADFile", "cmdComponentValues", "Label5", "Label4", "Label3", "Label2", "Label1", "picBlank", "picGreen", "picStatus", "picYellow"}
     ''' <summary>
     ''' picBlank, picGreen and picYellow wrap the legend boxes; _picYellow_1 is painted red in the
@@ -427,7 +463,7 @@ Friend Class frmMain
                 ' Without a license CAMCAD's window is hidden and focus returns to this program
                 ' before it shuts itself down below.
                 objCAMCAD.ShowMainWindow(eShowOptions.eHide)
-                AppActivate("GardeRix")
+                Me.Activate()
                 bLicensed = False
             End If
 

@@ -25,6 +25,13 @@ Partial Public Class HWDatabase
         exVDB4Scalar
         exVDB4Schema
         exVDB4Connection
+        ' The names the callers use for the same codes (016, 020, 013).
+        ecNone = ecSuccess
+        ERROR_SUCCESS = ecSuccess
+        DATABASE_ERROR_NONE = ecSuccess
+        AccessSuccess = ecSuccess
+        ERROR_NONE = ecSuccess
+        ERROR_ZERO_RECORDS_AFFECTED = ecVDB4NoRowsAffected
     End Enum
 
 #End Region

@@ -225,7 +225,7 @@ Partial Public Class HWDatabase
             If (vdbConnection IsNot Nothing) Then
                 ' The table name is joined in without quoting, so it must be a valid table name as
                 ' it stands, for example "Sequences".
-                sQuery = "COUNT(*) FROM " + sTable
+                sQuery = "SELECT COUNT(*) FROM " + sTable
                 ' The helper's status is returned as is. If it fails without throwing, dCount
                 ' keeps its initial 0.
                 ecError = ExecuteScalarQuery(sQuery, dCount)

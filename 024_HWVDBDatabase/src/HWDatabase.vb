@@ -328,7 +328,6 @@ Partial Public Class HWDatabase
                 ' The adapter's DeleteCommand, which this class never assigns, takes the place of
                 ' the shared command as the select command.
                 vdbGlobaldda.SelectCommand = vdbGlobaldda.DeleteCommand
-                vdbGlobaldda.Dispose()
                 Return enumErrorCode.ecSuccess
             End If
             Return enumErrorCode.exVDB4Connection
@@ -360,7 +359,6 @@ Partial Public Class HWDatabase
                 vdbGlobaldda.Fill(dtTable)
                 vdbGlobalCommand.Parameters.Clear()
                 vdbGlobaldda.SelectCommand = vdbGlobaldda.DeleteCommand
-                vdbGlobaldda.Dispose()
                 Return enumErrorCode.ecSuccess
             End If
             Return enumErrorCode.exVDB4Connection

@@ -1962,4 +1962,19 @@ Public Class niFgen
         Public imaginary As Int64
     End Structure
 End Class
+''' <summary>
+''' Attribute IDs for the typed Get/Set accessors of niFgen; CInt of a member is the ID sent to the
+''' driver.
+''' </summary>
+Public Enum niFgenProperties
+    OutputMode = 1250001
+    ReferenceClockSource = 1250002
+    OutputEnabled = 1250003
+    OutputImpedance = 1250004
+    FuncWaveform = 1250101
+    FuncAmplitude = 1250102
+    FuncDCOffset = 1250103
+    FuncFrequency = 1250104
+    FuncStartPhase = 1250105
+End Enum
 End Namespace

@@ -1769,7 +1769,7 @@ Namespace NationalInstruments.ModularInstruments.Interop
         End Function
         Public Function ConfigurePatternMatchAdvanceTriggerU32(ByVal Channel_List As String, ByVal Pattern() As System.UInt32, ByVal numberOfPatterns As Int32) As Integer
 
-            Dim status As Integer = PInvoke.ConfigurePatternMatchAdvanceTriggerU32(_handle, Channel_List, Pattern, numberOfPatterns)
+            Dim status As Integer = PInvoke.ConfigureMultiSamplePatternMatchAdvanceTriggerU32(_handle, Channel_List, Pattern, numberOfPatterns)
             PInvoke.TestForError(_handle, status)
             Return status
 
