@@ -358,7 +358,7 @@ Partial Public Class FormRemote
     End Sub
     Private Sub SaveImage(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Saving always writes the same fixed file, replacing any earlier save.
-        picImage.Image.Save("C:\RemoteAlignImage.bmp", System.Drawing.Imaging.ImageFormat.Bmp)
+        picImage.Image.Save(IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RemoteAlignImage.bmp"), System.Drawing.Imaging.ImageFormat.Bmp)
     End Sub
 
     Private Sub btnAlignUpdateImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAlignUpdateImage.Click

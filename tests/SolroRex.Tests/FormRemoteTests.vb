@@ -1,0 +1,125 @@
+Imports System.Reflection
+Imports Xunit
+
+' Each job group of the remote-control sample, run through its own form's handlers against a workstation
+' on this machine.
+Public Class FormRemoteTests
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Private Shared Sub Click(ByVal frm As SolroRex.FormRemote, ByVal sHandler As String)
+        frm.GetType().GetMethod(sHandler, Flags).Invoke(frm, New Object() {frm, EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Ctl(Of T)(ByVal frm As SolroRex.FormRemote, ByVal sName As String) As T
+        Return CType(frm.GetType().GetProperty(sName, Flags).GetValue(frm, Nothing), T)
+    End Function
+
+    Private Shared Function Connected(ByVal ws As Workstation) As SolroRex.FormRemote
+        Dim frm As New SolroRex.FormRemote
+        Ctl(Of TextBox)(frm, "txtIPAddress").Text = "localhost"
+        Ctl(Of TextBox)(frm, "txtPort").Text = ws.Port.ToString
+        Click(frm, "btnConnect_Click")
+        Assert.True(Ctl(Of CheckBox)(frm, "chkConnect").Checked)
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub SetupJobs_OpenFileAndSelectSequence_ReachTheWorkstation()
+        Using ws As New Workstation
+            Using frm = Connected(ws)
+                Ctl(Of TextBox)(frm, "txtFilePath").Text = "/tmp/board.hwdb"
+                Click(frm, "btnOpenFile_Click")
+                Assert.True(Ctl(Of CheckBox)(frm, "chkOpenFile").Checked)
+                Click(frm, "btnGetSequences_Click")
+                Dim cbo = Ctl(Of ComboBox)(frm, "cboSequences")
+                Assert.Equal(2, cbo.Items.Count)
+                cbo.Text = "SEQ2"
+                Click(frm, "btnSelectSequence_Click")
+                Click(frm, "btnDisconnect_Click")
+                Assert.True(Ctl(Of CheckBox)(frm, "chkDisconnect").Checked)
+                Assert.StartsWith("OpenFile|/tmp/board.hwdb|", ws.Received(0))
+                Assert.StartsWith("SelectSequence||SEQ2|", ws.Received(2))
+                Assert.StartsWith("Close|", ws.Received(3))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ScanJobs_ReturnFailCountSignaturesAndFailedComponents()
+        Using ws As New Workstation
+            Using frm = Connected(ws)
+                Ctl(Of TextBox)(frm, "txtSerialNumber").Text = "SN42"
+                Ctl(Of TextBox)(frm, "txtOperator").Text = "Op"
+                Click(frm, "btnScanSequence_Click")
+                Assert.True(Ctl(Of CheckBox)(frm, "chkScanSequence").Checked)
+                Assert.Equal("3", Ctl(Of TextBox)(frm, "txtFailed").Text)
+                Click(frm, "btnScanPin_Click")
+                Assert.Equal("2", Ctl(Of TextBox)(frm, "txtPinRanges").Text)
+                Assert.Equal(400, Ctl(Of ComboBox)(frm, "cboPinData").Items.Count)
+                Assert.Equal("7", Ctl(Of ComboBox)(frm, "cboPinData").Items(201))
+                Click(frm, "btnGetFailedComponents_Click")
+                Assert.Equal(2, Ctl(Of ComboBox)(frm, "cboFailedComponents").Items.Count)
+                Assert.StartsWith("ScanSequence|||||SN42|Op|", ws.Received(0))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProberAndCameraJobs_CarryTheirSettings()
+        Using ws As New Workstation
+            Using frm = Connected(ws)
+                Dim client As New DorrovelClientDLL.clsRemote
+                Assert.True(client.Connect("localhost", ws.Port.ToString))
+                Dim dX, dY As Double
+                Assert.True(client.GetStoredAlignPoint(1, dX, dY, "/tmp/stored.bmp"))
+                Assert.Equal(12.5, dX)
+                Assert.Equal(-3.25, dY)
+                Assert.True(client.MoveXYDistance(1.5, -2, True))
+                Assert.True(client.RingLightControl(40, 60))
+                Dim sImage As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-test.bmp")
+                Ctl(Of TextBox)(frm, "txtImagePath").Text = sImage
+                Ctl(Of TextBox)(frm, "txtImageType").Text = "BMP"
+                Ctl(Of TextBox)(frm, "txtCameraNumber").Text = "2"
+                Click(frm, "btnCameraImage_Click")
+                Assert.True(Ctl(Of CheckBox)(frm, "chkCameraImage").Checked)
+                Assert.True(IO.File.Exists(sImage))
+                Assert.Equal("MoveXYDistance||||||||||0|1.5|-2|True|0|0|0|False", ws.Received(1))
+                Assert.EndsWith("|40|60|False", ws.Received(2))
+                Assert.Contains("|2|0|0|False", ws.Received(3))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloseWorkstation_EndsItsCommandLoop()
+        Using ws As New Workstation
+            Using frm = Connected(ws)
+                Click(frm, "btnStopWorkstation_Click")
+                Assert.True(Ctl(Of CheckBox)(frm, "chkStopWorkstation").Checked)
+                Dim client As New DorrovelClientDLL.clsRemote
+                client.Connect("localhost", ws.Port.ToString)
+                Assert.False(client.IsWorkstationActive())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ACommandThatNobodyAnswers_TimesOut()
+        Using ws As New Workstation(bPoll:=False)
+            Dim client As New DorrovelClientDLL.clsRemote
+            client.Timeout = 300
+            Assert.True(client.Connect("localhost", ws.Port.ToString))
+            Assert.True(client.IsWorkstationActive())
+            Dim sw = Diagnostics.Stopwatch.StartNew()
+            Assert.False(client.OpenFile("/tmp/x.hwdb"))
+            Assert.InRange(sw.ElapsedMilliseconds, 250, 5000)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NoWorkstation_CommandsFailAtOnce()
+        Dim client As New DorrovelClientDLL.clsRemote
+        Assert.False(client.ProberInitHome())
+        Assert.False(client.IsWorkstationActive())
+    End Sub
+End Class
