@@ -18,8 +18,15 @@ Partial Public Class FormMain
     Friend WithEvents rbPXI6541WC32 As System.Windows.Forms.RadioButton
     Friend WithEvents rbPXI6541WC16 As System.Windows.Forms.RadioButton
 
-    ' Definitions for the code that opens a URL in a browser.
-    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Int32, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Int32) As Long
+    ' Opens a URL in the browser through Process.Start: the shell's handler for lpFile, or
+    ' xdg-open where the system is Unix.
+    Private Sub ShellExecute(ByVal hwnd As Int32, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Int32)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", lpFile)
+        Else
+            Process.Start(lpFile)
+        End If
+    End Sub
 
     ''' <summary>
     ''' A plain TabPage reference with no WithEvents, so no handlers bind through it. It is Nothing

@@ -1,5 +1,4 @@
 Imports System.Xml
-Imports System.Runtime.InteropServices
 Imports StimulusControl.NIFGenInterop
 Imports StimulusControl.NationalInstruments.ModularInstruments.Interop
 
