@@ -653,7 +653,7 @@ Public Class frmMain
         Try
             txtError.Text = ""
             eError = pcProber.CreateCommand(cbController.SelectedItem.ToString()(0), cbCommand.SelectedItem.ToString()(0), cbSubCommand.SelectedItem.ToString(), txtParamenter1.Text, txtParamenter2.Text, txtParamenter3.Text, txtParamenter4.Text, baCommand)
-            If eError <> clsProberController.ErrorCode.Good Then
+            If eError <> clsProberController.ErrorCode.CommandOk Then
                 txtError.Text = pcProber.ErrorMessage(eError)
                 Exit Sub
             End If

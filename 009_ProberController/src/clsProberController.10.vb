@@ -694,6 +694,8 @@ Partial Public Class clsProberController
                     Return "Position Beyond Hardware Limits (" & gsLastError & ")"
                 Case ErrorCode.PastLimit
                     Return "Movement Attempt Past Hardware Limits  (" & gsLastError & ")"
+                Case ErrorCode.MotorAccuracyLimited
+                    Return "Motor Accuracy Limited (" & gsLastError & ")"
             End Select
             ' Every named member of ErrorCode has a case above, so this is only reached for
             ' integer values outside the enum, for example CType(99, ErrorCode).

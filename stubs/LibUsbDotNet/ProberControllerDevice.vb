@@ -67,7 +67,7 @@ Friend Class ProberControllerDevice
         Get
             If Not mbLoaded Then
                 mbLoaded = True
-                Dim sFile As String = Path.Combine(Path.GetDirectoryName(GetType(ProberControllerDevice).Assembly.Location), "LibUsbDotNet.ProberController.ini")
+                Dim sFile As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(ProberControllerDevice).Assembly.CodeBase).LocalPath), "LibUsbDotNet.ProberController.ini")
                 If File.Exists(sFile) Then moAttached = New ProberControllerDevice(sFile)
             End If
             Return moAttached
