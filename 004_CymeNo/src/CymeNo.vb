@@ -926,7 +926,7 @@ Public Class CymeNo
         ' divides and multiplies back out. At 1 V/div a byte of 75 gives 25 × 0.04 = 1 V, 100
         ' gives 0 V, and 0 and 200 give +4 V and -4 V, the edges of the ±4 division window.
         Dim baDataArray() As Byte 'baDataArray is a data array converted to bytes and loaded from the DSO
-        Dim sValue As New Text.StringBuilder
+        Dim sValue As New StringBuilder
         Dim iLoop As Integer
         Dim bInvert As Boolean
 
