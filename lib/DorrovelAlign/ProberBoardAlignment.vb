@@ -1,0 +1,25 @@
+''' <summary>
+''' Two-point board alignment: moves a position given in the stored board frame onto the board as it
+''' lies now, from two points stored with the board and the same two points measured by the user.
+''' </summary>
+Public Class ProberBoardAlignment
+    ''' <summary>
+    ''' Rotates the position about the first stored point by the turn between the two point pairs and
+    ''' moves it onto the first user point. With bLengthAdjust the distance from the first point is
+    ''' also scaled by the ratio of the user and stored point spacings.
+    ''' </summary>
+    Public Sub AlignXY(ByRef dXPosition As Double, ByRef dYPosition As Double,
+                       ByVal dUserX1 As Double, ByVal dUserY1 As Double, ByVal dUserX2 As Double, ByVal dUserY2 As Double,
+                       ByVal dStoredX1 As Double, ByVal dStoredY1 As Double, ByVal dStoredX2 As Double, ByVal dStoredY2 As Double,
+                       ByVal bLengthAdjust As Boolean)
+        Dim dStoredLength As Double = Math.Sqrt((dStoredX2 - dStoredX1) ^ 2 + (dStoredY2 - dStoredY1) ^ 2)
+        Dim dUserLength As Double = Math.Sqrt((dUserX2 - dUserX1) ^ 2 + (dUserY2 - dUserY1) ^ 2)
+        If dStoredLength = 0 OrElse dUserLength = 0 Then Return
+        Dim dAngle As Double = Math.Atan2(dUserY2 - dUserY1, dUserX2 - dUserX1) - Math.Atan2(dStoredY2 - dStoredY1, dStoredX2 - dStoredX1)
+        Dim dScale As Double = If(bLengthAdjust, dUserLength / dStoredLength, 1.0)
+        Dim dX As Double = dXPosition - dStoredX1
+        Dim dY As Double = dYPosition - dStoredY1
+        dXPosition = dUserX1 + dScale * (dX * Math.Cos(dAngle) - dY * Math.Sin(dAngle))
+        dYPosition = dUserY1 + dScale * (dX * Math.Sin(dAngle) + dY * Math.Cos(dAngle))
+    End Sub
+End Class
