@@ -118,6 +118,18 @@ Friend Class frmMain
 
         '   This call is required by the Windows Form Designer.
         InitializeComponent()
+        AddHandler Application.Idle, AddressOf Application_Idle
+    End Sub
+
+    ''' <summary>
+    ''' Mono leaves the forms that ShowDialog disabled disabled when the modal dialog hides itself,
+    ''' as every step's Close button does, instead of closing; once no step dialog is shown, this
+    ''' form is enabled again.
+    ''' </summary>
+    Private Sub Application_Idle(ByVal sender As Object, ByVal e As EventArgs)
+        If Not Me.Enabled AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(f) f IsNot Me AndAlso f.Modal AndAlso f.Visible) Then
+            Me.Enabled = True
+        End If
     End Sub
 
 
@@ -485,6 +497,7 @@ Friend Class frmMain
     Private Sub frmMain_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.FormClosing
         Dim COMError As Boolean
         Try
+            RemoveHandler Application.Idle, AddressOf Application_Idle
             COMError = True
             objCAMCAD.Exit()
             COMError = False

@@ -1,5 +1,4 @@
 ' Stand-in for the CAD program's automation object CAMCAD.Application (the program itself can't be had): only the members GardeRix calls, acting on an in-memory board document.
-Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("GardeRix.Tests")>
@@ -11,7 +10,6 @@ Namespace CAMCAD
     ''' return code; results come back through the ByRef arguments. The program's own window lists
     ''' the items of the board, and picking one there is the selection the Get*SubSelect* calls read.
     ''' </summary>
-    <ComVisible(True)>
     Public Class Application
 
         Private Const RC_SUCCESS As Integer = 0

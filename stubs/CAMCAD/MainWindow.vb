@@ -13,7 +13,7 @@ Namespace CAMCAD
         ''' <summary>The CAD program is a program of its own, usable while GardeRix shows a modal
         ''' dialog; in this process a modal loop disables every other window, so the window enables
         ''' itself again.</summary>
-        Private WithEvents m_KeepEnabled As New Timer With {.Interval = 250, .Enabled = False}
+        Private WithEvents m_KeepEnabled As New Timer With {.Interval = 250, .Enabled = True}
 
         Public Sub New(ByVal app As Application)
             m_App = app
@@ -72,6 +72,10 @@ Namespace CAMCAD
             Next
             Return s
         End Function
+
+        Private Sub MainWindow_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.EnabledChanged
+            If Not Enabled Then Enabled = True
+        End Sub
 
         Private Sub m_KeepEnabled_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_KeepEnabled.Tick
             If Visible Then OnEnabledChanged(EventArgs.Empty)
