@@ -56,7 +56,7 @@ Friend Class ProberControllerDevice
     Private msReadFile As String = ""
     Private miReadOffset As Integer
     Private mbEcho As Boolean
-    Private mbLastError As Byte = CommandOk
+    Private mbLastError As Byte = MessageOk
 
     ' Bytes received and not yet answered, and the answers not yet read.
     Private ReadOnly mlInput As New List(Of Byte)
@@ -232,6 +232,7 @@ Friend Class ProberControllerDevice
             Case "C LE"
                 If Not bQuery Then Return ParameterInvalid
                 baParams = Fields(mbLastError.ToString)
+                mbLastError = MessageOk
             Case "C DCI"
                 If Not bQuery Then Return ParameterInvalid
                 baParams = Fields(Setting("DigitalInputs", "000000000000000"))
