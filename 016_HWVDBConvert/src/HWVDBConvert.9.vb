@@ -26,6 +26,12 @@ Partial Public Class HWVDBConvert
         ecHighRange = 6
         ecDelayNotZero = 7
         ecHighRangeAndDelayNotZero = 8
+        ' Names the calling program uses: success, and the three codes of a conversion that ran
+        ' and flagged components for the user.
+        Convert_Success = ecSuccess
+        HWVDB_Error_ReservedInfo = ecHighRange
+        HWVDB_Error_FutureInfo = ecDelayNotZero
+        Convert_Success_FutureInfo = ecHighRangeAndDelayNotZero
     End Enum
 
     'variables to save Exception data
@@ -36,7 +42,7 @@ Partial Public Class HWVDBConvert
     ''' board connection last. When g_Board is Nothing the whole body is skipped and any other
     ''' wrappers stay alive. Because each field is cleared, a second call does nothing.
     ''' </summary>
-    Public Sub CloseDatabase(ByVal bHomeProber As Boolean)
+    Public Sub CloseDatabase(Optional ByVal bHomeProber As Boolean = False)
         Try
             'close database
             If g_Board IsNot Nothing Then

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports JetOleDb
 
 ''' <summary>
 ''' Wraps one Jet OLE DB connection and one DataSet that every instance shares, so the database-path

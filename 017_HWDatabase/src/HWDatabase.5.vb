@@ -30,7 +30,7 @@ Partial Public Class HWDatabase
             ' returned Object is implicitly converted to the variable's ADOX type. A failed
             ' lookup, creation or conversion throws and ends in the Catch with False.
             typ = Type.GetTypeFromCLSID(New Guid("00000609-0000-0010-8000-00AA006D2EA4"))
-            t = Activator.CreateInstance(typ)
+            t = New ADOX.Table
             ' This name appears again as a literal in the Tables.Item lookup and in the primary
             ' key's RelatedTable, so all three must change together.
             t.Name = "CompExternal"
@@ -50,7 +50,7 @@ Partial Public Class HWDatabase
             ' A fresh column object is created for each column rather than reconfiguring one that
             ' has already been appended; the same create, set, append, clear pattern holds for
             ' every column below.
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' CompNetId is the only column the keys use, and both keys name it again as a
@@ -72,7 +72,7 @@ Partial Public Class HWDatabase
             typ = Type.GetTypeFromCLSID(New Guid("00000621-0000-0010-8000-00AA006D2EA4"))
             ' A key object is created the same way, by CLSID. This variable first holds the
             ' primary key and later, after being cleared, the foreign key.
-            idxPrimaryKey = Activator.CreateInstance(typ)
+            idxPrimaryKey = New ADOX.Key
 
             'Write the primary key of the table
             With idxPrimaryKey
@@ -99,7 +99,7 @@ Partial Public Class HWDatabase
 
             'Create the foreign key to link to the component table
             typ = Type.GetTypeFromCLSID(New Guid("00000621-0000-0010-8000-00AA006D2EA4"))
-            idxPrimaryKey = Activator.CreateInstance(typ)
+            idxPrimaryKey = New ADOX.Key
 
             'Write the foreign key of the table
             With idxPrimaryKey
@@ -132,7 +132,7 @@ Partial Public Class HWDatabase
             ' From here on the extra fields are added one at a time in four steps: create a column
             ' object by CLSID, set its name and type, append it to the table, clear the reference.
             ' External1Setting0 becomes column 2 of 73.
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Setting0"
@@ -151,7 +151,7 @@ Partial Public Class HWDatabase
             ' column object, never one that is already in the table.
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Setting1"
@@ -164,7 +164,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' Setting columns are numbered 0 to 5 within each group; External1Setting2 is
@@ -179,7 +179,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Setting3"
@@ -192,7 +192,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Setting4"
@@ -205,7 +205,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External1Setting5 is the sixth and last setting column of the first group,
@@ -220,7 +220,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' Text columns are declared exactly like Setting columns, as 64-character nullable
@@ -235,7 +235,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Text1"
@@ -248,7 +248,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Text2"
@@ -261,7 +261,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Text3"
@@ -274,7 +274,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Text4"
@@ -287,7 +287,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External1Text5 closes the first group's text columns at column 13.
@@ -301,7 +301,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' Boolean columns set only Name and Type. Unlike the text columns, they get no
@@ -314,7 +314,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Boolean1"
@@ -325,7 +325,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Boolean2"
@@ -336,7 +336,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External1Boolean3, column 17; two more flags follow before the first group ends.
@@ -348,7 +348,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External1Boolean4"
@@ -359,7 +359,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External1Boolean5 is column 19 of 73, ending the first group: 1 key column plus
@@ -372,7 +372,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' The second group repeats the first group's 18 columns in the same order,
@@ -388,7 +388,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Setting1"
@@ -401,7 +401,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Setting2"
@@ -414,7 +414,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Setting3"
@@ -427,7 +427,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Setting4"
@@ -440,7 +440,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External2Setting5, column 25, ends the second group's settings.
@@ -454,7 +454,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External2Text0 is column 26; this group's six text columns run to column 31.
@@ -468,7 +468,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Text1"
@@ -481,7 +481,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Text2"
@@ -494,7 +494,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Text3"
@@ -507,7 +507,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Text4"
@@ -520,7 +520,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Text5"
@@ -533,7 +533,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External2Boolean0 is column 32. Like the other flags, it is built with a type
@@ -546,7 +546,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Boolean1"
@@ -557,7 +557,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Boolean2"
@@ -568,7 +568,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Boolean3"
@@ -579,7 +579,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Boolean4"
@@ -590,7 +590,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External2Boolean5"
@@ -601,7 +601,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' The third group, External3, fills columns 38 to 55 in the same order and with
@@ -616,7 +616,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Setting1"
@@ -629,7 +629,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Setting2"
@@ -642,7 +642,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Setting3"
@@ -655,7 +655,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Setting4"
@@ -668,7 +668,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Setting5"
@@ -681,7 +681,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External3Text0 is column 44; its text columns end at 49.
@@ -695,7 +695,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Text1"
@@ -708,7 +708,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Text2"
@@ -721,7 +721,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Text3"
@@ -734,7 +734,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Text4"
@@ -747,7 +747,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Text5"
@@ -760,7 +760,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External3Boolean0 is column 50, and External3Boolean5 will be column 55, closing
@@ -773,7 +773,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Boolean1"
@@ -784,7 +784,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Boolean2"
@@ -795,7 +795,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Boolean3"
@@ -806,7 +806,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Boolean4"
@@ -817,7 +817,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External3Boolean5"
@@ -828,7 +828,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' The fourth and last group, External4, takes columns 56 to 73. A fifth group
@@ -844,7 +844,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Setting1"
@@ -857,7 +857,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Setting2"
@@ -870,7 +870,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Setting3"
@@ -883,7 +883,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Setting4"
@@ -896,7 +896,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Setting5"
@@ -909,7 +909,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External4Text0, column 62; the last text column, External4Text5, is 67.
@@ -923,7 +923,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Text1"
@@ -936,7 +936,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Text2"
@@ -949,7 +949,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Text3"
@@ -962,7 +962,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Text4"
@@ -975,7 +975,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Text5"
@@ -988,7 +988,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 ' External4Boolean0 is column 68, the first of the final six flags.
@@ -1000,7 +1000,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Boolean1"
@@ -1011,7 +1011,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Boolean2"
@@ -1022,7 +1022,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Boolean3"
@@ -1033,7 +1033,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Boolean4"
@@ -1044,7 +1044,7 @@ Partial Public Class HWDatabase
 
             clmId = Nothing 'Releases the object
             typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
-            clmId = Activator.CreateInstance(typ)
+            clmId = New ADOX.Column
 
             With clmId
                 .Name = "External4Boolean5"

@@ -32,7 +32,7 @@ Partial Public Class HWDatabase
         Try
             ' The late-bound instance is stored in a Table variable, so the created object must
             ' support the ADOX Table interface or this assignment throws into the Catch.
-            objTable = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objTable = New ADOX.Table
             objTable.Name = "Scan"
 
             ' Appending adds the table to the catalog; if a table called Scan already exists, this
@@ -48,7 +48,7 @@ Partial Public Class HWDatabase
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
             ' Every column in this function is created from this one CLSID; only the properties
             ' set in each With block differ.
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "ScanId"
@@ -65,7 +65,7 @@ Partial Public Class HWDatabase
 
             objGuid = New Guid("00000621-0000-0010-8000-00AA006D2EA4")
             ' Keys use a different CLSID from columns; the instance is stored as an ADOX Key.
-            objKey = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objKey = New ADOX.Key
             With objKey
                 .Name = "PrimaryKey"
                 .Type = KeyTypeEnum.adKeyPrimary
@@ -88,7 +88,7 @@ Partial Public Class HWDatabase
             objGuid = New Guid("00000621-0000-0010-8000-00AA006D2EA4")
             ' A fresh Key object is needed because the primary key object was released above and
             ' cannot be appended a second time.
-            objKey = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objKey = New ADOX.Key
             With objKey
                 .Name = "ScanCompNetForeignKey"
                 .Type = KeyTypeEnum.adKeyForeign
@@ -111,7 +111,7 @@ Partial Public Class HWDatabase
             're: CCC19
             'Old LearnNumber column
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "OldLearnNumber"
@@ -129,7 +129,7 @@ Partial Public Class HWDatabase
             're: CCC51
             'Merged column
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' A Boolean column without the nullable attribute, so its rows carry an explicit
@@ -142,7 +142,7 @@ Partial Public Class HWDatabase
 
             'Create column serial number
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "SerialNumber"
@@ -157,7 +157,7 @@ Partial Public Class HWDatabase
 
             'Create column Operator
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Operator"
@@ -170,7 +170,7 @@ Partial Public Class HWDatabase
 
             'Created column Date
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' A date column that may be Null, so a Scan row can be saved before a timestamp is
@@ -184,7 +184,7 @@ Partial Public Class HWDatabase
 
             're: CCC40
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' Compare, Passed and Removed are plain Boolean flags on each Scan row, all
@@ -198,7 +198,7 @@ Partial Public Class HWDatabase
             're: CCC33
             'Created column Passed
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Passed"
@@ -211,7 +211,7 @@ Partial Public Class HWDatabase
             're: CCC29
             'Create column Removed
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Removed"
@@ -223,7 +223,7 @@ Partial Public Class HWDatabase
 
             'CREATE COLUMN Area
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Area"
@@ -238,7 +238,7 @@ Partial Public Class HWDatabase
             're: CCC11
             'CREATE COLUMN Deviation
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Deviation"
@@ -250,7 +250,7 @@ Partial Public Class HWDatabase
 
             'CREATE COLUMN MinMax
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "MinMax"
@@ -263,7 +263,7 @@ Partial Public Class HWDatabase
 
             'CREATE COLUMN shorts
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Shorts"
@@ -279,7 +279,7 @@ Partial Public Class HWDatabase
             're: CCC42
             'CREATE COLUMN stimulus
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' Stimulus is stored as free text of up to 255 characters rather than as a number.
@@ -296,7 +296,7 @@ Partial Public Class HWDatabase
             'Create Status column
             'Pass/Fail or Compare result
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' Status is text, not a code number, while the Signature table below uses a small
@@ -348,7 +348,7 @@ Partial Public Class HWDatabase
         Try
             ' Appending fails if Signature already exists, so running this function twice on one
             ' catalog returns False the second time.
-            objTable = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objTable = New ADOX.Table
             objTable.Name = "Signature"
 
             catDatabase.Tables.Append(objTable)
@@ -360,7 +360,7 @@ Partial Public Class HWDatabase
 
             'Create column SigId (Autoincrement)
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
             With objColumn
                 .Name = "SigId"
                 .Type = DataTypeEnum.adInteger
@@ -373,7 +373,7 @@ Partial Public Class HWDatabase
 
             'COLUMN SIGID
             objGuid = New Guid("00000621-0000-0010-8000-00AA006D2EA4")
-            objKey = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objKey = New ADOX.Key
             With objKey
                 .Name = "PrimaryKey"
                 .Type = KeyTypeEnum.adKeyPrimary
@@ -396,7 +396,7 @@ Partial Public Class HWDatabase
             'Create foreign key
             objGuid = New Guid("00000621-0000-0010-8000-00AA006D2EA4")
             ' A second key on the same table, linking each signature to its scan.
-            objKey = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objKey = New ADOX.Key
             With objKey
                 .Name = "SigScanForeignKey"
                 .Type = KeyTypeEnum.adKeyForeign
@@ -420,7 +420,7 @@ Partial Public Class HWDatabase
 
             'Create foreign key
             objGuid = New Guid("00000621-0000-0010-8000-00AA006D2EA4")
-            objKey = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objKey = New ADOX.Key
             With objKey
                 .Name = "SigRangeForeignKey"
                 .Type = KeyTypeEnum.adKeyForeign
@@ -440,7 +440,7 @@ Partial Public Class HWDatabase
             're: CCC19
             'Create column Status
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Status"
@@ -454,7 +454,7 @@ Partial Public Class HWDatabase
             're: CCC25
             'Create column HWUsed
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "HWUsed"
@@ -468,7 +468,7 @@ Partial Public Class HWDatabase
             're: CCC20
             'Create column horizontal
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Horizontal"
@@ -483,7 +483,7 @@ Partial Public Class HWDatabase
             're: CCC20
             'Create column vertical
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Vertical"
@@ -496,7 +496,7 @@ Partial Public Class HWDatabase
             're: CCC33
             'Create column Compare
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' Compare, SigMin, SigMax, Passed and WaveformOverTime are the Boolean columns of
@@ -510,7 +510,7 @@ Partial Public Class HWDatabase
             're: CCC40
             'CREATE COLUMN SigMin
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' SigMin and SigMax are two separate yes or no flags rather than numeric limits.
@@ -523,7 +523,7 @@ Partial Public Class HWDatabase
             're: CCC40
             'CREATE COLUMN SigMax
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "SigMax"
@@ -535,7 +535,7 @@ Partial Public Class HWDatabase
             're: CCC21
             'Create column Capacitance
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' Capacitance, Resistance, Power and both breakdown values are nullable doubles,
@@ -550,7 +550,7 @@ Partial Public Class HWDatabase
             're: CCC21
             'CREATE COLUMN Resistance
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Resistance"
@@ -563,7 +563,7 @@ Partial Public Class HWDatabase
             're: CCC21
             'Create column Power
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Power"
@@ -576,7 +576,7 @@ Partial Public Class HWDatabase
             're: CCC21
             'Create column ForwardBreakdown
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "ForwardBreakdown"
@@ -589,7 +589,7 @@ Partial Public Class HWDatabase
             're: CCC21
             'Create column ReverseBreakdown
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "ReverseBreakdown"
@@ -602,7 +602,7 @@ Partial Public Class HWDatabase
             're: CCC20
             'Create column Hpeak
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "HPeak"
@@ -617,7 +617,7 @@ Partial Public Class HWDatabase
             're: CCC20
             'Create column Vpeak
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "VPeak"
@@ -632,7 +632,7 @@ Partial Public Class HWDatabase
             're: CCC40
             'Create column Passed
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' Passed has the same name and type as the Passed column in Scan, so each
@@ -647,7 +647,7 @@ Partial Public Class HWDatabase
             're: CCC40
             'CREATE COLUMN Area
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' Area and Deviation repeat the Scan columns of the same names, as nullable
@@ -663,7 +663,7 @@ Partial Public Class HWDatabase
             're: CCC40
             'CREATE COLUMN Deviation
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Deviation"
@@ -676,7 +676,7 @@ Partial Public Class HWDatabase
             're: CCC40
             'Create column CompareSigId 
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "CompareSigId"
@@ -693,7 +693,7 @@ Partial Public Class HWDatabase
             're: CCC38
             'CREATE COLUMN PinArea
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "PinArea"
@@ -706,7 +706,7 @@ Partial Public Class HWDatabase
             're: CCC51
             'Create column Reading
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' Reading, Reading2 and Reading3 are three independent nullable doubles on each
@@ -721,7 +721,7 @@ Partial Public Class HWDatabase
             're: CCC51
             'Create column Reading2
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Reading2"
@@ -734,7 +734,7 @@ Partial Public Class HWDatabase
             're: CCC51
             'Create column Reading3
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Reading3"
@@ -747,7 +747,7 @@ Partial Public Class HWDatabase
             're: CCC49
             'CREATE COLUMN Waveform
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Waveform"
@@ -762,7 +762,7 @@ Partial Public Class HWDatabase
             're: CCC50
             'Create column Picture
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "Picture"
@@ -777,7 +777,7 @@ Partial Public Class HWDatabase
             're: CCC49
             'Create column WaveformXSize
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' The six Waveform size and limit columns are nullable doubles stored beside the
@@ -792,7 +792,7 @@ Partial Public Class HWDatabase
             're: CCC49
             'Create column WaveformYsize
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "WaveformYSize"
@@ -805,7 +805,7 @@ Partial Public Class HWDatabase
             're: CCC49
             'Create column WaveformXMin
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "WaveformXMin"
@@ -818,7 +818,7 @@ Partial Public Class HWDatabase
             're: CCC49
             'Create column WaveformXMax
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "WaveformXMax"
@@ -831,7 +831,7 @@ Partial Public Class HWDatabase
             're: CCC49
             'Create column WaveformYMin
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "WaveformYMin"
@@ -844,7 +844,7 @@ Partial Public Class HWDatabase
             're: CCC49
             'Create column WaveformYMax
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 .Name = "WaveformYMax"
@@ -857,7 +857,7 @@ Partial Public Class HWDatabase
             're: CCC49
             'Create column WaveformOverTime
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            objColumn = Activator.CreateInstance(Type.GetTypeFromCLSID(objGuid))
+            objColumn = New ADOX.Column
 
             With objColumn
                 ' The last column appended; only after it succeeds does the function report

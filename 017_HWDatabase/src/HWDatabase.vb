@@ -21,7 +21,7 @@ Partial Public Class HWDatabase
       ' makes the cast throw InvalidCastException, which lands in the Catch and yields False.
       catID = New System.Guid("00000602-0000-0010-8000-00AA006D2EA4")
       'Create an ADOX Catalog object based on the class ID.
-      catDatabase = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Catalog)
+      catDatabase = New ADOX.Catalog
       'BE carful of spaces in the string
       catDatabase.Create("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _
       sFilename & ";Jet OLEDB:Engine Type=5;")
@@ -77,7 +77,7 @@ Partial Public Class HWDatabase
       ' Catalog.
       catID = New System.Guid("00000609-0000-0010-8000-00AA006D2EA4")
 
-      tblTemp = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Table)
+      tblTemp = New ADOX.Table
       tblTemp.Name = "Board"
       ' If the catalog already has a table named Board, this append throws, and the method returns
       ' False before any column is touched.
@@ -91,7 +91,7 @@ Partial Public Class HWDatabase
       ' The Column class ID is reassigned before every column, but its value never changes between
       ' these blocks.
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "BoardId"
         .Type = ADOX.DataTypeEnum.adInteger
@@ -105,7 +105,7 @@ Partial Public Class HWDatabase
 
       ' Class ID whose instance is cast to ADOX.Key.
       catID = New System.Guid("00000621-0000-0010-8000-00AA006D2EA4")
-      key = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Key)
+      key = New ADOX.Key
 
       With key
         .Name = "PrimaryKey"
@@ -125,7 +125,7 @@ Partial Public Class HWDatabase
       ' Every remaining column follows one pattern: create a Column, set Name, Type and, for text,
       ' DefinedSize, mark it nullable, append it, then drop the reference.
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "Name"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -138,7 +138,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "Revision"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -149,7 +149,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "Unit"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -160,7 +160,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "TopName"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -171,7 +171,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "BottomName"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -182,7 +182,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "GoldDisk"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -193,7 +193,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "UnitofMeasure"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -205,7 +205,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "Manufacturer"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -216,7 +216,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "DataSource"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -227,7 +227,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "BoardSystem"
         .Type = ADOX.DataTypeEnum.adVarWChar
@@ -238,7 +238,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "TopImage"
         ' adLongVarBinary takes no DefinedSize and stores a byte block of any length, used here
@@ -250,7 +250,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "TopImageRightX"
         ' The four adDouble columns stored beside each image (RightX, BackY, PixelSizeX,
@@ -263,7 +263,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "TopImageBackY"
         .Type = ADOX.DataTypeEnum.adDouble
@@ -273,7 +273,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "TopImagePixelSizeX"
         .Type = ADOX.DataTypeEnum.adDouble
@@ -282,7 +282,7 @@ Partial Public Class HWDatabase
       tblTemp.Columns.Append(column, ADOX.DataTypeEnum.adVarWChar, 0)
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "TopImagePixelSizeY"
         .Type = ADOX.DataTypeEnum.adDouble
@@ -295,7 +295,7 @@ Partial Public Class HWDatabase
       ' The bottom side repeats the top image column and its four doubles with the same types. The
       ' two sets differ only in the Top/Bottom prefix.
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "BottomImage"
         .Type = ADOX.DataTypeEnum.adLongVarBinary
@@ -305,7 +305,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "BottomImageRightX"
         .Type = ADOX.DataTypeEnum.adDouble
@@ -315,7 +315,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "BottomImageBackY"
         .Type = ADOX.DataTypeEnum.adDouble
@@ -325,7 +325,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "BottomImagePixelSizeX"
         .Type = ADOX.DataTypeEnum.adDouble
@@ -335,7 +335,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "BottomImagePixelSizeY"
         .Type = ADOX.DataTypeEnum.adDouble
@@ -345,7 +345,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         ' CCFile is another unbounded binary column, so a whole file's bytes can be kept in the
         ' row.
@@ -357,7 +357,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "Instructions"
         ' adLongVarWChar makes Instructions a long Unicode text column, free of the 255 character
@@ -369,7 +369,7 @@ Partial Public Class HWDatabase
       column = Nothing
 
       catID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-      column = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(catID)), ADOX.Column)
+      column = New ADOX.Column
       With column
         .Name = "ShowInstructions"
         ' ShowInstructions is the only column without adColNullable, so it is not defined as

@@ -263,7 +263,7 @@ Module CvtWzd
 
             ' Command() returns the raw argument string without the program name, and
             ' ParseParameters splits it on double quotes into the sP fields.
-            sParameters = Command()
+            sParameters = Interaction.Command()
             ParseParameters(sParameters)
             ' bHBKMode needs the system, board and revision arguments all to equal the same
             ' marker. bGoldDiskMode needs a fixed board name with revision "Any", and in that mode
@@ -301,7 +301,7 @@ Module CvtWzd
             ' ADODB.Connection. It stays closed until LoadBoard sets its connection string and
             ' opens it.
             uuid = New Guid("00000514-0000-0010-8000-00AA006D2EA4")
-            cnnDatabase = Activator.CreateInstance(System.Type.GetTypeFromCLSID(uuid))
+            cnnDatabase = New ADODB.Connection
 
             ' load forms
             formBoard = New frmBoard
