@@ -90,6 +90,9 @@ namespace GarviRia
         /// </summary>
         static public int TRIGGER_MODE_14 = 14;
 
+        static public global::PixeLINK.Feature FEATURE_TRIGGER = global::PixeLINK.Feature.TRIGGER;
+        static public global::PixeLINK.Feature FEATURE_GPIO = global::PixeLINK.Feature.GPIO;
+
         /* GPIO */
         static public int FEATURE_GPIO_PARAM_GPIO_INDEX = 0;
         static public int FEATURE_GPIO_PARAM_MODE = 1;
@@ -104,6 +107,7 @@ namespace GarviRia
         static public int GPIO_MODE_PULSE = 2;
         static public int GPIO_MODE_BUSY = 3;
         static public int GPIO_MODE_FLASH = 4;
+        static public int GPIO_MODE_INPUT = 5;
 
         /* GPIO_MODE_STROBE */
         static public int FEATURE_GPIO_MODE_STROBE_PARAM_DELAY = 3;

@@ -1,7 +1,5 @@
 using DevExpress.Xpf.Core;
-using NAV.Components;
 using PixeLINK;
-using GarviRia.Converters;
 using GarviRia.Views;
 using System.Windows;
 using System.Windows.Controls;

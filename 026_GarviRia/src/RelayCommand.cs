@@ -1,6 +1,5 @@
 using System;
 using System.Windows.Input;
-using OpenCvSharp;
 
 /// <summary>
 /// This is the relaycommand class for the viewmodel

@@ -1,8 +1,6 @@
-using DevExpress.Xpf.Charts;
 using GarviRia.ViewModels;
 using GarviRia.Views;
 using PixeLINK;
-using OpenCvSharp;
 
 namespace GarviRia
 {

@@ -6,10 +6,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 
-using GalaSoft.MvvmLight;
-using GalaSoft.MvvmLight.Ioc;
-using GalaSoft.MvvmLight.Command;
-using GalaSoft.MvvmLight.Messaging;
 
 using PixeLINK;
 using GarviRia.Models;
@@ -360,10 +356,10 @@ namespace GarviRia.ViewModels
         }
         /// <summary>
         /// Builds the full parameter set from the current line's text fields and writes it to the
-        /// camera. On failure, the entry is rebuilt from what the camera really holds. The gpo
+        /// camera. On failure, the entry is rebuilt from what the camera really holds. The gpoItem
         /// argument is ignored; CurrentGPO is used.
         /// </summary>
-        public void UpdateGPO(object gpo)
+        public void UpdateGPO(object gpoItem)
         {
             //The GPO features return 6 parameter regardless of the actual requested featues. This is okay.
             //Setting it to 4 parameters works only if it's GPO 1 or 2.

@@ -1,4 +1,3 @@
-using GalaSoft.MvvmLight;
 using GarviRia.Models;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;

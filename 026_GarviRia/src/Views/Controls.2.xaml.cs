@@ -13,10 +13,7 @@ using System.Windows.Media.TextFormatting;
 using System.Windows.Threading;
 using GarviRia.Views;
 using PixeLINK;
-using NAV_SDK;
-using OpenCvSharp;
-using OpenCvSharp.Extensions;
-using AForge.Imaging.Filters;
+using Action = System.Action;
 using System.Windows.Media.Effects;
 
 namespace GarviRia.Views

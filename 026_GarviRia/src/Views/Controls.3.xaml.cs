@@ -11,13 +11,10 @@ using System.Drawing.Imaging;
 using System.Windows.Threading;
 using System.Threading;
 using DevExpress.Xpf.Docking;
-using Nav.Common.VDF.Logging;
 using GarviRia.ViewModels;
-using GarviRia.Helpers;
 using GarviRia;
-using GarviRia.Helpers.JSON_serialization;
-using DevExpress.Xpf.Grid;
-using Settings = GarviRia.Helpers.Constants;
+using Settings = GarviRia.Constants;
+using Logger = Logging.LogFile;
 
 namespace GarviRia.Views
 {

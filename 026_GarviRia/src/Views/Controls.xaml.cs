@@ -10,28 +10,16 @@ using System.Windows.Controls;
 using System.Windows.Media;
 using System.Windows.Media.Animation;
 using System.Windows.Input;
-using OpenCvSharp;
 using GarviRia.ViewModels;
 using GarviRia.Models;
 using System.Security.Permissions;
 using Microsoft.Win32;
-using nav_sdk;
 using System.Xml.Linq;
 using System.Net.NetworkInformation;
-using OpenCvSharp.Extensions;
 using System.Windows.Threading;
 using System.Management;
-using AForge.Imaging;
-using ImageProcessor.Imaging.Formats;
-using ImageProcessor;
-using AForge.Math;
-using Microsoft.Practices.ServiceLocation;
-using GalaSoft.MvvmLight.Threading;
 using System.Security.Cryptography;
-using GarviRia.Helpers;
 using System.Windows.Documents;
-using GarviRia.ViewModels.Interfaces;
-using GarviRia.ViewModels.Container;
 
 
 namespace GarviRia.Views {
@@ -688,7 +676,7 @@ namespace GarviRia.Views {
         /// </summary>
         private void HdrCombobox_DropDownClosed(object sender, EventArgs e) {
 
-            Preview.HdrMode drop = (GarviRia.Preview.HdrMode)HdrCombobox.SelectedValue;
+            Preview.HdrMode drop = (GarviRia.Views.Preview.HdrMode)HdrCombobox.SelectedValue;
 
 
 
@@ -708,14 +696,14 @@ namespace GarviRia.Views {
             }
             // The same gain, saturation, temperature and multiplier rules as in LoadSettings are
             // applied after the mode change.
-            if (parms[0] == (int)GarviRia.Preview.HdrMode.Dual_View || parms[0] == (int)GarviRia.Preview.HdrMode.Enabled) {
+            if (parms[0] == (int)GarviRia.Views.Preview.HdrMode.Dual_View || parms[0] == (int)GarviRia.Views.Preview.HdrMode.Enabled) {
                 GainControlAuto.IsEnabled = false;
                 GainControlSlider.IsEnabled = false;
             } else {
                 GainControlAuto.IsEnabled = true;
                 GainControlSlider.IsEnabled = true;
             }
-            if (parms[0] == (int)GarviRia.Preview.HdrMode.Dual_View) {
+            if (parms[0] == (int)GarviRia.Views.Preview.HdrMode.Dual_View) {
                 Satstuff.IsEnabled = false;
                 TempStuff.IsEnabled = false;
                 cam.preview.HdrMultipler = 2;

@@ -10,7 +10,7 @@ namespace GarviRia.Views
 
     public enum DialogBoxImage
     {
-        Application, Asterisk, Error, Exclamation, Hand, Question, Shield, Warning, WinLogo
+        Application, Asterisk, Error, Exclamation, Hand, Question, Shield, Warning, WinLogo, None
     }
 
     public enum DialogBoxResult

@@ -1,5 +1,4 @@
 using PixeLINK;
-using setcam;
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -8,7 +7,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Controls.Primitives;
 using System.Windows.Input;
-using static ErrorCodes;
 
 namespace GarviRia.Views
 {

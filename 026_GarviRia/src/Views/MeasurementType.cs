@@ -16,7 +16,8 @@ namespace GarviRia.Views
 		Polygon,
 		Angle,
 		CircleDiameter,
-		CircleThreePoint
+		CircleThreePoint,
+		Calibration
 	}
 
 	#endregion

@@ -11,18 +11,13 @@ using System.Windows.Media.Effects;
 using System.Windows.Media.Imaging;
 using System.Windows.Shapes;
 using System.Windows.Threading;
-using GarviRia.Annotations;
-using GarviRia.ImageProcessing;
 using GarviRia.Properties;
 using PixeLINK;
 using Point = System.Windows.Point;
 using System.Xml.XPath;
 using DevExpress.Xpf.Docking;
-using ImageProcessor;
 using Microsoft.Win32;
-using nav_sdk;
 using Path = System.IO.Path;
-using AForge.Imaging;
 
 using Size = System.Drawing.Size;
 
@@ -1549,7 +1544,7 @@ namespace GarviRia.Views
             {
                 measurement.ActiveCalibration = activeCalibration;
                 // Points[1] is the vertex; points 0 and 2 are the ends of the two arms.
-                double measuredAngle = this.AngleFromThreePoints(measurement.Points[0], measurement.Points[1], measurement.Points[2]); //getting angle from 3 points
+                double measuredAngle = AngleFromThreePoints(measurement.Points[0], measurement.Points[1], measurement.Points[2]); //getting angle from 3 points
                 //Line from start point to end point, must be updated when the shape moves
                 Polyline angleLines = new Polyline();
                 angleLines.Stroke = this.drawBrush;

@@ -1,8 +1,4 @@
 using PixeLINK;
-using GarviRia.MachineVision.Helpers;
-using GarviRia.MachineVision.Helpers.Markup;
-using GarviRia.MachineVision.Models;
-using GarviRia.MachineVision.ViewModels;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -269,7 +265,7 @@ namespace GarviRia.Views
             newAngle.Points.Add(lineTwoStart);
 
             // If angle click start and end are clight reversed, reverse the order of the points that generate the arc and text anchor.
-            if (this.AngleFromThreePoints(newAngle.Points[0], newAngle.Points[1], newAngle.Points[2]) > 180)
+            if (AngleFromThreePoints(newAngle.Points[0], newAngle.Points[1], newAngle.Points[2]) > 180)
             {                
                 newAngle.Points = new List<Point>();
                 newAngle.Points.Add(lineTwoStart);
@@ -304,8 +300,8 @@ namespace GarviRia.Views
             // A point 10 units to the right of the vertex serves as a 0-degree reference along +X,
             // so start and end become absolute directions.
             Point refP = new Point(p2.X + 10, p2.Y);
-            double start = this.AngleFromThreePoints(p1, p2, refP);
-            double end = this.AngleFromThreePoints(p3, p2, refP);
+            double start = AngleFromThreePoints(p1, p2, refP);
+            double end = AngleFromThreePoints(p3, p2, refP);
 
             // Degrees are turned into radians and negated because screen Y points down. Start and
             // end are swapped, so the arc runs from the p3 direction to the p1 direction.
@@ -329,7 +325,7 @@ namespace GarviRia.Views
         private double ArcStartAngle(Point p1, Point p2, Point p3)
         {
             Point refP = new Point(p2.X + 10, p2.Y);
-            double angle = this.AngleFromThreePoints(p3, p2, refP);
+            double angle = AngleFromThreePoints(p3, p2, refP);
             return -1 * angle * Math.PI / 180;
         }
 
@@ -341,7 +337,7 @@ namespace GarviRia.Views
         private double ArcEndAngle(Point p1, Point p2, Point p3)
         {
             Point refP = new Point(p2.X + 10, p2.Y);
-            double angle = this.AngleFromThreePoints(p1, p2, refP);
+            double angle = AngleFromThreePoints(p1, p2, refP);
             return -1 * angle * Math.PI / 180;
         }
 

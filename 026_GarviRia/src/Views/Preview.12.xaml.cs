@@ -1,4 +1,3 @@
-using GarviRia.Core;
 using GarviRia.Models;
 using System;
 using System.Collections.Generic;
@@ -93,7 +92,7 @@ namespace GarviRia.Views
 
                         if (c.Uid.Equals(attachedMeasurement.LabelUid[canvasIndex]))
                         {
-                            ((Controls.Label)c).Foreground = handleBrush;
+                            ((System.Windows.Controls.Label)c).Foreground = handleBrush;
                         }
 
                         if (c.Uid.Equals(attachedMeasurement.DrawUid))
@@ -187,7 +186,7 @@ namespace GarviRia.Views
 
                         if (c.Uid.Equals(attachedMeasurement.LabelUid))
                         {
-                            ((Controls.Label)c).Foreground = handleBrush;
+                            ((System.Windows.Controls.Label)c).Foreground = handleBrush;
                         }
 
                         if (c.Uid.Equals(attachedMeasurement.DrawUid))
@@ -255,7 +254,7 @@ namespace GarviRia.Views
 
                         if (c.Uid.Equals(attachedMeasurement.LabelUid[canvasIndex]))
                         {
-                            ((Controls.Label)c).Foreground = handleBrush;
+                            ((System.Windows.Controls.Label)c).Foreground = handleBrush;
                         }
 
                         if (c.Uid.Equals(attachedMeasurement.DrawUid))
@@ -328,7 +327,7 @@ namespace GarviRia.Views
 
                         if (c.Uid.Equals(attachedMeasurement.LabelUid))
                         {
-                            ((Controls.Label)c).Foreground = handleBrush;
+                            ((System.Windows.Controls.Label)c).Foreground = handleBrush;
                         }
 
                         if (c.Uid.Equals(attachedMeasurement.DrawUid))
@@ -387,7 +386,7 @@ namespace GarviRia.Views
 
                         if (c.Uid.Equals(attachedMeasurement.LabelUid))
                         {
-                            ((Controls.Label)c).Foreground = handleBrush;
+                            ((System.Windows.Controls.Label)c).Foreground = handleBrush;
                         }
 
                         if (c.Uid.Equals(attachedMeasurement.DrawUid))
@@ -437,7 +436,7 @@ namespace GarviRia.Views
 
                         if (c.Uid.Equals(attachedMeasurement.LabelUid))
                         {
-                            ((Controls.Label)c).Foreground = handleBrush;
+                            ((System.Windows.Controls.Label)c).Foreground = handleBrush;
                         }
 
                         if (c.Uid.Equals(attachedMeasurement.DrawUid))
@@ -493,7 +492,7 @@ namespace GarviRia.Views
 
                         if (c.Uid.Equals(attachedMeasurement.LabelUid))
                         {
-                            ((Controls.Label)c).Foreground = handleBrush;
+                            ((System.Windows.Controls.Label)c).Foreground = handleBrush;
                         }
 
                         if (c.Uid.Equals(attachedMeasurement.DrawUid))
@@ -559,7 +558,7 @@ namespace GarviRia.Views
 
                         if (c.Uid.Equals(attachedMeasurement.LabelUid))
                         {
-                            ((Controls.Label)c).Foreground = handleBrush;
+                            ((System.Windows.Controls.Label)c).Foreground = handleBrush;
                         }
 
                         if (c.Uid.Equals(attachedMeasurement.DrawUid))

@@ -3,8 +3,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using System.Windows.Media.Imaging;
-using GarviRia.ApiWrapper;
-using AForge.Imaging;
 using System.ComponentModel;
 
 namespace GarviRia.Views

@@ -18,15 +18,9 @@ using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Core;
 using DevExpress.Xpf.Docking;
 using DevExpress.Xpf.Editors;
-using DevExpress.Xpf.Grid;
-using ImageProcessor;
-using ImageProcessor.Imaging.Filters.EdgeDetection;
 using Microsoft.Win32;
-using nav_sdk.Model;
-using PixeLINK.API;
 using GarviRia;
 
-using GarviRia.Bitmaps;
 using Point = System.Windows.Point;
 using ProgressBar = System.Windows.Controls.ProgressBar;
 using MessageBoxButton = System.Windows.MessageBoxButton;
@@ -41,7 +35,6 @@ using System.Linq;
 using System.Xml.Serialization;
 using IForm = System.Windows.Forms.IWin32Window;
 using System.Windows.Media.Effects;
-using nav_sdk;
 
 namespace GarviRia.Views
 {

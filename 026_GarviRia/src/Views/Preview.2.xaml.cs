@@ -2,10 +2,6 @@ namespace GarviRia.Views
 {
     using DevExpress.Xpf.Bars;
     using Models;
-    using MVVM.Mediator;
-    using nav_sdk;
-    using nav_sdk.Stream_Processors.Image_Processor;
-    using OpenCvSharp;
     using PixeLINK;
     using GarviRia;
     using System;

@@ -9,7 +9,6 @@ using System.Windows.Controls;
 using System.Windows.Media;
 using System.Windows.Input;
 using PixeLINK;
-using nav_sdk;
 using DevExpress.Xpf.Core;
 using System.Windows.Shapes;
 
@@ -88,7 +87,7 @@ namespace GarviRia.Views
                     // from its starting value. The point is committed at once, with no temporary
                     // shape.
                     measurementList.Add(new Measurement(min, "Point" + pointInc++, MeasurementType.Point));
-                    ((controlsContainer.metrology.Content as Metrology).ChangeSelectedMeasurement(measurementList.Last()));
+                    (controlsContainer.metrology.Content as Metrology).ChangeSelectedMeasurement(measurementList.Last());
                     RedrawMeasurements();
                 }
 
@@ -404,7 +403,7 @@ namespace GarviRia.Views
                         // tempMeasurement, not a copy. Changing one changes the other until
                         // tempMeasurement is replaced.
                         measurementList.Add(new Measurement("Angle" + angleInc++, MeasurementType.Angle) { Points = tempMeasurement.Points });
-                        ((controlsContainer.metrology.Content as Metrology).ChangeSelectedMeasurement(measurementList.Last()));
+                        (controlsContainer.metrology.Content as Metrology).ChangeSelectedMeasurement(measurementList.Last());
                         RedrawMeasurements();
                     }
                 }
@@ -443,7 +442,7 @@ namespace GarviRia.Views
                         // Three-point circles use the "Circle" prefix but their own counter,
                         // circleInc.
                         measurementList.Add(new Measurement("Circle" + circleInc++, MeasurementType.CircleThreePoint) { Points = tempMeasurement.Points });
-                        ((controlsContainer.metrology.Content as Metrology).ChangeSelectedMeasurement(measurementList.Last()));
+                        (controlsContainer.metrology.Content as Metrology).ChangeSelectedMeasurement(measurementList.Last());
                         RedrawMeasurements();
                     }
                 }

@@ -10,7 +10,6 @@ using System.Windows.Shapes;
 using System.Windows.Input;
 using System.Windows.Controls;
 using DevExpress.Xpf.Docking;
-using DevExpress.Xpf.Docking.Base;
 using PixeLINK;
 using System.ComponentModel;
 

@@ -7,7 +7,6 @@ using System.Windows.Ink;
 using System.Windows.Input;
 using System.Windows.Media;
 using System.Windows.Shapes;
-using GarviRia.Utilities;
 using System.Windows;
 
 namespace GarviRia.Views

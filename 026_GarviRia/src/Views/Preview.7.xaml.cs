@@ -5,7 +5,6 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
 using System.Windows.Shapes;
-using PixeLINK_API_Example_2;
 
 namespace GarviRia.Views
 {

@@ -1,5 +1,3 @@
-using ImageProcessor;
-using ImageProcessor.Imaging;
 using GarviRia.ViewModels;
 using GarviRia.Views;
 using System;
@@ -13,20 +11,12 @@ using System.Windows.Media;
 using System.Windows.Media.Imaging;
 using System.Windows.Shapes;
 using GarviRia.Models;
-using PixeLINKApi;
 using System.Windows.Threading;
-using GarviRia.Utilities.Measurement;
-using GarviRia.Utilities;
 using System.ComponentModel;
-using DevExpress.Xpf.Grid;
-using GarviRia.Resources;
 using System.Windows.Annotations;
 using System.Windows.Ink;
 using System.Windows.Interop;
 using System.Runtime.CompilerServices;
-using GarviRia.Utilities.StreamProcessing;
-using static GarviRia.Resources.Constants;
-using GarviRia.Utilities.Measurement.ScaleBarTypes;
 
 namespace GarviRia.Views
 {

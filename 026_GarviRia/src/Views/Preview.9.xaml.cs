@@ -13,11 +13,9 @@ using System.Linq;
 using System.Windows.Shapes;
 using System.Xml.Linq;
 
-using ImageProcessor;
 
 using System.Xml.Serialization;
 using System.Data;
-using DevExpress.Xpf.Charts;
 
 namespace GarviRia.Views
 {

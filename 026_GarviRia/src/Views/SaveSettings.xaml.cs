@@ -1,11 +1,9 @@
-using ImageProcessor.Imaging.Filters.EdgeDetection;
 using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Runtime.InteropServices;
 using System.Windows;
 using System.Windows.Controls;
-using GarviRiaCamera;
 using System.Windows.Input;
 using PixeLINK;
 

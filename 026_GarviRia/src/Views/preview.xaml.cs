@@ -2,14 +2,12 @@ using DevExpress.Xpf.Bars;
 using DevExpress.Xpf.Docking;
 using PixeLINK;
 using GarviRia.Models;
-using GarviRia.Utilities;
 using GarviRia.ViewModels;
 using GarviRia.Views;
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
 using System.Diagnostics;
-using DevExpress.Xpf.Charts;
 using DevExpress.Xpf.Editors;
 using System.Linq;
 using System.Linq.Expressions;
@@ -21,7 +19,6 @@ using System.Windows.Media;
 using System.Windows.Media.Imaging;
 using System.Xml.Serialization;
 using System.Management;
-using ImageProcessor.Common.Extensions;
 using Brushes = System.Windows.Media.Brushes;
 
 
