@@ -246,18 +246,18 @@ Partial Public Class frmProberDiagnostics
             ' Checked selects the 4.0 branch and unchecked the 4.3 branch; the key path ends in
             ' the displayed type name, for example "Access USB".
             If chkWorkstation42.Checked Then
-                strKey = "Huntron\Workstation 4.0\Measurement\" & txtProberType.Text
+                strKey = "Dorrovel\Workstation 4.0\Measurement\" & txtProberType.Text
             Else
-                strKey = "Huntron\Workstation 4.3\Measurement\" & txtProberType.Text
+                strKey = "Dorrovel\Workstation 4.3\Measurement\" & txtProberType.Text
             End If
             ' Passing False makes a missing key a no-op instead of an error; DeleteSubKey still
             ' throws if the key has child keys, and that exception skips the second delete.
             regSoftware.DeleteSubKey(strKey, False)
 
             If chkWorkstation42.Checked Then
-                strKey = "Huntron\Workstation 4.0\Measurement2\" & txtProberType.Text
+                strKey = "Dorrovel\Workstation 4.0\Measurement2\" & txtProberType.Text
             Else
-                strKey = "Huntron\Workstation 4.3\Measurement2\" & txtProberType.Text
+                strKey = "Dorrovel\Workstation 4.3\Measurement2\" & txtProberType.Text
             End If
             regSoftware.DeleteSubKey(strKey, False)
         Catch ex As Exception

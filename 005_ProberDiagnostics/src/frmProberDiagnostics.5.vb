@@ -17,7 +17,7 @@ Partial Public Class frmProberDiagnostics
     ''' motor 2 leaves the identity, encoder and motor 0 and 1 lines on screen and reports nothing
     ''' about limits or door.
     ''' </summary>
-    Private Sub btnCheckComNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCheckComNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheckComNMC.Click
         Try
             ' Any prober type outside the NMC family falls to Case Else and only gets a message
             ' box.
@@ -420,7 +420,7 @@ Partial Public Class frmProberDiagnostics
     ''' Compares the prober's firmware through FirmwareCheck and reports the result in a message
     ''' box. Only the True or False outcome is used, so any detail stays inside FirmwareCheck.
     ''' </summary>
-    Private Sub btnCheckVerNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCheckVerNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheckVerNMC.Click
         Dim strProberVer As String = ""
         Try
             Select Case gptProber
@@ -445,7 +445,7 @@ Partial Public Class frmProberDiagnostics
     ''' Runs FirmwareUpdate and reports the outcome, then always calls UpdateHPFFiles. This means
     ''' the files are pushed even when the firmware update returned False.
     ''' </summary>
-    Private Sub btnUpdateFWNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnUpdateFWNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdateFWNMC.Click
         Try
             Select Case gptProber
                 Case ProberType.NMC, ProberType.NMCxy, ProberType.NMCz, ProberType.NMCxz, ProberType.NMCxyz
@@ -471,7 +471,7 @@ Partial Public Class frmProberDiagnostics
     ''' <summary>
     ''' For NMC types, only calls UpdateHPFFiles. Its result is not reported by this handler.
     ''' </summary>
-    Private Sub btnFactoryNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnFactoryNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFactoryNMC.Click
 
         Dim Key As New System.Security.Cryptography.TripleDESCryptoServiceProvider
         Dim Hash As New SHA1CryptoServiceProvider
@@ -502,7 +502,7 @@ Partial Public Class frmProberDiagnostics
     ''' files. Writing and loading are reported apart, so a failed write is still followed by a load
     ''' attempt.
     ''' </summary>
-    Private Sub btnUpdateAlignmentNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnUpdateAlignmentNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdateAlignmentNMC.Click
         Try
             ' There is no Case Else here, so prober types outside the NMC family do nothing and
             ' get no message.
@@ -546,7 +546,7 @@ Partial Public Class frmProberDiagnostics
     ''' given "prober.txt" as its second argument. The suggested file name is the entered serial
     ''' number plus ".HPA".
     ''' </summary>
-    Private Sub btnCreateAlignNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCreateAlignNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateAlignNMC.Click
         Try
             Select Case gptProber
                 Case ProberType.NMC, ProberType.NMCxy, ProberType.NMCz, ProberType.NMCxz, ProberType.NMCxyz

@@ -505,7 +505,7 @@ Partial Public Class frmProberDiagnostics
     ''' enables the maintenance buttons. An open error is tolerated when Open reports boot loader
     ''' mode. In that case the motor query is skipped and the buttons are still enabled.
     ''' </summary>
-    Private Sub btnConnectNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnConnectNMC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConnectNMC.Click
         Dim bReset As Boolean
         Dim siError As clsProberController.ErrorCode
         Dim bMC1 As Boolean

@@ -14,7 +14,7 @@ Partial Public Class frmProberDiagnostics
     ''' logs an Error line and ends the run at once; the relays stay as last written and no summary
     ''' line is logged.
     ''' </summary>
-    Private Sub btnRelayTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRelayTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRelayTest.Click
         Try
             Dim bOpen As Boolean
             Dim bTestPassed As Boolean
@@ -1052,7 +1052,7 @@ Partial Public Class frmProberDiagnostics
     ''' first successful tick; on stop the last readings are blanked. Any CheckState other than
     ''' Checked, including Indeterminate, takes the stop branch.
     ''' </summary>
-    Private Sub chkNMCUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkNMCUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNMCUpdate.CheckedChanged
         If (chkNMCUpdate.CheckState = CheckState.Checked) Then
             timerNMCUpdate.Enabled = True
             chkNMCStop.CheckState = CheckState.Indeterminate
@@ -1077,7 +1077,7 @@ Partial Public Class frmProberDiagnostics
     ''' One poll: reads the door, inspection door and stop flags in a single QueryDoorInterlockStop
     ''' call and copies them into the indicators.
     ''' </summary>
-    Private Sub timerNMCUpdate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub timerNMCUpdate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerNMCUpdate.Tick
         Dim bDoor As Boolean
         Dim bInspectionDoor As Boolean
         Dim bStop As Boolean
@@ -1147,7 +1147,7 @@ Partial Public Class frmProberDiagnostics
     ''' stop indicator changes on the next tick. A failure is logged under the Query Door Interlock
     ''' Stop label and unchecks the polling switch.
     ''' </summary>
-    Private Sub btnNMCClearStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnNMCClearStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNMCClearStop.Click
 
         Dim eReturnC As ProberController.clsProberController.ErrorCode
         eReturnC = gProberController.ClearStop

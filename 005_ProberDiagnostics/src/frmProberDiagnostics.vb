@@ -50,7 +50,7 @@ Partial Public Class frmProberDiagnostics
     ''' A Dim field at class level is Private, so this serial object and the fields below belong to
     ''' one form instance, and two open diagnostics windows would not share a connection.
     ''' </summary>
-    Dim gcSerial As HuntronSerial.HuntronSerial
+    Dim gcSerial As DorrovelSerial.DorrovelSerial
     ''' <summary>
     ''' The prober type is kept at form level so that every tab's methods work from the same value
     ''' rather than each keeping its own copy.

@@ -168,4 +168,22 @@ Partial Public Class DorrovelTracker
     Private giInterfaceType As Integer
 #End Region
 
+    ''' <summary>
+    ''' Fills the range tables that the Convert* functions index and that SetVoltageResistance,
+    ''' SetVRF and the Get* lists check against.
+    ''' </summary>
+    Public Sub New()
+        Voltage = "0.2;0.4;0.6;0.8;1;2;3;4;5;6;7;8;9;10;11;12;13;14;15;16;17;18;19;20".Split(";"c)
+        Resistance = "10;20;50;100;200;500;1K;2K;5K;10K;20K;50K;100K;54;1.2K;27K;LOW;MED1;MED2".Split(";"c)
+        ResistanceHV = "10;20;50;100;200;500;1K;2K;5K;10K;20K;50K;100K;200K;500K;1M".Split(";"c)
+        Frequency = "20;30;40;50;60;70;80;90;100;110;120;130;140;150;160;170;180;190;200;300;400;500;600;700;800;900;1K;1.1K;1.2K;1.3K;1.4K;1.5K;1.6K;1.7K;1.8K;1.9K;2K;3K;4K;5K".Split(";"c)
+        Channel = "A;B".Split(";"c)
+        gVoltage = Voltage
+        gResistance = Resistance
+        gFrequency = Frequency
+        gVoltage2800 = "0.2;1;2;5;10;15;20".Split(";"c)
+        gResistance2800 = "10;50;100;500;1K;5K;10K;50K;100K".Split(";"c)
+        gFrequency2800 = "20;50;60;100;200;500;1K;2K;5K".Split(";"c)
+    End Sub
+
 End Class

@@ -71,6 +71,18 @@ Partial Public Class DorrovelTracker
     ''' <summary>
     ''' gets the tracker revision
     ''' </summary>
+    ''' <summary>
+    ''' The error behind the last failed call, for ErrorMessage: a stored exception, else a stored
+    ''' hardware code.
+    ''' </summary>
+    Public ReadOnly Property LastError() As TrackerError
+        Get
+            If exError IsNot Nothing Then Return TrackerError.SoftwareError
+            If iHardwareError <> 0 Then Return TrackerError.Hardware
+            Return TrackerError.None
+        End Get
+    End Property
+
     Public Function GetRevision(ByRef iRevision As Integer) As TrackerError
         Try
             Dim iError As Integer = 0
@@ -185,6 +197,26 @@ Partial Public Class DorrovelTracker
         PulsePositive = 5
         PulseNegative = 9
         PulseBipolar = 13
+        PULSE_OFF = Off
+        PulseOff = Off
+        AllOff = Off
+        Immediate = Off
+        DC_POSITIVE = DCPositive
+        PulseDCPositive = DCPositive
+        PosClampNoRet = DCPositive
+        DCPlus = DCPositive
+        DC_NEGATIVE = DCNegative
+        PulseDCNegative = DCNegative
+        NegClampNoRet = DCNegative
+        DCMinus = DCNegative
+        PULSE_POSITIVE = PulsePositive
+        PosClampRet = PulsePositive
+        PulsePlus = PulsePositive
+        PULSE_NEGATIVE = PulseNegative
+        NegClampRet = PulseNegative
+        PulseMinus = PulseNegative
+        PULSE_POS_NEG = PulseBipolar
+        BiClampRet = PulseBipolar
     End Enum
 
     Public Enum MeasurementType
@@ -224,6 +256,16 @@ Partial Public Class DorrovelTracker
         TrackerCypress
         Tracker3200SHV
         TrackerAnyUSB = 100
+        Tracker_32 = Tracker32
+        TRACKER_SERIAL = TrackerAccess
+        TRACKER_3200HV_DH = Tracker3200S
+        TRACKER_3200HV_DH2 = TrackerCypress
+        TRACKER35AT = ProTrack
+        TRACKER35MT = ProTrack
+        TRACKER8500 = Tracker30
+        TRACKER29000 = Tracker5100DS
+        TRACKER32_AND_3200S = Tracker3200S
+        TRACKERACCESS_AND_OUTPUTMODULE = TrackerAccess
     End Enum
 
     Public Enum TrackerPort As Integer
@@ -233,6 +275,9 @@ Partial Public Class DorrovelTracker
         Parallel278 = 3
         Parallel3BC = 4
         USB = 5
+        COM1 = None
+        PORT4 = USB
+        TRACKER_INTERFACE_BRIDGE = USB
     End Enum
 
     Public Enum ChannelType As Integer
@@ -244,6 +289,13 @@ Partial Public Class DorrovelTracker
         AYBY = 6
         AOnlyMatchB = 7
         BOnlyMatchA = 8
+        ChannelA = AOnly
+        ChanA = AOnly
+        Achannel = AOnly
+        CHANNEL1 = AOnly
+        ChannelB = BOnly
+        ChanB = BOnly
+        Bchannel = BOnly
     End Enum
 
     ''' <summary>
@@ -296,6 +348,23 @@ Partial Public Class DorrovelTracker
         Old30Cypress
         SetDCLevel
         SetDCPulse
+        StopProgramming
+        NoError = None
+        OK = None
+        GoodReply = None
+        ERROR_SUCCESS = None
+        ERROR_CODE_SUCCESS = None
+        TCERR_SUCCESS = None
+        LOAD_LOOPCALC_ERROR = MissingLoopCompFile
+        ERROR_VERTICAL_SCAN_LAYOUT = FunctionNotSupported
+    End Enum
+
+    Public Enum OutputType As Integer
+        Normal = 0
+    End Enum
+
+    Public Enum ScanPattern As Integer
+        LINEAR = 1
     End Enum
 
     ''' <summary>

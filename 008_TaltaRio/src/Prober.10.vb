@@ -5,11 +5,6 @@ Imports System.Threading
 Partial Public Class Prober
 
 
-    ''' <summary>
-    ''' Base of the denominator for the Access-family short resolution factors, to which the scaled
-    ''' raw value is added.
-    ''' </summary>
-    Private Const mcMaxCorrectionRS As Double = 10.0
 
 
     ''' <summary>

@@ -2,7 +2,6 @@ Imports System
 Imports System.Runtime.InteropServices
 
 Imports ProberController.clsProberController
-Imports DorrovelSerial.clsDorrovelSerial
 
 Partial Public Class Prober
 
@@ -10,11 +9,6 @@ Partial Public Class Prober
 
     ' ZZ motor, stepper, resolution, travel
 
-    ''' <summary>
-    ''' Evaluates to 5080 microns, the largest single correction move. A 7000 micron error therefore
-    ''' takes two passes, 5080 then 1920, provided miZCorrections allows two.
-    ''' </summary>
-    Private Const mcMaxCorrectionZ As Double = 100 * 50.8
 
 
     ' Flag initialized by calling initialization function; checked on most methods

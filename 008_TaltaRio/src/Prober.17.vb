@@ -9,7 +9,7 @@ Partial Public Class Prober
 
 
     Public Function MoveXYXYPosition(ByRef dX1Microns As Double, ByRef dY1Microns As Double, _
-                                     ByRef dX2Microns As Double, ByRef dY2Microns As Double, _
+                                     Optional ByRef dX2Microns As Double = 0, Optional ByRef dY2Microns As Double = 0, _
                                      Optional ByVal bValidate As Boolean = True, _
                                      Optional ByRef spMessage As StatusBarPanel = Nothing, _
                                      Optional ByVal bOverrideZ1 As Boolean = False, _

@@ -4,11 +4,6 @@ Option Explicit On
 Partial Public Class Prober
 
 
-    ''' <summary>
-    ''' Stop threshold for MoveHFDistance: both signed remaining distances must fall below it before
-    ''' the loop ends.
-    ''' </summary>
-    Private Const mcMaxCorrectionRS As Double = 10.0#
 
 
     ''' <summary>

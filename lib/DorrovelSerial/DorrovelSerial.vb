@@ -24,7 +24,25 @@ Public Class DorrovelSerial
     Private Const cReplyTerminator As Char = ChrW(13)
 
     Private mPort As System.IO.Ports.SerialPort
+    ' A pseudo-terminal has no modem lines, and Mono's SerialPort sets them when it opens, so such a
+    ' device is opened through the C library instead (non-blocking descriptor, or -1).
+    Private miTty As Integer = -1
     Private mPortNumber As Integer
+
+    <System.Runtime.InteropServices.DllImport("libc", EntryPoint:="open", SetLastError:=True)>
+    Private Shared Function tty_open(ByVal sPath As String, ByVal iFlags As Integer) As Integer
+    End Function
+    <System.Runtime.InteropServices.DllImport("libc", EntryPoint:="read", SetLastError:=True)>
+    Private Shared Function tty_read(ByVal iFd As Integer, ByVal abBuffer As Byte(), ByVal iCount As IntPtr) As IntPtr
+    End Function
+    <System.Runtime.InteropServices.DllImport("libc", EntryPoint:="write", SetLastError:=True)>
+    Private Shared Function tty_write(ByVal iFd As Integer, ByVal abBuffer As Byte(), ByVal iCount As IntPtr) As IntPtr
+    End Function
+    <System.Runtime.InteropServices.DllImport("libc", EntryPoint:="close")>
+    Private Shared Function tty_close(ByVal iFd As Integer) As Integer
+    End Function
+    ' O_RDWR Or O_NOCTTY Or O_NONBLOCK
+    Private Const TTY_OPEN_FLAGS As Integer = &H2 Or &H100 Or &H800
     Private mLogTarget As Object
     Private mbLogging As Boolean
     Private mbRxOver, mbOverRun, mbParity, mbFrame, mbBreak, mbTxFull As Boolean
@@ -36,7 +54,7 @@ Public Class DorrovelSerial
     End Sub
 
     ''' <summary>The device behind port n: the DORROVEL_COM&lt;n&gt; setting, else the n-th serial device.</summary>
-    Public Shared Function PortDeviceName(ByVal iPort As Integer) As String
+    Private Shared Function PortDeviceName(ByVal iPort As Integer) As String
         Dim sSetting As String = Environment.GetEnvironmentVariable("DORROVEL_COM" & iPort.ToString())
         If Not String.IsNullOrEmpty(sSetting) Then Return sSetting
         If IO.Path.DirectorySeparatorChar = "\"c Then Return "COM" & iPort.ToString()
@@ -97,7 +115,14 @@ Public Class DorrovelSerial
             mPort.Encoding = System.Text.Encoding.GetEncoding(28591)
             AddHandler mPort.ErrorReceived, AddressOf PortErrorReceived
             AddHandler mPort.PinChanged, AddressOf PortPinChanged
-            mPort.Open()
+            Try
+                mPort.Open()
+            Catch exLines As System.IO.IOException
+                ' A device without modem lines (a pseudo-terminal): opened directly.
+                mPort = Nothing
+                miTty = tty_open(sDevice, TTY_OPEN_FLAGS)
+                If miTty < 0 Then Throw
+            End Try
             mPortNumber = iPort
             LogLine("Init COM" & iPort & " (" & sDevice & ") " & iBaudRate)
             Return SerialError.ERROR_SUCCESS
@@ -109,7 +134,7 @@ Public Class DorrovelSerial
     End Function
 
     Public Function SerialIsOpen() As Boolean
-        Return mPort IsNot Nothing AndAlso mPort.IsOpen
+        Return (mPort IsNot Nothing AndAlso mPort.IsOpen) OrElse miTty >= 0
     End Function
 
     Public Function SerialClose() As SerialError
@@ -119,9 +144,14 @@ Public Class DorrovelSerial
                 mPort.Dispose()
                 LogLine("Close COM" & mPortNumber)
             End If
+            If miTty >= 0 Then
+                tty_close(miTty)
+                LogLine("Close COM" & mPortNumber)
+            End If
         Catch
         End Try
         mPort = Nothing
+        miTty = -1
         Return SerialError.ERROR_SUCCESS
     End Function
 
@@ -164,7 +194,25 @@ Public Class DorrovelSerial
     Public Function SerialWriteData(ByVal sData As String) As SerialError
         If Not SerialIsOpen() Then Return SerialError.ERROR_NOT_OPEN
         Try
-            mPort.Write(sData)
+            If mPort IsNot Nothing Then
+                mPort.Write(sData)
+            Else
+                Dim abData As Byte() = System.Text.Encoding.GetEncoding(28591).GetBytes(sData)
+                Dim iDone As Integer = 0
+                Dim dtEnd As DateTime = DateTime.Now.AddMilliseconds(2000)
+                Do While iDone < abData.Length
+                    Dim abRest(abData.Length - iDone - 1) As Byte
+                    Array.Copy(abData, iDone, abRest, 0, abRest.Length)
+                    Dim iWritten As Integer = tty_write(miTty, abRest, New IntPtr(abRest.Length)).ToInt32()
+                    If iWritten > 0 Then
+                        iDone += iWritten
+                    ElseIf DateTime.Now >= dtEnd Then
+                        Throw New System.IO.IOException("write timed out")
+                    Else
+                        System.Threading.Thread.Sleep(1)
+                    End If
+                Loop
+            End If
             LogLine("Send [" & sData & "]")
             Return SerialError.ERROR_SUCCESS
         Catch ex As Exception
@@ -189,8 +237,9 @@ Public Class DorrovelSerial
         Try
             Dim dtEnd As DateTime = DateTime.Now.AddMilliseconds(iTimeout)
             Do
-                If mPort.BytesToRead > 0 Then
-                    Dim c As Char = ChrW(mPort.ReadByte())
+                Dim iByte As Integer = NextByte()
+                If iByte >= 0 Then
+                    Dim c As Char = ChrW(iByte)
                     sbRaw.Append(c)
                     If c = cReplyTerminator Then
                         If sbData.Length > 0 OrElse iLength <= 0 Then Exit Do
@@ -222,10 +271,11 @@ Public Class DorrovelSerial
     Public Function SerialClearReadBuffer() As SerialError
         If Not SerialIsOpen() Then Return SerialError.ERROR_NOT_OPEN
         Try
-            mPort.DiscardInBuffer()
+            If mPort IsNot Nothing Then mPort.DiscardInBuffer()
             ' Bytes already on their way are dropped too.
             System.Threading.Thread.Sleep(10)
-            If mPort.BytesToRead > 0 Then mPort.ReadExisting()
+            Do While NextByte() >= 0
+            Loop
             Return SerialError.ERROR_SUCCESS
         Catch
             Return SerialError.ERROR_CLEAR_READ
@@ -235,11 +285,22 @@ Public Class DorrovelSerial
     Public Function SerialClearWriteBuffer() As SerialError
         If Not SerialIsOpen() Then Return SerialError.ERROR_NOT_OPEN
         Try
-            mPort.DiscardOutBuffer()
+            If mPort IsNot Nothing Then mPort.DiscardOutBuffer()
             Return SerialError.ERROR_SUCCESS
         Catch
             Return SerialError.ERROR_CLEAR_WRITE
         End Try
+    End Function
+
+    ''' <summary>The next received byte, or -1 when none is waiting.</summary>
+    Private Function NextByte() As Integer
+        If mPort IsNot Nothing Then
+            If mPort.BytesToRead > 0 Then Return mPort.ReadByte()
+            Return -1
+        End If
+        Dim abOne(0) As Byte
+        If tty_read(miTty, abOne, New IntPtr(1)).ToInt32() = 1 Then Return abOne(0)
+        Return -1
     End Function
 
     ''' <summary>The version of this serial library.</summary>

@@ -1,0 +1,1 @@
+<Assembly: System.Reflection.AssemblyVersion("1.0.0.0")>
