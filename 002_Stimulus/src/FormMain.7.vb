@@ -1,6 +1,3 @@
-Imports StimulusControl.StimulusControl
-Imports System.Xml
-
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 

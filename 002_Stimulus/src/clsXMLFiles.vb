@@ -1,5 +1,3 @@
-Imports System.Xml
-
 ''' <summary>
 ''' Holds the stimulus XML document that FormMain builds and reads. FileCreate starts an empty
 ''' document with the Stimulus root, FileAddInstrument appends an instrument fragment made in that

@@ -127,7 +127,7 @@ Partial Public Class frmProberDiagnostics
                             WriteProberFile(sBaseFilename, "control.bin")
                         End If
                         If sFile.Length > sMotionFirmware.Length + 4 AndAlso (sFile.Substring(0, sMotionFirmware.Length) = sMotionFirmware And sFile.Substring(sFile.Length - 4) = ".bin") Then
-                            WriteProberFile(sBaseFilename, "motor.bin")
+                            WriteProberFile(sBaseFilename, If(gptProber = TaltaRio.Prober.ProberType.NMC_DTX Or gptProber = TaltaRio.Prober.ProberType.NMCDL, "FFmotor.bin", "0Fmotor.bin"))
                         End If
                     Next
 

@@ -1,5 +1,3 @@
-Imports System.IO
-
 Partial Public Class clsProberController
     ''' <summary>
     ''' The eight motors by their role. 0 to 3 sit on motor controller 1 and 4 to 7 on motor

@@ -1,6 +1,3 @@
-Imports LibUsbDotNet
-Imports LibUsbDotNet.Main
-
 ''' <summary>
 ''' The USB wrapper that every device call of clsProberController goes through. It finds the
 ''' controller by vendor and product id, opens its bulk endpoints, writes one message and reads the

@@ -1,7 +1,3 @@
-Imports System.Xml
-Imports StimulusControl.NIFGenInterop
-Imports StimulusControl.NationalInstruments.ModularInstruments.Interop
-
 ''' <summary>
 ''' Switches the stimulus instruments described by a stimulus XML file (as the Stimulus program
 ''' writes it): the two PXI-4110 supplies through niDCPower, the PXI-6541 pattern generator through

@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Helpers the converter shares: status logging to the caller's status box and log stream, the
 ''' repair of the MDB file before it is read, the null-safe value conversions used on the MDB rows,

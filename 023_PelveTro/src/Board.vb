@@ -1,5 +1,3 @@
-Imports ADODB
-
 ''' <summary>
 ''' The board step of the conversion: copies the chosen board's HBOARD.DBF record into the Board
 ''' table and gives the later steps the board's definition folder. HBOARD.DBF (in systemPath)

@@ -1,5 +1,3 @@
-Imports ADODB
-
 ''' <summary>
 ''' The button step: copies the legacy tool buttons of one level from HBUTTON.DBF in the board's
 ''' definition folder into the Button table. HBUTTON.DBF holds LEVEL ("ROOT" for the board's own

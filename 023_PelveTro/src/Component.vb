@@ -1,5 +1,3 @@
-Imports ADODB
-
 ''' <summary>
 ''' The component step: each component or net of the current section (HCOMP.DBF in
 ''' systemPath\BRD&lt;boardID&gt;\SECT&lt;sectionID&gt;) becomes a Component row, followed by its

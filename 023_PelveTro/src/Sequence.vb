@@ -1,5 +1,3 @@
-Imports ADODB
-
 ''' <summary>
 ''' The sequence step: each section of the legacy board becomes a Sequence row, and its components
 ''' are converted after it. HSECT.DBF in the board's definition folder holds one record per section:

@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports System.Windows.Forms
 ''' <summary>
 ''' Asks for a valid board file name when the default one (board-revision.MDB) is not valid, or
 ''' for another name when the user declines to overwrite an existing file (checkFile). OK puts

@@ -1,5 +1,4 @@
 ' Stand-in for the CAD program's automation object CAMCAD.Application (the program itself can't be had): only the members GardeRix calls, acting on an in-memory board document.
-Imports System.Windows.Forms
 
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("GardeRix.Tests")>
 

@@ -1,5 +1,4 @@
 ' Stand-in for the CAD program behind CAMCAD.Application: the board document it keeps in memory, read from and written to its own plain .CC file.
-Imports System.Globalization
 
 Namespace CAMCAD
 

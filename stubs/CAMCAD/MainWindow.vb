@@ -1,5 +1,4 @@
 ' Stand-in for the CAD program's main window: lists the board's items so that one can be picked (a pin line is the drill-down into its component), and shows the last command.
-Imports System.Windows.Forms
 
 Namespace CAMCAD
 

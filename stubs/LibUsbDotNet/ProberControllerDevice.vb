@@ -4,8 +4,6 @@
 ' idle, healthy controller: one record per command (3 hex count, parameters, code byte) and a final
 ' status byte. Values that set-commands set are returned by the matching queries; its identity comes
 ' from LibUsbDotNet.ProberController.ini beside this assembly.
-Imports System.IO
-Imports System.Text
 
 Friend Class ProberControllerDevice
     ' Codes as clsProberController.ErrorCode numbers them.
@@ -29,6 +27,7 @@ Friend Class ProberControllerDevice
     Private Const CommandTerminator As Byte = 8
     Private Const EchoPrefix As Byte = 5
     Private Const SDBlockSize As Integer = 3584
+    Private Const LimitOverride As Integer = 1000000
 
     Private Shared moAttached As ProberControllerDevice
     Private Shared mbLoaded As Boolean
@@ -380,8 +379,12 @@ Friend Class ProberControllerDevice
         Dim sMinimum As String = GetSlots(iController, "M", "M")(iSlot)
         Dim sMaximum As String = GetSlots(iController, "M", "X")(iSlot)
         If Not IsNumeric(sMinimum) Or Not IsNumeric(sMaximum) Then Return True
-        If CInt(sMaximum) <= CInt(sMinimum) Then Return True
-        Return iTarget >= CInt(sMinimum) And iTarget <= CInt(sMaximum)
+        ' A bound of LimitOverride or more is the bound with the host's override added (the
+        ' DH2 and HF windows are the NMC ones plus 1000000); the motor is checked against the bound.
+        Dim iMinimum As Integer = CInt(sMinimum) - If(CInt(sMinimum) >= LimitOverride, LimitOverride, 0)
+        Dim iMaximum As Integer = CInt(sMaximum) - If(CInt(sMaximum) >= LimitOverride, LimitOverride, 0)
+        If iMaximum <= iMinimum Then Return True
+        Return iTarget >= iMinimum And iTarget <= iMaximum
     End Function
 
     ''' <summary>The four slots of one setting, with the idle controller's values until set.</summary>

@@ -1,5 +1,4 @@
 ' Stand-in for LibUsbDotNet (namespace LibUsbDotNet): an open device and its bulk endpoints, joined to the stand-in controller.
-Imports LibUsbDotNet.Main
 
 Namespace LibUsbDotNet
 

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' The external-system jobs through the dispatcher, each slot's plug-in and the instruments behind visa32.
 Public Class ExternalTests
     Private Shared Function Connected(ByVal iSystem As Integer, ByVal sPort As String, ByVal sDevice As String, ByVal sAddress As String) As DorrovelExternal.clsExternal

@@ -1,5 +1,3 @@
-Imports Xunit
-
 Public Class AlignTests
     <Fact>
     Public Sub AlignXY_TurnsAndMovesAPointWithTheBoard()

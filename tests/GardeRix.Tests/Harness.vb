@@ -1,9 +1,3 @@
-Imports Xunit
-Imports System.Reflection
-Imports System.Runtime.InteropServices
-Imports System.Windows.Forms
-Imports GardeRix
-
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>

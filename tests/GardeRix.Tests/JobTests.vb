@@ -1,7 +1,3 @@
-Imports Xunit
-Imports System.Windows.Forms
-Imports GardeRix
-
 ''' <summary>Each step of the wizard, through its own form, against the CAD program stand-in.</summary>
 Public Class JobTests
 

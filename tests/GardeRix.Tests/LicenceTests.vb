@@ -1,6 +1,3 @@
-Imports Xunit
-Imports GardeRix
-
 ''' <summary>The bracketed code that the Workstation passes, as CCLicenseActivation reads it.</summary>
 Public Class LicenceTests
 

@@ -1,6 +1,3 @@
-Imports System.IO
-Imports Xunit
-
 ''' <summary>
 ''' HWDatabase.CreateDatabase, the empty intermediate board file that 023 fills: its tables, keys,
 ''' cascading foreign keys and column defaults, read back through the same Jet provider (ADODB).

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports Xunit
-Imports Converter = HWVDBConvert.HWVDBConvert
-
 ''' <summary>
 ''' HWVDBConvert.ProcessMDBTree, as 013's FormConvertMDB calls it: an intermediate board file made
 ''' by 017 and filled through the Jet provider becomes a board file of 024.
@@ -53,11 +49,11 @@ Public Class ProcessMDBTreeTests
     <Fact>
     Public Sub ProcessMDBTree_ConvertsIntermediateFileToBoardFile()
         FillMdb("U1|100|0", "R1|1K|0")
-        Dim conv As New Converter
-        Dim eResult As Converter.enumErrorCode = conv.ProcessMDBTree(m_sMdb, m_sBoardFile)
+        Dim conv As New Global.HWVDBConvert.HWVDBConvert
+        Dim eResult As Global.HWVDBConvert.HWVDBConvert.enumErrorCode = conv.ProcessMDBTree(m_sMdb, m_sBoardFile)
         conv.CloseDatabase()
 
-        Assert.Equal(Converter.enumErrorCode.Convert_Success, eResult)
+        Assert.Equal(Global.HWVDBConvert.HWVDBConvert.enumErrorCode.Convert_Success, eResult)
         Assert.Equal("B1", BoardFileQuery("SELECT Name FROM Boards").Rows(0)(0))
         Assert.Equal(1, BoardFileQuery("SELECT SeqId FROM Sequences WHERE Name = 'Top'").Rows.Count)
         Dim dtPins As DataTable = BoardFileQuery("SELECT c.Name, p.NetName, r.Resistance FROM Components c, Pins p, Ranges r WHERE p.CompNetId = c.CompNetId AND r.PinId = p.PinId ORDER BY c.OrderNumber")
@@ -68,13 +64,13 @@ Public Class ProcessMDBTreeTests
     <Fact>
     Public Sub ProcessMDBTree_FlagsHighOnlyAndDelayedComponents()
         FillMdb("U1|High|0", "R1|1K|0.5", "C1|100|0")
-        Dim conv As New Converter
-        Dim eResult As Converter.enumErrorCode = conv.ProcessMDBTree(m_sMdb, m_sBoardFile)
+        Dim conv As New Global.HWVDBConvert.HWVDBConvert
+        Dim eResult As Global.HWVDBConvert.HWVDBConvert.enumErrorCode = conv.ProcessMDBTree(m_sMdb, m_sBoardFile)
         conv.CloseDatabase()
 
         ' Both kinds found: the conversion ran, and 013 takes this code as success.
-        Assert.Equal(Converter.enumErrorCode.Convert_Success_FutureInfo, eResult)
-        Assert.Equal(Converter.enumErrorCode.ecHighRangeAndDelayNotZero, eResult)
+        Assert.Equal(Global.HWVDBConvert.HWVDBConvert.enumErrorCode.Convert_Success_FutureInfo, eResult)
+        Assert.Equal(Global.HWVDBConvert.HWVDBConvert.enumErrorCode.ecHighRangeAndDelayNotZero, eResult)
         Dim dt As DataTable = BoardFileQuery("SELECT Name, PartPackage FROM Components ORDER BY OrderNumber")
         Assert.Equal({"U1|HIGH", "R1|DELAY", "C1|"}, dt.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
     End Sub
@@ -89,11 +85,11 @@ Public Class ProcessMDBTreeTests
         cnn.Close()
 
         ' The code takes the backup folder from the backslash path, as 013 passes it.
-        Dim conv As New Converter
-        Dim eResult As Converter.enumErrorCode = conv.ProcessMDBTree(m_sMdb.Replace("/", "\"), m_sBoardFile)
+        Dim conv As New Global.HWVDBConvert.HWVDBConvert
+        Dim eResult As Global.HWVDBConvert.HWVDBConvert.enumErrorCode = conv.ProcessMDBTree(m_sMdb.Replace("/", "\"), m_sBoardFile)
         conv.CloseDatabase()
 
-        Assert.Equal(Converter.enumErrorCode.Convert_Success, eResult)
+        Assert.Equal(Global.HWVDBConvert.HWVDBConvert.enumErrorCode.Convert_Success, eResult)
         Assert.True(File.Exists(Path.Combine(m_sDir, "OLD", "B1.MDB")))
         cnn = New ADODB.Connection
         cnn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & m_sMdb)
@@ -104,9 +100,9 @@ Public Class ProcessMDBTreeTests
 
     <Fact>
     Public Sub ProcessMDBTree_MissingFile_ReportsFileDoesNotExist()
-        Dim conv As New Converter
-        Dim eResult As Converter.enumErrorCode = conv.ProcessMDBTree(Path.Combine(m_sDir, "NONE.MDB"), m_sBoardFile)
-        Assert.Equal(Converter.enumErrorCode.ecFileDoesNotExist, eResult)
+        Dim conv As New Global.HWVDBConvert.HWVDBConvert
+        Dim eResult As Global.HWVDBConvert.HWVDBConvert.enumErrorCode = conv.ProcessMDBTree(Path.Combine(m_sDir, "NONE.MDB"), m_sBoardFile)
+        Assert.Equal(Global.HWVDBConvert.HWVDBConvert.enumErrorCode.ecFileDoesNotExist, eResult)
         Assert.False(File.Exists(m_sBoardFile))
     End Sub
 

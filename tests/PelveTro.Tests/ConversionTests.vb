@@ -1,8 +1,3 @@
-Imports System.Diagnostics
-Imports System.IO
-Imports Microsoft.Win32
-Imports Xunit
-
 ''' <summary>
 ''' Runs PelveTro.exe as 013 and the README start it, on a legacy system of dBase files that the
 ''' test writes, and checks the intermediate board file it leaves, the registry result and the

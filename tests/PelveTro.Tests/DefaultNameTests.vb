@@ -1,6 +1,3 @@
-Imports System.IO
-Imports Xunit
-
 ''' <summary>
 ''' frmDefaultName, as the board step shows it when board-revision.MDB is not a valid file name:
 ''' OK keeps asking while the name is invalid and hands a valid one on in DbFileName.

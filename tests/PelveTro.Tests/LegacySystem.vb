@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Text
-
 ''' <summary>
 ''' Writes a small legacy system of FoxPro dBase files (.DBF with .FPT memos and an empty .CDX
 ''' beside each): SYSTEM.DBF naming one system, HBOARD.DBF with board PSU rev A (ID 1) and

@@ -1,9 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports ProberController
-Imports ProberControllerApp
-Imports Xunit
-
 ' One stand-in controller serves the whole process, so the tests run one after another.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 

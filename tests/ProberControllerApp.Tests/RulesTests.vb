@@ -1,7 +1,3 @@
-Imports System.Text
-Imports ProberController
-Imports Xunit
-
 ''' <summary>
 ''' clsProberController's rules that the jobs rest on: the framing of commands and messages, the
 ''' parsing of replies, and the error paths.

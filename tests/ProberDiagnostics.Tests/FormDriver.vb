@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports ProberDiagnostics
-
 ''' <summary>
 ''' Drives frmProberDiagnostics as its controls do: the form is made but not shown, controls are
 ''' set and the handlers that its buttons are joined to are called. Message boxes and file

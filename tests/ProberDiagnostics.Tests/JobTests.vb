@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Security.Cryptography
-Imports Xunit
-Imports ProberDiagnostics.Tests
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>

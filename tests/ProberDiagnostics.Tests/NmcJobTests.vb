@@ -1,6 +1,3 @@
-Imports System.IO
-Imports Xunit
-
 ''' <summary>
 ''' The NMC Diagnostics tab on the stand-in USB controller, each job from the serial number typed
 ''' on the first tab and the Connect button.

@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports Xunit
-
 ' Each job group of the remote-control sample, run through its own form's handlers against a workstation
 ' on this machine.
 Public Class FormRemoteTests

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' A workstation for the tests: it registers the shared object on a loopback channel as the workstation's
 ' RemoteCreateServer does and answers the posted commands through DorrovelAppDLL.clsRemote, as the
 ' workstation's command loop does, over a small board.

@@ -1,8 +1,3 @@
-Imports System.Reflection
-Imports System.Threading
-Imports System.Windows.Forms
-Imports Stimulus
-
 ''' <summary>
 ''' Drives FormMain the way a user does: the form is shown, menu items and buttons are clicked
 ''' through their own Click events, and the modal file dialogs and About box are answered by a

@@ -1,11 +1,3 @@
-Imports System.IO
-Imports System.Windows.Forms
-Imports System.Xml
-Imports Stimulus
-Imports StimulusControl.NIFGenInterop
-Imports StimulusControl.NationalInstruments.ModularInstruments.Interop
-Imports Xunit
-
 ' One class, so the form tests run one after another.
 Public Class FormMainTests
 

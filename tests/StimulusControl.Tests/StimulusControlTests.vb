@@ -1,8 +1,3 @@
-Imports System.IO
-Imports StimulusControl.NIFGenInterop
-Imports StimulusControl.NationalInstruments.ModularInstruments.Interop
-Imports Xunit
-
 ' Each test names its own devices, so the stand-in drivers' device state of one test is not seen by another.
 Public Class StimulusControlTests
 

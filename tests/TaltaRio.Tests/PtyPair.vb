@@ -1,7 +1,3 @@
-Imports System.Diagnostics
-Imports System.IO
-Imports System.Threading
-
 ''' <summary>
 ''' Two linked pseudo-terminals made by socat: the program under test opens Device (through the
 ''' DORROVEL_COM&lt;n&gt; setting), and the test plays the prober on Peer.
@@ -25,7 +21,7 @@ Public Class PtyPair
         mSocat = Process.Start(psi)
         Dim dtEnd As DateTime = DateTime.Now.AddSeconds(5)
         Do While Not (File.Exists(Device) And File.Exists(sPeer)) And DateTime.Now < dtEnd
-            Thread.Sleep(20)
+            Threading.Thread.Sleep(20)
         Loop
         miPeer = open(sPeer, &H2 Or &H100 Or &H800)
         If miPeer < 0 Then
@@ -71,7 +67,7 @@ Public Class PtyPair
         Dim dtEnd As DateTime = DateTime.Now.AddMilliseconds(iMilliseconds)
         Do While DateTime.Now < dtEnd
             Dim sIn As String = PeerAvailable()
-            If sIn <> "" Then sb.Append(sIn) Else Thread.Sleep(5)
+            If sIn <> "" Then sb.Append(sIn) Else Threading.Thread.Sleep(5)
         Loop
         Return sb.ToString()
     End Function
@@ -81,7 +77,7 @@ Public Class PtyPair
     ''' thread, with the reply the function gives for it (Nothing: no reply).
     ''' </summary>
     Public Sub Respond(ByVal fAnswer As Func(Of String, String))
-        Dim t As New Thread(Sub()
+        Dim t As New Threading.Thread(Sub()
                                 Dim sPending As String = ""
                                 Try
                                     Do While Not mbClosed
@@ -97,7 +93,7 @@ Public Class PtyPair
                                                 i = sPending.IndexOfAny(New Char() {" "c, ChrW(13)})
                                             Loop
                                         Else
-                                            Thread.Sleep(2)
+                                            Threading.Thread.Sleep(2)
                                         End If
                                     Loop
                                 Catch
@@ -109,7 +105,7 @@ Public Class PtyPair
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mbClosed = True
-        Thread.Sleep(20)
+        Threading.Thread.Sleep(20)
         If miPeer >= 0 Then close(miPeer)
         Try
             If Not mSocat.HasExited Then mSocat.Kill()

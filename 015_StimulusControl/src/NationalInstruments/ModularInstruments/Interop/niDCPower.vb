@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Namespace NationalInstruments.ModularInstruments.Interop
 
     ''' <summary>
