@@ -551,7 +551,7 @@ Partial Public Class DorrovelTracker
     ''' does the same and also reads one calibration EEPROM byte to decide local mode. Any
     ''' failed read returns Read or the SendCommand error.
     ''' </summary>
-    Public Function QueryStatus(ByRef bLocalMode As Boolean, ByRef bFootswitch As Boolean, ByRef bScanner As Boolean, ByRef dMaxV As Double, ByRef bTriggerIn As Boolean, ByRef bFIFOData As Boolean, ByRef bFIFOFull As Boolean, ByRef bSinewave As Boolean, ByRef bDigitizerRunning As Boolean, ByRef bLineIn As Boolean, ByRef bOverVoltage As Boolean, ByRef bAdcXOTR As Boolean, ByRef bAdcYOTR As Boolean, Optional ByRef bScannerBusy As Boolean = False) As TrackerError
+    Public Function QueryStatus(Optional ByRef bLocalMode As Boolean = False, Optional ByRef bFootswitch As Boolean = False, Optional ByRef bScanner As Boolean = False, Optional ByRef dMaxV As Double = 0, Optional ByRef bTriggerIn As Boolean = False, Optional ByRef bFIFOData As Boolean = False, Optional ByRef bFIFOFull As Boolean = False, Optional ByRef bSinewave As Boolean = False, Optional ByRef bDigitizerRunning As Boolean = False, Optional ByRef bLineIn As Boolean = False, Optional ByRef bOverVoltage As Boolean = False, Optional ByRef bAdcXOTR As Boolean = False, Optional ByRef bAdcYOTR As Boolean = False, Optional ByRef bScannerBusy As Boolean = False) As TrackerError
         Dim baCommand(64) As Byte
         Dim baReady(255) As Byte
         Dim iSize As Short
