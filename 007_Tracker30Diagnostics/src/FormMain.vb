@@ -1260,7 +1260,7 @@ Partial Public Class FormMain
         If sFilePath.Substring(sFilePath.Length - 1, 1) <> "\" Then sFilePath &= "\"
         sFilePath &= "Firmware\"
 
-        sLower = "nxp-3200S-v".ToLower
+        sLower = "nxp-30-v".ToLower
         asFiles = System.IO.Directory.GetFiles(sFilePath)
 
         sFirmwareFilePath = ""
@@ -1377,7 +1377,7 @@ Partial Public Class FormMain
         If sFilePath.Substring(sFilePath.Length - 1, 1) <> "\" Then sFilePath &= "\"
         sFilePath &= "Firmware\"
 
-        sLower = "xilinx-3200s-v".ToLower
+        sLower = "xilinx-30-v".ToLower
         asFiles = System.IO.Directory.GetFiles(sFilePath)
 
         sFirmwareFilePath = ""

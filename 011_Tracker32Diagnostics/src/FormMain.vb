@@ -1478,7 +1478,7 @@ Public Class FormMain
 
         Select Case Tracker.giInterfaceType
             Case 0
-                sFirmwarePrefix = "nxp-2800-v".ToLower
+                sFirmwarePrefix = "nxp-32-v".ToLower
                 sFirmwareExtension = ".hex"
             Case 1
                 sFirmwarePrefix = "TrackerMain-v".ToLower

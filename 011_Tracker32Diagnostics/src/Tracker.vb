@@ -25,12 +25,12 @@ Module Tracker
     ''' </summary>
     Public giInterfaceType As Integer = 0
     ''' <summary>
-    ''' Returns True when a device is opened. It first tries Tracker_32 over USB with the caller's
+    ''' Returns True when a device is opened. It first tries TrackerModel (the program's model, Tracker_32 here) over USB with the caller's
     ''' interface type, and any nonzero TrackerError makes it retry as TrackerCypress with interface
     ''' 0. Only if both opens fail does it show the error and return False. An exception anywhere
     ''' falls through to False.
     ''' </summary>
-    Public Function Init(ByVal iScanners As Short, ByRef iInterfaceType As Integer) As Boolean
+    Public Function Init(ByVal iScanners As Short, Optional ByRef iInterfaceType As Integer = 0) As Boolean
         Dim iTemp As Integer
 
         Try
@@ -40,7 +40,7 @@ Module Tracker
 
             ' Only this first attempt uses the caller's interface type, and only its success leads
             ' on to the model check below.
-            iReturn = oTracker.Init(TrackerClass.DorrovelTracker.TrackerType.Tracker_32, TrackerClass.DorrovelTracker.TrackerPort.USB, "", 1, iScanners, True, iInterfaceType)
+            iReturn = oTracker.Init(TrackerModel, TrackerClass.DorrovelTracker.TrackerPort.USB, "", 1, iScanners, True, iInterfaceType)
 
             ' TrackerError is compared with 0 as the success code throughout this module. Any
             ' other value is a failure whose text comes from oTracker.ErrorMessage.

@@ -693,8 +693,7 @@ Module Tracker
 
         ' The data from this capture is never used; only its error status decides whether the test
         ' continues to the operator prompt.
-        oError = oTracker.QuerySignature2000(iSignature:=iSineData, iCommand:=5, _
-                                            bOutputOn:=True)
+        oError = oTracker.QuerySignature2000(baSignatureData:=iSineData, iMuxValue:=5)
         If oError <> DorrovelTracker.TrackerError.ERROR_CODE_SUCCESS Then
             sResults = sResults & "Sine Voltage Error: " & oTracker.ErrorMessage(oError) & " FAILED" & vbNewLine
             Return (False)
@@ -734,8 +733,8 @@ Module Tracker
         ' This capture serves only as the zero reference. dAvg becomes the mean of its first 1000
         ' samples minus 2048; for example, a mean of 2060 gives an offset of 12 counts, which is
         ' removed from every sample of the next capture.
-        oError = oTracker.QuerySignature2000(iSignature:=iSineData, iCommand:=7, _
-                                                iOffset:=100, bOutputOn:=True)
+        oError = oTracker.QuerySignature2000(baSignatureData:=iSineData, iMuxValue:=7, _
+                                                iDelay:=100)
         If oError <> DorrovelTracker.TrackerError.ERROR_CODE_SUCCESS Then
             sResults = sResults & "Sine Voltage Error: " & oTracker.ErrorMessage(oError) & " FAILED" & vbNewLine
             Return (False)
@@ -749,8 +748,8 @@ Module Tracker
         dAvg = (lAcc / 1000) - 2048.0#
 
         ' This capture, taken at a different offset, supplies the samples for the RMS value.
-        oError = oTracker.QuerySignature2000(iSignature:=iSineData, iCommand:=5, _
-                                                iOffset:=500, bOutputOn:=True)
+        oError = oTracker.QuerySignature2000(baSignatureData:=iSineData, iMuxValue:=5, _
+                                                iDelay:=500)
         If oError <> DorrovelTracker.TrackerError.ERROR_CODE_SUCCESS Then
             sResults = sResults & "Sine Voltage Error: " & oTracker.ErrorMessage(oError) & " FAILED" & vbNewLine
             Return (False)

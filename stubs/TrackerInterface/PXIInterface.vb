@@ -18,6 +18,8 @@ Public Module PXIInterface
     Private Const SAMPLES As Integer = 1000
     Private Const CENTRE As Integer = 2048
     Private Const FULL_SCALE As Double = 1433.6
+    ' Signature full scale at the A/D: the open-circuit voltage and the short-circuit current span 2 x 1600 counts.
+    Private Const SIGNATURE_SCALE As Double = 1600
 
     Private bOpen As Boolean
     Private sSettingsFolder As String
@@ -663,10 +665,10 @@ Public Module PXIInterface
 
     ''' <summary>
     ''' One cycle of iLength samples starting at iStart: X (first half) is the voltage across the load and Y (second
-    ''' half) the current, both as A/D counts about 2048 with full scale at the open-circuit voltage and the
-    ''' short-circuit current of the set source (voltage, resistance); frequency sets a capacitor's reactance.
-    ''' iMux picks the input: 0 and the scanner inputs the outputs, 1-4 and 6 the supply rails, 5 the sine
-    ''' meter, 7 and 23 ground.
+    ''' half) the current, both as A/D counts about 2048 (1600 counts at the open-circuit voltage and at the
+    ''' short-circuit current of the set source: voltage, resistance); frequency sets a capacitor's reactance.
+    ''' iMux picks the input: 0 and the scanner inputs the outputs, 1-4 and 6 the supply rails (3 also the
+    ''' divided pulse/sine output), 5 the sine meter, 7 and 23 ground.
     ''' </summary>
     Public Function QuerySignature2000(ByVal iStart As Integer, ByVal iLength As Integer, ByRef iaData() As Integer, ByVal iMux As Integer) As Integer
         If Not bOpen Then Return ERR_NOT_OPEN
@@ -712,26 +714,30 @@ Public Module PXIInterface
             Case 6 : dRailX = -5 / 10.090909090909092
             Case 7, 23 : dRailX = 0
             Case 5
-                dVr = dVoltage / FULL_SCALE * CENTRE : dVi = 0 : dIr = 0 : dIi = 0
+                ' The sine meter reads through a divide-by-7 above 3 V.
+                dVr = dVoltage / If(dVoltage > 3, 7, 1) / SIGNATURE_SCALE * CENTRE : dVi = 0 : dIr = 0 : dIi = 0
         End Select
 
-        ' The range's trim DACs: coarse and fine gain and an offset for X (0, 1, 2) and Y (3, 4, 5); 128 is neutral.
-        Dim dGainX As Double = 1 + (Trim(0) - 128) * 0.004 + (Trim(1) - 128) * 0.0002
-        Dim dGainY As Double = 1 + (Trim(3) - 128) * 0.004 + (Trim(4) - 128) * 0.0002
-        If iMux = 0 Then dGainX *= 1 + (Trim(6) - 128) * 0.004 + (Trim(7) - 128) * 0.0002
+        ' The range's trim DACs, 128 neutral: coarse and fine gain of the sine meter path (0, 1) and of the
+        ' output sine (6, 7), the X offset (2), and coarse and fine gain and offset of Y (3, 4, 5).
+        Dim dGainX As Double = 1 + (Trim(0) - 128) * 0.004 + (Trim(1) - 128) * 0.001
+        Dim dGainY As Double = 1 + (Trim(3) - 128) * 0.004 + (Trim(4) - 128) * 0.001
+        If iMux <> 5 Then dGainX = 1 + (Trim(6) - 128) * 0.004 + (Trim(7) - 128) * 0.001
         Dim dOffsetX As Double = Trim(2) - 128, dOffsetY As Double = Trim(5) - 128
 
         For i As Integer = 0 To iLength - 1
+            Dim iSample As Integer = (iStart + i) Mod SAMPLES
             If Not Double.IsNaN(dRailX) Then
                 iaData(i) = Clip(CENTRE + dRailX * CENTRE)
                 iaData(i + iLength) = Clip(CENTRE + dRailY * CENTRE)
+                ' Input 3 carries the pulse/sine output, divided by 0.305 (and by 7 above 3 V), on its second half.
+                If iMux = 3 Then iaData(i + iLength) = Clip(CENTRE + (1 + (Trim(0) - 128) * 0.004 + (Trim(1) - 128) * 0.001) * dVoltage / If(dVoltage > 3, 7, 1) * 0.3050847457627119 * CENTRE * UnitSine(iSample))
                 Continue For
             End If
-            Dim iSample As Integer = (iStart + i) Mod SAMPLES
             Dim dSin As Double = UnitSine(iSample)
             Dim dCos As Double = UnitSine((iSample + SAMPLES \ 4) Mod SAMPLES)
-            iaData(i) = Clip(CENTRE + dOffsetX + dGainX * FULL_SCALE * (dVr * dSin + dVi * dCos))
-            iaData(i + iLength) = Clip(CENTRE + dOffsetY + dGainY * FULL_SCALE * (dIr * dSin + dIi * dCos))
+            iaData(i) = Clip(CENTRE + dOffsetX + dGainX * SIGNATURE_SCALE * (dVr * dSin + dVi * dCos))
+            iaData(i + iLength) = Clip(CENTRE + dOffsetY + dGainY * SIGNATURE_SCALE * (dIr * dSin + dIi * dCos))
         Next
         Return 0
     End Function

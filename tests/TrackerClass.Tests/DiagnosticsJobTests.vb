@@ -1,0 +1,150 @@
+Imports TT = TrackerClass.DorrovelTracker
+
+''' <summary>One test per diagnostics job, through the programs' Tracker module against the stand-in.</summary>
+Public Class DiagnosticsJobTests
+    Implements IDisposable
+
+    Private ReadOnly txtResults As New TextBox With {.Multiline = True}
+    Private ReadOnly txtStatus As New TextBox
+
+    Private Sub Connect(ByVal sLoad As String)
+        StandIn.Configure(sLoad)
+        Assert.True(Tracker.Init(1, Tracker.giInterfaceType))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If oTracker IsNot Nothing Then Tracker.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Connect_ReadsVersionsFromTheDevice()
+        Connect("Open")
+        Assert.Equal("IF 1.00 OS 1.00 FW 1.00 BR: B", Tracker.QueryVersion())
+        Assert.True(Tracker.VerifyModel(0))
+    End Sub
+
+    <Fact>
+    Public Sub SerialNumberAndMfgDate_AreKeptByTheDevice()
+        Connect("Open")
+        Tracker.WriteSerialNumber("T32-0042")
+        Tracker.WriteMfgDate("12/18/2026")
+        Tracker.Close()
+        Assert.True(Tracker.Init(1, Tracker.giInterfaceType))
+        Assert.Equal("T32-0042", Tracker.QuerySerialNumber())
+        Assert.Equal("12/18/2026", Tracker.QueryMfgDate())
+    End Sub
+
+    <Fact>
+    Public Sub VerifyAlignment_RunsTheSelfTest()
+        Connect("Open")
+        Using New BenchOperator()
+            Tracker.VerifyCalibration(txtResults, txtStatus)
+        End Using
+        Assert.Contains("PASSED", txtResults.Text)
+    End Sub
+
+    ''' <summary>
+    ''' The alignment itself walks every range's trim DACs and runs for a long time; its first step, the
+    ''' check that nothing is connected, is what this test holds: shorted outputs stop it.
+    ''' </summary>
+    <Fact>
+    Public Sub Alignment_RefusesShortedOutputs()
+        Connect("Short")
+        Using New BenchOperator()
+            Assert.Equal(CInt(TT.TrackerError.Shorted), Tracker.Calibrate(txtResults, txtStatus))
+        End Using
+        Assert.Equal("Banana Jack and/or BNCs shorted", oTracker.ErrorMessage(TT.TrackerError.Shorted))
+        Assert.Equal("", Tracker.QueryCalDate())
+    End Sub
+
+    <Fact>
+    Public Sub VerifyHardware_PowerSuppliesAndRelays()
+        Connect("Short")
+        Dim sResults As String = ""
+        Assert.True(Tracker.PowerSupplyTest(sResults), sResults)
+        Assert.True(Tracker.RelayTest(sResults, True), sResults)
+    End Sub
+
+    <Fact>
+    Public Sub VerifyHardware_SineMeterTakesTheOperatorsReading()
+        Connect("Open")
+        Dim sResults As String = ""
+        Using New BenchOperator((0.6 / Math.Sqrt(2)).ToString("0.0000", Globalization.CultureInfo.InvariantCulture), "0.1")
+            Assert.True(Tracker.SineMeterTest(sResults), sResults)
+            Assert.False(Tracker.SineMeterTest(sResults), sResults)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub VerifyHardware_SineFrequencyAndZeroCrossing()
+        Connect("Open")
+        Dim sResults As String = ""
+        Using New BenchOperator("200", "50")
+            Assert.True(Tracker.SineFrequencyTest(sResults), sResults)
+            Assert.True(Tracker.SineZeroCrossingTest(sResults), sResults)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub VerifyHardware_AUXLoopBackAndShortedOutputs()
+        Connect("Short")
+        Dim sResults As String = ""
+        Assert.True(Tracker.AUXTriggerTest(sResults), sResults)
+        Assert.True(Tracker.AUXLineTest(sResults), sResults)
+        Assert.True(Tracker.OutputTest(sResults), sResults)
+        Tracker.Close()
+        Connect("Open")
+        Assert.False(Tracker.OutputTest(sResults), sResults)
+    End Sub
+
+    <Fact>
+    Public Sub EEPROMTest_WriteIsReadBack()
+        Connect("Open")
+        Dim baWrite() As Byte = {1, 2, 3, 250}
+        Dim baRead(3) As Byte
+        Assert.Equal(TT.TrackerError.None, oTracker.WriteEEPROM(100, baWrite))
+        Assert.Equal(TT.TrackerError.None, oTracker.ReadEEPROM(100, baRead, 4))
+        Assert.Equal(baWrite, baRead)
+    End Sub
+
+    <Fact>
+    Public Sub ScannerTest_Runs()
+        Connect("Open")
+        Using New BenchOperator()
+            Tracker.ScannerTest(txtResults, txtStatus, 1, 2)
+        End Using
+        Assert.NotEqual("", txtResults.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SetLCD_IsReadBack()
+        Connect("Open")
+        Assert.Equal(TT.TrackerError.None, oTracker.SetLCD(1))
+        Assert.Equal("1", Tracker.QueryLCD())
+    End Sub
+
+    <Fact>
+    Public Sub Firmware_CheckAgainstFolderThenUpdate()
+        Connect("Open")
+        Dim sFolder As String = Path.Combine(Path.GetTempPath(), "h3-firmware-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(sFolder)
+        File.WriteAllText(Path.Combine(sFolder, "nxp-32-v1.05.hex"), ":00000001FF")
+        Try
+            oTracker.FirmwareCheck(sFolder, txtResults)
+            Assert.Contains("Tracker OS (1.0) is older than file (1.5)", txtResults.Text)
+
+            Dim iProgress As Integer, bDone As Boolean
+            Assert.Equal(TT.TrackerError.None, oTracker.ProgramNXP("", Path.Combine(sFolder, "nxp-32-v1.05.hex")))
+            Do
+                Assert.Equal(TT.TrackerError.None, oTracker.ProgramStatus(iProgress, bDone))
+            Loop Until bDone
+            Assert.Equal(100, iProgress)
+            txtResults.Clear()
+            oTracker.FirmwareCheck(sFolder, txtResults)
+            Assert.Contains("Tracker OS (1.5) matches file (1.5)", txtResults.Text)
+        Finally
+            Directory.Delete(sFolder, True)
+        End Try
+    End Sub
+
+End Class
