@@ -3,9 +3,6 @@
 ' signatures are computed from the voltage, resistance, frequency and sine table that the calls set, into the load
 ' named in TrackerStandIn.ini. Return code 0 = OK.
 
-Imports System.IO
-Imports System.Collections.Generic
-
 Public Module PXIInterface
 
     Private Const ERR_NOT_OPEN As Integer = 2

@@ -1,4 +1,3 @@
-Imports TT = TrackerClass.DorrovelTracker
 
 ''' <summary>One test per diagnostics job, through the programs' Tracker module against the stand-in.</summary>
 Public Class DiagnosticsJobTests
@@ -51,9 +50,9 @@ Public Class DiagnosticsJobTests
     Public Sub Alignment_RefusesShortedOutputs()
         Connect("Short")
         Using New BenchOperator()
-            Assert.Equal(CInt(TT.TrackerError.Shorted), Tracker.Calibrate(txtResults, txtStatus))
+            Assert.Equal(CInt(TrackerClass.DorrovelTracker.TrackerError.Shorted), Tracker.Calibrate(txtResults, txtStatus))
         End Using
-        Assert.Equal("Banana Jack and/or BNCs shorted", oTracker.ErrorMessage(TT.TrackerError.Shorted))
+        Assert.Equal("Banana Jack and/or BNCs shorted", oTracker.ErrorMessage(TrackerClass.DorrovelTracker.TrackerError.Shorted))
         Assert.Equal("", Tracker.QueryCalDate())
     End Sub
 
@@ -102,8 +101,8 @@ Public Class DiagnosticsJobTests
         Connect("Open")
         Dim baWrite() As Byte = {1, 2, 3, 250}
         Dim baRead(3) As Byte
-        Assert.Equal(TT.TrackerError.None, oTracker.WriteEEPROM(100, baWrite))
-        Assert.Equal(TT.TrackerError.None, oTracker.ReadEEPROM(100, baRead, 4))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oTracker.WriteEEPROM(100, baWrite))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oTracker.ReadEEPROM(100, baRead, 4))
         Assert.Equal(baWrite, baRead)
     End Sub
 
@@ -119,7 +118,7 @@ Public Class DiagnosticsJobTests
     <Fact>
     Public Sub SetLCD_IsReadBack()
         Connect("Open")
-        Assert.Equal(TT.TrackerError.None, oTracker.SetLCD(1))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oTracker.SetLCD(1))
         Assert.Equal("1", Tracker.QueryLCD())
     End Sub
 
@@ -134,9 +133,9 @@ Public Class DiagnosticsJobTests
             Assert.Contains("Tracker OS (1.0) is older than file (1.5)", txtResults.Text)
 
             Dim iProgress As Integer, bDone As Boolean
-            Assert.Equal(TT.TrackerError.None, oTracker.ProgramNXP("", Path.Combine(sFolder, "nxp-32-v1.05.hex")))
+            Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oTracker.ProgramNXP("", Path.Combine(sFolder, "nxp-32-v1.05.hex")))
             Do
-                Assert.Equal(TT.TrackerError.None, oTracker.ProgramStatus(iProgress, bDone))
+                Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oTracker.ProgramStatus(iProgress, bDone))
             Loop Until bDone
             Assert.Equal(100, iProgress)
             txtResults.Clear()

@@ -1,4 +1,3 @@
-Imports TT = TrackerClass.DorrovelTracker
 
 ''' <summary>The rules in 006 that the jobs rest on: range tables, signatures, error texts.</summary>
 Public Class TrackerRulesTests
@@ -8,7 +7,7 @@ Public Class TrackerRulesTests
 
     Private Sub Open(ByVal sLoad As String, Optional ByVal dValue As Double = 1000)
         StandIn.Configure(sLoad, dValue)
-        Assert.Equal(TT.TrackerError.None, oUnit.Init(TT.TrackerType.Tracker32, TT.TrackerPort.USB, ""))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oUnit.Init(TrackerClass.DorrovelTracker.TrackerType.Tracker32, TrackerClass.DorrovelTracker.TrackerPort.USB, ""))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -19,7 +18,7 @@ Public Class TrackerRulesTests
     Public Sub ConvertTables_NumberAndStringBothWays()
         Open("Open")
         Dim iNumber As Short, sText As String = ""
-        Assert.Equal(TT.TrackerError.None, oUnit.ConvertToVoltageNumber("10", iNumber))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oUnit.ConvertToVoltageNumber("10", iNumber))
         Assert.Equal(13S, iNumber)
         oUnit.ConvertToVoltageString(iNumber, sText)
         Assert.Equal("10", sText)
@@ -38,8 +37,8 @@ Public Class TrackerRulesTests
     <Fact>
     Public Sub SetVoltageResistance_AcceptsOnlyTheModelsRanges()
         Open("Open")
-        Assert.Equal(TT.TrackerError.None, oUnit.SetVoltageResistance("0.4", "20K", False))
-        Assert.Equal(TT.TrackerError.InvalidRange, oUnit.SetVoltageResistance("0.3", "20K", False))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oUnit.SetVoltageResistance("0.4", "20K", False))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.InvalidRange, oUnit.SetVoltageResistance("0.3", "20K", False))
         Assert.Equal("0.2", oUnit.GetVoltages().Split(ControlChars.Tab)(0))
         Assert.Equal(19, oUnit.GetResistances().Split(ControlChars.Tab).Length)
     End Sub
@@ -51,21 +50,21 @@ Public Class TrackerRulesTests
         oUnit.SetChannel(True, False)
         oUnit.SetVoltageResistance("10", "1K", False)
         Dim iaRaw(1999) As Integer, iaFixed(1999) As Integer
-        Assert.Equal(TT.TrackerError.None, oUnit.QuerySignature2000(iaRaw, 0))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oUnit.QuerySignature2000(iaRaw, 0))
         Assert.InRange(iaRaw.Take(1000).Max() - iaRaw.Take(1000).Min(), 1550, 1650)
         Assert.InRange(iaRaw.Skip(1000).Max() - iaRaw.Skip(1000).Min(), 1550, 1650)
 
-        Assert.Equal(TT.TrackerError.None, oUnit.QuerySignature2000(iaFixed, 0, bSetFix:=True))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oUnit.QuerySignature2000(iaFixed, 0, bSetFix:=True))
         Assert.True(iaFixed.Take(1000).Max() <= iaRaw.Take(1000).Max())
         Assert.NotEqual(iaRaw, iaFixed)
     End Sub
 
     <Fact>
     Public Sub ErrorMessage_NamesLibraryAndDeviceErrors()
-        Assert.Equal("The Tracker connection has not been initialized", oUnit.ErrorMessage(TT.TrackerError.NotInit))
+        Assert.Equal("The Tracker connection has not been initialized", oUnit.ErrorMessage(TrackerClass.DorrovelTracker.TrackerError.NotInit))
         Open("Open")
-        Assert.Equal(TT.TrackerError.Hardware, oUnit.ProgramNXP("", Path.Combine(Path.GetTempPath(), "missing-nxp-32-v1.00.hex")))
-        Assert.Equal(TT.TrackerError.Hardware, oUnit.LastError)
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.Hardware, oUnit.ProgramNXP("", Path.Combine(Path.GetTempPath(), "missing-nxp-32-v1.00.hex")))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.Hardware, oUnit.LastError)
         Assert.Equal("Hardware Error: File not found", oUnit.ErrorMessage(oUnit.LastError))
     End Sub
 
