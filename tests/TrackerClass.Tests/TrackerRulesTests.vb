@@ -3,7 +3,7 @@
 Public Class TrackerRulesTests
     Implements IDisposable
 
-    Private ReadOnly oUnit As New TT
+    Private ReadOnly oUnit As New TrackerClass.DorrovelTracker
 
     Private Sub Open(ByVal sLoad As String, Optional ByVal dValue As Double = 1000)
         StandIn.Configure(sLoad, dValue)
