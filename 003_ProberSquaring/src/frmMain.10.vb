@@ -16,7 +16,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub cboCamera_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboCamera.SelectedIndexChanged
         Dim iCount As Int32
-        Dim error2 As HuntronCamera.HuntronCamera.CameraError
+        Dim error2 As DorrovelCamera.DorrovelCamera.CameraError
         Dim iError As Int32
         Dim iRotation As Int32
         Dim serials(0) As String
@@ -43,11 +43,11 @@ Partial Public Class frmMain
                 End If
                 ' The interactive camera is initialised with index 0. The error code is kept in
                 ' error2 but is not shown in this branch.
-                gCamera1 = New HuntronCamera.HuntronCamera(False)
+                gCamera1 = New DorrovelCamera.DorrovelCamera(False)
                 If gCamera1 Is Nothing Then
-                    error2 = HuntronCamera.HuntronCamera.CameraError.icerror_unknown
+                    error2 = DorrovelCamera.DorrovelCamera.CameraError.icerror_unknown
                 Else
-                    error2 = gCamera1.Init(HuntronCamera.HuntronCamera.CameraType.icinteractive, Nothing, 0, 1160, 0, "")
+                    error2 = gCamera1.Init(DorrovelCamera.DorrovelCamera.CameraType.icinteractive, Nothing, 0, 1160, 0, "")
                 End If
             Case 1, 2 'autosquaring DH2 or AutoProber
                 PicHort.Visible = True
@@ -130,28 +130,28 @@ Partial Public Class frmMain
                     gCamera2.Close()
                     gCamera2 = Nothing
                 End If
-                gCamera1 = New HuntronCamera.HuntronCamera(False)
+                gCamera1 = New DorrovelCamera.DorrovelCamera(False)
                 If gCamera1 Is Nothing Then
-                    error2 = HuntronCamera.HuntronCamera.CameraError.icerror_unknown
+                    error2 = DorrovelCamera.DorrovelCamera.CameraError.icerror_unknown
                     DisplayMessage("Camera 2 Init failure", MsgBoxStyle.OkOnly, Nothing)
                 Else
                     ' Both icerror_ok and icerror_alreadyinitialized count as success.
                     ' LoadConfiguration is first called with an empty name before the saved file
                     ' is applied further down.
-                    error2 = gCamera1.Init(HuntronCamera.HuntronCamera.CameraType.ictopneedle, Nothing, 0, 0, 0, Nothing)
-                    If error2 = HuntronCamera.HuntronCamera.CameraError.icerror_ok Or error2 = HuntronCamera.HuntronCamera.CameraError.icerror_alreadyinitialized Then
+                    error2 = gCamera1.Init(DorrovelCamera.DorrovelCamera.CameraType.ictopneedle, Nothing, 0, 0, 0, Nothing)
+                    If error2 = DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Or error2 = DorrovelCamera.DorrovelCamera.CameraError.icerror_alreadyinitialized Then
                         gCamera1.LoadConfiguration("")
                         ' A second camera is opened on device index 1 only for the DH2 prober
                         ' type. The timer starts only if that camera also initialises; a
                         ' single-camera prober starts it at once.
                         If gProberType = ProberType.ptDH2 Then
-                            gCamera2 = New HuntronCamera.HuntronCamera(False)
+                            gCamera2 = New DorrovelCamera.DorrovelCamera(False)
                             If gCamera2 Is Nothing Then
-                                error2 = HuntronCamera.HuntronCamera.CameraError.icerror_unknown
+                                error2 = DorrovelCamera.DorrovelCamera.CameraError.icerror_unknown
                                 DisplayMessage("Camera 2 Init failure", MsgBoxStyle.OkOnly, Nothing)
                             Else
-                                error2 = gCamera2.Init(HuntronCamera.HuntronCamera.CameraType.ictopneedle, Nothing, 1, 0, 0, Nothing)
-                                If error2 = HuntronCamera.HuntronCamera.CameraError.icerror_ok Or error2 = HuntronCamera.HuntronCamera.CameraError.icerror_alreadyinitialized Then
+                                error2 = gCamera2.Init(DorrovelCamera.DorrovelCamera.CameraType.ictopneedle, Nothing, 1, 0, 0, Nothing)
+                                If error2 = DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Or error2 = DorrovelCamera.DorrovelCamera.CameraError.icerror_alreadyinitialized Then
                                     gCamera2.LoadConfiguration("")
                                     Timer1.Enabled = True
                                     LoadCameraConfig(2)
@@ -374,11 +374,11 @@ Partial Public Class frmMain
             ' range checks see whatever the previous read left in it, or zero at first.
             Dim dValue1 As Double
             Dim iValue As Int32
-            Dim errorinfo As HuntronCamera.HuntronCamera.CameraError
+            Dim errorinfo As DorrovelCamera.DorrovelCamera.CameraError
             If rbZ1.Checked = True Then
                 If (gCamera1 IsNot Nothing) Then
                     errorinfo = gCamera1.GetGain(dValue1)
-                    If (errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok) Then
+                    If (errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok) Then
                         DisplayMessage(gCamera1.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Gain")
                     End If
                 End If
@@ -386,7 +386,7 @@ Partial Public Class frmMain
             Else
                 If (gCamera2 IsNot Nothing) Then
                     errorinfo = gCamera2.GetGain(dValue1)
-                    If (errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok) Then
+                    If (errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok) Then
                         DisplayMessage(gCamera2.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Gain")
                     End If
                 End If
@@ -405,14 +405,14 @@ Partial Public Class frmMain
             If rbZ1.Checked = True Then
                 If gCamera1 IsNot Nothing Then
                     errorinfo = gCamera1.GetGamma(dValue1)
-                    If (errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok) Then
+                    If (errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok) Then
                         DisplayMessage(gCamera1.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Gamma")
                     End If
                 End If
             Else
                 If gCamera2 IsNot Nothing Then
                     errorinfo = gCamera2.GetGamma(dValue1)
-                    If (errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok) Then
+                    If (errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok) Then
                         DisplayMessage(gCamera2.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Gamma")
                     End If
                 End If
@@ -429,14 +429,14 @@ Partial Public Class frmMain
             If rbZ1.Checked = True Then
                 If gCamera1 IsNot Nothing Then
                     errorinfo = gCamera1.GetSaturation(dValue1)
-                    If (errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok) Then
+                    If (errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok) Then
                         DisplayMessage(gCamera1.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Saturation")
                     End If
                 End If
             Else
                 If gCamera2 IsNot Nothing Then
                     errorinfo = gCamera2.GetSaturation(dValue1)
-                    If (errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok) Then
+                    If (errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok) Then
                         DisplayMessage(gCamera2.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Saturation")
                     End If
                 End If
@@ -453,14 +453,14 @@ Partial Public Class frmMain
             If rbZ1.Checked = True Then
                 If gCamera1 IsNot Nothing Then
                     errorinfo = gCamera1.GetFocus(iValue)
-                    If errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok Then
+                    If errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Then
                         DisplayMessage(gCamera1.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Focus")
                     End If
                 End If
             Else
                 If gCamera2 IsNot Nothing Then
                     errorinfo = gCamera2.GetFocus(iValue)
-                    If errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok Then
+                    If errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Then
                         DisplayMessage(gCamera2.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Focus")
                     End If
                 End If
@@ -477,14 +477,14 @@ Partial Public Class frmMain
             If rbZ1.Checked = True Then
                 If gCamera1 IsNot Nothing Then
                     errorinfo = gCamera1.GetExposure(dValue1)
-                    If errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok Then
+                    If errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Then
                         DisplayMessage(gCamera1.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Exposure")
                     End If
                 End If
             Else
                 If gCamera2 IsNot Nothing Then
                     errorinfo = gCamera2.GetExposure(dValue1)
-                    If errorinfo <> HuntronCamera.HuntronCamera.CameraError.icerror_ok Then
+                    If errorinfo <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Then
                         DisplayMessage(gCamera2.ErrorMessage(errorinfo), MsgBoxStyle.Critical, "Set Camera Controls Exposure")
                     End If
                 End If
@@ -518,7 +518,7 @@ Partial Public Class frmMain
         Dim sFolder As String
         Dim sFilename As String
         Dim sFilename2 As String
-        Dim tError As HuntronCamera.HuntronCamera.CameraError
+        Dim tError As DorrovelCamera.DorrovelCamera.CameraError
 
         Try
 
@@ -567,14 +567,14 @@ Partial Public Class frmMain
             If iCamera = 1 Then
                 If gCamera1 IsNot Nothing Then
                     tError = gCamera1.LoadConfiguration(sFilename)
-                    If tError <> HuntronCamera.HuntronCamera.CameraError.icerror_ok Then
+                    If tError <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Then
                         DisplayMessage(gCamera1.ErrorMessage(tError), MsgBoxStyle.Critical, "Settings")
                     End If
                 End If
             Else
                 If gCamera2 IsNot Nothing Then
                     tError = gCamera2.LoadConfiguration(sFilename2)
-                    If tError <> HuntronCamera.HuntronCamera.CameraError.icerror_ok Then
+                    If tError <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Then
                         DisplayMessage(gCamera2.ErrorMessage(tError), MsgBoxStyle.Critical, "Settings")
                     End If
                 End If
@@ -607,7 +607,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub btnCameraSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCameraSave.Click
         Try
-            Dim tError As HuntronCamera.HuntronCamera.CameraError
+            Dim tError As DorrovelCamera.DorrovelCamera.CameraError
             Dim sFolder As String
             Dim sFilename As String
             Dim sFilename2 As String
@@ -649,12 +649,12 @@ Partial Public Class frmMain
             ' Nothing before saving.
             If rbZ1.Checked = True Then
                 tError = gCamera1.SaveConfiguration(sFilename)
-                If tError <> HuntronCamera.HuntronCamera.CameraError.icerror_ok Then
+                If tError <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Then
                     DisplayMessage(gCamera1.ErrorMessage(tError), MsgBoxStyle.Critical, "Settings")
                 End If
             Else
                 tError = gCamera2.SaveConfiguration(sFilename2)
-                If tError <> HuntronCamera.HuntronCamera.CameraError.icerror_ok Then
+                If tError <> DorrovelCamera.DorrovelCamera.CameraError.icerror_ok Then
                     DisplayMessage(gCamera2.ErrorMessage(tError), MsgBoxStyle.Critical, "Settings")
                 End If
             End If

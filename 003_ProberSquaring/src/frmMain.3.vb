@@ -72,7 +72,7 @@ Partial Public Class frmMain
                     IcImagingControl1.MemorySnapImage()
                     ' Every capture writes to the same fixed bitmap path and replaces the previous
                     ' file; other camera indices capture nothing.
-                    IcImagingControl1.MemorySaveImage("C:\image.bmp")
+                    IcImagingControl1.MemorySaveImage(gsProberCalibartionPath & "image.bmp")
 
                 Case Else
             End Select
@@ -182,7 +182,8 @@ Partial Public Class frmMain
             End If
 
             ' The reference and template bitmap paths below are built from this folder.
-            gsProberCalibartionPath = sDocsPath & "\Dorrovel\Prober Calibration\"
+            gsProberCalibartionPath = Path.Combine(sDocsPath, "Dorrovel", "Prober Calibration") & Path.DirectorySeparatorChar
+            Directory.CreateDirectory(gsProberCalibartionPath)
 
             gsReferencePath = gsProberCalibartionPath + "ReferenceCI.BMP"
             gsTemplatePath = gsProberCalibartionPath + "TemplateCI.BMP"

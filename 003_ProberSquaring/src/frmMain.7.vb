@@ -12,26 +12,6 @@ Partial Public Class frmMain
     'Image matching
 
     ''' <summary>
-    ''' Native matcher with cdecl calling and ANSI string paths; the matched centre point and the
-    ''' confidence come back through the ByRef arguments, and it is called only through
-    ''' ColorPatternMatchMN.
-    ''' </summary>
-    <DllImport("MsiImageLibrary.dll", EntryPoint:="msiBruteForceTemplateMatchGetCenterOffset", CallingConvention:=CallingConvention.Cdecl)> Private Shared Function msiBruteForceTemplateMatchGetCenterOffset(
-     <MarshalAs(UnmanagedType.LPStr)> ByVal referenceFilename As String,
-     <MarshalAs(UnmanagedType.LPStr)> ByVal templateFilename As String,
-     ByVal minRotationDegrees As Single,
-     ByVal maxRotationDegrees As Single,
-     ByVal rotationStepDegrees As Single,
-     ByRef centerPointX As Single,
-     ByRef centerPointY As Single,
-     ByRef confidence As Single,
-     ByRef score As Double,
-     ByVal fittingMethod As Integer,
-     ByVal lowerEdgeThreshold As Integer,
-     ByVal upperEdgeThreshold As Integer) As Integer
-    End Function
-
-    ''' <summary>
     ''' Computes the stage target for working-grid point (iRow, iColumn) as its nominal position
     ''' plus a correction interpolated from the surrounding calibration cells, and writes a
     ''' pipe-delimited trace of every intermediate value into sStatus. It returns False only when an

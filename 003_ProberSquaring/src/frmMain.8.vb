@@ -9,8 +9,8 @@ Partial Public Class frmMain
 #Region "Get Image"
     ''' <summary>
     ''' Copies an iSizeX by iSizeY block into a new bitmap and saves it to TemplatePath. It returns
-    ''' True only after the save. All three branches centre the block on picImage.Image's size, not
-    ''' bmp's, so the block is centred in bmp only when both have the same size. Example: a 640x480
+    ''' True only after the save. The block is centred on IcImagingControl1's image size when that
+    ''' control is visible, and on picImage.Image's size otherwise, not on bmp's. Example: a 640x480
     ''' image and a 100x80 template start the source block at (270, 200). A Nothing bmp, or any
     ''' exception, returns False.
     ''' </summary>
@@ -29,7 +29,7 @@ Partial Public Class frmMain
                         Dim rect As New Rectangle(0, 0, iSizeX, iSizeY)
                         If IcImagingControl1 IsNot Nothing Then
                             If IcImagingControl1.Visible = True Then
-                                g.DrawImage(bmp, rect, CInt(Val(picImage.Image.Width / 2) - iSizeX / 2), CInt(Val(picImage.Image.Height / 2) - iSizeY / 2), iSizeX, iSizeY, GraphicsUnit.Pixel)
+                                g.DrawImage(bmp, rect, CInt(Val(IcImagingControl1.ImageWidth / 2) - iSizeX / 2), CInt(Val(IcImagingControl1.ImageHeight / 2) - iSizeY / 2), iSizeX, iSizeY, GraphicsUnit.Pixel)
                             Else
                                 g.DrawImage(bmp, rect, CInt(Val(picImage.Image.Width / 2) - iSizeX / 2), CInt(Val(picImage.Image.Height / 2) - iSizeY / 2), iSizeX, iSizeY, GraphicsUnit.Pixel)
                             End If

@@ -4,7 +4,7 @@ Imports ProberController.clsProberController
 Imports System.Math
 Imports TIS.Imaging
 Imports System.Net.Mail
-Imports HuntronCamera.HuntronCamera
+Imports DorrovelCamera.DorrovelCamera
 Imports System.Runtime.InteropServices
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
@@ -195,8 +195,8 @@ Partial Public Class frmMain
     Dim gStartTime As Date
     Dim gsSerialNumber As String
     Dim gsProberCalibartionPath As String
-    Dim gCamera1 As HuntronCamera.HuntronCamera
-    Dim gCamera2 As HuntronCamera.HuntronCamera
+    Dim gCamera1 As DorrovelCamera.DorrovelCamera
+    Dim gCamera2 As DorrovelCamera.DorrovelCamera
     Dim bImageCapture As Boolean
 
     ''' <summary>
