@@ -561,7 +561,7 @@ Partial Public Class FormImage
          ' ModifierKeys reads the keyboard state at the moment the handler runs, not the state
          ' stored in the event arguments.
          If (ModifierKeys And Keys.Control) = Keys.Control Then
-            RaiseEvent CtrlKeyPressed(e.KeyChar)
+            RaiseEvent CtrlKeyPressed(AscW(e.KeyChar))
          End If
       Catch ex As Exception
          DisplayException(ex)

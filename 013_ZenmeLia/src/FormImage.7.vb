@@ -207,7 +207,7 @@ Partial Public Class FormImage
             ProberError = g_Prober.QueryXYXY(m_GridSize.BackRightX, m_GridSize.BackRightY, dBack_X, dRight_Y, False, -1, False)
             ' A prober error is shown but does not stop the handler. The enabling check below
             ' still passes if both corners already hold non-zero X values.
-            If ProberError <> Prober.ProberError.None Then
+            If ProberError <> TaltaRio.Prober.ProberError.None Then
                 DisplayMessage(g_Prober.ErrorMessage(ProberError), vbInformation, "Query Prober Back Position", True)
             End If
             ' The create controls are enabled only once both corners have a non-zero X. A corner
@@ -247,7 +247,7 @@ Partial Public Class FormImage
             ' The prober reading is stored in m_GridSize.FrontLeftX and FrontLeftY. The enabling
             ' check below and btnCreateGridComponent_Click read these fields.
             ProberError = g_Prober.QueryXYXY(m_GridSize.FrontLeftX, m_GridSize.FrontLeftY, dFront_X, dLeft_Y, False, -1, False)
-            If ProberError <> Prober.ProberError.None Then
+            If ProberError <> TaltaRio.Prober.ProberError.None Then
                 DisplayMessage(g_Prober.ErrorMessage(ProberError), vbInformation, "Query Prober Front Position", True)
             End If
             ' Whichever corner is set second, this check enables the create controls. That happens

@@ -254,7 +254,7 @@ Partial Public Class FormProber
                                                 iJunctionIndex, iPinIndex, iViewIndex, cbTwoHeadProber)
                 ' When option 6 is on, the head alignment points are also written, flagged True as
                 ' head points.
-                If ConvertToBoolean(g_OptProber.Item(6)) = True Then
+                If ConvertToBoolean(g_OptProber(6)) = True Then
                     g_Dorrovel.SetSequenceAlignments(bTopSeq, True, 1,
                         ConvertToDouble(g_Dorrovel.ConvertUOM(m_AlignHeadsXY.Align1X, g_Dorrovel.m_UnitOfMeasure, "Microns")),
                         ConvertToDouble(g_Dorrovel.ConvertUOM(m_AlignHeadsXY.Align1Y, g_Dorrovel.m_UnitOfMeasure, "Microns")),
@@ -280,7 +280,7 @@ Partial Public Class FormProber
                         ConvertToDouble(g_Dorrovel.ConvertUOM(pAlignmentXY.Align2Y, g_Dorrovel.m_UnitOfMeasure, "Microns")),
                         pAlignmentXY.Align2Img, iDeviceIndex,
                                                     iJunctionIndex, iPinIndex, iViewIndex, cbTwoHeadProber)
-                    If ConvertToBoolean(g_OptProber.Item(6)) = True Then
+                    If ConvertToBoolean(g_OptProber(6)) = True Then
                         g_Dorrovel.SetSequenceAlignments(bTopSeq, True, 1,
                             ConvertToDouble(g_Dorrovel.ConvertUOM(m_AlignHeadsXY.Align1X, g_Dorrovel.m_UnitOfMeasure, "Microns")),
                             ConvertToDouble(g_Dorrovel.ConvertUOM(m_AlignHeadsXY.Align1Y, g_Dorrovel.m_UnitOfMeasure, "Microns")),

@@ -31,7 +31,7 @@ Partial Public Class FormProber
                 ' change. Finally still resets Me.Cursor.
                 g_Sequence.GetCurrentDataRow(dRow)
                 If dRow Is Nothing Then Return
-                g_Huntron.Cursor = Cursors.WaitCursor
+                g_Dorrovel.Cursor = Cursors.WaitCursor
                 Me.btnAlignStoredImg.Text = "Camera &Image"
                 Dim Top As Boolean
                 If ConvertToString(dRow("Side")) = "Top" Then Top = True Else Top = False
@@ -147,7 +147,7 @@ Partial Public Class FormProber
             If (Me.btnRealignStoredImg.Text = "Stored &Image") Then
                 g_Sequence.GetCurrentDataRow(dRow)
                 If dRow Is Nothing Then Return
-                g_Huntron.Cursor = Cursors.WaitCursor
+                g_Dorrovel.Cursor = Cursors.WaitCursor
                 Dim Top As Boolean
                 If ConvertToString(dRow("Side")) = "Top" Then Top = True Else Top = False
 
@@ -330,9 +330,9 @@ Partial Public Class FormProber
                 GetZPosition(CurrPosYOffset, CurrPosXOffset, 0)
                 If cboMode.Text <> "<Select>" Then 'do not go if just left selected
                     If GetCamera() = 0 Then
-                        m_ZOffsetDown = StringToDouble(g_Huntron.ConvertUOM(CurrPosYOffset, "Microns", g_Huntron.m_UnitOfMeasure))
+                        m_ZOffsetDown = StringToDouble(g_Dorrovel.ConvertUOM(CurrPosYOffset, "Microns", g_Dorrovel.m_UnitOfMeasure))
                     Else
-                        m_ZOffsetDown2 = StringToDouble(g_Huntron.ConvertUOM(CurrPosYOffset, "Microns", g_Huntron.m_UnitOfMeasure))
+                        m_ZOffsetDown2 = StringToDouble(g_Dorrovel.ConvertUOM(CurrPosYOffset, "Microns", g_Dorrovel.m_UnitOfMeasure))
                     End If
                 End If
 
@@ -487,7 +487,7 @@ Partial Public Class FormProber
 
         Try
             If g_Prober Is Nothing Then Return
-            g_Huntron.Cursor = Cursors.WaitCursor
+            g_Dorrovel.Cursor = Cursors.WaitCursor
 
             ' CurrPosZOffset receives the current Z. A value of 0 is taken to mean the probe has
             ' not been lowered.
@@ -525,8 +525,8 @@ Partial Public Class FormProber
                     ' A single-head prober reads XY directly and converts it from microns to the
                     ' current unit of measure.
                     GetXYPosition(CurrPosX1, CurrPosY1, CurrPosYOffset, True)
-                    CurrPosX1 = StringToDouble(g_Huntron.ConvertUOM(CurrPosX1, "Microns", g_Huntron.m_UnitOfMeasure))
-                    CurrPosY1 = StringToDouble(g_Huntron.ConvertUOM(CurrPosY1, "Microns", g_Huntron.m_UnitOfMeasure))
+                    CurrPosX1 = StringToDouble(g_Dorrovel.ConvertUOM(CurrPosX1, "Microns", g_Dorrovel.m_UnitOfMeasure))
+                    CurrPosY1 = StringToDouble(g_Dorrovel.ConvertUOM(CurrPosY1, "Microns", g_Dorrovel.m_UnitOfMeasure))
                 End If
             Else
                 CurrPosX1 = 0
@@ -556,7 +556,7 @@ Partial Public Class FormProber
                     ' Finally block.
                     If CurrPosZOffset = 0 Then
                         DisplayMessage("Move the Probe down until it just touches the board.", MsgBoxStyle.Information, "Set Offset", False)
-                        g_Huntron.Cursor = Cursors.Default
+                        g_Dorrovel.Cursor = Cursors.Default
                         Return
                     End If
                     ' The first checked radio button in this order decides which field receives
@@ -579,7 +579,7 @@ Partial Public Class FormProber
             If cboMode.Text <> "Camera" Then
                 ' On two-head probers, the converted Z is stored for the camera reported by
                 ' GetCamera. Other probers always use m_ZOffsetDown.
-                CurrPosZOffset = StringToDouble(g_Huntron.ConvertUOM(CurrPosZOffset, "Microns", g_Huntron.m_UnitOfMeasure))
+                CurrPosZOffset = StringToDouble(g_Dorrovel.ConvertUOM(CurrPosZOffset, "Microns", g_Dorrovel.m_UnitOfMeasure))
                 If IsTwoHeadProber() Then
                     If GetCamera() = 0 Then
                         m_ZOffsetDown = CurrPosZOffset
@@ -602,7 +602,7 @@ Partial Public Class FormProber
         Catch ex As Exception
             DisplayException(ex)
         Finally
-            g_Huntron.Cursor = Cursors.Default
+            g_Dorrovel.Cursor = Cursors.Default
         End Try
     End Sub
 
@@ -612,10 +612,10 @@ Partial Public Class FormProber
     ''' </summary>
     Private Sub DisplayXYOffsets(dx As Double, dy As Double, Optional dx2 As Double = 0, Optional dy2 As Double = 0)
         Try
-            txtXOffset.Text = g_Huntron.ConvertUOM(dx, g_Huntron.m_UnitOfMeasure, "Microns")
-            txtYOffset.Text = g_Huntron.ConvertUOM(dy, g_Huntron.m_UnitOfMeasure, "Microns")
-            txtXOffset2.Text = g_Huntron.ConvertUOM(dx2, g_Huntron.m_UnitOfMeasure, "Microns")
-            txtYOffset2.Text = g_Huntron.ConvertUOM(dy2, g_Huntron.m_UnitOfMeasure, "Microns")
+            txtXOffset.Text = g_Dorrovel.ConvertUOM(dx, g_Dorrovel.m_UnitOfMeasure, "Microns")
+            txtYOffset.Text = g_Dorrovel.ConvertUOM(dy, g_Dorrovel.m_UnitOfMeasure, "Microns")
+            txtXOffset2.Text = g_Dorrovel.ConvertUOM(dx2, g_Dorrovel.m_UnitOfMeasure, "Microns")
+            txtYOffset2.Text = g_Dorrovel.ConvertUOM(dy2, g_Dorrovel.m_UnitOfMeasure, "Microns")
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -626,8 +626,8 @@ Partial Public Class FormProber
     ''' </summary>
     Private Sub DisplayZOffset(dz As Double)
         Try
-            txtZOffset.Text = g_Huntron.ConvertUOM(dz, g_Huntron.m_UnitOfMeasure, "Microns")
-            txtZOffset2.Text = g_Huntron.ConvertUOM(dz, g_Huntron.m_UnitOfMeasure, "Microns")
+            txtZOffset.Text = g_Dorrovel.ConvertUOM(dz, g_Dorrovel.m_UnitOfMeasure, "Microns")
+            txtZOffset2.Text = g_Dorrovel.ConvertUOM(dz, g_Dorrovel.m_UnitOfMeasure, "Microns")
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -639,9 +639,9 @@ Partial Public Class FormProber
     ''' </summary>
     Private Sub DisplayDeltaOffsets(dx As Double, dy As Double, dz As Double)
         Try
-            txtXHeadOffset.Text = g_Huntron.ConvertUOM(dx, g_Huntron.m_UnitOfMeasure, "Microns")
-            txtYHeadOffset.Text = g_Huntron.ConvertUOM(dy, g_Huntron.m_UnitOfMeasure, "Microns")
-            txtZHeadOffset.Text = g_Huntron.ConvertUOM(dz, g_Huntron.m_UnitOfMeasure, "Microns")
+            txtXHeadOffset.Text = g_Dorrovel.ConvertUOM(dx, g_Dorrovel.m_UnitOfMeasure, "Microns")
+            txtYHeadOffset.Text = g_Dorrovel.ConvertUOM(dy, g_Dorrovel.m_UnitOfMeasure, "Microns")
+            txtZHeadOffset.Text = g_Dorrovel.ConvertUOM(dz, g_Dorrovel.m_UnitOfMeasure, "Microns")
         Catch ex As Exception
             DisplayException(ex)
         End Try

@@ -47,7 +47,7 @@ Partial Public Class FormProber
             dLower = 999999
             ' The probe offset is chosen by camera: the test-probe offset for the Common camera,
             ' the common-probe offset for any other camera.
-            If GetCamera() = Prober.CameraNumber.Common Then
+            If GetCamera() = TaltaRio.Prober.CameraNumber.Common Then
                 dProbeZUp = Me.m_XYZOffset.ZOffset
             Else
                 dProbeZUp = Me.m_XYZOffset2.ZOffset

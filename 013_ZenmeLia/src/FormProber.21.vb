@@ -503,7 +503,7 @@ Partial Public Class FormProber
     ''' head keeps its current height. Which head takes ZPos depends on GetCamera and the two-pin
     ''' setting. Returns False on any query, move or read-back failure, or on a caught exception.
     ''' </summary>
-    Private Function MoveZ(ByVal ZPos As Double, Optional ByVal bShowPosition As Boolean = True, Optional ByVal bBothHeads As Boolean = False) As Boolean
+    Private Function MoveZ(Optional ByVal ZPos As Double = 0, Optional ByVal bShowPosition As Boolean = True, Optional ByVal bBothHeads As Boolean = False) As Boolean
         Dim TZ As Double, BZ As Double, errorCode As TaltaRio.Prober.ProberError
 
         Try

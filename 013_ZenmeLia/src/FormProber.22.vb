@@ -532,8 +532,7 @@ Partial Public Class FormProber
 
     ''' <summary>
     ''' Moves one head to a target while holding the other at its queried position, then refreshes
-    ''' the camera view and records the target for the Acquire and Teach tabs. Also handles the jog
-    ''' and home button clicks. Returns True only when both the position query and the move succeed;
+    ''' the camera view and records the target for the Acquire and Teach tabs. Returns True only when both the position query and the move succeed;
     ''' errors are shown in a dialog rather than thrown.
     ''' </summary>
     Public Function MoveXY(ByVal PointX As Double,
@@ -543,22 +542,7 @@ Partial Public Class FormProber
                            Optional ByVal bZ1Override As Boolean = False,
                            Optional ByVal bShowImageCursor As Boolean = True,
                            Optional ByVal bTwoR180 As Boolean = False,
-                           Optional ByVal bDoNotUpdate As Boolean = False) As Boolean Handles _
-            btnAcquireHomeXY.Click, btnAcquireBackLeft.Click, btnAcquireForward.Click, btnAcquireForwardLeft.Click, _
-            btnAcquireLeft.Click, btnAcquireBack.Click, btnAcquireForwardRight.Click, btnAcquireRight.Click, _
-            btnAcquireBackRight.Click, btnRight.Click, btnLeft.Click, btnHome.Click, btnHomeTeach.Click, _
-            btnLeftTeach.Click, btnRightTeach.Click, btnHomeOffset.Click, btnLeftOffset.Click, btnHomePane.Click, _
-            btnLeftPane.Click, btnRightPane.Click, btnHomeRealign.Click, btnLeftRealign.Click, btnRightRealign.Click, _
-            btnBackLeft.Click, btnForward.Click, btnForwardLeft.Click, btnBack.Click, btnForwardRight.Click, _
-            btnBackRight.Click, btnBackLeftTeach.Click, btnForwardTeach.Click, btnForwardLeftTeach.Click, _
-            btnBackTeach.Click, btnForwardRightTeach.Click, btnBackRightTeach.Click, btnBackLeftOffset.Click, _
-            btnForwardOffset.Click, btnForwardLeftOffset.Click, btnBackOffset.Click, btnForwardRightOffset.Click, _
-            btnBackRightOffset.Click, btnBackLeftPane.Click, btnBackPane.Click, btnBackRightPane.Click, _
-            btnBackLeftRealign.Click, btnForwardRealign.Click, btnForwardLeftRealign.Click, btnBackRealign.Click, _
-            btnForwardRightRealign.Click, btnBackRightRealign.Click, btnRightOffset.Click, btnForwardLeftPane.Click, _
-            btnForwardPane.Click, btnForwardRightPane.Click, btnHomeCamera.Click, btnBackLeftCamera.Click, _
-            btnForwardCamera.Click, btnForwardLeftCamera.Click, btnLeftCamera.Click, btnBackCamera.Click, _
-            btnForwardRightCamera.Click, btnRightCamera.Click, btnBackRightCamera.Click
+                           Optional ByVal bDoNotUpdate As Boolean = False) As Boolean
         Dim dCurrX As Double
         Dim dCurrY As Double
         Dim iCamera As Integer

@@ -44,7 +44,7 @@ Partial Public Class FormProber
             ' Fills PinX and PinY with the probe position. On failure the error is shown and the
             ' cursor does not move.
             Dim perr As Prober.ProberError = g_Prober.QueryXYXY(PinX, PinY, stageX, stageY, False, -1, False)
-            If perr <> Prober.ProberError.NoError Then
+            If perr <> TaltaRio.Prober.ProberError.NoError Then
                 DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.Critical, "Move Image Cursor", True)
             Else
                 If SequenceIsAligned() Then
@@ -211,7 +211,7 @@ Partial Public Class FormProber
         Dim d1X As Double, d1Y As Double, d2X As Double, d2Y As Double
         Try
             Call GetStoredAlignmentPoint(d1X, d1Y, d2X, d2Y)
-            If GetCamera() = Prober.WhichCamera.TopCamera Then
+            If GetCamera() = TaltaRio.Prober.WhichCamera.TopCamera Then
                 Call AlignXY(PointX, PointY, d1X, d1Y, d2X, d2Y, m_AlignmentXY.Align1X, m_AlignmentXY.Align1Y, m_AlignmentXY.Align2X, m_AlignmentXY.Align2Y, False)
             Else
                 Call AlignXY(PointX, PointY, d1X, d1Y, d2X, d2Y, m_AlignmentXY.Align1X, m_AlignmentXY.Align1Y, m_AlignmentXY.Align2X, m_AlignmentXY.Align2Y, False)
@@ -222,7 +222,7 @@ Partial Public Class FormProber
             ' both.
             If bCameraPosition Then
                 If IsTwoHeadProber() Then
-                    If GetCamera() = Prober.WhichCamera.TopCamera Then
+                    If GetCamera() = TaltaRio.Prober.WhichCamera.TopCamera Then
                         PointX = PointX + m_XYZOffset.XOffset
                     Else
                         PointX = PointX + m_XYZOffset.XOffset : PointY = PointY + m_XYZOffset.YOffset
@@ -481,7 +481,7 @@ Partial Public Class FormProber
     ''' </summary>
     Private Sub chkZMotor_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkZMotor.CheckedChanged
 
-        Dim perr As Prober.ProberError = Prober.ProberError.NoError
+        Dim perr As TaltaRio.Prober.ProberError = TaltaRio.Prober.ProberError.NoError
 
         Try
 
@@ -502,11 +502,11 @@ Partial Public Class FormProber
                 btnZHomeProbe.Enabled = True
             End If
 
-            If perr = Prober.ProberError.NoError Then
+            If perr = TaltaRio.Prober.ProberError.NoError Then
                 ' Both motor arguments receive the same checked state.
                 perr = g_Prober.MotorPowerZZ(chkZMotor.Checked, chkZMotor.Checked)
             End If
-            If (perr <> Prober.ProberError.NoError) Then
+            If (perr <> TaltaRio.Prober.ProberError.NoError) Then
                 DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.Information, "Z Motor Power", True)
             End If
 
@@ -516,12 +516,12 @@ Partial Public Class FormProber
     End Sub
 
     Private Sub chkZLimit_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkZLimit.CheckedChanged
-        Dim perr As Prober.ProberError = Prober.ProberError.NoError
+        Dim perr As TaltaRio.Prober.ProberError = TaltaRio.Prober.ProberError.NoError
         Try
             If g_Prober Is Nothing Then Exit Sub
 
             perr = SwitchZLimit()
-            If (perr <> Prober.ProberError.NoError) Then
+            If (perr <> TaltaRio.Prober.ProberError.NoError) Then
                 DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.Information, "Z Motor Limit", True)
             End If
 

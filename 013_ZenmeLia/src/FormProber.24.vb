@@ -23,7 +23,7 @@ Partial Public Class FormProber
             If g_Prober Is Nothing Then Exit Sub
             ' Starts as ProberNone, so when the motor is being switched on, the power call below
             ' always runs.
-            Dim oError As Prober.ProberError = Prober.ProberError.ProberNone
+            Dim oError As TaltaRio.Prober.ProberError = TaltaRio.Prober.ProberError.ProberNone
             chkXLimit.Enabled = chkXMotor.Checked
             If chkXMotor.Checked = False Then
                 ' If the box was checked, unchecking it raises chkXLimit_CheckedChanged, which
@@ -54,10 +54,10 @@ Partial Public Class FormProber
             ' Motor power is only sent if the limit switch update succeeded, so a limit error
             ' leaves the motor state unchanged. The X/Y pair is passed twice, matching the
             ' four-flag call.
-            If oError = Prober.ProberError.ProberNone Then
+            If oError = TaltaRio.Prober.ProberError.ProberNone Then
                 oError = g_Prober.MotorPowerXYXY(chkXMotor.Checked, chkYMotor.Checked, chkXMotor.Checked, chkYMotor.Checked)
             End If
-            If oError <> Prober.ProberError.ProberNone Then
+            If oError <> TaltaRio.Prober.ProberError.ProberNone Then
                 ' The prober turns the error code into its own message text.
                 DisplayMessage(g_Prober.ErrorMessage(oError), MsgBoxStyle.Information, "X Motor Power", True)
             End If
@@ -73,7 +73,7 @@ Partial Public Class FormProber
     Private Sub chkYMotor_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkYMotor.CheckedChanged
         Try
             If g_Prober Is Nothing Then Exit Sub
-            Dim oError As Prober.ProberError = Prober.ProberError.ProberNone
+            Dim oError As TaltaRio.Prober.ProberError = TaltaRio.Prober.ProberError.ProberNone
             chkYLimit.Enabled = chkYMotor.Checked
             If chkYMotor.Checked = False Then
                 ' Unchecking can raise chkYLimit_CheckedChanged, so the limit state may be sent
@@ -101,10 +101,10 @@ Partial Public Class FormProber
                 btnForwardLeftCamera.Enabled = True
             End If
             ' Skipped when switching the Y limit off failed.
-            If oError = Prober.ProberError.ProberNone Then
+            If oError = TaltaRio.Prober.ProberError.ProberNone Then
                 oError = g_Prober.MotorPowerXYXY(chkXMotor.Checked, chkYMotor.Checked, chkXMotor.Checked, chkYMotor.Checked)
             End If
-            If oError <> Prober.ProberError.ProberNone Then
+            If oError <> TaltaRio.Prober.ProberError.ProberNone Then
                 DisplayMessage(g_Prober.ErrorMessage(oError), MsgBoxStyle.Information, "Y Motor Power", True)
             End If
         Catch ex As Exception
@@ -122,7 +122,7 @@ Partial Public Class FormProber
             ' exists.
             If g_Prober Is Nothing = False Then
                 Dim oError As Prober.ProberError = SwitchXLimit()
-                If oError <> Prober.ProberError.ProberNone Then
+                If oError <> TaltaRio.Prober.ProberError.ProberNone Then
                     DisplayMessage(g_Prober.ErrorMessage(oError), MsgBoxStyle.Information, "X Limit Switch", True)
                 End If
             End If
@@ -153,7 +153,7 @@ Partial Public Class FormProber
         Try
             If g_Prober Is Nothing = False Then
                 Dim oError As Prober.ProberError = SwitchYLimit()
-                If oError <> Prober.ProberError.ProberNone Then
+                If oError <> TaltaRio.Prober.ProberError.ProberNone Then
                     DisplayMessage(g_Prober.ErrorMessage(oError), MsgBoxStyle.Information, "Y Limit Switch", True)
                 End If
             End If
@@ -224,7 +224,7 @@ Partial Public Class FormProber
                     cbo.Items.Add("None")
                     ' Compared as exact strings. A serial number not in the lists below falls
                     ' through to the full four-slot list.
-                    Dim strProberSN As String = HWVDBDatabase.Activation.GetProberSerialNumber()
+                    Dim strProberSN As String = Activation.GetProberSerialNumber()
                     If strProberSN = "599-01001" Then
                         cbo.Items.Add("Bottom")
                     ElseIf strProberSN = "599-01002" Then

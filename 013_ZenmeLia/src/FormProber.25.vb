@@ -10,54 +10,6 @@ Imports System.IO
 Partial Public Class FormProber
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Offsets for the first head (camera 1 / Z1). MoveCameraHome reads its XOffset and YOffset as
-    ''' the camera 1 home, and the pin height code uses its ZOffset with the maximum Z travel to
-    ''' turn a stored pin Z into a tip position.
-    ''' </summary>
-    Public m_XYZOffset As XYZOffset
-    ''' <summary>
-    ''' Offsets for the second head (Z2). Only its ZOffset is read here: in the Z1/Z2 difference of
-    ''' the pin height scan and in the Z2 tip height sum.
-    ''' </summary>
-    Private m_XYZOffset2 As XYZOffset
-
-    ''' <summary>
-    ''' Reset to zero, with m_ZOffsetDown2, every time a different slot is chosen in cboSlot.
-    ''' </summary>
-    Private m_ZOffsetDown As Double
-    Private m_ZOffsetDown2 As Double
-
-    ''' <summary>
-    ''' While True, picking a non-zero entry in cboAlign first asks the operator to insert the
-    ''' board. Answering OK clears it, so later alignment picks no longer ask; Cancel leaves it set.
-    ''' </summary>
-    Private m_bBoardPrompt As Boolean 'pop-up window requesting user to insert board
-    ''' <summary>
-    ''' Cleared whenever a new alignment source is chosen in cboAlign; the align labels for stored
-    ''' images are hidden at the same time.
-    ''' </summary>
-    Private m_StoredImageMode As Boolean
-
-    Friend WithEvents rbTeachHeightLeft As System.Windows.Forms.RadioButton
-    Friend WithEvents rbTeachCommon As System.Windows.Forms.RadioButton
-    Friend WithEvents rbTeachSignal As System.Windows.Forms.RadioButton
-    Friend WithEvents rbTeachHeightBoth As System.Windows.Forms.RadioButton
-    Friend WithEvents chkSameC As System.Windows.Forms.CheckBox
-    Friend WithEvents cboSlot As System.Windows.Forms.ComboBox
-    Friend WithEvents btnAlignSet As System.Windows.Forms.Button
-    Friend WithEvents btnRealignSet As System.Windows.Forms.Button
-    Friend WithEvents btnAutoAlign As System.Windows.Forms.Button
-    Friend WithEvents btnSetPin As System.Windows.Forms.Button
-    Friend WithEvents cboPin As System.Windows.Forms.ComboBox
-    Friend WithEvents cboPinHeight As System.Windows.Forms.ComboBox
-    Friend WithEvents cboAlign As System.Windows.Forms.ComboBox
-    Friend WithEvents cboRealign As System.Windows.Forms.ComboBox
-    Friend WithEvents btnAlignStoredImg As System.Windows.Forms.Button
-    Friend WithEvents btnRealignStoredImg As System.Windows.Forms.Button
-    Friend WithEvents txtStoredPinZDown As System.Windows.Forms.TextBox
-    Friend WithEvents LblStored As System.Windows.Forms.Label
-    Friend WithEvents lblRealignStored As System.Windows.Forms.Label
 
     ''' <summary>
     ''' Returns 0 for success or "not applicable", 2 when no prober is connected, 1 on an exception,

@@ -94,7 +94,7 @@ Partial Public Class FormProber
                 ' The four head images are required only when the BASIC prober option is True;
                 ' each must be neither DBNull nor Nothing, and a missing one ends the run before
                 ' any motion.
-                If g_OptProber.Item(BASIC) = True Then
+                If g_OptProber(BASIC) = True Then
                     If IsDBNull(m_AlignHeadsXY.Align1Img) Or IsDBNull(m_AlignHeadsXY.Align2Img) _
                     Or IsDBNull(m_AlignStoredZ.Align1Img) Or IsDBNull(m_AlignStoredZ.Align2Img) _
                     Or m_AlignHeadsXY.Align1Img Is Nothing Or m_AlignHeadsXY.Align2Img Is Nothing _
@@ -140,7 +140,7 @@ Partial Public Class FormProber
             'If you have part way into the file it won't find these right away but will go further into the file to find them.
             'So don't be confused of why these Stored Z images are in a different alignment than the Stored XY.
             If IsTwoHeadProber() = True Then
-                If g_OptProber.Item(BASIC) = True Then
+                If g_OptProber(BASIC) = True Then
 
                     'Turn on the prober lights to ALIGN1 brightness level.  This is due to a hardware change.
                     'X and Y camera lights are different reverse current.
@@ -153,7 +153,7 @@ Partial Public Class FormProber
                         ' Every prober error below is handled the same way: the message is shown
                         ' only when bMessage is True, the alignment is zeroed, all panes are
                         ' re-enabled and the function returns False.
-                        If perr <> Prober.ProberError.NO_ERRORS Then
+                        If perr <> TaltaRio.Prober.ProberError.NO_ERRORS Then
 
                             If bMessage = True Then
                                 DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkCancel, "Auto Align")
@@ -177,7 +177,7 @@ Partial Public Class FormProber
                         'Get the prober position
                         perr = g_Prober.QueryXYXY(X, Y, XStored, YStored, True) 'Y,X,Y,X  Yes really Y,X order
 
-                        If perr <> Prober.ProberError.NO_ERRORS Then
+                        If perr <> TaltaRio.Prober.ProberError.NO_ERRORS Then
 
                             If bMessage = True Then
                                 DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkCancel, "Auto Align")
@@ -209,7 +209,7 @@ Partial Public Class FormProber
                             If IsDH2() Then
                                 perr = g_Prober.LightControl(-1, StringToLong(ModRegistry.GetRegKey(BRIGHTNESS2_TEXT, BRIGHTNESS_DEFAULT, ProberType)))
 
-                                If perr <> Prober.ProberError.NO_ERRORS Then
+                                If perr <> TaltaRio.Prober.ProberError.NO_ERRORS Then
 
                                     If bMessage = True Then
                                         DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkCancel, "Auto Align")
@@ -233,7 +233,7 @@ Partial Public Class FormProber
                                 'Get the prober position
                                 perr = g_Prober.QueryXYXY(X, Y, XStored, YStored, True) 'Y,X,Y,X  Yes really Y,X order
 
-                                If perr <> Prober.ProberError.NO_ERRORS Then
+                                If perr <> TaltaRio.Prober.ProberError.NO_ERRORS Then
 
                                     If bMessage = True Then
                                         DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkCancel, "Auto Align")
@@ -267,7 +267,7 @@ Partial Public Class FormProber
                                     ' before the board points are searched.
                                     perr = g_Prober.LightControl(StringToLong(ModRegistry.GetRegKey(BRIGHTNESS_TEXT, BRIGHTNESS_DEFAULT, ProberType)), -1)
 
-                                    If perr <> Prober.ProberError.NO_ERRORS Then
+                                    If perr <> TaltaRio.Prober.ProberError.NO_ERRORS Then
 
                                         If bMessage = True Then
                                             DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkCancel, "Auto Align")
@@ -325,7 +325,7 @@ Partial Public Class FormProber
 
                 ' On two-pin machines only the light level is set and no head points are searched,
                 ' so Ret stays True and the board search follows.
-                If perr <> Prober.ProberError.NO_ERRORS Then
+                If perr <> TaltaRio.Prober.ProberError.NO_ERRORS Then
 
                     If bMessage = True Then
                         DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkCancel, "Auto Align")
@@ -603,7 +603,7 @@ Partial Public Class FormProber
                         Attempts = 24   'fail to next align point
                         Found = 0
 
-                        DisplayMessage(g_Prober.ErrorMessage(Prober.ProberError.FAILTO_MOVE_XY_AACALCSEARCH), MsgBoxStyle.OkOnly, "Auto Align", True)
+                        DisplayMessage(g_Prober.ErrorMessage(TaltaRio.Prober.ProberError.FAILTO_MOVE_XY_AACALCSEARCH), MsgBoxStyle.OkOnly, "Auto Align", True)
                         AutoAlignPoint = False
                         Exit Function
                     End If

@@ -117,6 +117,13 @@ Partial Public Class FormProber
         Panelize = 6
         Camera = 7
         Prober = 8
+        Alignment = Align
+        Panel = Panelize
+        ' Tab names of pages this pane no longer has; no page index reaches them.
+        Pins = 9
+        Statistics = 10
+        Reference = 11
+        [Goto] = 12
     End Enum
 
 

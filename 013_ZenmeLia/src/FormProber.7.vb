@@ -393,14 +393,14 @@ Partial Public Class FormProber
                 If (g_Prober Is Nothing) = False Then
                     ' XY is queried before Z, and an XY error returns before the Z query is made.
                     iReturn = g_Prober.QueryXYXY(dX, dY, d2X, d2Y)
-                    If iReturn <> Prober.ProberError.peNone Then
+                    If iReturn <> TaltaRio.Prober.ProberError.peNone Then
                         DisplayMessage(g_Prober.ErrorMessage(iReturn), MsgBoxStyle.Critical, _
                                 "Prober Get XYZ Position XY")
                         Return False
                     End If
 
                     iReturn = g_Prober.QueryZZ(dZ, d2Z)
-                    If iReturn <> Prober.ProberError.peNone Then
+                    If iReturn <> TaltaRio.Prober.ProberError.peNone Then
                         DisplayMessage(g_Prober.ErrorMessage(iReturn), MsgBoxStyle.Critical, _
                                 "Prober Get XYZ Position Z")
                         Return False

@@ -209,14 +209,14 @@ Partial Public Class FormProber
                     If (IsDH2()) Then
                         If (rbCameraProbeRight.Checked) Then
                             status = g_Prober.LightControl(StringToLong(GetRegKey("Brightness", "0", strProberType)), -1)
-                            If status <> Prober.ProberError.Success Then Exit Sub
+                            If status <> TaltaRio.Prober.ProberError.Success Then Exit Sub
                         Else
                             status = g_Prober.LightControl(-1, StringToLong(GetRegKey("Brightness2", "0", strProberType)))
-                            If status <> Prober.ProberError.Success Then Exit Sub
+                            If status <> TaltaRio.Prober.ProberError.Success Then Exit Sub
                         End If
                     ElseIf (IsTwoPin()) Then
                         status = g_Prober.LightControl(StringToLong(GetRegKey("Brightness", "0", strProberType)), -1)
-                        If status <> Prober.ProberError.Success Then Exit Sub
+                        If status <> TaltaRio.Prober.ProberError.Success Then Exit Sub
                     End If
                 End If
             End If
@@ -254,7 +254,7 @@ Partial Public Class FormProber
                     ' already did so; a failure here also exits before the handlers are
                     ' reattached.
                     status = g_Prober.LightControl(StringToLong(GetRegKey("Brightness", "0", strProberType)), -1)
-                    If status <> Prober.ProberError.Success Then Exit Sub
+                    If status <> TaltaRio.Prober.ProberError.Success Then Exit Sub
                 End If
             Else
                 ' Any prober that is not two-pin keeps its slot groups visible so a slot can be
@@ -459,6 +459,7 @@ Partial Public Class FormProber
         ' An index past the last field fails inside the Try and leaves the remaining slots unset.
         strHardware = Split(g_Defaults.GetHardwareDefaults, vbTab)
         Try
+            ReDim m_TextBoxes(8)
 
             ' Load data into Teach and Offset Panels
             txtTravel.Text = strHardware(8)

@@ -643,7 +643,7 @@ Partial Public Class FormProber
             ' ModifierKeys reads the keyboard state at the moment of the event, since
             ' KeyPressEventArgs carries only the character.
             If (Control.ModifierKeys And Keys.Control) = Keys.Control Then
-                RaiseEvent CtrlKeyPressed(e.KeyChar)
+                RaiseEvent CtrlKeyPressed(AscW(e.KeyChar))
             End If
         Catch ex As Exception
             DisplayException(ex)

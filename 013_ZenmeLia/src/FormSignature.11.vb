@@ -7,7 +7,6 @@ Partial Public Class FormSignature
     ''' Height-to-width ratio of a signature cell or external panel, used by both sizing methods; a
     ''' width of 300 gives a height of 198, and a height of 264 gives a width of 400.
     ''' </summary>
-    Private Const Ratio As Double = 0.66R
 
     ''' <summary>
     ''' Draws signature trace from databases signature array. To be used with

@@ -207,7 +207,7 @@ Partial Public Class FormSignature
         Try
             If g_Tracker Is Nothing Then Return False
 
-            Dim iRet As TrackerError = g_Tracker.QuerySignature(b, True, True, True, chkFilter.Checked)
+            Dim iRet As TrackerError = g_Tracker.QuerySignature(b, True, True, True, chkFilter.Checked, True)
 
             If iRet <> TrackerError.NONE Then
                 DisplayMessage("Cannot get signature data from Tracker. " & _
@@ -560,7 +560,7 @@ Partial Public Class FormSignature
             ' power is switched back on before the result is checked.
             g_Dorrovel.DoScanZMotorPower(False)
             Dim iRet As TrackerError = g_Tracker.QuerySignature(m_TrackerSigData, _
-                                                                True, True, True, chkFilter.Checked)
+                                                                True, True, True, chkFilter.Checked, True)
             g_Dorrovel.DoScanZMotorPower(True)
 
             ' Both the timer and the checkbox are turned off before the message box, so polling

@@ -81,7 +81,7 @@ Partial Public Class FormSignature
     ''' <summary>
     ''' Starts True, so the first update check passes before any code of the class has cleared it.
     ''' </summary>
-    Private m_TSUpdate As Boolean = True
+    Friend m_TSUpdate As Boolean = True
     ''' <summary>
     ''' Starts as an empty string rather than Nothing, so string members can be called on it without
     ''' a null check.

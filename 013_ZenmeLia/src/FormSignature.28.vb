@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports Interop.XtremeCommandBars
-Imports Interop.XtremeDockingPane
 Imports HWVDBDatabase.ModDatabase
 Imports HWVDBDatabase.FormVDEST
 Imports ZenmeLia.ModGlobal

@@ -1,6 +1,5 @@
 Imports ZenmeLia.TrackerClass.DorrovelTracker
 Imports ZenmeLia.ProberClass.TaltaRio
-Imports Interop.Scripting
 Imports System.Security
 Imports HWVDBDatabase
 Imports HWVDBConvert
@@ -198,22 +197,22 @@ Partial Public Class FormSignature
                 Case "Pulse"
                     Select Case pt
                         Case "+"
-                            Return PulseType.PulsePlus
+                            Return TrackerClass.DorrovelTracker.PulseType.PulsePlus
                         Case "-"
-                            Return PulseType.PulseMinus
+                            Return TrackerClass.DorrovelTracker.PulseType.PulseMinus
                         Case "+-"
-                            Return PulseType.PulseBipolar
+                            Return TrackerClass.DorrovelTracker.PulseType.PulseBipolar
                     End Select
                 Case "DC"
                     Select Case pt
                         Case "+"
-                            Return PulseType.DCPlus
+                            Return TrackerClass.DorrovelTracker.PulseType.DCPlus
                         Case "-"
-                            Return PulseType.DCMinus
+                            Return TrackerClass.DorrovelTracker.PulseType.DCMinus
                     End Select
             End Select
 
-            Return PulseType.Off
+            Return TrackerClass.DorrovelTracker.PulseType.Off
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -243,35 +242,35 @@ Partial Public Class FormSignature
 
             Select Case strPulse
                 Case "OFF"
-                    ptPulse = PulseType.Off
+                    ptPulse = TrackerClass.DorrovelTracker.PulseType.Off
                 Case "DC"
                     Select Case strPulseType
                         Case "+"
-                            ptPulse = PulseType.DCPlus
+                            ptPulse = TrackerClass.DorrovelTracker.PulseType.DCPlus
                         Case "-"
-                            ptPulse = PulseType.DCMinus
+                            ptPulse = TrackerClass.DorrovelTracker.PulseType.DCMinus
                         ' Under DC, "+/-" and any unlisted polarity both give Off; only "+" and
                         ' "-" produce a DC output.
                         Case "+/-"
-                            ptPulse = PulseType.Off
+                            ptPulse = TrackerClass.DorrovelTracker.PulseType.Off
                         Case Else
-                            ptPulse = PulseType.Off
+                            ptPulse = TrackerClass.DorrovelTracker.PulseType.Off
                     End Select
                 Case "PULSE"
                     Select Case strPulseType
                         Case "+"
-                            ptPulse = PulseType.PulsePlus
+                            ptPulse = TrackerClass.DorrovelTracker.PulseType.PulsePlus
                         Case "-"
-                            ptPulse = PulseType.PulseMinus
+                            ptPulse = TrackerClass.DorrovelTracker.PulseType.PulseMinus
                         ' A bipolar pulse is matched only as "+-". "+/-" falls to Case Else and
                         ' turns the generator off.
                         Case "+-"
-                            ptPulse = PulseType.PulseBipolar
+                            ptPulse = TrackerClass.DorrovelTracker.PulseType.PulseBipolar
                         Case Else
-                            ptPulse = PulseType.Off
+                            ptPulse = TrackerClass.DorrovelTracker.PulseType.Off
                     End Select
                 Case Else
-                    ptPulse = PulseType.Off
+                    ptPulse = TrackerClass.DorrovelTracker.PulseType.Off
             End Select
 
             ' Duty cycle and level are always read and sent, even when ptPulse is Off.
@@ -564,7 +563,7 @@ Partial Public Class FormSignature
     Private Sub FormSignature_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         Try
             If (Control.ModifierKeys And Keys.Control) = Keys.Control Then
-                RaiseEvent CtrlKeyPressed(e.KeyChar)
+                RaiseEvent CtrlKeyPressed(AscW(e.KeyChar))
             End If
         Catch ex As Exception
             DisplayException(ex)

@@ -74,7 +74,7 @@ Partial Public Class FormSignature
         If dtRanges.Rows.Count > 1 Then
             bHr = False
         ElseIf dtRanges.Rows.Count = 1 Then
-            sRes = ConvertToString(dtRanges(0).Item("Resistance"))
+            sRes = ConvertToString(dtRanges.Rows(0).Item("Resistance"))
             If sRes.ToUpper = "HIGH" Then bHr = True
         End If
 

@@ -477,7 +477,7 @@ Partial Public Class FormSignature
             If blnSigTimer Then
                 SetTestRelay(0, "A")
                 SetCommonRelays(0, 0)
-                g_Tracker.SetPulseGenerator(PulseGenerator.One, 0, PulseType.Immediate)
+                g_Tracker.SetPulseGenerator(PulseGenerator.One, 0, TrackerClass.DorrovelTracker.PulseType.Immediate)
             End If
 
             If m_ZDown Then

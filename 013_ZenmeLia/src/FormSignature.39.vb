@@ -305,7 +305,7 @@ Partial Public Class FormSignature
                 iValue = -1
 
                 For Each dataRowRange In tbRange.Rows
-                    DoEvents()
+                    g_Dorrovel.DoEvents()
                     ' Reset for each range, so "Range" mode finds the best reference of this range
                     ' only.
                     iMinr = 3000

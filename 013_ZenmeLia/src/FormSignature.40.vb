@@ -65,14 +65,14 @@ Partial Public Class FormSignature
             For VRFCount = LBound(sngAutoRange) To UBound(sngAutoRange)
                 ' A failed setting aborts the whole sweep. cboVoltage stays unchanged and the
                 ' tracker stays at the last setting that was applied.
-                If g_Tracker.SetVRF(sngAutoRange(VRFCount), cboResistance.Text, cboFrequency.Text) <> TrackerClass.HuntronTracker.TrackerError.NoError Then
+                If g_Tracker.SetVRF(sngAutoRange(VRFCount), cboResistance.Text, cboFrequency.Text) <> TrackerClass.DorrovelTracker.TrackerError.NoError Then
                     DisplayMessage("Cannot set voltage, resistance, and frequency on Tracker.", MsgBoxStyle.Critical, "Set VRF", True)
                     Exit Sub
                 End If
 
                 ' The signature is read after each setting is applied; a failed read aborts the
                 ' sweep the same way.
-                If g_Tracker.QuerySignature(sngSignatureStore, True, True, True, chkFilter.Checked, True) <> TrackerClass.HuntronTracker.TrackerError.NoError Then
+                If g_Tracker.QuerySignature(sngSignatureStore, True, True, True, chkFilter.Checked, True) <> TrackerClass.DorrovelTracker.TrackerError.NoError Then
                     DisplayMessage("Cannot get signature data from Tracker.", MsgBoxStyle.Critical, "Get Signature Data", True)
                     Exit Sub
                 End If
@@ -322,24 +322,24 @@ Partial Public Class FormSignature
                         If ConvertToBoolean(arrGlobalDefaults(HWDefaults.mono2800)) Then
                             ' Each branch sends the same voltage and frequency with the X-th entry
                             ' of its table; any failure aborts with cboResistance unchanged.
-                            If g_Tracker.SetVRF(cboVoltage.Text, ResistanceDigit2800(X), cboFrequency.Text) <> TrackerClass.HuntronTracker.TrackerError.NoError Then
+                            If g_Tracker.SetVRF(cboVoltage.Text, ResistanceDigit2800(X), cboFrequency.Text) <> TrackerClass.DorrovelTracker.TrackerError.NoError Then
                                 DisplayMessage("Cannot set voltage, resistance, and frequency on Tracker.", MsgBoxStyle.Critical, "Set VRF", True)
                                 Exit Sub
                             End If
                         ElseIf Activation.GetPrototypeFeature() Then
-                            If g_Tracker.SetVRF(cboVoltage.Text, ResistanceDigitHV(X), cboFrequency.Text) <> TrackerClass.HuntronTracker.TrackerError.NoError Then
+                            If g_Tracker.SetVRF(cboVoltage.Text, ResistanceDigitHV(X), cboFrequency.Text) <> TrackerClass.DorrovelTracker.TrackerError.NoError Then
                                 DisplayMessage("Cannot set voltage, resistance, and frequency on Tracker.", MsgBoxStyle.Critical, "Set VRF", True)
                                 Exit Sub
                             End If
                         Else
-                            If g_Tracker.SetVRF(cboVoltage.Text, ResistanceDigit(X), cboFrequency.Text) <> TrackerClass.HuntronTracker.TrackerError.NoError Then
+                            If g_Tracker.SetVRF(cboVoltage.Text, ResistanceDigit(X), cboFrequency.Text) <> TrackerClass.DorrovelTracker.TrackerError.NoError Then
                                 DisplayMessage("Cannot set voltage, resistance, and frequency on Tracker.", MsgBoxStyle.Critical, "Set VRF", True)
                                 Exit Sub
                             End If
                         End If
                     Case SoftwareTester.Tracker2800
 
-                        If g_Tracker.SetVRF(cboVoltage.Text, ResistanceDigit2800(X), cboFrequency.Text) <> TrackerClass.HuntronTracker.TrackerError.NoError Then
+                        If g_Tracker.SetVRF(cboVoltage.Text, ResistanceDigit2800(X), cboFrequency.Text) <> TrackerClass.DorrovelTracker.TrackerError.NoError Then
                             DisplayMessage("Cannot set voltage, resistance, and frequency on Tracker.", MsgBoxStyle.Critical, "Set VRF", True)
                             Exit Sub
                         End If
@@ -347,7 +347,7 @@ Partial Public Class FormSignature
 
 
                 ' The curve is read after each setting; a failed read ends the sweep the same way.
-                If g_Tracker.QuerySignature(sngSignatureStore, True, True, True, chkFilter.Checked, True) <> TrackerClass.HuntronTracker.TrackerError.NoError Then
+                If g_Tracker.QuerySignature(sngSignatureStore, True, True, True, chkFilter.Checked, True) <> TrackerClass.DorrovelTracker.TrackerError.NoError Then
                     DisplayMessage("Cannot get signature data from Tracker. ", MsgBoxStyle.Critical, "Get Signature Data", True)
                     Exit Sub
                 End If

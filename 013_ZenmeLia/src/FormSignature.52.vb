@@ -197,10 +197,10 @@ Partial Public Class FormSignature
             ' current and hardware pens and the panel background. These pens and the background
             ' colour are form-level fields, so the colours set here stay in effect for every later
             ' drawing call, not just this one.
-            m_PenStoredSig.Color = Color.FromArgb(ConvertToInteger(g_OptColor.Item(0)))
-            m_PenCurrentSig.Color = Color.FromArgb(ConvertToInteger(g_OptColor.Item(1)))
-            m_PenHardwareSig.Color = Color.FromArgb(ConvertToInteger(g_OptColor.Item(2)))
-            m_SigBackColor = Color.FromArgb(ConvertToInteger(g_OptColor.Item(4)))
+            m_PenStoredSig.Color = Color.FromArgb(ConvertToInteger(g_OptColor(0)))
+            m_PenCurrentSig.Color = Color.FromArgb(ConvertToInteger(g_OptColor(1)))
+            m_PenHardwareSig.Color = Color.FromArgb(ConvertToInteger(g_OptColor(2)))
+            m_SigBackColor = Color.FromArgb(ConvertToInteger(g_OptColor(4)))
 
             'Determine the font size to use for all text
             p_intTextSize = ConvertToInteger(p.ClientRectangle.Height / 30)

@@ -9,9 +9,7 @@ Imports Scripting
 Imports TrackerClass
 Imports DorrovelExternal
 Imports AxInterop.AxXtremeDockingPane
-Imports Interop.XtremeDockingPane
 Imports AxInterop.XtremeCommandBars
-Imports Interop.XtremeCommandBars
 Imports System.Data
 Imports System.Runtime.InteropServices
 Imports System.Timers

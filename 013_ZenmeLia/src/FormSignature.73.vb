@@ -80,9 +80,9 @@ Partial Public Class FormSignature
         Dim wParam As Int32
         Dim lParam As Int32
         Dim time As Int32
-        Dim pt As POINT
+        Dim pt As POINTAPI
     End Structure
-    Structure POINT
+    Structure POINTAPI
         Dim x As Int32 ' replace Integer (16 bit) with Int32
         Dim y As Int32 ' replace Integer (16 bit) with Int32
     End Structure

@@ -67,49 +67,49 @@ Partial Public Class FormSignature
             nSig = False
 
             'Build datatable
-            DataCol = New DataColumn("SerialNumber", Type.GetType("System.Object"))
+            DataCol = New DataColumn("SerialNumber", System.Type.GetType("System.Object"))
             ' Every column is typed Object so ItemArray can mix strings, dates, doubles and
             ' shorts; the table only serves NewRow and never gets rows added.
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("ScanDateTime", Type.GetType("System.Object"))
+            DataCol = New DataColumn("ScanDateTime", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("Resistance", Type.GetType("System.Object"))
+            DataCol = New DataColumn("Resistance", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("Resistance_1", Type.GetType("System.Object"))
+            DataCol = New DataColumn("Resistance_1", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("Capacitance", Type.GetType("System.Object"))
+            DataCol = New DataColumn("Capacitance", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("Power", Type.GetType("System.Object"))
+            DataCol = New DataColumn("Power", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("ForwardBreakdown", Type.GetType("System.Object"))
+            DataCol = New DataColumn("ForwardBreakdown", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("ReverseBreakDown", Type.GetType("System.Object"))
+            DataCol = New DataColumn("ReverseBreakDown", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("Voltage", Type.GetType("System.Object"))
+            DataCol = New DataColumn("Voltage", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("HPeak", Type.GetType("System.Object"))
+            DataCol = New DataColumn("HPeak", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing
-            DataCol = New DataColumn("VPeak", Type.GetType("System.Object"))
+            DataCol = New DataColumn("VPeak", System.Type.GetType("System.Object"))
             SigDataTable.Columns.Add(DataCol)
 
             DataCol = Nothing

@@ -405,16 +405,6 @@ Partial Public Class FormTree
 #Region " Create Min Max Scan "
 
     ''' <summary>
-    ''' One merged range: the lowest and highest signature data found across the merged scans,
-    ''' tagged with its RangeId.
-    ''' </summary>
-    Private Structure StructMergeSigMinMax
-        Dim SigMin As StructCompareSignatureData       'Min signature data
-        Dim SigMax As StructCompareSignatureData       'Max signature data
-        Dim RangeId As Integer
-    End Structure
-
-    ''' <summary>
     ''' Builds the value array for a new ComponentScans row marked as a min/max scan and adds it
     ''' through g_Scan. It returns the value that AddDataRow leaves in Scans, which
     ''' SaveMinMaxSignatures then uses as the scan id of the merge.

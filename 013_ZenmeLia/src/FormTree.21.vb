@@ -587,7 +587,7 @@ Partial Public Class FormTree
         Try
             Dim Key As Keys = Control.ModifierKeys And Keys.Control
             If Key = Keys.Control Then
-                RaiseEvent CtrlKeyPressed(e.KeyChar)
+                RaiseEvent CtrlKeyPressed(AscW(e.KeyChar))
                 e.Handled = True
             End If
         Catch ex As System.Exception
@@ -679,7 +679,7 @@ Partial Public Class FormTree
         Try
             Dim Key As Keys = Control.ModifierKeys And Keys.Control
             If Key = Keys.Control Then
-                RaiseEvent CtrlKeyPressed(e.KeyChar)
+                RaiseEvent CtrlKeyPressed(AscW(e.KeyChar))
                 e.Handled = True
             End If
         Catch ex As System.Exception

@@ -535,7 +535,7 @@ Partial Public Class FormTree
                         ' as failed, although the grid is already bound.
                         If (dgSequence.TableStyles.Count < 1) Then
                             DisplayMessage("Unable to load Sequence, no Table Style", MsgBoxStyle.OkOnly, "Load Sequence", True)
-                            Me.LoadSequence = False
+                            LoadSequence = False
                         Else
                             dgSequence.TableStyles.Item(0).GridColumnStyles.Item(0).Width = GetColumnWidth(dgSequence, ConvertToString(dt.Rows(0).Item(0)), 0)
 

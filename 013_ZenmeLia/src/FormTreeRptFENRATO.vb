@@ -151,7 +151,7 @@ Public Class FormTreeRptFENRATO
 
     Private Sub ReportRange()
         Try
-            m_RptRange = New ReportRangeFENRATO(Nothing)
+            m_RptRange = New ReportRangeFENRATO()
             If Not m_RptRange Is Nothing Then
                 ' Needs m_RptPin, which ReportPin sets just before it calls this method.
                 m_RptPin.Subreport1.ReportSource = m_RptRange

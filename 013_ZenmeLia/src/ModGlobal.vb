@@ -113,7 +113,8 @@ Partial Module ModGlobal
 #End Region
 #Region "Codes"
     ''' <summary>
-    ''' Startup refuses to go on while this is False; nothing in this module sets it.
+    ''' Startup refuses to go on while this is False; Startup sets it when it creates mApp, True only
+    ''' when no other instance holds the mutex.
     ''' </summary>
     Private Permitted As Boolean
 #End Region
@@ -223,6 +224,7 @@ Partial Module ModGlobal
             Dim ProberType As String
 
             ' Checked before any window is shown, so a refused start leaves no splash form behind.
+            mApp = New System.Threading.Mutex(True, "ZenmeLia", Permitted)
             If Not Permitted Then
                 DisplayMessage("Another instance of ZenmeLia 4.3 is running.", MsgBoxStyle.Information, "ZenmeLia 4.3", False)
                 Return False
@@ -674,8 +676,7 @@ Partial Module ModGlobal
     End Sub
 
     ''' <summary>
-    ''' The module's application mutex; it is created outside this module, and CloseDown acquires
-    ''' and releases it.
+    ''' The module's application mutex; Startup creates it, and CloseDown acquires and releases it.
     ''' </summary>
     Private mApp As System.Threading.Mutex
     ''' <summary>

@@ -53,7 +53,7 @@ Public Class ReportRangeFENRATO
     ''' report to the container so the container disposes it.
     ''' </summary>
     Public Sub New(Container As System.ComponentModel.IContainer)
-        Me.New(Nothing)
+        Me.New()
         Container.Add(Me)
     End Sub
 

@@ -458,7 +458,7 @@ Partial Public Class frmDorrovel
 	''' The Update calls repaint at once, so progress text appears during long operations on the UI
 	''' thread, such as CompactDatabase and the deletes below.
 	''' </summary>
-	Public Sub SetStatusMessage(ByVal sString As String, Optional ByVal bRed As Boolean = False)
+	Public Sub SetStatusMessage(Optional ByVal sString As String = "", Optional ByVal bRed As Boolean = False)
 		Try
 			
 			' These guards let callers use this before the status controls exist or after they are

@@ -262,7 +262,7 @@ Partial Public Class frmDorrovel
                                     If cRemote.AppCommandDone(bResult, 0) = False Then
 
                                     End If
-                                Case "SelecComponentNet"
+                                Case "SelectComponentNet"
                                     bResult = RemoteSelectComponentNet(sComponent)
                                     If cRemote.AppCommandDone(bResult, 0) = False Then
 

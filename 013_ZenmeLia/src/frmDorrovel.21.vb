@@ -10,7 +10,6 @@ Imports Microsoft.VisualBasic.Compatibility.VB6
 Imports System.IO
 Imports System.Data.OleDb
 Imports System.Drawing.Imaging
-Imports Interop
 
 Partial Public Class frmDorrovel
 	Inherits System.Windows.Forms.Form

@@ -1,0 +1,82 @@
+''' <summary>
+''' Each report screen of the program, opened over a small board file and asked for its preview:
+''' the preview shows the board's records that the report is about.
+''' </summary>
+Public Class ReportScreenTests
+    Implements IClassFixture(Of BoardWindow)
+
+    Public Sub New(ByVal window As BoardWindow)
+    End Sub
+
+    <Fact>
+    Public Sub TreeReportShowsBoardAndSequences()
+        Dim screen As New FormTreeRpt
+        screen.Show()
+        CType(Field(screen, "cboTopLevel"), ComboBox).SelectedIndex = 0
+        Dim text As String = PreviewText(screen, "btnPreview")
+        Assert.Contains(BoardName, text)
+        Assert.Contains("SEQ-1", text)
+        Assert.Contains("SEQ-2", text)
+    End Sub
+
+    <Fact>
+    Public Sub FenratoTreeReportShowsBoardAndSequences()
+        Dim screen As New FormTreeRptFENRATO
+        screen.Show()
+        CType(Field(screen, "cboTopLevel"), ComboBox).SelectedIndex = 0
+        Dim text As String = PreviewText(screen, "btnPreview")
+        Assert.Contains(BoardName, text)
+        Assert.Contains("SEQ-2", text)
+    End Sub
+
+    <Fact>
+    Public Sub NetListReportShowsNets()
+        Dim text As String = PreviewText(New FormNetListRpt, "btnPreview")
+        Assert.Contains(BoardName, text)
+        Assert.Contains("NET2", text)
+    End Sub
+
+    <Fact>
+    Public Sub BomReportShowsParts()
+        Dim text As String = PreviewText(New FormRptBOM("BOM"), "btnPreview")
+        Assert.Contains(BoardName, text)
+        Assert.Contains("PN-22", text)
+    End Sub
+
+    <Fact>
+    Public Sub ScanReportShowsComponents()
+        Dim text As String = PreviewText(New FormScanRpt, "btnPreview")
+        Assert.Contains(BoardName, text)
+        Assert.Contains("U12", text)
+    End Sub
+
+    <Fact>
+    Public Sub SignatureReportShowsPins()
+        Dim text As String = PreviewText(New FormRptSignature, "btnPreview")
+        Assert.Contains(BoardName, text)
+        Assert.Contains("U11-2", text)
+    End Sub
+
+    <Fact>
+    Public Sub TroublesheetReportShowsScan()
+        Dim text As String = PreviewText(New FormTroublesheetRpt(1, ScannedComponentId, ScanId, 0, False), "btnPreview")
+        Assert.Contains(SerialNumber, text)
+        Assert.Contains("SEQ-1", text)
+    End Sub
+End Class
+
+''' <summary>The main window with the small board open, shared by the report screen tests.</summary>
+Public Class BoardWindow
+    Implements IDisposable
+
+    Private ReadOnly m_Main As Form
+
+    Public Sub New()
+        m_Main = StartMainWindow(True)
+        OpenBoard(m_Main, MakeBoard())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseMainWindow(m_Main)
+    End Sub
+End Class

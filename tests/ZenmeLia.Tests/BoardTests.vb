@@ -1,0 +1,37 @@
+Public Class BoardTests
+
+    ''' <summary>
+    ''' Makes a board as the New Board dialog does (a copy of the program's Template.HWDB, its
+    ''' Boards record added through ClsBase), closes it, and opens it again as the main window does:
+    ''' the record reads back.
+    ''' </summary>
+    <Fact>
+    Public Sub NewBoardCanBeOpenedAgain()
+        ControlMode()
+        Dim sFolder As String = IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location)
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "h11-test-board.hwdb")
+        IO.File.Copy(IO.Path.Combine(sFolder, "Template.HWDB"), sBoard, True)
+
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim board As New ClsBase(db, "Boards", "BoardId")
+        Dim iCols, iName, iNewId As Integer
+        Assert.True(board.GetColumnCount(iCols))
+        Assert.True(board.GetColumnIndex("Name", iName))
+        Dim values(iCols - 1) As Object
+        values(iName) = "h11 Board"
+        Assert.True(board.AddDataRow(values, iNewId))
+        board.Dispose(False)
+        db.Dispose()
+
+        Dim db2 As New HWVDBDatabase.HWDatabase
+        db2.Open(sBoard)
+        Dim board2 As New ClsBase(db2, "Boards", "BoardId")
+        Dim row As DataRow = Nothing
+        Assert.True(board2.GetDataRow(CStr(iNewId), row))
+        Assert.Equal("h11 Board", CStr(row.Item("Name")))
+        board2.Dispose(False)
+        db2.Dispose()
+    End Sub
+
+End Class

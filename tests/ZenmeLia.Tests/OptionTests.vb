@@ -1,0 +1,39 @@
+Public Class OptionTests
+
+    ''' <summary>
+    ''' A stored option string with too few fields keeps its own fields, gets the missing ones
+    ''' from the defaults, and the repaired string is written back to the registry.
+    ''' </summary>
+    <Fact>
+    Public Sub ShortOptionStringIsCompletedAndSaved()
+        ControlMode()
+        ModRegistry.SetRegKey("General", "h11-path" & vbTab & "FAIL" & vbTab & "PASS", "Options")
+
+        Dim defaults As New ClsDefaults
+        defaults.VerifyFixOptions()
+
+        Dim fields() As String = Split(defaults.GetGeneralDefaults(), vbTab)
+        Assert.Equal(ClsDefaults.GeneralCount, fields.Length)
+        Assert.Equal("h11-path", fields(0))
+        Assert.Equal("PASS", fields(2))
+        Assert.Equal(Split(defaults.DefGeneral(), vbTab)(3), fields(3))
+        Assert.Equal(defaults.GetGeneralDefaults(), ModRegistry.GetRegKey("General", "", "Options"))
+    End Sub
+
+    ''' <summary>
+    ''' A stored option string with more fields than the program knows is replaced by the defaults.
+    ''' </summary>
+    <Fact>
+    Public Sub LongOptionStringIsReplacedByDefaults()
+        ControlMode()
+        Dim fields() As String = Split(New ClsDefaults().DefGeneral(), vbTab)
+        ModRegistry.SetRegKey("General", Join(fields, vbTab) & vbTab & "extra", "Options")
+
+        Dim defaults As New ClsDefaults
+        defaults.VerifyFixOptions()
+
+        Assert.Equal(defaults.DefGeneral(), defaults.GetGeneralDefaults())
+        Assert.Equal(defaults.DefGeneral(), ModRegistry.GetRegKey("General", "", "Options"))
+    End Sub
+
+End Class
