@@ -19,26 +19,8 @@ Partial Friend Class EvreniaFile
         Dim sBuffer, sModules As String
         Dim sResult As String = ""
 
-        ' A non-zero return means the key could not be opened. sResult then stays empty and every
-        ' label below takes its non-"M" form.
-        rc = RegOpenKeyEx(HKEY_LOCAL_MACHINE, "Software\Dorrovel", 0, &H1, hKey)    ' Open The Registry
-        If (rc = 0) Then
-            ' The buffer is pre-filled with 256 spaces because the API writes into existing string
-            ' storage. lDataBufSize goes in as the capacity and comes back as the number of bytes
-            ' written.
-            sBuffer = Space(256)
-            lDataBufSize = Len(sBuffer)
-            rc = RegQueryValueEx(CInt(hKey), "Software Mode", 0, &H1, sBuffer, lDataBufSize)
-            If (rc = 0) Then
-                ' The returned size is taken to include a trailing terminator, so one character is
-                ' dropped. A stored "M" reports size 2 and Left keeps 1 character, giving "M".
-                sResult = Left(sBuffer, lDataBufSize - 1)
-            Else
-                sResult = ""
-            End If
-            ' The key is closed only on this path, because it was opened only when rc was 0.
-            rc = RegCloseKey(hKey)
-        End If
+        ' A missing key or value leaves sResult empty, and every label below takes its non-"M" form.
+        sResult = Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Dorrovel", "Software Mode", "")
 
         ' Matching is exact and case-sensitive on the label text. So "1.0K" matches but "1K",
         ' "1.0k" or "2.0K" fall through to Case Else. lFrequency is the same in both modes. In "M"

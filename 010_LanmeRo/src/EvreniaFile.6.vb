@@ -10,8 +10,6 @@ Partial Class EvreniaFile
     ''' Both methods read the export settings held on this class and on EvreniaFileClass, and the
     ''' constant is used as the index of sequence column 22.
     ''' </summary>
-    Public Const NumberOfColumnInBoard As Int32 = 22
-
     ''' <summary>
     ''' Returns True when every enabled builder succeeds, and also when ExportNetPriority is outside
     ''' 0 to 3, in which case no builder runs. Each builder gets the same board number and a side
@@ -619,9 +617,9 @@ Partial Class EvreniaFile
 
                 Return True
             Else
-                ' The error code indexes the database's message collection. The failure is logged,
-                ' and control falls through to the final Return.
-                sError = CStr(m_WorkstationDB.GetDatabaseErrorMessage.Item(
+                ' The error code is turned into its message. The failure is logged, and control
+                ' falls through to the final Return.
+                sError = CStr(m_WorkstationDB.ErrorMessage(
                     iErrorNumber))
 
                 tsTopLog.WriteLine("Error: " & sError & " Create Top Side " & _

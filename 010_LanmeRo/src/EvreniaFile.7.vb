@@ -331,7 +331,7 @@ Partial Friend Class EvreniaFile
 
             ' This is reached only when AddSequence returned a nonzero code. The code is turned
             ' into text for the log, and control falls through to Return False.
-            sError = CStr(m_WorkstationDB.GetDatabaseErrorMessage(iResult))
+            sError = CStr(m_WorkstationDB.ErrorMessage(iResult))
 
             tsBottomLog.WriteLine("Error: " & sError & " Create Bottom Side Sequence Record FAILED***")
 

@@ -338,23 +338,7 @@ DataError:
         sMachineMode = ""
 
         'get the software mode, first from the registry
-        nRet = RegOpenKeyEx(HKEY_LOCAL_MACHINE, "Software\Dorrovel", 0, 1, lKey)
-        If nRet = 0 Then
-            keyVal = Space$(256)
-            ' lastkey starts as the buffer size and the query replaces it with the byte count
-            ' written. For string data that count includes the terminating null, which is why one
-            ' character is dropped. A stored "M" returns 2, and Left$ keeps "M".
-            lastkey = Len(keyVal)
-            nRet = RegQueryValueEx(lKey, "Software Mode", 0, 1, keyVal, lastkey)
-            If nRet = 0 Then
-                sMachineMode = Left$(keyVal, lastkey - 1)
-            Else
-                sMachineMode = ""
-            End If
-            ' The key is closed only when it was opened, and the query result is not consulted
-            ' first.
-            nRet = RegCloseKey(lKey)
-        End If
+        sMachineMode = Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Dorrovel", "Software Mode", "")
 
         Select Case sResistanceLookup
             Case Is = "10" ' .01 or 10

@@ -21,7 +21,6 @@ Partial Class frmViewEdit
 		Me.ToolTip1 = New System.Windows.Forms.ToolTip(components)
 		Me.ToolTip1.Active = True
 		Me.RichTextBox1 = New System.Windows.Forms.RichTextBox()
-		CType(Me.RichTextBox1, System.ComponentModel.ISupportInitialize).BeginInit()
 		Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
 		Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
 		Me.Text = "View/Edit Evrenia File"
@@ -47,6 +46,5 @@ Partial Class frmViewEdit
 		Me.RichTextBox1.TabIndex = 0
 		Me.RichTextBox1.Name = "RichTextBox1"
 		Me.Controls.Add(RichTextBox1)
-		CType(Me.RichTextBox1, System.ComponentModel.ISupportInitialize).EndInit()
 	End Sub
 End Class

@@ -1830,27 +1830,7 @@ Friend Class HatFile
         Try
 
             sBuffer = ""
-            Do 'Open registry
-                ' The Do loop runs only once and serves as a block. A failed open leaves it at
-                ' once with sBuffer empty, which selects the non-M texts.
-                lReturn = RegOpenKeyEx(HKEY_LOCAL_MACHINE, "Software\Dorrovel", 0, KEY_QUERY_VALUE, lHandle)
-                If lReturn <> 0 Then Exit Do
-
-                ' A 256-character buffer is offered, and lBufferLen carries its size in and the
-                ' written length out.
-                sSoftMode = Space(256)           ' Allocate Some Space
-                lBufferLen = Len(sSoftMode)      ' Get the Buffer Length
-                ' On success the returned length counts the terminating null, so Left$ with one
-                ' less gives just the text. For example, a value M comes back with length 2 and is
-                ' trimmed to M.
-                lReturn = RegQueryValueEx(lHandle, "Software Mode", 0, REG_SZ, sSoftMode, lBufferLen)
-                If lReturn = 0 Then sBuffer = Left$(sSoftMode, lBufferLen - 1) _
-                    Else sBuffer = ""
-
-                ' The key is closed only after a successful open.
-                lReturn = RegCloseKey(lHandle)
-                Exit Do
-            Loop
+            sBuffer = Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Dorrovel", "Software Mode", "")
 
             Select Case sResistanceLookup
 
@@ -1907,23 +1887,7 @@ Friend Class HatFile
         Try
 
             sBuffer = ""
-            Do 'Open registry
-                ' Single-pass block, as in the resistance lookup. A failed open leaves sBuffer
-                ' empty.
-                lReturn = RegOpenKeyEx(HKEY_LOCAL_MACHINE, "Software\Dorrovel", 0, KEY_QUERY_VALUE, lHandle)
-                If lReturn <> 0 Then Exit Do
-
-                sSoftMode = Space(256)           ' Allocate Some Space
-                lBufferLen = Len(sSoftMode)      ' Get the Buffer Length
-                ' On success the returned length includes the terminating null, which Left$
-                ' removes.
-                lReturn = RegQueryValueEx(lHandle, "Software Mode", 0, REG_SZ, sSoftMode, lBufferLen)
-                If lReturn = 0 Then sBuffer = Left$(sSoftMode, lBufferLen - 1) _
-                    Else sBuffer = ""
-
-                lReturn = RegCloseKey(lHandle)
-                Exit Do
-            Loop
+            sBuffer = Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\Dorrovel", "Software Mode", "")
 
             Select Case sFrequencyLookup
 

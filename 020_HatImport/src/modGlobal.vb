@@ -84,6 +84,8 @@ Module modGlobal
             m_WorkstationDB = New WorkstationDB
             If (Not m_WorkstationDB Is Nothing) Then
                 m_WorkstationDB.OpenDatabase(HatFileClass.BoardPath)
+                ' The unit of measure is read from the database before the import window uses it.
+                HatFileClass.BoardUnitOfMeasure = m_WorkstationDB.GetUOM()
 
                 Dim myFrmMaiN = New frmMaiN
                 ' ShowDialog blocks here until the user closes the window, so the rest of Main
@@ -94,9 +96,6 @@ Module modGlobal
             Else
                 MsgBox("Hat Import", "Unable to create open " & HatFileClass.BoardPath)
             End If
-
-            ' The unit of measure is read from the database after the main window has returned.
-            HatFileClass.BoardUnitOfMeasure = m_WorkstationDB.GetUOM()
 
             HatFileClass = Nothing
 

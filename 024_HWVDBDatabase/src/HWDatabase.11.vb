@@ -558,9 +558,9 @@ Partial Public Class HWDatabase
                     ' rearranged into the new column order.
                     If dtComponentScanArchivesOld IsNot Nothing AndAlso dtComponentScanArchivesOld.Rows.Count <> 0 Then
                         For Each dRow In dtComponentScanArchivesOld.Rows
-                            ' The buffer is sized from the old row's item count. Index 0 is never
-                            ' assigned, so it stays Nothing.
-                            ReDim daColumnsTMP(dRow.ItemArray.Length - 1)
+                            ' The buffer is sized from the old row's item count plus the new Shorts
+                            ' column. Index 0 is never assigned, so it stays Nothing.
+                            ReDim daColumnsTMP(dRow.ItemArray.Length)
                             daColumnsTMP(1) = dRow(1)
                             daColumnsTMP(2) = dRow(2)
                             daColumnsTMP(3) = dRow(3)

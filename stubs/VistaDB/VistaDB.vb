@@ -423,12 +423,16 @@ Namespace VistaDB.Provider
 
         Public Property SelectCommand As VistaDBCommand
         Public Property DeleteCommand As VistaDBCommand
+        Private m_bDisposed As Boolean
 
         ''' <summary>
         ''' Adds the rows of SelectCommand to dtTable. A new table gets its columns from the result, with
         ''' INTEGER columns as Int32 as in VistaDB (SQLite hands them over as Int64).
         ''' </summary>
         Public Function Fill(ByVal dtTable As DataTable) As Integer
+            If m_bDisposed Then
+                Throw New ObjectDisposedException(NameOf(VistaDBDataAdapter))
+            End If
             Using cmd As SqliteCommand = SelectCommand.BuildCommand()
                 Using da As New SqliteDataAdapter(cmd)
                     If dtTable.Columns.Count > 0 Then
@@ -467,6 +471,7 @@ Namespace VistaDB.Provider
 
         Public Sub Dispose() Implements IDisposable.Dispose
             SelectCommand = Nothing
+            m_bDisposed = True
         End Sub
     End Class
 

@@ -1,0 +1,194 @@
+' The [NEW] import jobs, run the way Main joins them: a board file made by 024, the module's EvreniaFile
+' and 020's WorkstationDB, then frmMain's own handlers on a small CAD XML made for the test.
+Public Class LanmeRoTests
+    Implements IDisposable
+
+    Private Const AllFlags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+    Private ReadOnly m_sDir As String = Path.Combine(Path.GetTempPath(), "lanmero_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly m_sBoard As String
+    Private ReadOnly m_Assembly As Assembly = Assembly.Load("LanmeRo")
+    Private ReadOnly m_tModule As Type = m_Assembly.GetType("LanmeRo.modGlobal")
+    Private ReadOnly m_Evrenia As Object
+    Private ReadOnly m_Form As Object
+
+    Public Sub New()
+        Directory.CreateDirectory(m_sDir)
+        m_sBoard = Path.Combine(m_sDir, "board.hwdb")
+        Dim db As New HWDatabase()
+        Assert.Equal(HWDatabase.enumErrorCode.ecSuccess, db.Create(m_sBoard))
+        Assert.Equal(HWDatabase.enumErrorCode.ecSuccess, db.Open(m_sBoard))
+        Dim oaBoard(23) As Object
+        oaBoard(1) = "Board"
+        oaBoard(7) = "MILS"
+        Dim iId As Integer
+        Assert.Equal(HWDatabase.enumErrorCode.ecSuccess, db.AddRecord("Boards", "BoardId", oaBoard, iId))
+        db.Dispose()
+
+        ' As Main: the codes, the EvreniaFile with its paths, the board file opened.
+        m_tModule.GetField("sCADReaderCodes").SetValue(Nothing, "[NEW]")
+        m_Evrenia = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.EvreniaFile"), True)
+        m_Evrenia.ExportBoardPath = m_sBoard
+        m_Evrenia.ExportBoardCurrentPath = m_sDir
+        m_Evrenia.ExportCADPath = m_sDir
+        m_tModule.GetField("EvreniaFileClass").SetValue(Nothing, m_Evrenia)
+        Dim wdb As New HatImport.WorkstationDB()
+        m_tModule.GetField("m_WorkstationDB").SetValue(Nothing, wdb)
+        Assert.True(wdb.OpenDatabase(m_sBoard))
+        m_Form = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.frmMain"), True)
+        Handler("frmMain_Load")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DirectCast(m_Form, Form).Dispose()
+        Database().Dispose()
+        Directory.Delete(m_sDir, True)
+    End Sub
+
+    Private Function Database() As HWDatabase
+        Dim wdb As Object = m_tModule.GetField("m_WorkstationDB").GetValue(Nothing)
+        Return DirectCast(wdb.GetType().GetField("m_Database", AllFlags).GetValue(wdb), HWDatabase)
+    End Function
+
+    Private Sub Handler(ByVal sName As String)
+        m_Form.GetType().GetMethod(sName, AllFlags).Invoke(m_Form, New Object() {m_Form, EventArgs.Empty})
+    End Sub
+
+    Private Function Ctl(ByVal sName As String, Optional ByVal oForm As Object = Nothing) As Object
+        oForm = If(oForm, m_Form)
+        Return oForm.GetType().GetProperty(sName, AllFlags).GetValue(oForm)
+    End Function
+
+    Private Sub Click(ByVal oForm As Object, ByVal sName As String)
+        oForm.GetType().GetMethod(sName, AllFlags).Invoke(oForm, New Object() {oForm, EventArgs.Empty})
+    End Sub
+
+    Private Function Rows(ByVal sSQL As String) As DataTable
+        Dim dt As New DataTable
+        Assert.Equal(HWDatabase.enumErrorCode.ecSuccess, Database().ExecuteQuery(sSQL, dt))
+        Return dt
+    End Function
+
+    Private Function Results() As String()
+        Return DirectCast(Ctl("lbResults"), ListBox).Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray()
+    End Function
+
+    Private Sub PreProcess()
+        ' What Browse leaves behind: the XML and the F2B file chosen.
+        m_Evrenia.FilePath = Path.Combine(AppContext.BaseDirectory, "board.xml")
+        m_Evrenia.CCFile = Path.Combine(AppContext.BaseDirectory, "board.f2b")
+        Ctl("txtXMLFile").Text = m_Evrenia.FilePath
+        Handler("btnPreProcess_Click")
+    End Sub
+
+    <Fact>
+    Public Sub PreProcess_ListsTheBoardAndItsNets()
+        PreProcess()
+        Dim saResults() As String = Results()
+        Assert.Contains("PreScan Complete!", saResults)
+        Assert.Contains("COMPONENT RECORDS: 3", saResults)
+        Assert.Contains("PIN RECORDS: 8", saResults)
+        Assert.Equal(4, DirectCast(Ctl("cbCommonNet"), ComboBox).Items.Count)
+        Assert.True(Ctl("btnProcess").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Process_Components_StoresFilesSequencesComponentsPinsRangesAndLogs()
+        PreProcess()
+        Ctl("chkComponentTopSequence").Checked = True
+        Ctl("chkComponentBottomSequence").Checked = True
+        Handler("btnProcess_Click")
+
+        Assert.True(Rows("SELECT * FROM BoardCCFiles").Rows.Count >= 1)
+        Dim dtSeq As DataTable = Rows("SELECT Name, Side FROM Sequences ORDER BY SeqId")
+        Assert.Equal(2, dtSeq.Rows.Count)
+        Assert.Equal(2, Rows("SELECT * FROM SequenceInstructions").Rows.Count)
+        Assert.True(Rows("SELECT * FROM SequenceAlignments").Rows.Count >= 2)
+        Assert.Equal(3, Rows("SELECT * FROM Components").Rows.Count)
+        Assert.Equal(8, Rows("SELECT * FROM Pins").Rows.Count)
+        Assert.True(Rows("SELECT * FROM Ranges").Rows.Count >= 8)
+        Assert.True(File.Exists(Path.Combine(m_sDir, "EvreniaTopLog.txt")))
+        Assert.True(File.Exists(Path.Combine(m_sDir, "EvreniaBottomLog.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub Wizard_OtherCodes_NextThroughTheStepsThenProcess()
+        ' As Main does for a code other than [NEW]: both sides, then the wizard.
+        m_tModule.GetField("sCADReaderCodes").SetValue(Nothing, "[XML]")
+        m_Evrenia.ExportBottomSide = True
+        m_Evrenia.ExportTopSide = True
+        Dim wiz As Object = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.frmWizard"), True)
+        Click(wiz, "frmWizard_Load")
+        wiz.txt1.Text = Path.Combine(AppContext.BaseDirectory, "board.xml")
+        Click(wiz, "cmdLeftMiddle_Click")
+        wiz.txt1.Text = Path.Combine(AppContext.BaseDirectory, "board.f2b")
+        Dim iSteps As Integer = 0
+        Do While wiz.cmdMiddle.Text <> "&Process" And iSteps < 20
+            Click(wiz, "cmdLeftMiddle_Click")
+            iSteps += 1
+        Loop
+        Click(wiz, "cmdMiddle_Click")
+        DirectCast(wiz, Form).Dispose()
+
+        Assert.True(Rows("SELECT * FROM BoardCCFiles").Rows.Count >= 1)
+        Assert.Equal(2, Rows("SELECT * FROM Sequences").Rows.Count)
+        Assert.Equal(3, Rows("SELECT * FROM Components").Rows.Count)
+        Assert.Equal(8, Rows("SELECT * FROM Pins").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Wizard_ViewEditAndHelp_ShowTheFiles()
+        Dim ve As Object = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.frmViewEdit"), True)
+        ve.Tag = Path.Combine(AppContext.BaseDirectory, "board.xml")
+        Click(ve, "frmViewEdit_Activated")
+        Assert.Contains("<evrenia", CStr(ve.RichTextBox1.Text))
+        ' Not disposed here: its Closed handler asks with a message box whether to save.
+
+        ' The help file of the first step, from the Documents folder beside the program.
+        Dim help As Object = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.frmMoreInfo"), True)
+        help.Tag = Path.Combine(AppContext.BaseDirectory, "Documents", "LanmeRoFindEvreniaHelp.RTF")
+        Click(help, "frmMoreInfo_Activated")
+        Assert.Contains("Evrenia File", DirectCast(Ctl("RichTextBox1", help), RichTextBox).Text)
+        DirectCast(help, Form).Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Process_Nets_CreatesANetPerSignalWithItsPins()
+        PreProcess()
+        Ctl("chkNetBottomSequence").Checked = True
+        Handler("btnProcess_Click")
+        Dim dtNets As DataTable = Rows("SELECT Name FROM Components ORDER BY Name")
+        Assert.Equal({"GND", "N1", "N2", "VCC"}, dtNets.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString().Trim()).ToArray())
+        Assert.Equal(6, Rows("SELECT * FROM Pins").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SelectList_ExcludesTheChosenComponentsFromTheProcess()
+        PreProcess()
+        ' frmSelect as btnSelectExcludeComponents fills it: pick R1 and C1, then take C1 off again.
+        Dim frm As Object = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.frmSelect"), True)
+        Dim lbCAD As ListBox = Ctl("lbCADItems", frm)
+        Dim lbSelect As ListBox = Ctl("lbSelectItems", frm)
+        lbSelect.Sorted = True
+        For Each o In m_Evrenia.scComponents
+            lbCAD.Items.Add(o.ToString())
+        Next
+        lbCAD.SelectionMode = SelectionMode.MultiExtended
+        lbCAD.SelectedItems.Add("R1")
+        lbCAD.SelectedItems.Add("C1")
+        Click(frm, "btnAddSelected_Click")
+        Assert.Equal({"C1", "R1"}, lbSelect.Items.Cast(Of String).ToArray())
+        lbSelect.SelectedItem = "C1"
+        Click(frm, "btnDeleteSelected_Click")
+        Assert.Equal({"R1"}, lbSelect.Items.Cast(Of String).ToArray())
+        m_Form.GetType().GetMethod("ExcludeComponents", AllFlags).Invoke(m_Form, New Object() {lbSelect, False})
+        DirectCast(frm, Form).Dispose()
+
+        Ctl("chkExcludeComponents").Checked = True
+        Ctl("chkComponentTopSequence").Checked = True
+        Ctl("chkComponentBottomSequence").Checked = True
+        Handler("btnProcess_Click")
+        Dim dtComp As DataTable = Rows("SELECT Name FROM Components ORDER BY Name")
+        Assert.Equal({"C1", "U1"}, dtComp.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString().Trim()).ToArray())
+    End Sub
+
+End Class
