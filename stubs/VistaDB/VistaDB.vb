@@ -322,7 +322,7 @@ Namespace VistaDB.Provider
 
         ''' <summary>
         ''' Rewrites the VistaDB (T-SQL) forms that SQLite can't read: IDENTITY(1,1) keys, (MAX) sizes,
-        ''' @@IDENTITY, the [DATABASE SCHEMA] view, SELECT TOP n, LEN() and + between texts. Text columns
+        ''' @@IDENTITY, the [DATABASE SCHEMA] view, DROP INDEX … ON, SELECT TOP n, LEN() and + between texts. Text columns
         ''' compare without case, as the files are made with CASE SENSITIVE FALSE.
         ''' </summary>
         Friend Shared Function Translate(ByVal sSQL As String) As String
@@ -331,6 +331,7 @@ Namespace VistaDB.Provider
             s = Regex.Replace(s, "^(\s*ALTER\s+TABLE\s+\S+\s+ADD\s+\w+\s+NVARCHAR(?:\s*\(\s*(?:\d+|MAX)\s*\))?)\s*(;?)\s*$", "$1 COLLATE NOCASE$2", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "\(\s*MAX\s*\)", "", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "@@IDENTITY", "last_insert_rowid()", RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "^(\s*DROP\s+INDEX\s+\w+)\s+ON\s+\w+", "$1", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "\[DATABASE SCHEMA\]", "(SELECT 1 AS typeid, m.name AS name, '' AS foreignReference FROM sqlite_master m WHERE m.type = 'table' AND m.name NOT LIKE 'sqlite_%' " &
                 "UNION ALL SELECT 2, m.name, m.tbl_name FROM sqlite_master m WHERE m.type = 'index' " &
                 "UNION ALL SELECT 3, c.name, m.name FROM sqlite_master m, pragma_table_info(m.name) c WHERE m.type = 'table' AND m.name NOT LIKE 'sqlite_%')", RegexOptions.IgnoreCase)

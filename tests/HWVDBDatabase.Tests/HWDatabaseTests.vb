@@ -138,6 +138,16 @@ Public Class HWDatabaseTests
     End Sub
 
     <Fact>
+    Public Sub DropIndexOnTable_AsTheWorkstationRebuildsItsIndex()
+        Dim dt As New DataTable
+        Dim iRows As Integer
+        Ok(m_Database.ExecuteQuery("SELECT name FROM [DATABASE SCHEMA] WHERE typeid = 2 AND name = 'STSSTRIndex'", dt))
+        Assert.Equal(1, dt.Rows.Count)
+        Ok(m_Database.ExecuteNonQuery("DROP INDEX STSSTRIndex ON Signatures;", iRows, True))
+        Ok(m_Database.ExecuteNonQuery("CREATE INDEX STSSTRIndex ON Signatures (ScanId ASC, RangeId ASC);", iRows, True))
+    End Sub
+
+    <Fact>
     Public Sub ExecuteQuery_WithDataParameters_LeavesTheSharedAdapterWorking()
         Dim iBoard As Integer = AddBoard("Params")
         AddChild("Sequences", 29, iBoard, "Top")
