@@ -1,0 +1,181 @@
+''' <summary>
+''' Issue 13's jobs through 013's own code: a slot connected as the Options window's External tab
+''' connects it (ModGlobal.InitExternal), and a waveform and a reading taken and held on the
+''' Signature pane's External tab, compared with the reference and with a merged reference, on
+''' the plug-ins behind the visa32 stand-in (slots from DorrovelExternal.ini: 1 N9938A,
+''' 2 LCRE4980AL, 3 DSO1022A). Without a licence the feature checks keep the External tabs
+''' disabled and unfilled (FormSignature.InitExternal), so the tests call the routines that the
+''' tabs' buttons call, with the tab's lists filled as that routine fills them.
+''' </summary>
+Public Class ExternalJobsTests
+    Implements IClassFixture(Of MainWindow)
+
+    Private Shared ReadOnly m_ModGlobal As Type = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.ModGlobal")
+    Private ReadOnly m_Signature As Form
+
+    Public Sub New(ByVal window As MainWindow)
+        m_Signature = CType(Field(window.Main, "m_SignatureForm"), Form)
+        ' The dispatcher and the slots' names, as Startup makes them.
+        Dim ext As New DorrovelExternal.clsExternal
+        SetGlobal("g_External", ext)
+        SetGlobal("g_ExternalSystemNames", New String() {ext.GetName(1), ext.GetName(2), ext.GetName(3), ext.GetName(4)})
+    End Sub
+
+    Private Shared ReadOnly Property External As DorrovelExternal.clsExternal
+        Get
+            Return CType(GetGlobal("g_External"), DorrovelExternal.clsExternal)
+        End Get
+    End Property
+
+    ''' <summary>ModGlobal.InitExternal, as btnExternalNConnect_Click calls it: slot, device, port, address.</summary>
+    Private Shared Function InitExternal(ByVal iSystem As Integer, ByVal sDevice As String, ByVal sPort As String, ByVal sAddress As String) As Boolean
+        Return CBool(m_ModGlobal.GetMethod("InitExternal").Invoke(Nothing, New Object() {iSystem, sDevice, sPort, sAddress}))
+    End Function
+
+    Private Shared Function Run(ByVal o As Object, ByVal sName As String, ByVal args() As Object) As Object
+        Return o.GetType().GetMethod(sName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, args)
+    End Function
+
+    Private Shared Sub Click(ByVal o As Object, ByVal sHandler As String)
+        Run(o, sHandler, New Object() {o, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The oscilloscope's settings chosen on slot 3's External tab.</summary>
+    Private Sub ChooseScopeSettings(ByVal sMeasurement As String, ByVal sCompare As String)
+        Dim saSelections() As String = {sMeasurement, "1 V", "1 mS", "Channel 1", "DC", sCompare}
+        Dim saTexts() As String = {"2", "0", "0", "0|0|Rise", "CHAN1|DC", ""}
+        Dim baFlags() As Boolean = {False, True, False, True, False, False}
+        For i As Integer = 0 To 5
+            Dim cbo As ComboBox = CType(Field(m_Signature, "cboExternal3Selection" & i), ComboBox)
+            cbo.Items.Clear()
+            cbo.Items.AddRange(External.GetSelectionValues(3, i))
+            cbo.Text = saSelections(i)
+            CType(Field(m_Signature, "txtExternal3Text" & i), TextBox).Text = saTexts(i)
+            CType(Field(m_Signature, "chkExternal3Boolean" & i), CheckBox).Checked = baFlags(i)
+        Next
+    End Sub
+
+    ''' <summary>Slot 3 connected, its waveform taken and held on its External tab.</summary>
+    Private Function HeldScopeWave() As Double()
+        Assert.True(InitExternal(3, "0x0957::0x0588", "USB", "CN12345678"))
+        ChooseScopeSettings("None", "Waveform")
+        ' Its result also tells whether the trace was drawn; under Mono the pane's pens sometimes refuse
+        ' their colours (GDI+ InvalidParameter, logged), so the test looks at the waveform it read.
+        Run(m_Signature, "GetExternal3Wave", Nothing)
+        Assert.Equal(600, CType(Field(m_Signature, "m_External3Waveform"), Double()).Length)
+        Click(m_Signature, "btnExternal3HoldWave_Click")
+        Return CType(Field(m_Signature, "m_External3HoldWaveform"), Double())
+    End Function
+
+    ''' <summary>
+    ''' FormSignature.CompareExternal / CompareMergeExternal for slot 3's system; the range row
+    ''' names no tester, so no stored range settings are looked up. Returns the deviation.
+    ''' </summary>
+    Private Function Compare(ByVal sRoutine As String, ByVal daCurrent() As Double, ByVal daMin() As Double, ByVal daMax() As Double) As Double
+        Dim dt As New DataTable
+        dt.Columns.Add("RangeId", GetType(Integer))
+        dt.Columns.Add("Tester", GetType(String))
+        Dim drRange As DataRow = dt.Rows.Add(1, DBNull.Value)
+        Dim args() As Object
+        If sRoutine = "CompareExternal" Then
+            args = New Object() {0.0, 0.0, daCurrent, daMin, Nothing, Nothing, 0.1, 0.1, 0.0, 0.0, "DSO1022A", drRange, False}
+        Else
+            args = New Object() {0.0, 0.0, 0.0, daCurrent, daMin, daMax, Nothing, Nothing, Nothing, 0.1, 0.1, 0.0, 0.0, "DSO1022A", drRange, False}
+        End If
+        Run(m_Signature, sRoutine, args)
+        Return CDbl(args(args.Length - 5))
+    End Function
+
+    Private Sub CloseSlots()
+        For i As Integer = 1 To 3
+            If External.GetInit(i) Then External.Close(i)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub OptionsConnect_ConnectsEachSlotAndRefusesAWrongDevice()
+        Try
+            Assert.True(InitExternal(1, "N9938A", "LAN", "127.0.0.1"))
+            Assert.True(InitExternal(2, "0x2A8D::0x2F01", "USB", "MY54300001"))
+            Assert.True(InitExternal(3, "0x0957::0x0588", "USB", "CN12345678"))
+            Assert.True(External.GetInit(1) AndAlso External.GetInit(2) AndAlso External.GetInit(3))
+            External.Close(2)
+            Assert.False(InitExternal(2, "0x1234::0x5678", "USB", "MY54300001"))
+            Assert.False(External.GetInit(2))
+        Finally
+            CloseSlots()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExternalTab_GetsAndHoldsAReading()
+        Try
+            Assert.True(InitExternal(3, "0x0957::0x0588", "USB", "CN12345678"))
+            ChooseScopeSettings("Pk-Pk", "Nominal")
+            Assert.True(CBool(Run(m_Signature, "GetExternal3Reading", Nothing)))
+            Dim sReading As String = CType(Field(m_Signature, "txtExternal3"), TextBox).Text
+            Assert.StartsWith("2", sReading)
+            Click(m_Signature, "btnExternal3HoldReading_Click")
+            Assert.Equal(sReading, CType(Field(m_Signature, "txtExternal3Hold"), TextBox).Text)
+        Finally
+            CloseSlots()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExternalTab_GetsAndHoldsAWaveformOfTheScopesSignal()
+        Try
+            Dim daHold() As Double = HeldScopeWave()
+            Dim daWave() As Double = CType(Field(m_Signature, "m_External3Waveform"), Double())
+            Assert.InRange(daWave.Max, 0.96, 1.04)
+            Assert.InRange(daWave.Min, -1.04, -0.96)
+            Assert.Equal(daWave, daHold.Take(daWave.Length).ToArray())
+        Finally
+            CloseSlots()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Compare_WithTheHeldWaveform_GivesTheDeviationBeyondTolerance()
+        Try
+            Dim daHold() As Double = HeldScopeWave()
+            Dim daWave() As Double = CType(Field(m_Signature, "m_External3Waveform"), Double())
+            Assert.Equal(0.0, Compare("CompareExternal", daWave, daHold, daHold), 6)
+            Dim daShifted = daWave.Select(Function(v) v + 0.5).ToArray()
+            Assert.Equal(0.4, Compare("CompareExternal", daShifted, daHold, daHold), 6)
+        Finally
+            CloseSlots()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CompareMerge_AgainstTheMergedEnvelope_PassesInsideAndMeasuresOutside()
+        Try
+            Dim daMin() As Double = HeldScopeWave()
+            Dim daMax = daMin.Select(Function(v) v + 0.3).ToArray()
+            Dim daInside = daMin.Select(Function(v) v + 0.2).ToArray()
+            Dim daAbove = daMin.Select(Function(v) v + 0.5).ToArray()
+            Assert.Equal(0.0, Compare("CompareMergeExternal", daInside, daMin, daMax), 6)
+            Assert.Equal(0.1, Compare("CompareMergeExternal", daAbove, daMin, daMax), 6)
+        Finally
+            CloseSlots()
+        End Try
+    End Sub
+End Class
+
+''' <summary>The main window, started once for the tests, behind the activation dialog.</summary>
+Public Class MainWindow
+    Implements IDisposable
+    Public ReadOnly Main As Form
+
+    Public Sub New()
+        ' A first start, with the default panes and without the most recent board that a start reopens.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Dorrovel\Workstation 4.3\Panes", False)
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Dorrovel\Workstation 4.3\MRUFiles", False)
+        Main = StartMainWindow(True)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseMainWindow(Main)
+    End Sub
+End Class
