@@ -179,7 +179,9 @@ Public Class ReportBoard
             clDataSource.DataBindings.Add(Lot)
 
             PgBreakTop.Dispose()
-            tblBoard.Rows.Remove(tblBoard.Rows(6))
+            If tblBoard.Rows.Count > 6 Then
+                tblBoard.Rows.Remove(tblBoard.Rows(6))
+            End If
         Catch ex As Exception
             ' Errors are shown here rather than raised to the caller, so any bindings added before
             ' the failing step stay in place.

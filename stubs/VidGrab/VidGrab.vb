@@ -429,7 +429,15 @@ Namespace VidGrab
         Public Property Display_VideoPortEnabled As Boolean
         Public Property Display_Visible As Boolean
         Public Property Display_Width As Integer
+        ''' <summary>The control's own double buffering (Protected in Control), open to the designer.</summary>
         Public Shadows Property DoubleBuffered As Boolean
+            Get
+                Return MyBase.DoubleBuffered
+            End Get
+            Set(ByVal value As Boolean)
+                MyBase.DoubleBuffered = value
+            End Set
+        End Property
         Public Property DroppedFramesPollingInterval As Integer
         Public Property DualDisplay_Active As Boolean
         Public Property DualDisplay_AlphaBlendEnabled As Boolean

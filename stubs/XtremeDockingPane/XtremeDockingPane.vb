@@ -146,6 +146,8 @@ Namespace XtremeDockingPane
             PendingChild = Nothing
             Dim frm As Form = TryCast(child, Form)
             If frm IsNot Nothing Then
+                ' A form the program showed on its own before its pane was on the screen leaves the desktop first.
+                If frm.TopLevel AndAlso frm.Visible Then frm.Hide()
                 ' A maximized form placed inside another window keeps resizing itself under Mono.
                 frm.WindowState = FormWindowState.Normal
                 frm.FormBorderStyle = FormBorderStyle.None
@@ -239,11 +241,14 @@ Namespace AxXtremeDockingPane
             If m_HostForm IsNot Nothing Then
                 RemoveHandler m_HostForm.Resize, AddressOf HostResized
                 RemoveHandler m_HostForm.VisibleChanged, AddressOf HostVisibleChanged
+                If TypeOf m_HostForm Is Form Then RemoveHandler CType(m_HostForm, Form).Shown, AddressOf HostVisibleChanged
             End If
             m_HostForm = Parent
             If m_HostForm IsNot Nothing Then
                 AddHandler m_HostForm.Resize, AddressOf HostResized
-                AddHandler m_HostForm.VisibleChanged, AddressOf HostVisibleChanged
+                ' A frame form is on the screen once its Load has ended (Shown); a message box shown
+                ' during Load lets the messages run while the frame is not yet on the screen.
+                If TypeOf m_HostForm Is Form Then AddHandler CType(m_HostForm, Form).Shown, AddressOf HostVisibleChanged Else AddHandler m_HostForm.VisibleChanged, AddressOf HostVisibleChanged
             End If
         End Sub
 
@@ -406,7 +411,12 @@ Namespace AxXtremeDockingPane
                 End If
             Next
 
-            ' Panes docked to the frame take their side of what is left, in order.
+            ' A frame with no client area (minimized) keeps the panes where they are: a form in a
+            ' window of no size is never mapped under Mono and keeps re-showing itself.
+            If area.Width <= 0 OrElse area.Height <= 0 Then Exit Sub
+
+            ' Panes docked to the frame take their side of what is left, in order; each leaves room
+            ' for the panes docked after it, whatever side they take.
             Dim remaining As Rectangle = area
             Dim roots As List(Of XtremeDockingPane.Pane) = m_Panes.FindAll(Function(p) p.Neighbour Is Nothing OrElse Not m_Panes.Contains(p.Neighbour))
             For i As Integer = 0 To roots.Count - 1
@@ -415,7 +425,7 @@ Namespace AxXtremeDockingPane
                 Dim horizontal As Boolean = IsHorizontal(p.Direction)
                 Dim later As Integer = 0
                 For j As Integer = i + 1 To roots.Count - 1
-                    If HasShowing(roots(j)) AndAlso IsHorizontal(roots(j).Direction) = horizontal Then later += Extent(roots(j), horizontal)
+                    If HasShowing(roots(j)) Then later += Extent(roots(j), horizontal)
                 Next
                 Dim own As Integer = Extent(p, horizontal)
                 Dim share As Double = own / Math.Max(1, own + later + If(Options.HideClient, 0, own))
@@ -481,6 +491,8 @@ Namespace AxXtremeDockingPane
             For Each c As XtremeDockingPane.Pane In kids
                 rect = SplitOff(p, c, rect)
             Next
+            rect.Width = Math.Max(1, rect.Width)
+            rect.Height = Math.Max(1, rect.Height)
             If p.Host.Bounds <> rect Then p.Host.Bounds = rect
         End Sub
 

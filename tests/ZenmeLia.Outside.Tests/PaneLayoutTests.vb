@@ -23,6 +23,9 @@ Public Class PaneLayoutTests
             Assert.NotNull(Field(second, "m_TreeWnd"))
             Assert.NotNull(Field(second, "m_SignatureWnd"))
             Assert.NotNull(Field(second, "m_ImageWnd"))
+            Assert.False(DockedPlace(second, "m_TreeForm").IsEmpty)
+            Assert.False(DockedPlace(second, "m_SignatureForm").IsEmpty)
+            Assert.False(DockedPlace(second, "m_ImageForm").IsEmpty)
             Assert.Null(Field(second, "m_ProberWnd"))
             Assert.False(CType(Field(second, "mnuProbePane"), MenuItem).Checked)
             Assert.True(CType(Field(second, "mnuTreePane"), MenuItem).Checked)
@@ -30,4 +33,45 @@ Public Class PaneLayoutTests
             CloseMainWindow(second)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A first run (nothing saved) lays the panes out as PaneSelect and PaneReset ask for the
+    ''' normal tester: the tree on the left with the signature below it, the prober on the right
+    ''' with the image below it, each form shown inside the main window; the tester pane is closed.
+    ''' </summary>
+    <Fact>
+    Public Sub FirstRunDocksTheDefaultPanes()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Dorrovel\Workstation 4.3\Panes", False)
+
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim tree As System.Drawing.Rectangle = DockedPlace(main, "m_TreeForm")
+            Dim signature As System.Drawing.Rectangle = DockedPlace(main, "m_SignatureForm")
+            Dim prober As System.Drawing.Rectangle = DockedPlace(main, "m_ProberForm")
+            Dim image As System.Drawing.Rectangle = DockedPlace(main, "m_ImageForm")
+            For Each r As System.Drawing.Rectangle In {tree, signature, prober, image}
+                Assert.True(r.Width > 0 AndAlso r.Height > 0, r.ToString())
+            Next
+            Assert.True(signature.Top >= tree.Bottom)
+            Assert.True(image.Top >= prober.Bottom)
+            Assert.True(prober.Left >= tree.Right)
+            Assert.Null(Field(main, "m_TesterWnd"))
+            Assert.False(CType(Field(main, "m_TesterForm"), Form).Visible)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>Where a pane's form stands in the main window's client area; empty when it is not shown there.</summary>
+    Private Shared Function DockedPlace(ByVal main As Form, ByVal sForm As String) As System.Drawing.Rectangle
+        Dim frm As Form = CType(Field(main, sForm), Form)
+        If frm.TopLevel OrElse Not frm.Visible Then Return System.Drawing.Rectangle.Empty
+        Dim c As Control = frm
+        While c IsNot Nothing AndAlso c IsNot main
+            If Not c.Visible Then Return System.Drawing.Rectangle.Empty
+            c = c.Parent
+        End While
+        If c Is Nothing Then Return System.Drawing.Rectangle.Empty
+        Return main.RectangleToClient(frm.RectangleToScreen(frm.ClientRectangle))
+    End Function
 End Class
