@@ -34,7 +34,6 @@ Partial Public Class FormImage
     ''' As UpdateSequenceInstructions, for the current component or net.
     ''' </summary>
     Public Sub UpdateCompNetInstructions(Optional ByVal sInstructions As String = "", Optional ByVal bLoadTree As Boolean = True)
-        Dim varRegister() As String = Split(g_Defaults.GetGeneralDefaults, vbTab)
         Try
             Cursor = Cursors.WaitCursor
             If sInstructions = "" And bLoadTree Then
@@ -44,16 +43,28 @@ Partial Public Class FormImage
                 lblLevelInfo.Text = ""
                 rbInstructionsCompNet.Checked = True
             End If
-            If varRegister.Length >= 24 AndAlso varRegister(23) = "True" Then
-                recImageInstructions.Document.RtfText = sInstructions
-            Else
-                rtbInstructions.Rtf = sInstructions
-            End If
+            ShowInstructions(sInstructions)
 
         Catch ex As Exception
             DisplayException(ex)
         End Try
         Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Whether the general options (field 23) choose the rich-text editor over the plain box.
+    ''' </summary>
+    Private Function RichEditorInUse() As Boolean
+        Dim varRegister() As String = Split(g_Defaults.GetGeneralDefaults, vbTab)
+        Return varRegister.Length >= 24 AndAlso varRegister(23) = "True"
+    End Function
+
+    Private Sub ShowInstructions(ByVal sInstructions As String)
+        If RichEditorInUse() Then
+            recImageInstructions.Document.RtfText = sInstructions
+        Else
+            rtbInstructions.Rtf = sInstructions
+        End If
     End Sub
 
     Private Sub rbInstructionsPin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbInstructionsPin.Click
@@ -66,7 +77,6 @@ Partial Public Class FormImage
     ''' As UpdateSequenceInstructions, for the current pin.
     ''' </summary>
     Public Sub UpdatePinInstructions(Optional ByVal sInstructions As String = "", Optional ByVal bLoadTree As Boolean = True)
-        Dim varRegister() As String = Split(g_Defaults.GetGeneralDefaults, vbTab)
         Try
             Cursor = Cursors.WaitCursor
             If sInstructions = "" And bLoadTree Then
@@ -76,11 +86,7 @@ Partial Public Class FormImage
                 lblLevelInfo.Text = ""
                 rbInstructionsPin.Checked = True
             End If
-            If varRegister.Length >= 24 AndAlso varRegister(23) = "True" Then
-                recImageInstructions.Document.RtfText = sInstructions
-            Else
-                rtbInstructions.Rtf = sInstructions
-            End If
+            ShowInstructions(sInstructions)
 
         Catch ex As Exception
             DisplayException(ex)
@@ -96,10 +102,9 @@ Partial Public Class FormImage
     ''' Stores the editor's text as the instructions of the checked level.
     ''' </summary>
     Private Sub btnInstructionsUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInstructionsUpdate.Click
-        Dim varRegister() As String = Split(g_Defaults.GetGeneralDefaults, vbTab)
         Try
             Dim sInstructions As String
-            If varRegister.Length >= 24 AndAlso varRegister(23) = "True" Then
+            If RichEditorInUse() Then
                 sInstructions = recImageInstructions.Document.RtfText
             Else
                 sInstructions = rtbInstructions.Rtf
