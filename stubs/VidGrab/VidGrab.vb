@@ -1,4 +1,4 @@
-' Stand-in for the frame-grabber control (VidGrab.VideoGrabber): a plain control for one video source that shows a moving test pattern while previewing and writes the shown frame to the clipboard or a BMP file; only the members ZenmeLia calls or its designer sets.
+' Stand-in for the frame-grabber control (VidGrab.VideoGrabber): a plain control for one video device, the camera of the camera stand-in (DorrovelCamera), that shows its frames while previewing and writes the shown frame to the clipboard or a BMP file; only the members ZenmeLia calls or its designer sets.
 Imports System.Drawing
 Imports System.Windows.Forms
 
@@ -188,20 +188,21 @@ Namespace VidGrab
         Value0 = 0
     End Enum
     ''' <summary>
-    ''' The grabber. Its only source is a test pattern (colour bars with a frame counter); the frames
-    ''' are drawn at FrameRate (15 a second when that is not set) while the preview runs.
+    ''' The grabber. Its video device is the camera of the camera stand-in (DorrovelCamera); while the
+    ''' preview runs it takes a frame from that camera at FrameRate (15 a second when that is not set)
+    ''' and shows it scaled to the control.
     ''' </summary>
     Public Class VideoGrabber
         Inherits Control
         Implements System.ComponentModel.ISupportInitialize
 
-        Private Const TestPatternDevice As String = "Test Pattern"
+        Private Const CameraDevice As String = "DorrovelCamera"
         Private WithEvents m_FrameTimer As New Timer
-        Private m_Devices As String = TestPatternDevice
+        Private m_Devices As String = CameraDevice
+        Private m_Camera As DorrovelCamera.DorrovelCamera
+        Private m_Frame As Bitmap
         Private m_Previewing As Boolean
         Private m_Paused As Boolean
-        Private m_FrameCount As Long
-        Private m_VideoSize As New Size(640, 480)
 
         Public Sub New()
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer, True)
@@ -225,16 +226,24 @@ Namespace VidGrab
         End Property
 
         Public Sub RefreshDevicesAndCompressorsLists()
-            m_Devices = TestPatternDevice
+            m_Devices = CameraDevice
         End Sub
 
+        ''' <summary>Opens the chosen camera and shows its frames; False when no device is chosen or the camera fails.</summary>
         Public Function StartPreview() As Boolean
             If VideoDevice < 0 OrElse VideoDevice >= m_Devices.Split(New String() {vbCrLf}, StringSplitOptions.None).Length Then Return False
+            If m_Camera Is Nothing Then
+                m_Camera = New DorrovelCamera.DorrovelCamera(False)
+                If m_Camera.Init(DorrovelCamera.DorrovelCamera.CameraType.DFK, Me, VideoDevice, 0, 0, "") <> DorrovelCamera.DorrovelCamera.CameraError.CError_No_Error OrElse m_Camera.Activate() <> DorrovelCamera.DorrovelCamera.CameraError.CError_No_Error Then
+                    m_Camera = Nothing
+                    Return False
+                End If
+            End If
             m_Previewing = True
             m_Paused = False
+            NextFrame()
             m_FrameTimer.Interval = CInt(1000 / If(FrameRate > 0, FrameRate, 15))
             m_FrameTimer.Start()
-            Invalidate()
             Return True
         End Function
 
@@ -243,6 +252,8 @@ Namespace VidGrab
             m_Previewing = False
             m_Paused = False
             m_FrameTimer.Stop()
+            If m_Camera IsNot Nothing Then m_Camera.Close()
+            m_Camera = Nothing
             Invalidate()
             Return wasRunning
         End Function
@@ -267,64 +278,45 @@ Namespace VidGrab
         End Sub
 
         Public Function UseNearestVideoSize(ByVal width As Integer, ByVal height As Integer, ByVal stretch As Boolean) As Boolean
-            If width <= 0 OrElse height <= 0 Then Return False
-            m_VideoSize = New Size(width, height)
-            Return True
+            Return width > 0 AndAlso height > 0
         End Function
 
         Public Function ShowDialog(ByVal dialog As TDialog) As Boolean
-            MessageBox.Show(Me, "Video source: " & TestPatternDevice & vbCrLf & "Frame size: " & m_VideoSize.Width & " x " & m_VideoSize.Height, dialog.ToString())
+            Dim sSize As String = If(m_Frame Is Nothing, "-", m_Frame.Width & " x " & m_Frame.Height)
+            MessageBox.Show(Me, "Video source: " & CameraDevice & vbCrLf & "Frame size: " & sSize, dialog.ToString())
             Return True
         End Function
 
         ''' <summary>Writes the frame now shown to the clipboard or to a BMP file; False when no preview runs.</summary>
         Public Function CaptureFrameTo(ByVal dest As TFrameCaptureDest, ByVal fileName As String) As Boolean
-            If Not m_Previewing Then Return False
-            Using frame As Bitmap = RenderFrame()
-                Select Case dest
-                    Case TFrameCaptureDest.fc_Clipboard
-                        Clipboard.SetImage(frame)
-                    Case TFrameCaptureDest.fc_BmpFile
-                        If String.IsNullOrEmpty(fileName) Then Return False
-                        frame.Save(fileName, Imaging.ImageFormat.Bmp)
-                End Select
-            End Using
+            If Not m_Previewing OrElse m_Frame Is Nothing Then Return False
+            Select Case dest
+                Case TFrameCaptureDest.fc_Clipboard
+                    Clipboard.SetImage(m_Frame)
+                Case TFrameCaptureDest.fc_BmpFile
+                    If String.IsNullOrEmpty(fileName) Then Return False
+                    m_Frame.Save(fileName, Imaging.ImageFormat.Bmp)
+            End Select
             Return True
         End Function
 
         Private Sub m_FrameTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_FrameTimer.Tick
-            m_FrameCount += 1
+            NextFrame()
+        End Sub
+
+        ''' <summary>Takes the next frame from the camera and shows it.</summary>
+        Private Sub NextFrame()
+            Dim frame As Bitmap = Nothing
+            Dim iStatus As Integer
+            If m_Camera.GetImage(0, 0, 0, frame, Nothing, iStatus, "") <> DorrovelCamera.DorrovelCamera.CameraError.CError_No_Error Then Return
+            If m_Frame IsNot Nothing Then m_Frame.Dispose()
+            m_Frame = frame
             Invalidate()
         End Sub
 
-        Private Function RenderFrame() As Bitmap
-            Dim bmp As New Bitmap(m_VideoSize.Width, m_VideoSize.Height)
-            Using g As Graphics = Graphics.FromImage(bmp)
-                DrawPattern(g, New Rectangle(0, 0, bmp.Width, bmp.Height))
-            End Using
-            Return bmp
-        End Function
-
-        Private Sub DrawPattern(ByVal g As Graphics, ByVal r As Rectangle)
-            Dim bars() As Color = {Color.White, Color.Yellow, Color.Cyan, Color.Lime, Color.Magenta, Color.Red, Color.Blue, Color.Black}
-            Dim w As Single = r.Width / CSng(bars.Length)
-            For i As Integer = 0 To bars.Length - 1
-                Using b As New SolidBrush(bars(i))
-                    g.FillRectangle(b, r.Left + i * w, r.Top, w + 1, r.Height)
-                End Using
-            Next
-            ' A bar that moves one step a frame shows that the picture is live.
-            Dim x As Single = r.Left + (m_FrameCount * 4) Mod Math.Max(1, r.Width)
-            g.FillRectangle(Brushes.Gray, x, r.Top, 6, r.Height)
-            Using f As New Font(FontFamily.GenericSansSerif, 10)
-                g.FillRectangle(Brushes.Black, r.Left, r.Bottom - 20, r.Width, 20)
-                g.DrawString(TestPatternDevice & "  frame " & m_FrameCount, f, Brushes.White, r.Left + 4, r.Bottom - 18)
-            End Using
-        End Sub
-
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            If m_Previewing Then
-                DrawPattern(e.Graphics, ClientRectangle)
+            If m_Previewing AndAlso m_Frame IsNot Nothing Then
+                e.Graphics.DrawImage(m_Frame, ClientRectangle)
             Else
                 e.Graphics.Clear(BackColor)
             End If
@@ -332,11 +324,15 @@ Namespace VidGrab
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            If disposing Then m_FrameTimer.Dispose()
+            If disposing Then
+                m_FrameTimer.Dispose()
+                If m_Camera IsNot Nothing Then m_Camera.Close()
+                If m_Frame IsNot Nothing Then m_Frame.Dispose()
+            End If
             MyBase.Dispose(disposing)
         End Sub
 
-        ' Settings the designer gives the grabber; the test pattern does not depend on them.
+        ' Settings the designer gives the grabber; the camera's frames do not depend on them.
         Public Property AdjustOverlayAspectRatio As Boolean
         Public Property AdjustPixelAspectRatio As Boolean
         Public Property Aero As TAero

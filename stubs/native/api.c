@@ -69,9 +69,8 @@ short OpenBoard(char *file_name, char *additional_params)
     if (!file_name || !*file_name) return RAPI_BAD_PARAM;
     if (file_name[0] == '/' || file_name[0] == '\\' || file_name[1] == ':' || !*board_dir)
         snprintf(full, sizeof full, "%s", file_name);
-    else
-        snprintf(full, sizeof full, "%s%s%s", board_dir,
-                 board_dir[strlen(board_dir) - 1] == '/' ? "" : "/", file_name);
+    else  /* the folder and the name are joined as the callers join them: folder text, then name */
+        snprintf(full, sizeof full, "%s%s", board_dir, file_name);
     to_slashes(full);
     f = fopen(full, "rb");
     if (!f) return RAPI_BAD_PARAM;
