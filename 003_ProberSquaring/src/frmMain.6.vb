@@ -306,7 +306,7 @@ ActivateZ2CameraExit:
                             Case ProberType.ptDH2
                                 ' An absolute move. Success or the Z-up warning is accepted; any
                                 ' other code aborts the whole run.
-                                rc = gProberController.TravelPosition(True, 0, x, 1, y, -1, 0, -1, 0)
+                                rc = gProberController.TravelPosition(True, enX, x, enY, y, -1, 0, -1, 0)
                                 If rc <> 0 And rc <> clsProberController.ErrorCode.WarningZUpPreventedAxisMove Then
                                     AddCalData("TP" & iX.ToString, iY.ToString, "", "", "", Now.ToLongTimeString, "Failed")
                                     MsgBox("Position Move Failure")

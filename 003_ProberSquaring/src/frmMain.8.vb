@@ -257,8 +257,9 @@ Partial Public Class frmMain
     ''' <summary>
     ''' With no argument, it asks for a file through the dialog, then copies the saved file to the
     ''' controller card. With a path, it writes to CreateFilePath's result and skips both the dialog
-    ''' and the card. The format is one header line of column titles, then one line per list row,
-    ''' with every field followed by a tab, including the last.
+    ''' and the card. The format is one header line of column titles, then one line per list row
+    ''' whose row field is a number (the start row, then the points; the C, F, G, ... trace rows of
+    ''' AutoAlignPoint stay in the list only), with every field followed by a tab, including the last.
     ''' </summary>
     Public Sub SaveCalData(Optional ByVal sDiskFilePath As String = "")
 
@@ -298,6 +299,7 @@ Partial Public Class frmMain
                 sWriter.WriteLine(strData)
                 Dim i As Integer
                 For Each item As ListViewItem In lvCalData.Items
+                    If Not IsNumeric(item.Text) Then Continue For
                     strData = ""
                     For i = 0 To item.SubItems.Count - 1
                         strData &= item.SubItems(i).Text & vbTab

@@ -495,7 +495,7 @@ Public Class DorrovelCamera
         Return turned
     End Function
 
-    ''' <summary>A plain test pattern: a grey grid with distinct marks (their places fixed per camera index), and a centre cross.</summary>
+    ''' <summary>A plain test pattern: a grey grid with distinct marks (their places fixed per camera index, none near the centre), and a centre cross.</summary>
     Private Function TestPattern() As Bitmap
         Dim bmp As New Bitmap(cPatternWidth, cPatternHeight, PixelFormat.Format24bppRgb)
         Dim rnd As New Random(1000 + m_iIndex)
@@ -512,10 +512,13 @@ Public Class DorrovelCamera
             For i As Integer = 1 To 120
                 Dim iSize As Integer = rnd.Next(8, 40)
                 Using brush As New SolidBrush(Color.FromArgb(rnd.Next(30, 256), rnd.Next(30, 256), rnd.Next(30, 256)))
+                    Dim iX As Integer = rnd.Next(0, cPatternWidth - iSize), iY As Integer = rnd.Next(0, cPatternHeight - iSize)
+                    ' The centre target is kept clear of marks, so a template cut around it matches it symmetrically.
+                    If Math.Abs(iX + iSize \ 2 - cPatternWidth \ 2) < 160 + iSize \ 2 AndAlso Math.Abs(iY + iSize \ 2 - cPatternHeight \ 2) < 120 + iSize \ 2 Then Continue For
                     If i Mod 2 = 0 Then
-                        g.FillEllipse(brush, rnd.Next(0, cPatternWidth - iSize), rnd.Next(0, cPatternHeight - iSize), iSize, iSize)
+                        g.FillEllipse(brush, iX, iY, iSize, iSize)
                     Else
-                        g.FillRectangle(brush, rnd.Next(0, cPatternWidth - iSize), rnd.Next(0, cPatternHeight - iSize), iSize, iSize \ 2 + 4)
+                        g.FillRectangle(brush, iX, iY, iSize, iSize \ 2 + 4)
                     End If
                 End Using
             Next

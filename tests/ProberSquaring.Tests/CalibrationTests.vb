@@ -43,6 +43,8 @@ Public Class CalibrationTests
 
     <Fact>
     Public Sub CalPoints_AlignsEveryPointOfTheGridAndLogsTheStart()
+        ' On head Z2, whose stage is motors 2 and 3 (head Z1 is aligned in the save and load test below).
+        d.ChooseCamera(3, False)
         Assert.True(CBool(d.Call("CreateReferenceImage")))
         d.Field("giCalXCount") = 2
         d.Field("giCalYCount") = 2
@@ -84,25 +86,42 @@ Public Class CalibrationTests
     End Sub
 
     <Fact>
-    Public Sub SaveThenLoadCalData_GivesBackStartSpacingAndPoints()
-        Dim lv As ListView = d.Control(Of ListView)("lvCalData")
-        lv.Items.Clear()
-        d.Call("AddCalData", "0", "0", "1500", "-2500", "40000", "40000", "18/12/2026")
-        d.Call("AddCalData", "1", "0", "37", "-12", "", "", "")
-        d.Call("AddCalData", "0", "1", "-8", "21", "", "", "")
-        d.Call("SaveCalData", "RoundTrip")
-        Assert.True(File.Exists(d.CalibrationFolder & "RoundTrip"))
-        d.Field("giStartXLoc") = 0
-        d.Field("gbCalLoaded") = False
-        d.Call("LoadCalData", "RoundTrip")
-        Assert.True(CBool(d.Field("gbCalLoaded")))
-        Assert.Equal(1500, CInt(d.Field("giStartXLoc")))
-        Assert.Equal(-2500, CInt(d.Field("giStartYLoc")))
-        Assert.Equal(40000, CInt(d.Field("giCalGridSpacing")))
-        Assert.Equal("18/12/2026", d.Control(Of Label)("lblCalDate").Text)
-        Dim calX(,) As Integer = CType(d.Field("giCalX"), Integer(,))
-        Dim calY(,) As Integer = CType(d.Field("giCalY"), Integer(,))
-        Assert.Equal({37, -12, -8, 21}, {calX(1, 0), calY(1, 0), calX(0, 1), calY(0, 1)})
+    Public Sub SaveThenLoadCalData_GivesBackTheAlignedStartAndPointsForVerify()
+        Assert.True(CBool(d.Call("CreateReferenceImage")))
+        Assert.True(CBool(d.Call("MoveHead", 1500, 1, 1)))
+        Assert.True(CBool(d.Call("MoveHead", 2500, 1, 2)))
+        Dim start As Point = d.Encoders(1)
+        d.Field("giCalXCount") = 2
+        d.Field("giCalYCount") = 2
+        d.Field("gbCalRunning") = True
+        Try
+            Assert.True(CBool(d.Call("CalPoints")))
+            Dim points As New List(Of Integer)
+            For Each item As ListViewItem In d.Control(Of ListView)("lvCalData").Items
+                If item.Text <> "0" Or item.SubItems(1).Text <> "0" Then
+                    If IsNumeric(item.Text) Then points.AddRange({CInt(item.SubItems(2).Text), CInt(item.SubItems(3).Text)})
+                End If
+            Next
+            d.Call("SaveCalData", "RoundTrip")
+            d.Field("giStartXLoc") = 0
+            d.Field("giCalGridSpacing") = 0
+            d.Field("gbCalLoaded") = False
+            d.Call("LoadCalData", "RoundTrip")
+            Assert.True(CBool(d.Field("gbCalLoaded")))
+            Assert.Equal(start, New Point(CInt(d.Field("giStartXLoc")), CInt(d.Field("giStartYLoc"))))
+            Assert.Equal(40000, CInt(d.Field("giCalGridSpacing")))
+            Assert.Equal(Now.ToShortDateString, d.Control(Of Label)("lblCalDate").Text)
+            Dim calX(,) As Integer = CType(d.Field("giCalX"), Integer(,))
+            Dim calY(,) As Integer = CType(d.Field("giCalY"), Integer(,))
+            Assert.Equal(points, New List(Of Integer)({calX(0, 1), calY(0, 1), calX(1, 0), calY(1, 0), calX(1, 1), calY(1, 1)}))
+            d.Control(Of TextBox)("txtRows").Text = "2"
+            d.Control(Of TextBox)("txtColumns").Text = "2"
+            Assert.True(CBool(d.Call("VerifyCalPoints")))
+        Finally
+            d.Field("gbCalRunning") = False
+            d.Field("giCalXCount") = 12
+            d.Field("giCalYCount") = 10
+        End Try
     End Sub
 
     <Fact>
