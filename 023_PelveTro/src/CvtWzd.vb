@@ -1282,7 +1282,7 @@ Module CvtWzd
     End Function
 
     ''' <summary>
-    ''' Asks for an output folder, then queues the board selected in lstBoard under the file name
+    ''' Asks for an output folder, then queues each board selected in lstBoard under the file name
     ''' name-revision.MDB. Invalid or existing names are resolved with the user, and the status form
     ''' then runs the conversion. Exceptions are swallowed without a message.
     ''' </summary>
@@ -1300,13 +1300,12 @@ Module CvtWzd
             Dim len As Integer
 
             ' The loop stops one before the upper bound because GetBoards leaves an empty trailing
-            ' element. Only the index equal to lstBoard.SelectedIndex is handled, so at most one
-            ' board is queued per call.
+            ' element. Every selected index is queued.
             For len = 0 To boardArray.GetUpperBound(0) - 1
-                If formBoard.lstBoard.SelectedIndex = len Then
-                    ' Trailing spaces are trimmed from the name but not from the revision: name
-                    ' "PSU   " with revision "B" gives "PSU-B.MDB".
-                    DbFileName = boardArray(len).name.TrimEnd & "-" & boardArray(len).Revision & ".MDB"
+                If formBoard.lstBoard.GetSelected(len) Then
+                    ' Trailing spaces are trimmed from name and revision: name "PSU   " with
+                    ' revision "B  " gives "PSU-B.MDB".
+                    DbFileName = boardArray(len).name.TrimEnd & "-" & boardArray(len).Revision.TrimEnd & ".MDB"
                     ' The existence check below uses whatever DbFileName holds after
                     ' formDefaultName closes.
                     If Not ValidFilename(DbFileName) Then formDefaultName.ShowDialog()
@@ -1334,10 +1333,11 @@ Module CvtWzd
                             DisplayMessage(sMessage1, MsgBoxStyle.YesNoCancel, "Dorrovel Workstation Convert")
                         End If
                     End If
-                    ' The untrimmed board name and the full output path are stored in the empty
-                    ' last slot before the array grows.
+                    ' The untrimmed board name and revision and the full output path are stored in
+                    ' the empty last slot before the array grows.
                     boardsSelected(boardsSelected.GetUpperBound(0)).fileName = boardsPath & "\" & DbFileName
                     boardsSelected(boardsSelected.GetUpperBound(0)).boardName = boardArray(len).name
+                    boardsSelected(boardsSelected.GetUpperBound(0)).Revision = boardArray(len).Revision
                     ReDim Preserve boardsSelected(0 To boardsSelected.GetUpperBound(0) + 1)
                 End If
             Next
@@ -1764,17 +1764,19 @@ Module CvtWzd
         End Function
     End Structure
     ''' <summary>
-    ''' One queued conversion built by ConvertBoards: the untrimmed board name and the full output
-    ''' MDB path.
+    ''' One queued conversion built by ConvertBoards: the untrimmed board name and revision and the
+    ''' full output MDB path.
     ''' </summary>
     Public Structure boardSelected
         Public boardName As String
         Public fileName As String
+        Public Revision As String
 
         Public Shared Function CreateInstance() As boardSelected
             Dim result As New boardSelected()
             result.boardName = String.Empty
             result.fileName = String.Empty
+            result.Revision = String.Empty
             Return (result)
         End Function
 

@@ -150,11 +150,11 @@ Module ModRegistry
             regPath = "Dorrovel\Dorrovel Workstation (32Bit)\"
             regPath = regPath & regKey
             Dim value As RegistryKey = SoftwareKey.OpenSubKey(regPath, RegistryKeyPermissionCheck.ReadSubTree, RegistryRights.QueryValues)
-            regValue = value.GetValue(regKey).ToString()
+            keyVal = CInt(value.GetValue(regValue).ToString())
         Catch exp As Exception
             Read3xRegistryKey = -1
             Exit Function
         End Try
-        Read3xRegistryKey = -1
+        Read3xRegistryKey = 0
     End Function
 End Module

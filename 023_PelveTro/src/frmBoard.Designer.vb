@@ -48,7 +48,6 @@ Partial Class frmBoard
         Me.cmdSelAll.Text = "&Select All"
         Me.cmdSelAll.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.cmdSelAll.UseVisualStyleBackColor = False
-        Me.cmdSelAll.Visible = False
         '
         'cmdCancel
         '
@@ -139,6 +138,7 @@ Partial Class frmBoard
         Me.lstBoard.Location = New System.Drawing.Point(8, 208)
         Me.lstBoard.Name = "lstBoard"
         Me.lstBoard.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lstBoard.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Me.lstBoard.Size = New System.Drawing.Size(473, 212)
         Me.lstBoard.TabIndex = 1
         '

@@ -26,7 +26,6 @@ Friend Class frmBoard
 	End Sub
 	
 	Private Sub cmdNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNext.Click
-        Dim bSelected As boardSelected
         Dim answer As String
         Try
             Me.Tag = ""
@@ -51,14 +50,10 @@ Friend Class frmBoard
                     Me.Hide()
                 End If
             Else
-                ' With zero or several boards selected, formStatus is shown once per entry in
-                ' boardsSelected.
-                For Each bSelected In boardsSelected
-                    DbFileName = boardName.TrimEnd() & "-" & boardRev.TrimEnd() & ".MDB"
-                    If Not ValidFilename(DbFileName) Then
-                    End If
-                    formStatus.ShowDialog()
-                Next
+                ' With zero or several boards selected, ConvertBoards queues each selected board in
+                ' boardsSelected and formStatus converts them in one go.
+                ReDim boardsSelected(0)
+                ConvertBoards()
                 Me.Hide()
             End If
         Catch ex As Exception
@@ -80,6 +75,8 @@ Friend Class frmBoard
         ' The list index is used directly as the index into boardArray, so both must stay in the
         ' same order.
         Dim selectedI As Integer = lstBoard.SelectedIndex
+        ' Several boards may be selected, so deselecting the last one leaves no index to read.
+        If selectedI < 0 Then Exit Sub
 		boardID = boardArray(selectedI).ID 'selected item's node
 		boardName = boardArray(selectedI).name 'selected item's program
 		boardRev = boardArray(selectedI).Revision

@@ -122,6 +122,10 @@ Friend Class frmStatus
                         ' must be set before both calls.
                         DbFileName = boardsSelected(iCount).fileName
                         boardName = boardsSelected(iCount).boardName
+                        boardRev = boardsSelected(iCount).Revision
+                        ' LoadBoard opens the connection on each board's file, so the one of the
+                        ' board before is closed first.
+                        If Not (cnnDatabase Is Nothing) AndAlso cnnDatabase.State = ADODB.ObjectStateEnum.adStateOpen Then cnnDatabase.Close()
                         CreateDatabase()
                         LoadJetDatabase()
                     End If

@@ -3,6 +3,7 @@
 ''' test writes, and checks the intermediate board file it leaves, the registry result and the
 ''' exit code; then the whole chain on through 016 into a board file that 024 opens.
 ''' </summary>
+<Collection("PelveTro")>
 Public Class ConversionTests
     Implements IDisposable
 
@@ -36,7 +37,7 @@ Public Class ConversionTests
         End Using
     End Function
 
-    Private Shared Function Query(ByVal sFile As String, ByVal sSql As String) As List(Of Object())
+    Friend Shared Function Query(ByVal sFile As String, ByVal sSql As String) As List(Of Object())
         Dim lst As New List(Of Object())
         Dim cnn As New ADODB.Connection
         cnn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sFile)

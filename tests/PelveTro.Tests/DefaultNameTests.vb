@@ -2,6 +2,7 @@
 ''' frmDefaultName, as the board step shows it when board-revision.MDB is not a valid file name:
 ''' OK keeps asking while the name is invalid and hands a valid one on in DbFileName.
 ''' </summary>
+<Collection("PelveTro")>
 Public Class DefaultNameTests
 
     <Fact>

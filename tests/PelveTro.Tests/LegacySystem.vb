@@ -1,8 +1,9 @@
 ''' <summary>
 ''' Writes a small legacy system of FoxPro dBase files (.DBF with .FPT memos and an empty .CDX
 ''' beside each): SYSTEM.DBF naming one system, HBOARD.DBF with board PSU rev A (ID 1) and
-''' CPU/X rev B (ID 2), and for board 1 one section with components U1 and R1, two pins each,
-''' one learn and one signature block each, and one ROOT button.
+''' CPU/X rev B (ID 2), and for each board one section (board 1 "Top Side", board 2 "Bottom
+''' Side") with components U1 and R1, two pins each, one learn and one signature block each, and
+''' one ROOT button.
 ''' </summary>
 Public Module LegacySystem
 
@@ -126,28 +127,31 @@ Public Module LegacySystem
 
     ''' <summary>Writes the system under sRoot and returns the path of its SYSTEM.DBF.</summary>
     Public Function Create(ByVal sRoot As String) As String
-        Dim sSection As String = Path.Combine(sRoot, "BRD1", "SECT1")
-        Directory.CreateDirectory(sSection)
+        Directory.CreateDirectory(sRoot)
         WriteDbf(Path.Combine(sRoot, "SYSTEM.DBF"), {F("NAME", "C"c, 30), F("PATH", "C"c, 100), F("INSTR", "M"c, 10)},
                  {Rec("NAME", "SYS1", "PATH", sRoot, "INSTR", "System one")})
         WriteDbf(Path.Combine(sRoot, "HBOARD.DBF"), {F("ID", "C"c, 3), F("NAME", "C"c, 30), F("REV", "C"c, 30), F("UNIT", "C"c, 30), F("TOPNAME", "C"c, 30), F("BOTNAME", "C"c, 30), F("INSTR", "M"c, 10)},
                  {Rec("ID", "1", "NAME", "PSU", "REV", "A", "UNIT", "Power", "TOPNAME", "Top", "BOTNAME", "Bottom", "INSTR", "Board notes"),
                   Rec("ID", "2", "NAME", "CPU/X", "REV", "B")})
-        Dim sBoard As String = Path.Combine(sRoot, "BRD1")
-        WriteDbf(Path.Combine(sBoard, "HSECT.DBF"), {F("ID", "C"c, 2), F("NAME", "C"c, 30), F("SLOT", "N"c, 1), F("SIDE", "C"c, 1), F("COMPSEQ", "L"c, 1), F("INSTR", "M"c, 10)},
-                 {Rec("ID", "1", "NAME", "Top Side", "SLOT", 0, "SIDE", "T", "COMPSEQ", True, "INSTR", "Section notes")})
-        WriteDbf(Path.Combine(sBoard, "HBUTTON.DBF"), {F("LEVEL", "C"c, 10), F("ORDER", "N"c, 2), F("ENABLED", "L"c, 1), F("CAPTION", "C"c, 30), F("TOOLTIP", "C"c, 60), F("CMDLINE", "C"c, 100), F("FILEPATH", "C"c, 100), F("ICONPATH", "C"c, 100)},
-                 {Rec("LEVEL", "ROOT", "ORDER", 1, "ENABLED", True, "CAPTION", "Manual", "TOOLTIP", "Open the manual", "CMDLINE", "notepad manual.txt")})
-        WriteDbf(Path.Combine(sSection, "HCOMP.DBF"), {F("COMPID", "C"c, 10), F("NAME", "C"c, 20), F("TYPE", "C"c, 10), F("PACKAGE", "N"c, 1), F("PINS", "N"c, 3), F("SHORTS", "M"c, 10), F("INSTR", "M"c, 10)},
-                 {Rec("COMPID", "C1", "NAME", "U1", "TYPE", "IC", "PACKAGE", 1, "PINS", 2, "SHORTS", New Byte() {2, 0, 0, 0, 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0}, "INSTR", "Check U1"),
-                  Rec("COMPID", "C2", "NAME", "R1", "TYPE", "RES", "PACKAGE", 1, "PINS", 2)})
-        WriteDbf(Path.Combine(sSection, "HPIN.DBF"), {F("COMPID", "C"c, 10), F("PIN", "N"c, 3), F("PINST", "M"c, 10)},
-                 {Rec("COMPID", "C1", "PIN", 1, "PINST", PinState("1", "VCC")), Rec("COMPID", "C1", "PIN", 2, "PINST", PinState("2", "GND")),
-                  Rec("COMPID", "C2", "PIN", 1, "PINST", PinState("1", "N1")), Rec("COMPID", "C2", "PIN", 2, "PINST", PinState("2", "N2"))})
-        WriteDbf(Path.Combine(sSection, "HLEARN.DBF"), {F("ID", "C"c, 10), F("SERIAL", "C"c, 10), F("NUMBER", "C"c, 2), F("TECH", "C"c, 10), F("SIGFILE", "C"c, 12), F("MERGED", "C"c, 1), F("TIME", "C"c, 8), F("CTEMP", "C"c, 5), F("ITEMP", "C"c, 5)},
-                 {Rec("ID", "C1", "SERIAL", "SN1", "NUMBER", "1", "TECH", "Bob", "MERGED", "F"), Rec("ID", "C2", "SERIAL", "SN1", "NUMBER", "1", "TECH", "Bob", "MERGED", "F")})
-        WriteDbf(Path.Combine(sSection, "HSIG.DBF"), {F("COMPID", "C"c, 10), F("LEARN", "C"c, 1), F("BLOCK", "C"c, 2), F("SIGST", "M"c, 10)},
-                 {Rec("COMPID", "C1", "LEARN", "1", "BLOCK", " 0", "SIGST", SignatureBlock(0)), Rec("COMPID", "C2", "LEARN", "1", "BLOCK", " 0", "SIGST", SignatureBlock(5))})
+        For Each iBoard As Integer In {1, 2}
+            Dim sBoard As String = Path.Combine(sRoot, "BRD" & iBoard)
+            Dim sSection As String = Path.Combine(sBoard, "SECT1")
+            Directory.CreateDirectory(sSection)
+            WriteDbf(Path.Combine(sBoard, "HSECT.DBF"), {F("ID", "C"c, 2), F("NAME", "C"c, 30), F("SLOT", "N"c, 1), F("SIDE", "C"c, 1), F("COMPSEQ", "L"c, 1), F("INSTR", "M"c, 10)},
+                     {Rec("ID", "1", "NAME", If(iBoard = 1, "Top Side", "Bottom Side"), "SLOT", 0, "SIDE", "T", "COMPSEQ", True, "INSTR", "Section notes")})
+            WriteDbf(Path.Combine(sBoard, "HBUTTON.DBF"), {F("LEVEL", "C"c, 10), F("ORDER", "N"c, 2), F("ENABLED", "L"c, 1), F("CAPTION", "C"c, 30), F("TOOLTIP", "C"c, 60), F("CMDLINE", "C"c, 100), F("FILEPATH", "C"c, 100), F("ICONPATH", "C"c, 100)},
+                     {Rec("LEVEL", "ROOT", "ORDER", 1, "ENABLED", True, "CAPTION", "Manual", "TOOLTIP", "Open the manual", "CMDLINE", "notepad manual.txt")})
+            WriteDbf(Path.Combine(sSection, "HCOMP.DBF"), {F("COMPID", "C"c, 10), F("NAME", "C"c, 20), F("TYPE", "C"c, 10), F("PACKAGE", "N"c, 1), F("PINS", "N"c, 3), F("SHORTS", "M"c, 10), F("INSTR", "M"c, 10)},
+                     {Rec("COMPID", "C1", "NAME", "U1", "TYPE", "IC", "PACKAGE", 1, "PINS", 2, "SHORTS", New Byte() {2, 0, 0, 0, 0, 0, 0, 0, 1, 0, 0, 0, 0, 0, 0, 0}, "INSTR", "Check U1"),
+                      Rec("COMPID", "C2", "NAME", "R1", "TYPE", "RES", "PACKAGE", 1, "PINS", 2)})
+            WriteDbf(Path.Combine(sSection, "HPIN.DBF"), {F("COMPID", "C"c, 10), F("PIN", "N"c, 3), F("PINST", "M"c, 10)},
+                     {Rec("COMPID", "C1", "PIN", 1, "PINST", PinState("1", "VCC")), Rec("COMPID", "C1", "PIN", 2, "PINST", PinState("2", "GND")),
+                      Rec("COMPID", "C2", "PIN", 1, "PINST", PinState("1", "N1")), Rec("COMPID", "C2", "PIN", 2, "PINST", PinState("2", "N2"))})
+            WriteDbf(Path.Combine(sSection, "HLEARN.DBF"), {F("ID", "C"c, 10), F("SERIAL", "C"c, 10), F("NUMBER", "C"c, 2), F("TECH", "C"c, 10), F("SIGFILE", "C"c, 12), F("MERGED", "C"c, 1), F("TIME", "C"c, 8), F("CTEMP", "C"c, 5), F("ITEMP", "C"c, 5)},
+                     {Rec("ID", "C1", "SERIAL", "SN1", "NUMBER", "1", "TECH", "Bob", "MERGED", "F"), Rec("ID", "C2", "SERIAL", "SN1", "NUMBER", "1", "TECH", "Bob", "MERGED", "F")})
+            WriteDbf(Path.Combine(sSection, "HSIG.DBF"), {F("COMPID", "C"c, 10), F("LEARN", "C"c, 1), F("BLOCK", "C"c, 2), F("SIGST", "M"c, 10)},
+                     {Rec("COMPID", "C1", "LEARN", "1", "BLOCK", " 0", "SIGST", SignatureBlock(0)), Rec("COMPID", "C2", "LEARN", "1", "BLOCK", " 0", "SIGST", SignatureBlock(5))})
+        Next
         Return Path.Combine(sRoot, "SYSTEM.DBF")
     End Function
 
