@@ -1,7 +1,7 @@
 ' Stand-in for the tracker vendor interface layer (namespace LDS, module PXIInterface): a plain simulated tracker,
 ' idle and healthy. Identity, dates, EEPROM, LCD, trim DACs and firmware versions live in a small state file; the
 ' signatures are computed from the voltage, resistance, frequency and sine table that the calls set, into the load
-' named in TrackerStandIn.ini. Return code 0 = OK.
+' named in TrackerStandIn.ini; the pulse generator's level follows the DAC code set on it. Return code 0 = OK.
 
 Public Module PXIInterface
 
@@ -36,6 +36,7 @@ Public Module PXIInterface
     Private dResistance As Double = 1000
     Private dFrequency As Double = 60
     Private aSine() As Short
+    ' The sine on the rear SINE jack, for an external meter (SinewaveEnable); the signature source runs regardless.
     Private bSinewave As Boolean = True
     Private bShort As Boolean
     Private bBNCA, bBNCB, bBananaA, bBananaB, bChannelOn, bScannerOn As Boolean
@@ -44,8 +45,14 @@ Public Module PXIInterface
     Private ReadOnly bTriggerControls(15) As Boolean
     Private iADOffsetX, iADOffsetY As Integer
     Private iScannerTest, iScannerCommon1, iScannerCommon2 As Integer
-    Private iPulseLevel As Integer
+    ' The self-test source switched onto input 0 (1-4: internal resistors of 49.3 kOhm down to 49.3 Ohm), 0 = none.
+    Private iSelfTestSource As Integer
+    ' Pulse generator: the DAC code that is set (10 mV a code, times the device's own gain, PulseGain in the
+    ' settings), the width in percent of the cycle, and whether it runs.
+    Private iPulseDAC As Integer
+    Private iPulseWidth As Integer
     Private bPulseOn As Boolean
+    Private dPulseGain As Double = 1.002
 
     ' Firmware programming in progress.
     Private sProgramKey As String = ""
@@ -71,6 +78,7 @@ Public Module PXIInterface
                     Case "model" : iModelNumber = CInt(Val(sValue))
                     Case "interface" : iInterface = CInt(Val(sValue))
                     Case "auxloopback" : bAuxLoopback = (sValue.ToLowerInvariant = "true")
+                    Case "pulsegain" : dPulseGain = Val(sValue)
                     Case "statefile" : sStateName = sValue
                 End Select
             Next
@@ -133,9 +141,10 @@ Public Module PXIInterface
     End Function
 
     Public Function Reset() As Integer
-        bSinewave = True : bShort = False : bBNCA = False : bBNCB = False : bBananaA = False : bBananaB = False : bChannelOn = False : bScannerOn = False
+        ' The output jacks are switched on after a reset, so a board or a short across them is seen at once.
+        bSinewave = True : bShort = False : bBNCA = True : bBNCB = True : bBananaA = True : bBananaB = True : bChannelOn = False : bScannerOn = False
         bLineOut = False : bTriggerOut = False : bPST = False : bPulseOn = False
-        iScannerTest = 0 : iScannerCommon1 = 0 : iScannerCommon2 = 0
+        iScannerTest = 0 : iScannerCommon1 = 0 : iScannerCommon2 = 0 : iSelfTestSource = 0
         Return Ready()
     End Function
 
@@ -534,6 +543,7 @@ Public Module PXIInterface
     End Function
 
     Public Function SetSelfTest(ByVal iTest As Integer, ByVal bOn As Boolean) As Integer
+        iSelfTestSource = If(bOn, iTest, 0)
         Return Ready()
     End Function
 
@@ -640,14 +650,17 @@ Public Module PXIInterface
         Return 0
     End Function
 
-    Public Function SetPulseLevel(ByVal iLevel As Integer, ByVal bHighRange As Boolean) As Integer
+    ''' <summary>bDACCode True: iLevel is the DAC code itself (0-4095); False: iLevel is in tenths of a volt and
+    ''' the DAC code comes from the pulse level table (GetPulseLevel), as the alignment left it.</summary>
+    Public Function SetPulseLevel(ByVal iLevel As Integer, ByVal bDACCode As Boolean) As Integer
         If iLevel < 0 Then Return ERR_ARGUMENT
-        iPulseLevel = iLevel
+        iPulseDAC = Math.Min(4095, If(bDACCode, iLevel, GetPulseLevel(iLevel)))
         Return Ready()
     End Function
 
-    Public Function SetPulseMode(ByVal bOn As Boolean, ByVal bPositive As Boolean, ByVal bNegative As Boolean, ByVal bDC As Boolean, ByVal iPulseWidth As Integer) As Integer
+    Public Function SetPulseMode(ByVal bOn As Boolean, ByVal bPositive As Boolean, ByVal bNegative As Boolean, ByVal bDC As Boolean, ByVal iWidth As Integer) As Integer
         bPulseOn = bOn
+        iPulseWidth = iWidth
         Return Ready()
     End Function
 
@@ -665,17 +678,40 @@ Public Module PXIInterface
     ''' half) the current, both as A/D counts about 2048 (1600 counts at the open-circuit voltage and at the
     ''' short-circuit current of the set source: voltage, resistance); frequency sets a capacitor's reactance.
     ''' iMux picks the input: 0 and the scanner inputs the outputs, 1-4 and 6 the supply rails (3 also the
-    ''' divided pulse/sine output), 5 the sine meter, 7 and 23 ground.
+    ''' divided pulse/sine output), 5 the sine meter, 7 and 23 ground, 7 and 15 the pulse generator while it runs.
     ''' </summary>
     Public Function QuerySignature2000(ByVal iStart As Integer, ByVal iLength As Integer, ByRef iaData() As Integer, ByVal iMux As Integer) As Integer
         If Not bOpen Then Return ERR_NOT_OPEN
         If iLength < 1 Then Return ERR_ARGUMENT
         If iaData Is Nothing OrElse iaData.Length < 2 * iLength Then ReDim Preserve iaData(2 * iLength - 1)
 
-        ' Load impedance as seen at the outputs: short when the output is shorted, open when nothing is routed out.
+        ' Inputs 7 (up to 10 V, for levels below 2 V) and 15 (up to 20 V, inverting) read the pulse generator while
+        ' it runs: a pulse of the set level at the start of each cycle and one of the opposite sign half a cycle
+        ' later, each iPulseWidth percent of the cycle long, on both halves; the level is the DAC code times
+        ' 10 mV times the device's gain.
+        If bPulseOn AndAlso (iMux = 7 OrElse iMux = 15) Then
+            Dim dCounts As Double = iPulseDAC * 0.01 * dPulseGain / PulseADCToVoltage(CENTRE + CENTRE, iMux = 15) * CENTRE
+            If iMux = 15 Then dCounts = -dCounts
+            Dim iWidthSamples As Integer = iPulseWidth * SAMPLES \ 100
+            For i As Integer = 0 To iLength - 1
+                Dim iSample As Integer = (iStart + i) Mod SAMPLES
+                Dim dLevel As Double = 0
+                If iSample < iWidthSamples Then dLevel = dCounts
+                If iSample >= SAMPLES \ 2 AndAlso iSample < SAMPLES \ 2 + iWidthSamples Then dLevel = -dCounts
+                iaData(i) = Clip(CENTRE + dLevel)
+                iaData(i + iLength) = Clip(CENTRE + dLevel)
+            Next
+            Return 0
+        End If
+
+        ' Load impedance as seen at the outputs: the self-test resistor when one is switched on, short when the output
+        ' is shorted, open when nothing is routed out.
         Dim dZr As Double, dZi As Double
         Dim bOpenLoad As Boolean = False
-        If bShort Then
+        Dim bSelfTest As Boolean = (iMux = 0 AndAlso iSelfTestSource >= 1 AndAlso iSelfTestSource <= 4)
+        If bSelfTest Then
+            dZr = 49.3 * 10 ^ (4 - iSelfTestSource) : dZi = 0
+        ElseIf bShort Then
             dZr = 0 : dZi = 0
         ElseIf Not (bChannelOn OrElse bBNCA OrElse bBNCB OrElse bBananaA OrElse bBananaB OrElse bScannerOn) Then
             bOpenLoad = True
@@ -698,7 +734,9 @@ Public Module PXIInterface
             dVr = (dZr * dDr + dZi * dDi) / dDen : dVi = (dZi * dDr - dZr * dDi) / dDen
             dIr = dResistance * dDr / dDen : dIi = -dResistance * dDi / dDen
         End If
-        If Not bSinewave Then dVr = 0 : dVi = 0 : dIr = 0 : dIi = 0
+        ' With every output jack switched off the outputs are open inside the unit, and input 0 reads the internal
+        ' reference that the alignment levels X and Y against: the generator, at full scale on both halves.
+        If iMux = 0 AndAlso Not bSelfTest AndAlso Not bShort AndAlso Not (bBNCA OrElse bBNCB OrElse bBananaA OrElse bBananaB) Then dVr = 1 : dVi = 0 : dIr = 1 : dIi = 0
 
         ' Internal inputs of the digitizer multiplexer: the supply rails through their dividers (1 V = 2048
         ' counts after the divider), the sine meter (the generator itself, 1 V = 2048 counts) and ground.

@@ -43,9 +43,21 @@ Public Class DiagnosticsJobTests
     End Sub
 
     ''' <summary>
-    ''' The alignment itself walks every range's trim DACs and runs for a long time; its first step, the
-    ''' check that nothing is connected, is what this test holds: shorted outputs stop it.
+    ''' The whole alignment: every range's trim DACs, the phase offsets, then the pulse generator walked
+    ''' level by level until each of the 101 levels measures on voltage (about half a minute).
     ''' </summary>
+    <Fact>
+    Public Sub Alignment_RunsToTheEndAndDatesIt()
+        Connect("Open")
+        Using New BenchOperator()
+            Assert.Equal(0, Tracker.Calibrate(txtResults, txtStatus))
+        End Using
+        Assert.Contains("Alignment successfully completed", txtResults.Text)
+        Assert.DoesNotContain("FAILED", txtResults.Text)
+        Assert.Equal(Format(Today, "MM/dd/yyyy"), Tracker.QueryCalDate())
+    End Sub
+
+    ''' <summary>The alignment's first step, the check that nothing is connected: shorted outputs stop it.</summary>
     <Fact>
     Public Sub Alignment_RefusesShortedOutputs()
         Connect("Short")
