@@ -87,6 +87,9 @@ Friend Class ProberControllerDevice
             Pid = Convert.ToInt32(Setting("ProductID", "0"), 16)
         End If
         SetSlots("0", "C", "SN", Setting("SerialNumber", ""))
+        For Each sName As String In Setting("SDCard", "").Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
+            mdCard(sName.Trim) = New List(Of Byte)
+        Next
     End Sub
 
     Private Function Setting(ByVal sKey As String, ByVal sDefault As String) As String

@@ -25,7 +25,7 @@ Public Class RemoteControlTests
     ''' the workstation is closed. The client runs the job from another thread and then closes the
     ''' workstation. Message boxes that the workstation shows are answered with OK.
     ''' </summary>
-    Private Shared Sub RunWorkstation(ByVal job As Action(Of DorrovelClientDLL.clsRemote), Optional ByVal bCloseAfterJob As Boolean = True)
+    Friend Shared Sub RunWorkstation(ByVal job As Action(Of DorrovelClientDLL.clsRemote), Optional ByVal bCloseAfterJob As Boolean = True, Optional ByVal connect As Action(Of Form) = Nothing)
         Dim answer As New Timer With {.Interval = 200}
         AddHandler answer.Tick, Sub()
                                     For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
@@ -35,6 +35,7 @@ Public Class RemoteControlTests
         answer.Start()
         SetRemoteControlFeature(False)
         Dim main As Form = StartMainWindow(True)
+        If connect IsNot Nothing Then connect(main)
         main.Hide()
         Pump(200)
         Dim iPort As Integer = FreePort()

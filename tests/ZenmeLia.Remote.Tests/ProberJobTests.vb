@@ -1,0 +1,167 @@
+' 013's prober, scan and camera jobs in Control mode, driven by 021's client, with the device stand-ins
+' connected the way the Options dialog's Connect buttons connect them (frmDorrovel.ConnectHardware): an
+' Access DH2 prober on the USB stand-in (this project's LibUsbDotNet.ProberController.ini), its two
+' cameras (Phantom 2cams) and the Tracker Access DH2 on the tracker stand-in. The prober licence is set as
+' a licence that holds it leaves it.
+Public Class ProberJobTests
+
+    Private Shared ReadOnly s_Activation As Type = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.Activation")
+
+    Private Shared Sub SetActivation(ByVal sName As String, ByVal oValue As Object)
+        Dim f As FieldInfo = s_Activation.GetField(sName, BindingFlags.NonPublic Or BindingFlags.Static)
+        If f.FieldType.IsEnum Then oValue = [Enum].ToObject(f.FieldType, oValue)
+        f.SetValue(Nothing, oValue)
+    End Sub
+
+    ''' <summary>Hardware options as Tools > Options > Hardware saves them, then Connect for the prober and for the tracker.</summary>
+    Private Shared Sub ConnectHardware(ByVal main As Form)
+        SetActivation("amProberMode", 1)
+        SetActivation("dProberExpirationDate", Today.AddYears(1))
+        SetActivation("sProberSerialNumber", "522-00001")
+        Dim defaults As Object = GetGlobal("g_Defaults")
+        Dim h() As String = Split(CStr(CallByName(defaults, "GetHardwareDefaults", CallType.Method)), vbTab)
+        h(0) = CType(GetGlobal("Tracker"), String())(8) : h(1) = "None" : h(2) = "6" : h(3) = "2" : h(4) = "1" : h(5) = "0"
+        CallByName(defaults, "SetHardwareDefaults", CallType.Method, New Object() {h})
+        SetGlobal("g_OptHardware", h)
+        Dim connect As MethodInfo = main.GetType().GetMethod("ConnectHardware")
+        connect.Invoke(main, New Object() {Nothing, h, True, New Button With {.Text = "&Connect"}, False})
+        ' The controller stand-in lives on in this process: a move refused in an earlier test is still its last
+        ' error, which the first connection reads (and so clears) and refuses, as a bench controller would.
+        If GetGlobal("g_Prober") Is Nothing Then connect.Invoke(main, New Object() {Nothing, h, True, New Button With {.Text = "&Connect"}, False})
+        connect.Invoke(main, New Object() {Nothing, h, False, New Button With {.Text = "&Connect"}, False})
+        Assert.NotNull(GetGlobal("g_Prober"))
+        Assert.NotNull(GetGlobal("g_Tracker"))
+    End Sub
+
+    ''' <summary>Runs the job against 013 with the hardware, then lets go of the devices and the licence state.</summary>
+    Private Shared Sub RunWithHardware(ByVal job As Action(Of DorrovelClientDLL.clsRemote))
+        Try
+            RemoteControlTests.RunWorkstation(job, connect:=AddressOf ConnectHardware)
+        Finally
+            For Each sDevice As String In {"g_Prober", "g_Tracker", "g_Camera", "g_Camera2"}
+                Dim o As Object = GetGlobal(sDevice)
+                If o IsNot Nothing AndAlso sDevice = "g_Prober" Then CallByName(o, "Close", CallType.Method)
+                SetGlobal(sDevice, Nothing)
+            Next
+            SetActivation("amProberMode", 0)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The test board with what the prober jobs read: SEQ-2's two stored alignment points (Top1, Top2, in
+    ''' the board's mils, with their pictures), its pins' probe positions and one range on each pin.
+    ''' </summary>
+    Private Shared Function MakeProberBoard() As String
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-prober-board.hwdb")
+        IO.File.Copy(MakeBoard(), sBoard, True)
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iRows As Integer
+        Dim dt As New DataTable
+        db.ExecuteQuery("SELECT SeqId FROM Sequences WHERE Name = 'SEQ-2'", dt)
+        Dim iSeq As Integer = CInt(dt.Rows(0)(0))
+        Dim ms As New IO.MemoryStream
+        Using bmp As New Drawing.Bitmap(32, 32, Drawing.Imaging.PixelFormat.Format24bppRgb)
+            bmp.Save(ms, Drawing.Imaging.ImageFormat.Bmp)
+        End Using
+        For Each point In {New With {.Name = "Top1", .X = 800, .Y = 800}, New With {.Name = "Top2", .X = 2400, .Y = 1600}}
+            db.ExecuteNonQuery("INSERT INTO SequenceAlignments (SeqId, Name, X, Y, Picture, ROIX, ROIY, Score, MinimumContrast, SubPixel) VALUES (@Data1, @Data2, @Data3, @Data4, @Data5, 160, 120, 800, 0, 1)",
+                               New Object() {Nothing, iSeq, point.Name, point.X, point.Y, ms.ToArray()}, iRows)
+        Next
+        dt = New DataTable
+        db.ExecuteQuery("SELECT PinId, PinNumber FROM Pins INNER JOIN Components ON Pins.CompNetId = Components.CompNetId WHERE Components.SeqId = " & iSeq, dt)
+        For Each dr As DataRow In dt.Rows
+            db.ExecuteNonQuery("UPDATE Pins SET Z1X = @Data1, Z1Y = 3000, Z1Z = 100, Z2X = 2000, Z2Y = 3000, Z2Z = 100 WHERE PinId = @Data2",
+                               New Object() {Nothing, 1500 + 100 * CInt(dr("PinNumber")), dr("PinId")}, iRows)
+            db.ExecuteNonQuery("INSERT INTO Ranges (PinId, RangeNumber, Enable, Voltage, Resistance, Frequency, MaxSamples, Tolerance, Delay) VALUES (@Data1, 1, 1, '5', '500', '20', 5, 7, '0')",
+                               New Object() {Nothing, dr("PinId")}, iRows)
+        Next
+        db.Dispose()
+        Return sBoard
+    End Function
+
+    ''' <summary>Homes, selects SEQ-2's U22 pin 2 and aligns it by setting alignment points 1 and 2 at the places the probe is moved to.</summary>
+    Private Shared Sub OpenAndAlign(ByVal client As DorrovelClientDLL.clsRemote, ByVal sBoard As String)
+        Assert.True(client.ProberInitHome())
+        Assert.True(client.OpenFile(sBoard))
+        Assert.True(client.SelectSequence("SEQ-2"))
+        Assert.True(client.SelectComponentNet("U22"))
+        Assert.True(client.SelectPin("2"))
+        Assert.True(client.MoveXYPoint(40000, 20000, True))
+        Assert.True(client.SetAlign(3))
+        Assert.True(client.MoveXYDistance(60000, 40000, True))
+        Assert.True(client.SetAlign(4))
+    End Sub
+
+    Private Shared Function ProbePosition() As Double()
+        Dim x1, y1, x2, y2 As Double
+        Dim prober As Object = GetGlobal("g_Prober")
+        prober.QueryXYXY(x1, y1, x2, y2, True)
+        Return {x1, y1}
+    End Function
+
+    <Fact>
+    Public Sub ProberMoves_HomeMoveAlignAndClear()
+        Dim sBoard As String = MakeProberBoard()
+        Dim sImage As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-stored-align.bmp")
+        IO.File.Delete(sImage)
+        RunWithHardware(Sub(client)
+                            Assert.True(client.ProberZHome())
+                            Assert.True(client.RingLightControl(40, 60))
+                            ' An idle prober has no stop to clear.
+                            Assert.False(client.ClearStop())
+                            Assert.False(client.GetAligned())
+                            OpenAndAlign(client, sBoard)
+                            Dim before() As Double = ProbePosition()
+                            Assert.True(client.MoveXYDistance(-1000, 500, True))
+                            Dim after() As Double = ProbePosition()
+                            Assert.InRange(after(0) - before(0), -1010, -990)
+                            Assert.InRange(after(1) - before(1), 490, 510)
+                            Assert.True(client.GetAligned())
+                            Dim dX, dY As Double
+                            Assert.True(client.GetStoredAlignPoint(3, dX, dY, sImage))
+                            Assert.Equal(800 * 25.4, dX)
+                            Assert.True(IO.File.Exists(sImage))
+                            Assert.True(client.ClearAlign())
+                            Assert.False(client.GetAligned())
+                            ' Without alignment no pin is probed.
+                            Assert.False(client.DHPinDown(True, False))
+                            Assert.True(client.ProberInitHome())
+                        End Sub)
+    End Sub
+
+    <Fact(Skip:="Under the test host every scan answers False, while the same calls from 021's client to 013 in a program's own process scan (report of issue 14); not yet found")>
+    Public Sub Scans_ReturnTheirSignaturesAndFailures()
+        Dim sBoard As String = MakeProberBoard()
+        Dim sList As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-scan-list.txt")
+        IO.File.WriteAllText(sList, "U21" & vbCrLf & "U22" & vbCrLf)
+        RunWithHardware(Sub(client)
+                            Dim iFailed As Integer
+                            OpenAndAlign(client, sBoard)
+                            Dim baSignatures() As Byte = Nothing, baReference() As Byte = Nothing
+                            Dim iRanges As Integer
+                            Assert.True(client.ScanPin("SN1", iFailed, baSignatures, iRanges, baReference))
+                            Assert.Equal(1, iRanges)
+                            Assert.Equal(201, baSignatures.Length)
+                            Assert.True(client.ScanComponent("SN1", "op", iFailed))
+                            Assert.True(client.ScanSequence("SN1", "op", iFailed))
+                            Assert.True(client.ScanList("SN1", "op", sList, iFailed))
+                            Dim sFailed As String = Nothing, daDeviations() As Double = Nothing, daAreas() As Double = Nothing
+                            Assert.True(client.GetFailedComponents(sFailed, daDeviations, daAreas))
+                            Assert.True(client.ProberInitHome())
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CameraPicture_IsSavedInTheFormatAsked()
+        Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-camera.png")
+        IO.File.Delete(sPicture)
+        RunWithHardware(Sub(client)
+                            Assert.True(client.CurrentCameraPicture(sPicture, "PNG", 1))
+                        End Sub)
+        Using img As Drawing.Image = Drawing.Image.FromFile(sPicture)
+            Assert.Equal(Drawing.Imaging.ImageFormat.Png.Guid, img.RawFormat.Guid)
+            Assert.True(img.Width > 0)
+        End Using
+    End Sub
+End Class
