@@ -172,10 +172,10 @@ Partial Public Class FormProber
     Dim m_DisplayingImage As Boolean
 
     ''' <summary>
-    ''' m_CameraZoom is an Integer starting at 0, so any zoom read before assignment is 0, not 1.
+    ''' m_CameraZoom starts at 1x; Zoom and UnZoom keep it between 1 and 4.
     ''' </summary>
     Dim m_bmpCameraImage As System.Drawing.Bitmap
-    Dim m_CameraZoom As Integer
+    Dim m_CameraZoom As Integer = CameraZoomEnum._1x
 
     Dim m_OffsetImageDisplayed As Boolean
     ''' <summary>

@@ -174,7 +174,7 @@ Partial Module ModGlobal
     End Enum
 
     Public Enum CameraZoomEnum
-        _1x = 0
+        _1x = 1
     End Enum
 
     ''' <summary>Indexes into the hardware option string.</summary>

@@ -376,7 +376,9 @@ Partial Public Class frmDorrovel
             DoEvents(True)
             ' Shell is called with Wait set to True, so control returns only after the child
             ' process ends or launching it fails.
-            Shell(AppString, AppWinStyle.NormalFocus, True)
+            ' The path goes with the platform's separator, so that the started program finds the
+            ' libraries beside it (a no-op on Windows).
+            Shell(AppString.Replace("\"c, Path.DirectorySeparatorChar), AppWinStyle.NormalFocus, True)
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -393,7 +395,7 @@ Partial Public Class frmDorrovel
             ' The program path and the arguments are joined with a single space and run with Wait
             ' True. The caller blocks until the program exits, but unlike DoShellCmd the window is
             ' not minimized.
-            Shell(sAppString & " " & sArguments, AppWinStyle.NormalFocus, True)
+            Shell(sAppString.Replace("\"c, Path.DirectorySeparatorChar) & " " & sArguments, AppWinStyle.NormalFocus, True)
         Catch ex As Exception
             DisplayException(ex)
 

@@ -254,8 +254,8 @@ Partial Public Class frmDorrovel
                     DockingPanemanager.ShowPane(m_ProberWnd.Id)
                     m_ProberWnd.SetHandle(m_ProberForm.Handle.ToInt32)
                     m_ProberWnd.Options = XtremeDockingPane.PaneOptions.PaneNoCloseable + XtremeDockingPane.PaneOptions.PaneNoHideable
-                    m_ProberWnd.Title = m_ProberForm.SetFormTitle(SequenceAligned)
                     m_ProberForm.Show()
+                    m_ProberWnd.Title = m_ProberForm.SetFormTitle(SequenceAligned)
                     mnuProbePane.Checked = True
                 End If
             Else

@@ -1579,6 +1579,8 @@ Module CvtWzd
     ''' </summary>
     Public Sub ParseParameters(ByRef sParameters As String)
         Dim sArray() As String
+        ' Started through Shell under Mono, the quotes around the comma-separated values are gone.
+        If InStr(sParameters, """") = 0 Then sParameters = """" & Replace(sParameters, ",", """,""") & """"
         sArray = sParameters.Split("""")
         ' sArray(0) is 
         ' sArray(1) is sPSystemFilePath

@@ -64,6 +64,9 @@ Namespace XtremeCommandBars
         End Sub
 
         Public Sub AddBitmap(ByVal hBitmap As Integer, ByVal id As Integer, ByVal state As XTPImageState, ByVal alphaBitmap As Boolean)
+            ' Under Mono an HBITMAP is a full native pointer that the Integer has cut short; reading it
+            ' would crash the process, so such a button keeps no icon.
+            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso IntPtr.Size > 4 Then Exit Sub
             Try
                 Images(id) = Image.FromHbitmap(New IntPtr(hBitmap))
             Catch ex As Exception

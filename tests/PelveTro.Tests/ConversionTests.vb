@@ -77,6 +77,20 @@ Public Class ConversionTests
         Assert.Equal(101, CType(signatures(0)(0), Byte()).Length)
     End Sub
 
+    ''' <summary>
+    ''' 013's DoAppStart: the program, a space and the quoted, comma-separated values through Shell,
+    ''' which under Mono hands them on without their quotes; the run is still automated.
+    ''' </summary>
+    <Fact>
+    Public Sub ShellConversion_AsTheWorkstationStartsIt_WritesBoardFile()
+        Dim sMdb As String = Path.Combine(m_sRoot, "PSU-A.MDB")
+        Dim sExe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PelveTro.exe")
+        Shell(sExe & " """ & String.Join(""",""", {m_sSystem, "SYS1", "PSU", "A", sMdb, "Y", Path.Combine(m_sRoot, "convert.log")}) & """", AppWinStyle.NormalFocus, True, 90000)
+
+        Assert.Equal(sMdb, ConversionDBName())
+        Assert.Equal("PSU", Query(sMdb, "SELECT Name FROM Board").Single()(0))
+    End Sub
+
     <Fact>
     Public Sub CommandLineConversion_UnknownSystem_ExitsZeroWithoutFile()
         Dim sMdb As String = Path.Combine(m_sRoot, "NONE.MDB")

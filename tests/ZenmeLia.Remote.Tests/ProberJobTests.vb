@@ -130,7 +130,7 @@ Public Class ProberJobTests
                         End Sub)
     End Sub
 
-    <Fact(Skip:="Under the test host every scan answers False, while the same calls from 021's client to 013 in a program's own process scan (report of issue 14); not yet found")>
+    <Fact>
     Public Sub Scans_ReturnTheirSignaturesAndFailures()
         Dim sBoard As String = MakeProberBoard()
         Dim sList As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-scan-list.txt")
