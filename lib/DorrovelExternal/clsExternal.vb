@@ -347,7 +347,11 @@ Public Class clsExternal
     Public Function SetPinConfiguration(ByVal iSystem As Integer, ByVal saSelections() As String, ByVal saTexts() As String, ByVal baBooleans() As Boolean) As Integer
         Dim oPlugin As Object = Plugin(iSystem)
         If oPlugin Is Nothing Then Return NoSystem
-        Return oPlugin.SetPinConfiguration(saSelections, saTexts, baBooleans)
+        Try
+            Return oPlugin.SetPinConfiguration(saSelections, saTexts, baBooleans)
+        Catch ex As MissingMemberException
+            Return NotSupported
+        End Try
     End Function
 #End Region
 
@@ -419,7 +423,11 @@ Public Class clsExternal
     Public Function SetComponentConfiguration(ByVal iSystem As Integer, ByVal saSelections() As String, ByVal saTexts() As String, ByVal baBooleans() As Boolean) As Integer
         Dim oPlugin As Object = Plugin(iSystem)
         If oPlugin Is Nothing Then Return NoSystem
-        Return oPlugin.SetComponentConfiguration(saSelections, saTexts, baBooleans)
+        Try
+            Return oPlugin.SetComponentConfiguration(saSelections, saTexts, baBooleans)
+        Catch ex As MissingMemberException
+            Return NotSupported
+        End Try
     End Function
 #End Region
 
@@ -491,7 +499,11 @@ Public Class clsExternal
     Public Function SetSequenceConfiguration(ByVal iSystem As Integer, ByVal saSelections() As String, ByVal saTexts() As String, ByVal baBooleans() As Boolean) As Integer
         Dim oPlugin As Object = Plugin(iSystem)
         If oPlugin Is Nothing Then Return NoSystem
-        Return oPlugin.SetSequenceConfiguration(saSelections, saTexts, baBooleans)
+        Try
+            Return oPlugin.SetSequenceConfiguration(saSelections, saTexts, baBooleans)
+        Catch ex As MissingMemberException
+            Return NotSupported
+        End Try
     End Function
 #End Region
 

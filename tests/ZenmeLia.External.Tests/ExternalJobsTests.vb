@@ -42,16 +42,22 @@ Public Class ExternalJobsTests
 
     ''' <summary>The oscilloscope's settings chosen on slot 3's External tab.</summary>
     Private Sub ChooseScopeSettings(ByVal sMeasurement As String, ByVal sCompare As String)
-        Dim saSelections() As String = {sMeasurement, "1 V", "1 mS", "Channel 1", "DC", sCompare}
-        Dim saTexts() As String = {"2", "0", "0", "0|0|Rise", "CHAN1|DC", ""}
-        Dim baFlags() As Boolean = {False, True, False, True, False, False}
+        ChooseSettings(3, {sMeasurement, "1 V", "1 mS", "Channel 1", "DC", sCompare}, {"2", "0", "0", "0|0|Rise", "CHAN1|DC", ""}, {False, True, False, True, False, False})
+    End Sub
+
+    ''' <summary>The RF analyser's settings chosen on slot 1's External tab: a span around the carrier of visa32.ini.</summary>
+    Private Sub ChooseAnalyserSettings()
+        ChooseSettings(1, {"POW", "Nominal", "", "", "", ""}, {"-30", "900000000", "1100000000", "0", "AUTO|1|AUTO", ""}, New Boolean(5) {})
+    End Sub
+
+    Private Sub ChooseSettings(ByVal iSystem As Integer, ByVal saSelections() As String, ByVal saTexts() As String, ByVal baFlags() As Boolean)
         For i As Integer = 0 To 5
-            Dim cbo As ComboBox = CType(Field(m_Signature, "cboExternal3Selection" & i), ComboBox)
+            Dim cbo As ComboBox = CType(Field(m_Signature, "cboExternal" & iSystem & "Selection" & i), ComboBox)
             cbo.Items.Clear()
-            cbo.Items.AddRange(External.GetSelectionValues(3, i))
+            cbo.Items.AddRange(External.GetSelectionValues(iSystem, i))
             cbo.Text = saSelections(i)
-            CType(Field(m_Signature, "txtExternal3Text" & i), TextBox).Text = saTexts(i)
-            CType(Field(m_Signature, "chkExternal3Boolean" & i), CheckBox).Checked = baFlags(i)
+            CType(Field(m_Signature, "txtExternal" & iSystem & "Text" & i), TextBox).Text = saTexts(i)
+            CType(Field(m_Signature, "chkExternal" & iSystem & "Boolean" & i), CheckBox).Checked = baFlags(i)
         Next
     End Sub
 
@@ -117,6 +123,38 @@ Public Class ExternalJobsTests
             Assert.StartsWith("2", sReading)
             Click(m_Signature, "btnExternal3HoldReading_Click")
             Assert.Equal(sReading, CType(Field(m_Signature, "txtExternal3Hold"), TextBox).Text)
+        Finally
+            CloseSlots()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExternalTab_RfAnalyserReadsTheCarrierInItsSpan()
+        Try
+            Assert.True(InitExternal(1, "N9938A", "LAN", "127.0.0.1"))
+            ChooseAnalyserSettings()
+            Assert.True(CBool(Run(m_Signature, "GetExternal1Reading", Nothing)))
+            Assert.StartsWith("-30", CType(Field(m_Signature, "txtExternal1"), TextBox).Text)
+        Finally
+            CloseSlots()
+        End Try
+    End Sub
+
+    ''' <summary>The analyser's trace is drawn point by point across the tab's graticule, its carrier a peak in the middle.</summary>
+    <Fact>
+    Public Sub ExternalTab_DrawsTheRfTraceAcrossItsSpan()
+        Try
+            Assert.True(InitExternal(1, "N9938A", "LAN", "127.0.0.1"))
+            ChooseAnalyserSettings()
+            ' The tab is not shown without a licence: its picture, which fills the tab, is given a size of its own.
+            Dim pb As PictureBox = CType(Field(m_Signature, "pbExternal1"), PictureBox)
+            pb.Dock = DockStyle.None
+            pb.Size = New Drawing.Size(600, 400)
+            Assert.True(CBool(Run(m_Signature, "GetExternal1Wave", Nothing)))
+            Dim bmp As Drawing.Bitmap = CType(Field(m_Signature, "m_External1WaveformBitmap"), Drawing.Bitmap)
+            Dim iTrace As Integer = CType(Field(m_Signature, "m_PenHardwareSig"), Drawing.Pen).Color.ToArgb()
+            Dim iColumns As Integer = Enumerable.Range(0, bmp.Width).Count(Function(x) Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(x, y).ToArgb() = iTrace))
+            Assert.True(iColumns > bmp.Width \ 2, iColumns & " of " & bmp.Width & " columns show the trace")
         Finally
             CloseSlots()
         End Try
