@@ -49,8 +49,10 @@ Partial Public Class FormRemote
         ' ending in "\" is left as it is.
         If strSubFolderPath.Substring(strSubFolderPath.Length - 1, 1) <> "\" Then strSubFolderPath = strSubFolderPath & "\"
         strSubFolderPath = strSubFolderPath & "Dorrovel\Boards"
-        sCurrentImagePath = strSubFolderPath & "\" & "RemoteAlignCurrentImage.bmp"
-        sStoredImagePath = strSubFolderPath & "\" & "RemoteAlignStoredImage.bmp"
+        ' The workstation writes the images where these paths say, so they go with the platform's
+        ' separator.
+        sCurrentImagePath = (strSubFolderPath & "\" & "RemoteAlignCurrentImage.bmp").Replace("\"c, IO.Path.DirectorySeparatorChar)
+        sStoredImagePath = (strSubFolderPath & "\" & "RemoteAlignStoredImage.bmp").Replace("\"c, IO.Path.DirectorySeparatorChar)
 
     End Sub
 
@@ -314,8 +316,9 @@ Partial Public Class FormRemote
                 sFile = sFile & " /ControlNM /P" & sPort
             End If
             ' Shell starts the process and returns without waiting for it, so readiness is found
-            ' by polling below.
-            Call Shell(sFile, AppWinStyle.MinimizedFocus)
+            ' by polling below. The path goes with the platform's separator, so that the started
+            ' program finds the libraries beside it.
+            Call Shell(sFile.Replace("\"c, IO.Path.DirectorySeparatorChar), AppWinStyle.MinimizedFocus)
             Cursor = Cursors.WaitCursor
             bWSRunning = False
             ' This polls IsWorkstationActive over and over on the UI thread with no delay or

@@ -15,10 +15,13 @@ Public Class clsRemote
                 s_Channel = New System.Runtime.Remoting.Channels.Tcp.TcpClientChannel()
                 System.Runtime.Remoting.Channels.ChannelServices.RegisterChannel(s_Channel, False)
             End If
-            m_Remote = CType(Activator.GetObject(GetType(DorrovelRemote.DorrovelRemote), "tcp://" & sAddress & ":" & CInt(sPort) & "/DorrovelInvoke"), DorrovelRemote.DorrovelRemote)
-            Return m_Remote IsNot Nothing
-        Catch
             m_Remote = Nothing
+            m_Remote = CType(Activator.GetObject(GetType(DorrovelRemote.DorrovelRemote), "tcp://" & sAddress & ":" & CInt(sPort) & "/DorrovelInvoke"), DorrovelRemote.DorrovelRemote)
+            'The proxy contacts nothing until it is called: the first call fails where no workstation listens.
+            'The proxy stays, for Start Workstation waits on it for the workstation it starts.
+            Dim bActive As Boolean = m_Remote.Active
+            Return True
+        Catch
             Return False
         End Try
     End Function

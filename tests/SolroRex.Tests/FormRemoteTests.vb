@@ -114,6 +114,63 @@ Public Class FormRemoteTests
     End Sub
 
     <Fact>
+    Public Sub Connect_WhereNoWorkstationListens_Fails()
+        Using frm As New SolroRex.FormRemote
+            Ctl(Of TextBox)(frm, "txtIPAddress").Text = "localhost"
+            Ctl(Of TextBox)(frm, "txtPort").Text = Workstation.FreePort().ToString
+            Click(frm, "btnConnect_Click")
+            Assert.False(Ctl(Of CheckBox)(frm, "chkConnect").Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AlignUpdateImage_ShowsThePictureTheWorkstationTook()
+        Dim sBoards As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Dorrovel", "Boards")
+        IO.Directory.CreateDirectory(sBoards)
+        IO.File.Delete(IO.Path.Combine(sBoards, "RemoteAlignCurrentImage.bmp"))
+        Using ws As New Workstation
+            Using frm = Connected(ws)
+                Click(frm, "FormRemote_Load")
+                Click(frm, "btnAlignUpdateImage_Click")
+                Assert.Equal(8, Ctl(Of PictureBox)(frm, "picImage").Image.Width)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Start Workstation runs the program in the install folder (here this sample itself, in ZenmeLia.exe's place
+    ''' beside its libraries, named in a machine registry of the test's own); started from a wrong path it ends at
+    ''' once, not finding its libraries.
+    ''' </summary>
+    <Fact>
+    Public Sub StartWorkstation_RunsTheProgramInTheInstallFolder()
+        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+        For Each sFile As String In {".exe", ".exe.config"}
+            IO.File.Copy(IO.Path.Combine(sDir, "SolroRex" & sFile), IO.Path.Combine(sDir, "ZenmeLia" & sFile), True)
+        Next
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", IO.Path.Combine(IO.Path.GetTempPath(), "remote-registry-" & Workstation.FreePort()))
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Dorrovel, Inc.\Dorrovel Workstation 4.3\").SetValue("InstallDir", sDir)
+        Using ws As New Workstation
+            Using frm = Connected(ws)
+                Click(frm, "btnStartWorkstation_Click")
+                Assert.True(Ctl(Of CheckBox)(frm, "chkStartWorkstation").Checked)
+            End Using
+        End Using
+        Threading.Thread.Sleep(4000)
+        Dim started = IO.Directory.GetDirectories("/proc").Where(Function(d)
+                                                                     Try
+                                                                         Return IO.File.ReadAllText(d & "/cmdline").Contains(sDir & "/ZenmeLia.exe")
+                                                                     Catch
+                                                                         Return False
+                                                                     End Try
+                                                                 End Function).ToList()
+        For Each d As String In started
+            Diagnostics.Process.GetProcessById(CInt(IO.Path.GetFileName(d))).Kill()
+        Next
+        Assert.NotEmpty(started)
+    End Sub
+
+    <Fact>
     Public Sub NoWorkstation_CommandsFailAtOnce()
         Dim client As New DorrovelClientDLL.clsRemote
         Assert.False(client.ProberInitHome())

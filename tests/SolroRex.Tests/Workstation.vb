@@ -31,7 +31,7 @@ Public Class Workstation
         End If
     End Sub
 
-    Private Shared Function FreePort() As Integer
+    Friend Shared Function FreePort() As Integer
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
         Dim p As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
@@ -65,7 +65,7 @@ Public Class Workstation
                             cRemote.AppFailedComponentNets("R1" & vbTab & "C2", New Double() {1.5, 2.5}, New Double() {0.1, 0.2})
                         Case "GetStoredAlignPoint"
                             cRemote.AppStoredAlignPoint(12.5, -3.25)
-                        Case "CameraPicture"
+                        Case "CameraPicture", "CurrentCameraPicture"
                             Using bmp As New Drawing.Bitmap(8, 8)
                                 bmp.Save(sOverwrite, Drawing.Imaging.ImageFormat.Bmp)
                             End Using
