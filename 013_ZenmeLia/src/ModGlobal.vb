@@ -144,8 +144,9 @@ Partial Module ModGlobal
             Ndx = 0
             For i = 0 To Args.Length - 1
                 ' An empty argument makes Substring throw; so does a lone "/" at the two-character
-                ' checks. The Catch then reports it and skips all remaining arguments.
-                If Args(i).Substring(0, 1) = "/" Then
+                ' checks. The Catch then reports it and skips all remaining arguments. A file that
+                ' exists is the board even when its path starts with "/", as full paths do on Unix.
+                If Args(i).Substring(0, 1) = "/" AndAlso Not File.Exists(Args(i)) Then
                     'Software Mode
                     If Args(i) = "/Tester" Then g_SoftwareMode = SoftwareMode.Tester
                     If Args(i) = "/Control" Then

@@ -23,4 +23,18 @@ Public Class StartupTests
         splash.Close()
     End Sub
 
+    ''' <summary>
+    ''' A board named on the command line by its full path (which starts with "/" on Unix) is the
+    ''' board to open, not a switch; the switches around it still count.
+    ''' </summary>
+    <Fact>
+    Public Sub FullBoardPathOnCommandLineIsTheBoard()
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "h18-argument-board.hwdb")
+        IO.File.WriteAllText(sBoard, "")
+        CallGlobal("ParseCmdArgs", New Object() {New String() {"/Control", sBoard, "SEQ-1"}})
+        Assert.Equal(sBoard, GetGlobal("g_ArgBoard"))
+        Assert.Equal("SEQ-1", GetGlobal("g_ArgSequence"))
+        Assert.Equal(6, CInt(GetGlobal("g_SoftwareMode")))
+    End Sub
+
 End Class
