@@ -462,13 +462,13 @@ Partial Module ModGlobal
             msg &= " : " & ex.Message
             msg &= " in version: " & Application.ProductVersion
             msg &= "Source: " & ex.Source
-            msg &= "Target: " & ex.TargetSite.Name()
+            msg &= "Target: " & ex.TargetSite?.Name()
             msg &= "Stack: " & LTrim(ex.StackTrace())
-            g_LogFile.WriteString(msg)
+            g_LogFile?.WriteString(msg)
         Catch ex1 As Exception
             MsgBox(ex1.Message & " Program Will Exit", MsgBoxStyle.Critical, "Error displaying Exception")
-            g_LogFile.WriteString(ex1.Message & " Program Will Exit")
-            g_Dorrovel.Close()
+            g_LogFile?.WriteString(ex1.Message & " Program Will Exit")
+            g_Dorrovel?.Close()
         End Try
     End Sub
 

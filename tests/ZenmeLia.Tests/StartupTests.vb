@@ -37,4 +37,37 @@ Public Class StartupTests
         Assert.Equal(6, CInt(GetGlobal("g_SoftwareMode")))
     End Sub
 
+    ''' <summary>
+    ''' An error at start, before the log is open, shows its own message in the exception box: an
+    ''' exception with no target method (one never thrown) breaks neither the box nor the logging.
+    ''' Each box is answered as a user would; any box other than the exception box fails the test.
+    ''' </summary>
+    <Fact>
+    Public Sub ErrorBeforeTheLogIsOpenShowsItsMessage()
+        SetGlobal("g_SoftwareMode", 0)
+        SetGlobal("g_LogFile", Nothing)
+        SetGlobal("g_Dorrovel", Nothing)
+        Dim shown As New List(Of String)
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        If box.Modal Then
+                                            shown.Add(box.Text & ": " & String.Join(" ", box.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                            box.Close()
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        Try
+            CallGlobal("DisplayException", New InvalidOperationException("h18 board folder is missing"))
+        Finally
+            answer.Stop()
+            answer.Dispose()
+            ControlMode()
+        End Try
+        Assert.Single(shown)
+        Assert.Contains("ZenmeLia Exception Error", shown(0))
+        Assert.Contains("h18 board folder is missing", shown(0))
+    End Sub
+
 End Class
