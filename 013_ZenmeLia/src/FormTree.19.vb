@@ -497,8 +497,8 @@ Partial Public Class FormTree
          general = Split(g_Defaults.GetGeneralDefaults, vbTab)
          SetTreeLevelName(0)
          ' A negative current row means the grid has no current row yet, so nothing is searched or
-         ' reloaded.
-         If dgSequence.CurrentRowIndex < 0 Then
+         ' reloaded; so does an empty view, where Mono's grid reports row 0.
+         If dgSequence.CurrentRowIndex < 0 OrElse CType(dgSequence.DataSource, DataView).Count = 0 Then
             Return bResult
          End If
 
