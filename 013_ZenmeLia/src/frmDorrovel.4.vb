@@ -231,9 +231,10 @@ Partial Public Class frmDorrovel
             End If
 
             ' Panes are initialised before one is selected. PaneReset restores the default
-            ' arrangement only on a first run, when g_bFirstTime is set.
+            ' arrangement only on a first run, when g_bFirstTime is set. A saved layout that holds
+            ' no pane (none was saved yet) gets the default panes, as Window > Reset Panes lays out.
             Call PaneInit(g_bFirstTime)
-            Call PaneSelect(g_bFirstTime)
+            Call PaneSelect(g_bFirstTime Or (m_TreeWnd Is Nothing And m_SignatureWnd Is Nothing And m_ProberWnd Is Nothing And m_ImageWnd Is Nothing And m_TesterWnd Is Nothing))
             If g_bFirstTime Then Call PaneReset()
 
             ShowLoadStatus("Setting Menus...")

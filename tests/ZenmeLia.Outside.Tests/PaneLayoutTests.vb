@@ -62,6 +62,25 @@ Public Class PaneLayoutTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A start that is not the first but finds no pane layout saved (the first session never closed
+    ''' its main window, for example it ended at the activation dialog) docks the default panes
+    ''' instead of leaving the window empty.
+    ''' </summary>
+    <Fact>
+    Public Sub StartWithNoSavedLayoutDocksTheDefaultPanes()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Dorrovel\Workstation 4.3\Panes", False)
+
+        Dim main As Form = StartMainWindow(False)
+        Try
+            For Each sForm As String In {"m_TreeForm", "m_SignatureForm", "m_ProberForm", "m_ImageForm"}
+                Assert.False(DockedPlace(main, sForm).IsEmpty, sForm)
+            Next
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
     ''' <summary>Where a pane's form stands in the main window's client area; empty when it is not shown there.</summary>
     Private Shared Function DockedPlace(ByVal main As Form, ByVal sForm As String) As System.Drawing.Rectangle
         Dim frm As Form = CType(Field(main, sForm), Form)
