@@ -28,9 +28,9 @@ Partial Public Class FormProber
 
             'make sure we get the latest saved align data from the sequence file
             If (Not g_Sequence Is Nothing) Then
-                ' Without a current row the stored alignment fields keep whatever values they held
-                ' before.
-                If (g_Sequence.GetCurrentDataRow(drCurr)) Then
+                ' Without a current row (none, or no sequence id: True with no row) the stored
+                ' alignment fields keep whatever values they held before.
+                If (g_Sequence.GetCurrentDataRow(drCurr)) AndAlso drCurr IsNot Nothing Then
                     ' Only the exact text "Top" selects the top side; any other value, including
                     ' an empty one, is treated as the bottom side.
                     If (ConvertToString(drCurr("Side")) = "Top") Then
