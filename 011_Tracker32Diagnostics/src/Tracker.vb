@@ -674,8 +674,9 @@ Module Tracker
         SineMeterTest = False
 
         ' Level and 200 Hz frequency are set before the prompt, and any error here ends the test
-        ' at once.
-        iReturn = oTracker.SetVoltageResistance("0.6", "1K", True)
+        ' at once. 0.6 V is not in the 2800's own range table, so the 2800 takes it through its
+        ' diagnostic override (the other models ignore that argument).
+        iReturn = oTracker.SetVoltageResistance("0.6", "1K", True, True)
         If iReturn <> 0 Then
             sResults = sResults & "Output Test Error: " & oTracker.ErrorMessage(iReturn) & " " & "FAILED" & vbCrLf
             Exit Function

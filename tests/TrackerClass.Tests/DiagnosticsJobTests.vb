@@ -11,6 +11,12 @@ Public Class DiagnosticsJobTests
         Assert.True(Tracker.Init(1, Tracker.giInterfaceType))
     End Sub
 
+    Private Sub Connect2800(ByVal sLoad As String)
+        StandIn.Configure(sLoad)
+        oTracker = New TrackerClass.DorrovelTracker
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oTracker.Init(TrackerClass.DorrovelTracker.TrackerType.Tracker2800, TrackerClass.DorrovelTracker.TrackerPort.USB, ""))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If oTracker IsNot Nothing Then Tracker.Close()
     End Sub
@@ -83,6 +89,16 @@ Public Class DiagnosticsJobTests
         Using New BenchOperator((0.6 / Math.Sqrt(2)).ToString("0.0000", Globalization.CultureInfo.InvariantCulture), "0.1")
             Assert.True(Tracker.SineMeterTest(sResults), sResults)
             Assert.False(Tracker.SineMeterTest(sResults), sResults)
+        End Using
+    End Sub
+
+    ''' <summary>The 2800 takes the meter test's 0.6 V, which its own range table lacks.</summary>
+    <Fact>
+    Public Sub VerifyHardware_SineMeterOnThe2800()
+        Connect2800("Short")
+        Dim sResults As String = ""
+        Using New BenchOperator((0.6 / Math.Sqrt(2)).ToString("0.0000", Globalization.CultureInfo.InvariantCulture))
+            Assert.True(Tracker.SineMeterTest(sResults), sResults)
         End Using
     End Sub
 
