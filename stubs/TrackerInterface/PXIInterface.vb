@@ -532,8 +532,21 @@ Public Module PXIInterface
         Return Ready()
     End Function
 
+    ''' <summary>A test relay closes the output onto its channel's front connector, across which the load fitted
+    ''' there now is read from the settings file (an operator who fits other cables mid-test changes Load).</summary>
     Public Function SetScannerTest(ByVal iRelay As Integer) As Integer
         iScannerTest = iRelay
+        Dim sIni As String = Path.Combine(If(sSettingsFolder, ""), "TrackerStandIn.ini")
+        If iRelay <> 0 AndAlso File.Exists(sIni) Then
+            For Each sLine As String In File.ReadAllLines(sIni)
+                Dim iPos As Integer = sLine.IndexOf("="c)
+                If sLine.TrimStart.StartsWith(";") OrElse iPos < 1 Then Continue For
+                Select Case sLine.Substring(0, iPos).Trim.ToLowerInvariant
+                    Case "load" : sLoad = sLine.Substring(iPos + 1).Trim
+                    Case "loadvalue" : dLoadValue = Val(sLine.Substring(iPos + 1).Trim)
+                End Select
+            Next
+        End If
         Return Ready()
     End Function
 
@@ -709,11 +722,15 @@ Public Module PXIInterface
         Dim dZr As Double, dZi As Double
         Dim bOpenLoad As Boolean = False
         Dim bSelfTest As Boolean = (iMux = 0 AndAlso iSelfTestSource >= 1 AndAlso iSelfTestSource <= 4)
+        ' Scanner relays closed: a common relay alone reaches no channel (open); a test relay reaches its channel's
+        ' front connector and the load fitted there, or, with the same channel's common relay closed too, the
+        ' scanner's common line (a short).
+        Dim bScanner As Boolean = (iMux = 0 AndAlso (iScannerTest <> 0 OrElse iScannerCommon1 <> 0))
         If bSelfTest Then
             dZr = 49.3 * 10 ^ (4 - iSelfTestSource) : dZi = 0
-        ElseIf bShort Then
+        ElseIf bShort OrElse (bScanner AndAlso iScannerTest = iScannerCommon1) Then
             dZr = 0 : dZi = 0
-        ElseIf Not (bChannelOn OrElse bBNCA OrElse bBNCB OrElse bBananaA OrElse bBananaB OrElse bScannerOn) Then
+        ElseIf Not (bChannelOn OrElse bBNCA OrElse bBNCB OrElse bBananaA OrElse bBananaB OrElse bScannerOn) OrElse (bScanner AndAlso iScannerTest = 0) Then
             bOpenLoad = True
         Else
             Select Case sLoad.ToLowerInvariant
@@ -736,7 +753,7 @@ Public Module PXIInterface
         End If
         ' With every output jack switched off the outputs are open inside the unit, and input 0 reads the internal
         ' reference that the alignment levels X and Y against: the generator, at full scale on both halves.
-        If iMux = 0 AndAlso Not bSelfTest AndAlso Not bShort AndAlso Not (bBNCA OrElse bBNCB OrElse bBananaA OrElse bBananaB) Then dVr = 1 : dVi = 0 : dIr = 1 : dIi = 0
+        If iMux = 0 AndAlso Not bSelfTest AndAlso Not bShort AndAlso Not bScanner AndAlso Not (bBNCA OrElse bBNCB OrElse bBananaA OrElse bBananaB) Then dVr = 1 : dVi = 0 : dIr = 1 : dIi = 0
 
         ' Internal inputs of the digitizer multiplexer: the supply rails through their dividers (1 V = 2048
         ' counts after the divider), the sine meter (the generator itself, 1 V = 2048 counts) and ground.

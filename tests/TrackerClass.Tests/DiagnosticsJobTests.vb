@@ -134,13 +134,23 @@ Public Class DiagnosticsJobTests
         Assert.Equal(baWrite, baRead)
     End Sub
 
+    ''' <summary>Nothing fitted to the scanner, as the test asks: each relay alone reads open, a channel's pair short.</summary>
     <Fact>
-    Public Sub ScannerTest_Runs()
+    Public Sub ScannerTest_PassesWithNothingFitted()
         Connect("Open")
         Using New BenchOperator()
-            Tracker.ScannerTest(txtResults, txtStatus, 1, 2)
+            Assert.True(Tracker.ScannerTest(txtResults, txtStatus, 1, 2), txtResults.Text)
         End Using
-        Assert.NotEqual("", txtResults.Text)
+    End Sub
+
+    ''' <summary>The 2800's relays through the cables it asks for: shorting cables, then (at its second prompt) resistor cables.</summary>
+    <Fact>
+    Public Sub ScannerTest_2800ShortingThenResistorCables()
+        Connect2800("Short")
+        Using oOperator As New BenchOperator()
+            oOperator.BeforeOk = Sub() If oOperator.Seen.Count = 2 Then StandIn.Configure("Resistor", 1000)
+            Assert.True(Tracker.ScannerTest(txtResults, txtStatus, 1, 2), txtResults.Text)
+        End Using
     End Sub
 
     <Fact>

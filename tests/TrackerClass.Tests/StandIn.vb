@@ -27,6 +27,8 @@ Friend Class BenchOperator
     Private WithEvents tmrAnswer As New Timer With {.Interval = 50}
     Private ReadOnly qAnswers As Queue(Of String)
     Friend ReadOnly Seen As New List(Of String)
+    ''' <summary>What the operator does before pressing OK on a message box (Seen then holds its title).</summary>
+    Friend BeforeOk As Action
 
     Friend Sub New(ByVal ParamArray sAnswers() As String)
         qAnswers = New Queue(Of String)(sAnswers)
@@ -43,6 +45,7 @@ Friend Class BenchOperator
                 fPrompt.cmdOk.PerformClick()
             ElseIf fOpen.Modal Then
                 Seen.Add(fOpen.Text)
+                If BeforeOk IsNot Nothing Then BeforeOk()
                 Dim btnOk As Button = fOpen.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK" OrElse b.Text.Replace("&", "") = "Yes")
                 If btnOk IsNot Nothing Then btnOk.PerformClick() Else fOpen.Close()
             End If
