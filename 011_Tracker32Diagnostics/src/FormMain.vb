@@ -43,7 +43,7 @@ Public Class FormMain
 
     Private Sub FormMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' ProductVersion comes from the running assembly, so the title shows the build in use.
-        Me.Text = "Tracker Model 32 Diagnostics " & Application.ProductVersion
+        Me.Text = sTrackerName & " Diagnostics " & Application.ProductVersion
 
         'disable different buttons per mode
         If bMfgMode Then
@@ -75,13 +75,13 @@ Public Class FormMain
         ' holds the UI thread.
         Me.Update()
 
-        txtStatus.Text = "Initializing Tracker Model 32..."
+        txtStatus.Text = "Initializing " & sTrackerName & "..."
         txtStatus.Update()
         ' The Update call above forces the status text to paint before Init, since this handler
         ' keeps the UI thread until Init returns. On failure only the basic buttons follow
         ' bEnable, and the handler returns before reading data or setting sLogFilePath.
         If Not Tracker.Init(1, Tracker.giInterfaceType) Then
-            MsgBox("Restart Tracker Model 32 Diagnostics to try to connect again.", MsgBoxStyle.Exclamation, "Tracker Model 32 Diagnostics")
+            MsgBox("Restart " & sTrackerName & " Diagnostics to try to connect again.", MsgBoxStyle.Exclamation, sTrackerName & " Diagnostics")
             txtStatus.Text = ""
             txtStatus.Update()
             ' With bCheckFirmware False, no firmware check is run on a connection that failed.
@@ -97,13 +97,13 @@ Public Class FormMain
         ' types go straight to the warm-up reminder.
         If Tracker.giInterfaceType = 1 Then
             If Tracker.VerifyModel(0) Then
-                MsgBox("Make sure that the Tracker Model 32 has been ON for 10 minutes before proceeding.", MsgBoxStyle.Exclamation, "Tracker Model 32 Diagnostics")
+                MsgBox("Make sure that the " & sTrackerName & " has been ON for 10 minutes before proceeding.", MsgBoxStyle.Exclamation, sTrackerName & " Diagnostics")
             Else
-                MsgBox("The Tracker connected is not an Tracker Model 32. This application will close!", MsgBoxStyle.OkOnly, "Tracker Initialize")
+                MsgBox("The Tracker connected is not an " & sTrackerName & ". This application will close!", MsgBoxStyle.OkOnly, "Tracker Initialize")
                 Me.Close()
             End If
         Else
-            MsgBox("Make sure that the Tracker Model 32 has been ON for 10 minutes before proceeding.", MsgBoxStyle.Exclamation, "Tracker Model 32 Diagnostics")
+            MsgBox("Make sure that the " & sTrackerName & " has been ON for 10 minutes before proceeding.", MsgBoxStyle.Exclamation, sTrackerName & " Diagnostics")
         End If
 
         ' Recomputed here as well because UpdateDatesVersions sets the path only outside
@@ -1053,14 +1053,14 @@ Public Class FormMain
                     ' The operator power cycles the unit twice. Thread.Sleep holds the UI thread
                     ' for 90 s and then 30 s, so the window neither repaints nor responds during
                     ' those waits.
-                    MsgBox("1. Turn off the Tracker Model 32. " & vbNewLine &
+                    MsgBox("1. Turn off the " & sTrackerName & ". " & vbNewLine &
                            "2. Wait 10 seconds. " & vbNewLine &
-                           "3. Turn on the Tracker Model 32. " & vbNewLine &
+                           "3. Turn on the " & sTrackerName & ". " & vbNewLine &
                            "4. Click OK on this window and wait 90 seconds for the next window.", MsgBoxStyle.OkOnly, "Update Firmware")
                     System.Threading.Thread.Sleep(90000)
-                    MsgBox("1. Turn off the Tracker Model 32. " & vbNewLine &
+                    MsgBox("1. Turn off the " & sTrackerName & ". " & vbNewLine &
                            "2. Wait 10 seconds. " & vbNewLine &
-                           "3. Turn on the Tracker Model 32. " & vbNewLine &
+                           "3. Turn on the " & sTrackerName & ". " & vbNewLine &
                            "4. Click OK on this window and wait 30 seconds for the next window.", MsgBoxStyle.OkOnly, "Update Firmware")
                     System.Threading.Thread.Sleep(30000)
                     ' Reconnects with interface type 1 given explicitly.
@@ -1792,7 +1792,7 @@ Public Class FormMain
         txtStatus.Text = "Update Abort"
         txtResults.AppendText("Update Aborted" & vbNewLine)
         txtResults.AppendText("Close the Application." & vbNewLine)
-        txtResults.AppendText("Power cycle the Tracker 32." & vbNewLine)
+        txtResults.AppendText("Power cycle the " & sTrackerName & "." & vbNewLine)
         txtResults.AppendText("Restart the Application." & vbNewLine)
         txtResults.AppendText("Click Update Firmware." & vbNewLine)
         txtStatus.Update()

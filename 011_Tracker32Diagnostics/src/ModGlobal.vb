@@ -6,17 +6,21 @@ Module ModGlobal
 
     Public oTracker As TrackerClass.DorrovelTracker
 
-    ''' <summary>Model that Tracker.Init opens, chosen by the program's TRACKER_MODEL compile constant.</summary>
+    ''' <summary>Model that Tracker.Init opens, chosen by the program's TRACKER_MODEL compile constant, and the
+    ''' name that the shared texts give it (012 sets its own at its start).</summary>
 #If TRACKER_MODEL = 30 Then
     Public Const TrackerModel As TrackerClass.DorrovelTracker.TrackerType = TrackerClass.DorrovelTracker.TrackerType.Tracker30
+    Public sTrackerName As String = "Tracker Model 30"
 #ElseIf TRACKER_MODEL = 2800 Then
     Public Const TrackerModel As TrackerClass.DorrovelTracker.TrackerType = TrackerClass.DorrovelTracker.TrackerType.Tracker2800
+    Public sTrackerName As String = "Tracker 2800"
 #Else
     Public Const TrackerModel As TrackerClass.DorrovelTracker.TrackerType = TrackerClass.DorrovelTracker.TrackerType.Tracker_32
+    Public sTrackerName As String = "Tracker Model 32"
 #End If
 
-    ''' <summary>Factory mode: the program was started with the /Mfg switch.</summary>
-    Public bMfgMode As Boolean = (Command() = "/Mfg")
+    ''' <summary>Factory mode: /Mfg is one of the words on the command line.</summary>
+    Public bMfgMode As Boolean = (Array.IndexOf(Split(Command()), "/Mfg") >= 0)
 
     Public bFENRATOMode As Boolean = False
 

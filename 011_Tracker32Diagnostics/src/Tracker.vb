@@ -48,7 +48,7 @@ Module Tracker
                 ' The fallback open ignores the caller's interface type and always passes 0.
                 iReturn = oTracker.Init(TrackerClass.DorrovelTracker.TrackerType.TrackerCypress, TrackerClass.DorrovelTracker.TrackerPort.USB, "", 1, iScanners, True, 0)
                 If iReturn <> 0 Then
-                    MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker 32 Diagnostics")
+                    MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                     Init = False
                     Exit Function
                 Else
@@ -68,14 +68,14 @@ Module Tracker
                 ' A failing GetModel shows the error but still returns True without setting
                 ' giInterfaceType, so the open is kept.
                 If iReturn <> 0 Then
-                    MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                    MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                     Init = True
                     Exit Function
                 End If
                 ' Any model other than 0, e.g. 1, rejects the device and returns False. oTracker
                 ' is not cleared on this path.
                 If iTemp <> 0 Then
-                    MsgBox("The attached Tracker is not 32", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                    MsgBox("The attached Tracker is not " & sTrackerName, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                     Init = False
                     Exit Function
                 End If
@@ -107,7 +107,7 @@ Module Tracker
             ' it.
             iReturn = oTracker.Close(bExitRemote)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 oTracker = Nothing
                 Close = False
                 Exit Function
@@ -138,7 +138,7 @@ Module Tracker
             ' sVersion is read back after the call and becomes the result on success.
             iReturn = oTracker.QueryVersion(sVersion)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 QueryVersion = "ERROR"
                 Exit Function
             End If
@@ -163,7 +163,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.QuerySerialNumber(sSerialNumber)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 QuerySerialNumber = "ERROR"
                 Exit Function
             End If
@@ -188,7 +188,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.WriteSerialNumber("MFGRV1", sSerialNumber)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 Exit Sub
             End If
 
@@ -210,7 +210,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.QueryMfgDate(sMfgDate)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 QueryMfgDate = "ERROR"
                 Exit Function
             End If
@@ -234,7 +234,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.QueryMeterDate(sMeterDate)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 QueryMeterDate = "ERROR"
                 Exit Function
             End If
@@ -257,7 +257,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.WriteMfgDate("MFGRV1", sMfgDate)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 Exit Sub
             End If
 
@@ -277,7 +277,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.WriteMeterDate("MFGRV1", sMeterDate)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 Exit Sub
             End If
 
@@ -300,7 +300,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.QueryCalDate(sCalibrationDate)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 QueryCalDate = "ERROR"
                 Exit Function
             End If
@@ -324,7 +324,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.QueryCalVerifyDate(sCalibrationVerifyDate)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 QueryCalVerifyDate = "ERROR"
                 Exit Function
             End If
@@ -353,7 +353,7 @@ Module Tracker
             ' method.
             iReturn = oTracker.QueryStatus(bDriveVoltageSet, bPGAChanged, bAutoRanging, dVoltage, bTriggerIn, bFIFOData, bFIFOFull, bSinewave, bDigitizerRunning, bLineIn, bOverVoltage, bAdcXOTR, bAdcYOTR)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 Return 0
             End If
             Return 1
@@ -374,7 +374,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.SelfTest(sResults, sStatus, swLogFile, bMfgMode, True)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 Return -1
             End If
             Return 0
@@ -397,7 +397,7 @@ Module Tracker
         Try
             iReturn = oTracker.Calibrate(sResults, sStatus, swLogFile)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
             End If
 
         Catch excp As System.Exception
@@ -703,7 +703,7 @@ Module Tracker
         End If
 
         FormPrompt.Text = "Sine Voltage Reading"
-        FormPrompt.lblPrompt.Text = "Make sure that the meter is connected to the Yellow and Black banana jacks on the back of the Model 32. Meter Input should be connected to the Yellow/SINE and Common to the BLK/AGND. Set the meter to read AC Voltage and auto range. Enter the Voltage displayed on the meter  NOTE: Meter Connection (DIAGS ONLY) Ports are labeled: Yellow=SINE, BLK=AGND. Set Meter and connect Input to Yellow/SINE, Common to BLK/AGND. reading entry inst. 0.xxxxxxx or .xxxxx V, Select OK."
+        FormPrompt.lblPrompt.Text = "Make sure that the meter is connected to the Yellow and Black banana jacks on the back of the " & sTrackerName & ". Meter Input should be connected to the Yellow/SINE and Common to the BLK/AGND. Set the meter to read AC Voltage and auto range. Enter the Voltage displayed on the meter  NOTE: Meter Connection (DIAGS ONLY) Ports are labeled: Yellow=SINE, BLK=AGND. Set Meter and connect Input to Yellow/SINE, Common to BLK/AGND. reading entry inst. 0.xxxxxxx or .xxxxx V, Select OK."
         FormPrompt.txtPrompt.Text = ""
         FormPrompt.AcceptButton = FormPrompt.cmdOk
         ' Cancel ends the test with a failure line, and any other dialog result continues. The
@@ -880,7 +880,7 @@ Module Tracker
         End If
 
         FormPrompt.Text = "Sine Frequency Reading"
-        FormPrompt.lblPrompt.Text = "Make sure that the meter is connected to the Yellow and Black banana jacks on the back of the Model 32. Meter Input should be connected to the Yellow/SINE and Common to the BLK/AGND. Set the meter to read frequency and auto range. Enter the Frequency displayed on the meter to two decimal places."
+        FormPrompt.lblPrompt.Text = "Make sure that the meter is connected to the Yellow and Black banana jacks on the back of the " & sTrackerName & ". Meter Input should be connected to the Yellow/SINE and Common to the BLK/AGND. Set the meter to read frequency and auto range. Enter the Frequency displayed on the meter to two decimal places."
         FormPrompt.txtPrompt.Text = ""
         FormPrompt.AcceptButton = FormPrompt.cmdOk
         If FormPrompt.ShowDialog() = DialogResult.Cancel Then
@@ -1210,7 +1210,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.ScannerTest(sResults, iScanners, iChannels, bHasCablePullFault, sStatus, swLogFile, True)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
             End If
 
         Catch excp As System.Exception
@@ -1239,7 +1239,7 @@ Module Tracker
 
             iReturn = oTracker.FirmwareCheck(sTempFirmwarePath, sResults, sStatus, swLogFile)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker Model 32 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
             End If
             Return iReturn
 
@@ -1264,7 +1264,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.GetLCD(iType)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker 2800 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 Return "ERROR"
             End If
             ' Success returns the number as decimal text, e.g. 3 becomes "3".
@@ -1289,7 +1289,7 @@ Module Tracker
             Dim iReturn As TrackerClass.DorrovelTracker.TrackerError
             iReturn = oTracker.GetModel(iTempModel)
             If iReturn <> 0 Then
-                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Tracker 2800 Diagnostics")
+                MsgBox(oTracker.ErrorMessage(iReturn), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTrackerName & " Diagnostics")
                 Return False
             End If
             Return iModel = iTempModel

@@ -1,18 +1,17 @@
 ''' <summary>
 ''' Start of the Tracker 3200S (and Access DH2) diagnostics: the Model 32 diagnostics form (011's FormMain,
-''' built here as linked files) over this part's Tracker module, with what differs set here: the title,
-''' the model (through this part's Tracker.Init) and the DH2 choice (/DH2 on the command line).
+''' built here as linked files) over this part's Tracker module, with what differs set here: the model's
+''' name, the model (through this part's Tracker.Init) and the DH2 choice (/DH2 on the command line).
 ''' </summary>
 Module Program
 
     Public bDH2 As Boolean
 
     Public Sub Main()
-        bDH2 = (Command() = "/DH2")
+        bDH2 = (Array.IndexOf(Split(Command()), "/DH2") >= 0)
+        sTrackerName = If(bDH2, "Access DH2 Tracker", "Tracker Model 3200S")
         Application.EnableVisualStyles()
-        Dim fMain As New FormMain
-        AddHandler fMain.Shown, Sub() fMain.Text = If(bDH2, "Access DH2 Tracker Diagnostics ", "Tracker Model 3200S Diagnostics ") & Application.ProductVersion
-        Application.Run(fMain)
+        Application.Run(New FormMain)
     End Sub
 
 End Module

@@ -153,6 +153,34 @@ Public Class DiagnosticsJobTests
         End Using
     End Sub
 
+    ''' <summary>012's own start with both switches: the Access DH2 variant in factory mode, named so in its title and warm-up box.</summary>
+    <Fact>
+    Public Sub Tracker3200S_StartsAsAccessDH2InFactoryMode()
+        StandIn.Configure("Open")
+        Dim saOld() As String = Environment.GetCommandLineArgs()
+        Dim sTitle As String = "", bFactory As Boolean
+        Using oOperator As New BenchOperator(), tmrClose As New Timer With {.Interval = 100}
+            AddHandler tmrClose.Tick, Sub()
+                                          Dim fMain As Form = Application.OpenForms.OfType(Of Tracker_3200S_Diagnostics.FormMain)().FirstOrDefault()
+                                          If fMain Is Nothing OrElse Not fMain.Controls.Find("btnClose", True)(0).Enabled OrElse Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal) Then Return
+                                          tmrClose.Stop()
+                                          sTitle = fMain.Text
+                                          bFactory = fMain.Controls.Find("btnEEPROMTest", True)(0).Visible
+                                          fMain.BeginInvoke(New MethodInvoker(AddressOf fMain.Close))
+                                      End Sub
+            tmrClose.Start()
+            StandIn.SetCommandLine({"Tracker 3200S Diagnostics.exe", "/DH2", "/Mfg"})
+            Try
+                GetType(Tracker_3200S_Diagnostics.FormMain).Assembly.EntryPoint.Invoke(Nothing, Nothing)
+            Finally
+                StandIn.SetCommandLine(saOld)
+            End Try
+            Assert.Contains("Access DH2 Tracker Diagnostics", oOperator.Seen)
+        End Using
+        Assert.StartsWith("Access DH2 Tracker Diagnostics", sTitle)
+        Assert.True(bFactory)
+    End Sub
+
     <Fact>
     Public Sub SetLCD_IsReadBack()
         Connect("Open")

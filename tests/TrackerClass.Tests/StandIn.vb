@@ -15,6 +15,15 @@ Friend Module StandIn
         File.Delete(Path.Combine(Folder, "TrackerStandIn.test.state"))
     End Sub
 
+    <Runtime.InteropServices.DllImport("__Internal")>
+    Private Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv() As String) As Integer
+    End Function
+
+    ''' <summary>Makes Command() read the given words, as a program started with them does.</summary>
+    Friend Sub SetCommandLine(ByVal saArgs() As String)
+        mono_runtime_set_main_args(saArgs.Length, saArgs)
+    End Sub
+
 End Module
 
 ''' <summary>
