@@ -11,6 +11,12 @@ Public Class DiagnosticsJobTests
         Assert.True(Tracker.Init(1, Tracker.giInterfaceType))
     End Sub
 
+    Private Sub Connect2800(ByVal sLoad As String)
+        StandIn.Configure(sLoad)
+        oTracker = New TrackerClass.DorrovelTracker
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oTracker.Init(TrackerClass.DorrovelTracker.TrackerType.Tracker2800, TrackerClass.DorrovelTracker.TrackerPort.USB, ""))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If oTracker IsNot Nothing Then Tracker.Close()
     End Sub
@@ -86,6 +92,16 @@ Public Class DiagnosticsJobTests
         End Using
     End Sub
 
+    ''' <summary>The 2800 takes the meter test's 0.6 V, which its own range table lacks.</summary>
+    <Fact>
+    Public Sub VerifyHardware_SineMeterOnThe2800()
+        Connect2800("Short")
+        Dim sResults As String = ""
+        Using New BenchOperator((0.6 / Math.Sqrt(2)).ToString("0.0000", Globalization.CultureInfo.InvariantCulture))
+            Assert.True(Tracker.SineMeterTest(sResults), sResults)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub VerifyHardware_SineFrequencyAndZeroCrossing()
         Connect("Open")
@@ -118,13 +134,51 @@ Public Class DiagnosticsJobTests
         Assert.Equal(baWrite, baRead)
     End Sub
 
+    ''' <summary>Nothing fitted to the scanner, as the test asks: each relay alone reads open, a channel's pair short.</summary>
     <Fact>
-    Public Sub ScannerTest_Runs()
+    Public Sub ScannerTest_PassesWithNothingFitted()
         Connect("Open")
         Using New BenchOperator()
-            Tracker.ScannerTest(txtResults, txtStatus, 1, 2)
+            Assert.True(Tracker.ScannerTest(txtResults, txtStatus, 1, 2), txtResults.Text)
         End Using
-        Assert.NotEqual("", txtResults.Text)
+    End Sub
+
+    ''' <summary>The 2800's relays through the cables it asks for: shorting cables, then (at its second prompt) resistor cables.</summary>
+    <Fact>
+    Public Sub ScannerTest_2800ShortingThenResistorCables()
+        Connect2800("Short")
+        Using oOperator As New BenchOperator()
+            oOperator.BeforeOk = Sub() If oOperator.Seen.Count = 2 Then StandIn.Configure("Resistor", 1000)
+            Assert.True(Tracker.ScannerTest(txtResults, txtStatus, 1, 2), txtResults.Text)
+        End Using
+    End Sub
+
+    ''' <summary>012's own start with both switches: the Access DH2 variant in factory mode, named so in its title and warm-up box.</summary>
+    <Fact>
+    Public Sub Tracker3200S_StartsAsAccessDH2InFactoryMode()
+        StandIn.Configure("Open")
+        Dim saOld() As String = Environment.GetCommandLineArgs()
+        Dim sTitle As String = "", bFactory As Boolean
+        Using oOperator As New BenchOperator(), tmrClose As New Timer With {.Interval = 100}
+            AddHandler tmrClose.Tick, Sub()
+                                          Dim fMain As Form = Application.OpenForms.OfType(Of Tracker_3200S_Diagnostics.FormMain)().FirstOrDefault()
+                                          If fMain Is Nothing OrElse Not fMain.Controls.Find("btnClose", True)(0).Enabled OrElse Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal) Then Return
+                                          tmrClose.Stop()
+                                          sTitle = fMain.Text
+                                          bFactory = fMain.Controls.Find("btnEEPROMTest", True)(0).Visible
+                                          fMain.BeginInvoke(New MethodInvoker(AddressOf fMain.Close))
+                                      End Sub
+            tmrClose.Start()
+            StandIn.SetCommandLine({"Tracker 3200S Diagnostics.exe", "/DH2", "/Mfg"})
+            Try
+                GetType(Tracker_3200S_Diagnostics.FormMain).Assembly.EntryPoint.Invoke(Nothing, Nothing)
+            Finally
+                StandIn.SetCommandLine(saOld)
+            End Try
+            Assert.Contains("Access DH2 Tracker Diagnostics", oOperator.Seen)
+        End Using
+        Assert.StartsWith("Access DH2 Tracker Diagnostics", sTitle)
+        Assert.True(bFactory)
     End Sub
 
     <Fact>

@@ -15,6 +15,15 @@ Friend Module StandIn
         File.Delete(Path.Combine(Folder, "TrackerStandIn.test.state"))
     End Sub
 
+    <Runtime.InteropServices.DllImport("__Internal")>
+    Private Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv() As String) As Integer
+    End Function
+
+    ''' <summary>Makes Command() read the given words, as a program started with them does.</summary>
+    Friend Sub SetCommandLine(ByVal saArgs() As String)
+        mono_runtime_set_main_args(saArgs.Length, saArgs)
+    End Sub
+
 End Module
 
 ''' <summary>
@@ -27,6 +36,8 @@ Friend Class BenchOperator
     Private WithEvents tmrAnswer As New Timer With {.Interval = 50}
     Private ReadOnly qAnswers As Queue(Of String)
     Friend ReadOnly Seen As New List(Of String)
+    ''' <summary>What the operator does before pressing OK on a message box (Seen then holds its title).</summary>
+    Friend BeforeOk As Action
 
     Friend Sub New(ByVal ParamArray sAnswers() As String)
         qAnswers = New Queue(Of String)(sAnswers)
@@ -43,6 +54,7 @@ Friend Class BenchOperator
                 fPrompt.cmdOk.PerformClick()
             ElseIf fOpen.Modal Then
                 Seen.Add(fOpen.Text)
+                If BeforeOk IsNot Nothing Then BeforeOk()
                 Dim btnOk As Button = fOpen.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK" OrElse b.Text.Replace("&", "") = "Yes")
                 If btnOk IsNot Nothing Then btnOk.PerformClick() Else fOpen.Close()
             End If
