@@ -372,12 +372,6 @@ Partial Module ModGlobal
             g_HelpFile = "ZenmeLia_Help.chm"
             g_ManualFile = "Documents\Workstation Manual.PDF"
 
-            ' Without the prototype feature, the Prober list is cut to indexes 0 to 7, so a
-            ' selected prober index of 8 or more then fails the range test in the serial check.
-            If GetPrototypeFeature() = False Then
-                ReDim Preserve Prober(7)
-            End If
-
             ' The prober is started only for a Normal tester with hardware entry 2 above zero.
             ' Option sets with fewer than 35 entries default the prober type to "12mm"; otherwise
             ' entry 34 is used, unless entry 3 begins with the same eight-character text, which
@@ -461,6 +455,13 @@ Partial Module ModGlobal
                         frmActivation.Dispose()
                         Return False
                 End Select
+            End If
+
+            ' Without the prototype feature, the Prober list is cut to indexes 0 to 7, so a
+            ' selected prober index of 8 or more then fails the range test in the serial check.
+            ' The cut follows the activation dialog, which may turn the feature on.
+            If GetPrototypeFeature() = False Then
+                ReDim Preserve Prober(7)
             End If
 
             ' Keeps the tracker name list at exactly ten entries, indexes 0 to 9, preserving the
