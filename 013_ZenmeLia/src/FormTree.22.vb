@@ -19,9 +19,10 @@ Partial Public Class FormTree
             If dg.DataSource IsNot Nothing Then
                 With dg
                     ' The row is captured before EndEdit and written back afterwards, so the
-                    ' current row stays where the user left it after the commit.
+                    ' current row stays where the user left it after the commit. The list's
+                    ' position is -1 while the grid has no rows (Mono's CurrentRowIndex stays 0).
                     iRowNumber = .CurrentCell.RowNumber
-                    If .CurrentCell.RowNumber > -1 And .CurrentRowIndex > -1 Then
+                    If .CurrentCell.RowNumber > -1 And .BindingContext(.DataSource, .DataMember).Position > -1 Then
                         ' The column comes from the first table style and the current cell's
                         ' column number. shouldAbort is False, so the edited value is kept rather
                         ' than discarded.

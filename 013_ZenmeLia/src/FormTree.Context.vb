@@ -116,6 +116,7 @@ Partial Public Class FormTree
                     ' failed query leaves the grid empty rather than showing the previous
                     ' sequence's rows.
                     dgComponent.DataSource = g_Component.GetDataView
+                    dgComponent.TableStyles.Clear() : dgComponent.TableStyles.Add(If(IsComponent(), m_tsComponent, m_tsNet)) ' Mono takes a grid's style only while it is bound
 
                     Dim DefaultView = CType(dgComponent.DataSource, DataView)
                     ' Giving the view the same sort string keeps its row order equal to the SQL
@@ -258,6 +259,7 @@ Partial Public Class FormTree
 
                     ' associate a datasource to the grid
                     dgPin.DataSource = g_Pin.GetDataView
+                    dgPin.TableStyles.Clear() : dgPin.TableStyles.Add(m_tsPin) ' Mono takes a grid's style only while it is bound
 
                     ' The view gets the same sort as the SQL so that grid row 0, read below, is
                     ' the first pin by that order.
@@ -415,6 +417,7 @@ Partial Public Class FormTree
                 ' The grid is bound before the row count is known; the zero-row branch below
                 ' unbinds it again.
                 dgRange.DataSource = g_Range.GetDataView()
+                dgRange.TableStyles.Clear() : dgRange.TableStyles.Add(m_tsRange) ' Mono takes a grid's style only while it is bound
 
                 'populate the number of records found. you may need it
                 If g_Range.GetRowCount(CountOfRecords) Then

@@ -34,7 +34,7 @@ Friend Module Board
         Return sBoard
     End Function
 
-    Private Function AddRow(ByVal db As Object, ByVal sTable As String, ByVal sKey As String, ByVal values() As Object) As Integer
+    Friend Function AddRow(ByVal db As Object, ByVal sTable As String, ByVal sKey As String, ByVal values() As Object) As Integer
         Dim table As New ClsBase(db, sTable, sKey)
         Dim iCols, iIndex, iNewId As Integer
         table.GetColumnCount(iCols)

@@ -1,0 +1,86 @@
+''' <summary>
+''' The tree pane's jobs on a board the main window opens, with a third sequence that has no
+''' components: moving between sequences, adding to the empty sequence, closing the board.
+''' </summary>
+Public Class TreeEditTests
+
+    Private Shared Function StartOnBoardWithEmptySequence() As Form
+        Dim sBoard As String = MakeBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        AddRow(db, "Sequences", "SeqId", {"BoardId", 1, "Name", "SEQ-EMPTY", "Side", "Top", "OrderNumber", 3})
+        db.Dispose()
+        Return StartMainWindow(True, sBoard)
+    End Function
+
+    Private Shared Function Tree(ByVal main As Form) As Form
+        Return CType(Field(main, "m_TreeForm"), Form)
+    End Function
+
+    ''' <summary>
+    ''' After the sequence without components, the first sequence's pins show again: the pin grid
+    ''' takes its new layout when it is bound again, and the first pin becomes the current pin.
+    ''' </summary>
+    <Fact>
+    Public Sub PinsShowAgainAfterASequenceWithoutComponents()
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Try
+            Dim sequences As DataGrid = CType(Field(Tree(main), "dgSequence"), DataGrid)
+            sequences.CurrentRowIndex = 2
+            Pump(300)
+            sequences.CurrentRowIndex = 0
+            Pump(300)
+            Assert.Equal("U11-1", CStr(CType(Field(Tree(main), "dgPin"), DataGrid)(0, 0)))
+            Assert.Equal("U11-1", CStr(CallByName(GetGlobal("g_Pin"), "GetName", CallType.Method)))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adding to a sequence without components first commits the component grid's edit: on the
+    ''' empty grid that commits nothing and adds no row.
+    ''' </summary>
+    <Fact>
+    Public Sub CommittingTheEmptyComponentGridAddsNoRow()
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Try
+            CType(Field(Tree(main), "dgSequence"), DataGrid).CurrentRowIndex = 2
+            CType(Field(Tree(main), "TabControl"), TabControl).SelectedIndex = 1
+            Pump(300)
+            Dim components As DataGrid = CType(Field(Tree(main), "dgComponent"), DataGrid)
+            Tree(main).GetType().GetMethod("EndCellEdit", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Tree(main), New Object() {components})
+            Assert.Equal(0, CType(components.DataSource, DataView).Count)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' File > Close while the component grid is the tree's active control: the
+    ''' board closes without an error.
+    ''' </summary>
+    <Fact>
+    Public Sub CloseWithTheComponentGridActiveShowsNoError()
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Dim sLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "i18b-tree-log")
+        Try
+            CType(Field(Tree(main), "TabControl"), TabControl).SelectedIndex = 1
+            Dim components As DataGrid = CType(Field(Tree(main), "dgComponent"), DataGrid)
+            components.CurrentRowIndex = 0
+            Tree(main).ActiveControl = components
+            Pump(300)
+            IO.Directory.CreateDirectory(sLog)
+            IO.File.Delete(IO.Path.Combine(sLog, "WorkstationLog1.txt"))
+            Dim log As New clsLogFile
+            log.Init(sLog, "1")
+            SetGlobal("g_LogFile", log)
+            CType(Field(main, "mnuClose"), MenuItem).PerformClick()
+            log.Close()
+            Assert.Null(GetGlobal("g_Board"))
+            Assert.DoesNotContain("OnLeave", IO.File.ReadAllText(IO.Path.Combine(sLog, "WorkstationLog1.txt")))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+End Class
