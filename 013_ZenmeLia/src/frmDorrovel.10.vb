@@ -85,10 +85,10 @@ Partial Public Class frmDorrovel
 				gDatabase = New HWVDBDatabase.HWDatabase
 			End If
 			
-			' The backup name comes from lowering the whole path and replacing "hwdb" with "hwbk".
-			' For example, "C:\Boards\Main.HWDB" becomes "c:\boards\main.hwbk".
-			BackupDbName = String.Copy(DbName).ToLower()
-			BackupDbName = Replace(BackupDbName, "hwdb", "hwbk")
+			' The backup name comes from replacing "hwdb" with "hwbk" in any case, the rest of the
+			' path kept as it is. For example, "C:\Boards\Main.HWDB" becomes "C:\Boards\Main.hwbk".
+			BackupDbName = String.Copy(DbName)
+			BackupDbName = Replace(BackupDbName, "hwdb", "hwbk", Compare:=CompareMethod.Text)
 			
 			' Any stale backup is removed first, although File.Copy with overwrite True below
 			' would also replace it.

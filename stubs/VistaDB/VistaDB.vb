@@ -322,7 +322,7 @@ Namespace VistaDB.Provider
 
         ''' <summary>
         ''' Rewrites the VistaDB (T-SQL) forms that SQLite can't read: IDENTITY(1,1) keys, (MAX) sizes,
-        ''' @@IDENTITY, the [DATABASE SCHEMA] view, DROP INDEX … ON, SELECT TOP n, LEN() and + between texts. Text columns
+        ''' @@IDENTITY, the [DATABASE SCHEMA] view, DROP INDEX … ON, SELECT TOP n, DELETE t FROM t JOIN, LEN() and + between texts. Text columns
         ''' compare without case, as the files are made with CASE SENSITIVE FALSE.
         ''' </summary>
         Friend Shared Function Translate(ByVal sSQL As String) As String
@@ -338,6 +338,11 @@ Namespace VistaDB.Provider
             Dim m As Match = Regex.Match(s, "^\s*SELECT\s+TOP\s+(\d+)\s+(.*?)\s*;?\s*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             If m.Success Then
                 s = "SELECT " & m.Groups(2).Value & " LIMIT " & m.Groups(1).Value
+            End If
+            ' DELETE t FROM t JOIN … WHERE …: the rows of t that the joined query finds.
+            m = Regex.Match(s, "^\s*DELETE\s+(\w+)\s+FROM\s+(\1\b.*?)\s*;?\s*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+            If m.Success Then
+                s = "DELETE FROM " & m.Groups(1).Value & " WHERE rowid IN (SELECT " & m.Groups(1).Value & ".rowid FROM " & m.Groups(2).Value & ")"
             End If
             s = Regex.Replace(s, "\bLEN\s*\(", "LENGTH(", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "('|\])\s*\+\s*('|IIF\s*\(|\w)", "$1 || $2", RegexOptions.IgnoreCase)

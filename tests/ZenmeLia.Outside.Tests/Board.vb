@@ -91,7 +91,7 @@ Friend Module Board
         Return String.Join(vbCrLf, pages)
     End Function
 
-    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+    Friend Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
         Dim result As New List(Of Control)
         For Each child As Control In c.Controls
             result.Add(child)

@@ -72,4 +72,57 @@ Friend Module Harness
         SetGlobal("g_Dorrovel", Nothing)
         Pump(500)
     End Sub
+
+    ''' <summary>Does what a click starts and answers the modal dialog it opens with the given action.</summary>
+    Friend Sub Answer(ByVal isDialog As Func(Of Form, Boolean), ByVal answerIt As Action(Of Form), ByVal click As Action)
+        Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim answered As Boolean
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) Not before.Contains(f) AndAlso f.Visible AndAlso isDialog(f))
+                                   If dialog IsNot Nothing AndAlso Not answered Then
+                                       answered = True
+                                       answerIt(dialog)
+                                   End If
+                               End Sub
+        timer.Start()
+        Try
+            click()
+            Pump(300)
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Assert.True(answered)
+    End Sub
+
+    Friend Function SaveButton(ByVal dialog As Form) As Button
+        Dim pending As New Queue(Of Control)({dialog})
+        While pending.Count > 0
+            Dim c As Control = pending.Dequeue()
+            If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = "Save" Then Return CType(c, Button)
+            For Each child As Control In c.Controls
+                pending.Enqueue(child)
+            Next
+        End While
+        Throw New InvalidOperationException("no Save button on " & dialog.GetType().Name)
+    End Function
+
+    ''' <summary>What the program logs (its messages and shown exceptions) while the action runs.</summary>
+    Friend Function LoggedWhile(ByVal action As Action) As String
+        Dim sFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "i18b-log")
+        IO.Directory.CreateDirectory(sFolder)
+        IO.File.Delete(IO.Path.Combine(sFolder, "WorkstationLog1.txt"))
+        Dim log As New clsLogFile
+        log.Init(sFolder, "1")
+        Dim before As Object = GetGlobal("g_LogFile")
+        SetGlobal("g_LogFile", log)
+        Try
+            action()
+        Finally
+            log.Close()
+            SetGlobal("g_LogFile", before)
+        End Try
+        Return IO.File.ReadAllText(IO.Path.Combine(sFolder, "WorkstationLog1.txt"))
+    End Function
 End Module

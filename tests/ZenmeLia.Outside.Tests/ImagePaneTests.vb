@@ -118,41 +118,6 @@ Public Class ImagePaneTests
         ModRegistry.SetRegKey("General", m_SavedGeneral, "Options")
     End Sub
 
-    ''' <summary>Does what a click starts and answers the modal dialog it opens with the given action.</summary>
-    Private Shared Sub Answer(ByVal isDialog As Func(Of Form, Boolean), ByVal answerIt As Action(Of Form), ByVal click As Action)
-        Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form))
-        Dim answered As Boolean
-        Dim timer As New Timer With {.Interval = 300}
-        AddHandler timer.Tick, Sub()
-                                   Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) Not before.Contains(f) AndAlso f.Visible AndAlso isDialog(f))
-                                   If dialog IsNot Nothing AndAlso Not answered Then
-                                       answered = True
-                                       answerIt(dialog)
-                                   End If
-                               End Sub
-        timer.Start()
-        Try
-            click()
-            Pump(300)
-        Finally
-            timer.Stop()
-            timer.Dispose()
-        End Try
-        Assert.True(answered)
-    End Sub
-
-    Private Shared Function SaveButton(ByVal dialog As Form) As Button
-        Dim pending As New Queue(Of Control)({dialog})
-        While pending.Count > 0
-            Dim c As Control = pending.Dequeue()
-            If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = "Save" Then Return CType(c, Button)
-            For Each child As Control In c.Controls
-                pending.Enqueue(child)
-            Next
-        End While
-        Throw New InvalidOperationException("no Save button on " & dialog.GetType().Name)
-    End Function
-
     ''' <summary>The board's CAD files (the viewer's board file and its XML export) stored as the board dialog stores them.</summary>
     Private Shared Sub AddCadFiles(ByVal sBoard As String)
         Dim files As New Dictionary(Of Boolean, String) From {

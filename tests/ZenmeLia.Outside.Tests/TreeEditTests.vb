@@ -63,22 +63,15 @@ Public Class TreeEditTests
     <Fact>
     Public Sub CloseWithTheComponentGridActiveShowsNoError()
         Dim main As Form = StartOnBoardWithEmptySequence()
-        Dim sLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "i18b-tree-log")
         Try
             CType(Field(Tree(main), "TabControl"), TabControl).SelectedIndex = 1
             Dim components As DataGrid = CType(Field(Tree(main), "dgComponent"), DataGrid)
             components.CurrentRowIndex = 0
             Tree(main).ActiveControl = components
             Pump(300)
-            IO.Directory.CreateDirectory(sLog)
-            IO.File.Delete(IO.Path.Combine(sLog, "WorkstationLog1.txt"))
-            Dim log As New clsLogFile
-            log.Init(sLog, "1")
-            SetGlobal("g_LogFile", log)
-            CType(Field(main, "mnuClose"), MenuItem).PerformClick()
-            log.Close()
+            Dim sLog As String = LoggedWhile(Sub() CType(Field(main, "mnuClose"), MenuItem).PerformClick())
             Assert.Null(GetGlobal("g_Board"))
-            Assert.DoesNotContain("OnLeave", IO.File.ReadAllText(IO.Path.Combine(sLog, "WorkstationLog1.txt")))
+            Assert.DoesNotContain("OnLeave", sLog)
         Finally
             CloseMainWindow(main)
         End Try

@@ -1,0 +1,88 @@
+''' <summary>
+''' The File and Edit menus' jobs on a whole board file, from the main window: Save Copy, Compact
+''' and Delete Board Non-Reference Scans.
+''' </summary>
+Public Class BoardFileTests
+
+    Private Shared Function IsFileDialog(ByVal f As Form) As Boolean
+        Return f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm"
+    End Function
+
+    Private Shared Function Count(ByVal sBoard As String, ByVal sTable As String) As Integer
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim dt As New DataTable
+        db.ExecuteQuery("SELECT COUNT(*) FROM " & sTable, dt)
+        db.Dispose()
+        Return CInt(dt.Rows(0)(0))
+    End Function
+
+    ''' <summary>
+    ''' Save Copy proposes "Copy of" the board file's name in the board's folder; saving there
+    ''' writes the copy and the board is open again afterwards.
+    ''' </summary>
+    <Fact>
+    Public Sub SaveCopyWritesTheCopyBesideTheBoard()
+        Dim sBoard As String = MakeBoard()
+        Dim sCopy As String = IO.Path.Combine(IO.Path.GetDirectoryName(sBoard), "Copy of " & IO.Path.GetFileName(sBoard))
+        IO.File.Delete(sCopy)
+        Dim main As Form = StartMainWindow(True, sBoard)
+        Try
+            Answer(AddressOf IsFileDialog, Sub(f) SaveButton(f).PerformClick(),
+                   Sub() CType(Field(main, "mnuFileSaveCopy"), MenuItem).PerformClick())
+            Assert.True(IO.File.Exists(sCopy))
+            Assert.NotNull(GetGlobal("g_Board"))
+        Finally
+            CloseMainWindow(main)
+            IO.File.Delete(sCopy)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' File > Compact on a board file in a folder named with capitals: the backup is taken beside
+    ''' the file and removed again once the board-file tool has run.
+    ''' </summary>
+    <Fact>
+    Public Sub CompactBacksUpBesideTheChosenBoardFile()
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "I18B Boards", "Packed Board.hwdb")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sBoard))
+        IO.File.Copy(MakeBoard(), sBoard, True)
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim sLog As String = LoggedWhile(
+                Sub() Answer(AddressOf IsFileDialog,
+                             Sub(f)
+                                 AllControls(f).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*")).Text = sBoard
+                                 AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                             End Sub,
+                             Sub() CType(Field(main, "mnuCompact"), MenuItem).PerformClick()))
+            Assert.Contains("Before performing", sLog)
+            Assert.DoesNotContain("Could not find a part of the path", sLog)
+            Assert.False(IO.File.Exists(IO.Path.ChangeExtension(sBoard, ".hwbk")))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Delete Board Non-Reference Scans removes the non-reference component scan together with
+    ''' the sequence scan it belongs to.
+    ''' </summary>
+    <Fact>
+    Public Sub DeleteBoardScansRemovesNonReferenceScans()
+        Dim sBoard As String = MakeBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iSeqScan As Integer = AddRow(db, "SequenceScans", "SeqScanId", {"SeqId", 1, "SerialNumber", SerialNumber, "Compare", False})
+        db.ExecuteNonQuery("UPDATE ComponentScans SET MinMax = 0, SequenceScanId = " & iSeqScan, 0, True)
+        db.Dispose()
+        Dim main As Form = StartMainWindow(True, sBoard)
+        Try
+            CType(main, frmDorrovel).DeleteBoardScans(False, False)
+        Finally
+            CloseMainWindow(main)
+        End Try
+        Assert.Equal(0, Count(sBoard, "ComponentScans"))
+        Assert.Equal(0, Count(sBoard, "SequenceScans"))
+    End Sub
+End Class
