@@ -251,7 +251,7 @@ Public Class ReportSignature
                     baV = ConvertToByteArray(GetCurrentColumnValue("Vertical"))
                 End If
 
-                Dim m_Bitmap = New System.Drawing.Bitmap(Me.xrPicture.Width, Me.xrPicture.Height, System.Drawing.Imaging.PixelFormat.Format16bppRgb555)
+                Dim m_Bitmap = New System.Drawing.Bitmap(Me.xrPicture.Width, Me.xrPicture.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
                 If m_Bitmap Is Nothing Then Exit Sub
                 Dim g As System.Drawing.Graphics = Nothing
                 g = System.Drawing.Graphics.FromImage(m_Bitmap)
@@ -315,7 +315,7 @@ Public Class ReportSignature
                 End Select
 
                 If iTester > 0 Then
-                    Dim m_Bitmap = New System.Drawing.Bitmap(Me.xrPicture.Width, Me.xrPicture.Height, System.Drawing.Imaging.PixelFormat.Format16bppRgb555)
+                    Dim m_Bitmap = New System.Drawing.Bitmap(Me.xrPicture.Width, Me.xrPicture.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
                     If m_Bitmap Is Nothing Then Exit Sub
                     Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(m_Bitmap)
                     If g Is Nothing Then Exit Sub

@@ -92,9 +92,9 @@ Partial Public Class ReportTSheetRange
                 ExtSignatures(iSign).SigPen = m_PenCurrentSig
 
                 ' The bitmap matches the picture control's width and height, so the graticule and
-                ' signatures are drawn at the size the report shows. It uses the 16-bit RGB555
+                ' signatures are drawn at the size the report shows. It uses the 24-bit RGB
                 ' pixel format.
-                Dim bmp As New Bitmap(xrPicture.Width, xrPicture.Height, Imaging.PixelFormat.Format16bppRgb555)
+                Dim bmp As New Bitmap(xrPicture.Width, xrPicture.Height, Imaging.PixelFormat.Format24bppRgb)
                 Dim g As Graphics
                 Dim pb As PictureBox
 
@@ -585,7 +585,7 @@ Partial Public Class ReportTSheetRange
                     ' Drawing is set up as on the software path, but with the external graticule.
                     ' That graticule takes the SystemId and the row's RangeId instead of using
                     ' only the picture size.
-                    Dim bmp As New Bitmap(xrPicture.Width, xrPicture.Height, Imaging.PixelFormat.Format16bppRgb555)
+                    Dim bmp As New Bitmap(xrPicture.Width, xrPicture.Height, Imaging.PixelFormat.Format24bppRgb)
                     Dim g As Graphics
                     Dim pb As PictureBox
 

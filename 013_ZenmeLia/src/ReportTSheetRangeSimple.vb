@@ -960,9 +960,9 @@ Public Class ReportTSheetRangeSimple
                 SigArray(Index).SigV = ConvertToByteArray(GetCurrentColumnValue("Vertical"))
                 SigArray(Index).SigPen = m_PenCurrentSig
 
-                ' A new 16-bit bitmap the size of the picture control is made for every row, so
+                ' A new 24-bit bitmap the size of the picture control is made for every row, so
                 ' traces from earlier rows never carry over.
-                ScanBitmap = New Bitmap(xrPicture.Width, xrPicture.Height, Imaging.PixelFormat.Format16bppRgb555)
+                ScanBitmap = New Bitmap(xrPicture.Width, xrPicture.Height, Imaging.PixelFormat.Format24bppRgb)
 
                 ' *** Create a graphics surface on the bitmap image ***
 
@@ -1259,7 +1259,7 @@ Public Class ReportTSheetRangeSimple
 
                 ' The external path starts from a fresh bitmap of the same size, so it never
                 ' shares a surface with the built-in path.
-                ScanBitmap = New Bitmap(xrPicture.Width, xrPicture.Height, Imaging.PixelFormat.Format16bppRgb555)
+                ScanBitmap = New Bitmap(xrPicture.Width, xrPicture.Height, Imaging.PixelFormat.Format24bppRgb)
 
                 ' *** Create a graphics surface on the bitmap image ***
 

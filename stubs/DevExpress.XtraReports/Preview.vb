@@ -1,4 +1,4 @@
-' Stand-in for the report library's preview window: the laid-out pages drawn with System.Drawing onto page pictures, one under the other, with Print and page buttons.
+' Stand-in for the report library's preview window: the laid-out pages drawn with System.Drawing onto page pictures, one under the other, with Print, PDF export and page buttons.
 Imports System.Drawing
 Imports System.Windows.Forms
 
@@ -25,6 +25,13 @@ Namespace DevExpress.XtraReports.UI
             Dim print As New ToolStripButton("Print...")
             AddHandler print.Click, Sub() m_Report.PrintDialog()
             bar.Items.Add(print)
+            Dim pdf As New ToolStripButton("PDF...")
+            AddHandler pdf.Click, Sub()
+                                      Using dlg As New SaveFileDialog With {.Filter = "PDF Files (*.pdf)|*.pdf", .FileName = m_Report.GetType().Name & ".pdf"}
+                                          If dlg.ShowDialog(Me) = DialogResult.OK Then m_Report.ExportToPdf(dlg.FileName)
+                                      End Using
+                                  End Sub
+            bar.Items.Add(pdf)
             bar.Items.Add(New ToolStripSeparator)
             bar.Items.Add(m_Status)
             Controls.Add(m_Pages)

@@ -57,6 +57,27 @@ Public Class ReportScreenTests
         Assert.Contains("U11-2", text)
     End Sub
 
+    ''' <summary>
+    ''' The signature report draws each stored signature of the scanned component into its row's
+    ''' picture.
+    ''' </summary>
+    <Fact>
+    Public Sub SignatureReportDrawsTheStoredSignature()
+        Dim db As Object = GetGlobal("gDatabaseObject")
+        Dim pins As New DataTable
+        db.ExecuteQuery("SELECT PinId FROM Pins WHERE Name = 'U11-1'", pins)
+        Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", pins.Rows(0)(0), "RangeNumber", 1})
+        AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iRange, "Resistance", 1000.0})
+        Dim screen As New FormRptSignature
+        screen.Show()
+        CType(Field(screen, "cboScan"), ComboBox).Text = "All"
+        CType(Field(screen, "btnPreview"), Button).PerformClick()
+        Pump(1000)
+        Dim picture As Object = Field(Field(screen, "m_RptSignature"), "xrPicture")
+        Assert.NotNull(CallByName(picture, "Image", CallType.Get))
+        CType(Field(screen, "btnCancel"), Button).PerformClick()
+    End Sub
+
     <Fact>
     Public Sub TroublesheetReportShowsScan()
         Dim text As String = PreviewText(New FormTroublesheetRpt(1, ScannedComponentId, ScanId, 0, False), "btnPreview")
