@@ -15,6 +15,15 @@ Public Class StartActivationTests
         ModRegistry.SetRegKey("General", Join(opts, vbTab), "Options")
         ModRegistry.SetRegKey("UserInstalled", "TRUE", "UserInstalled")
         Dim activation As Type = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.Activation")
+        SetGlobal("frmSplash", Nothing)
+        ' Should the state not be set in time, the activation dialog is answered with Exit.
+        Dim answer As New Timer With {.Interval = 500}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "FormActivation").ToList()
+                                        CType(Field(f, "cmdExit"), Button).PerformClick()
+                                    Next
+                                End Sub
+        answer.Start()
         Dim watch As New Threading.Thread(
             Sub()
                 While GetGlobal("frmSplash") Is Nothing
@@ -41,6 +50,7 @@ Public Class StartActivationTests
             cbo.SelectedIndex = 8
             Assert.True(CType(Field(options, "txtXYAccuracy"), Control).Enabled)
         Finally
+            answer.Dispose()
             options?.Close()
             CType(GetGlobal("frmSplash"), Form)?.Close()
             activation.GetField("bPrototype", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
