@@ -239,9 +239,10 @@ Public Class StimulusControl
             hsdio = niHSDIO.InitGenerationSession(xeInstrument.GetAttribute("ConnectionString"), False, False, "")
             mSessions(xeInstrument.Name) = hsdio
         End If
-        ' Stop any generation and let every data channel go to high impedance.
+        ' Stop any generation, let every data channel go to high impedance and set the PFI lines low.
         hsdio.Abort()
         hsdio.TristateChannels("0-31", True)
+        hsdio.WriteStaticPFIU32(0, &HFUI)
         CloseSession(xeInstrument.Name)
     End Sub
 

@@ -86,6 +86,8 @@ Public Class StimulusControlTests
             Dim uData As UInteger
             hs.ReadStaticU32(uData)
             Assert.Equal(0UI, uData)
+            hs.ReadStaticPFIU32(uData)
+            Assert.Equal(0UI, uData)
         End Using
         Using fg As New niFgen("FG-a", False, False)
             Assert.False(fg.GetBoolean(niFgenProperties.OutputEnabled, "0"))
