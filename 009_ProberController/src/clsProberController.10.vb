@@ -62,9 +62,11 @@ Partial Public Class clsProberController
         ecNoError = MessageOk
         ePassed = MessageOk
         PortNotOpen = USBIO
-        NonErrMove = CommandOk
-        NO_MOVE_REQUIRED = CommandOk
-        WarnEmptyCommand = CommandOk
+        ' 003's other success names: MessageOk, what its calls return on success, so that CommandOk
+        ' keeps one name and a good command's code prints as CommandOk.
+        NonErrMove = MessageOk
+        NO_MOVE_REQUIRED = MessageOk
+        WarnEmptyCommand = MessageOk
         Failure = CommandFailed
         FAILED = CommandFailed
         eFailed = CommandFailed

@@ -84,6 +84,7 @@ Public Class JobTests
             d.Click("btnSend_Click")
             Assert.Equal("0111C[6]TO[7]500[7]600[8]00B1C[6]TO[7]?[8]", d.Text("txtSent"))
             Assert.StartsWith("[7]500[7]600[7]0[7]0[", d.Text("txtReturn"))
+            Assert.EndsWith("[CommandOk][CommandOk]", d.Text("txtReturn"))
             Assert.Contains("Command Successful" & vbCrLf & "Command Successful" & vbCrLf & "Message Successful", d.Text("txtError"))
             ' The same reply in hex.
             d.Ctl(Of RadioButton)("rbReturnHex").Checked = True
