@@ -217,10 +217,12 @@ Friend Class ProberControllerDevice
                 Return CommandNotSupported
             Case "C V"
                 If Not bQuery Then Return ParameterInvalid
+                ' The controller's firmware then its boot loader's; a motor controller's, once per motor.
                 If iController = 0 Then
-                    baParams = Fields(Setting("Version", ""), Setting("VersionDate", ""))
+                    baParams = Fields(Setting("Version", ""), Setting("BootVersion", ""))
                 Else
-                    baParams = Fields(Setting("MotorVersion", ""), Setting("MotorVersionDate", ""))
+                    Dim sMotor As String = Setting("MotorVersion", "")
+                    baParams = Fields(sMotor, sMotor, sMotor, sMotor)
                 End If
             Case "C C"
                 If Not bQuery Then Return ParameterInvalid

@@ -55,7 +55,7 @@ Public Class JobTests
         Using d As New MainFormDriver
             d.Click("btnInit_Click")
             Assert.True(d.Text("txtVersions") <> "", d.Text("txtError"))
-            Assert.Equal("1.00 : Stand-in [1.00  Stand-in] [1.00  Stand-in]", d.Text("txtVersions"))
+            Assert.Equal("1.00 : 1.00 [1.00  1.00  1.00  1.00] [1.00  1.00  1.00  1.00]", d.Text("txtVersions"))
             Assert.StartsWith(vbCrLf & "Last Error: ", d.Text("txtError"))
             d.Click("btnFlushUSB_Click")
             d.Click("btnClose_Click")

@@ -24,6 +24,16 @@ Public Class NmcJobTests
     End Sub
 
     <Fact>
+    Public Sub CheckVersion_ReadsTheBootAndMotorVersionsWhereTheyStand()
+        Using d As FormDriver = Connected("522-00001")
+            d.Click("btnCheckVerNMC")
+            Dim sResults As String = d.Text("txtResultsNMC")
+            Assert.Contains("Controller Boot Firmware Version 1.00 ", sResults)
+            Assert.Contains("Motor 2 Firmware Version 1.00", sResults)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Alignment_UploadThenSaveGivesTheSameFile()
         Dim sUpload As String = Path.Combine(Path.GetTempPath(), "prober-test-align.HPA")
         Dim sSaved As String = Path.Combine(Path.GetTempPath(), "prober-test-saved.HPA")
