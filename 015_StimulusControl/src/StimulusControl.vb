@@ -21,8 +21,8 @@ Public Class StimulusControl
     End Enum
 
     ' Generation repeat modes of the pattern generator.
-    Private Const HSDIO_Finite As Int32 = 16
-    Private Const HSDIO_Continuous As Int32 = 17
+    Private Const HSDIO_Finite As Int32 = 0
+    Private Const HSDIO_Continuous As Int32 = 1
     ' The name under which the pattern generator keeps the waveform of the file.
     Private Const HSDIO_WaveformName As String = "StimulusWaveform"
 

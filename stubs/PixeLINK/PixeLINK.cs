@@ -7,15 +7,17 @@ using System.Runtime.InteropServices;
 
 namespace PixeLINK
 {
+    // InvalidParameter has the number that 026's frame rate setting compares (-2147483645).
     public enum ReturnCode : uint
     {
         Success = 0,
-        InvalidHandle = 0x80000001,
+        InvalidHandle = 1,
+        NotSupported = 2,
         InvalidParameter = 0x80000003,
-        NotSupported = 0x80000010,
     }
 
-    // Both naming styles that the callers use (Exposure and EXPOSURE and FEATURE_SHUTTER) are one value.
+    // Both naming styles that the callers use (Exposure and EXPOSURE and FEATURE_SHUTTER) are one value. The
+    // ids are those of 026's Features; auto frame timing, which Features lacks, follows its last id.
     public enum Feature
     {
         Brightness = 0, BRIGHTNESS = 0, FEATURE_BRIGHTNESS = 0,
@@ -39,7 +41,7 @@ namespace PixeLINK
         MemoryChannel = 26, MEMORY_CHANNEL = 26,
         WhiteShading = 27, WHITE_SHADING = 27, FEATURE_WHITE_SHADING = 27, WHITE_BALANCE = 27,
         Rotate = 28, ROTATE = 28,
-        AutoFrameTiming = 30, FEATURE_AUTO_FRAME_TIMING = 30,
+        AutoFrameTiming = 43, FEATURE_AUTO_FRAME_TIMING = 43,
         MaxPacketSize = 33, MAX_PACKET_SIZE = 33,
         Bandwidth = 34, BandwidthLimit = 34, BANDWIDTH_LIMIT = 34,
         ActualFrameRate = 35, ACTUAL_FRAME_RATE = 35,
@@ -239,7 +241,7 @@ namespace PixeLINK
 
         public static bool IsSuccess(ReturnCode rc)
         {
-            return ((uint)rc & 0x80000000) == 0;
+            return rc == ReturnCode.Success;
         }
 
         public static ReturnCode SetStreamState(int hCamera, StreamState state)

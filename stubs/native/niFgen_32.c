@@ -8,23 +8,23 @@
 
 #define MAX_DEVICES 16
 #define MAX_SESSIONS 64
-#define ERR_INVALID_SESSION (-1074130544)     /* invalid session handle */
-#define ERR_RSRC_NFOUND (-1073807343)         /* resource not found */
-#define ERR_ATTR_NOT_SUPPORTED (-1074135022)  /* attribute not supported */
-#define ERR_FILE_NOT_FOUND (-1074118652)      /* waveform file could not be opened */
-#define ERR_INVALID_WAVEFORM (-1074118650)    /* unknown waveform handle */
-#define ERR_INVALID_VALUE (-1074135024)       /* value out of range */
+#define ERR_INVALID_SESSION (-1)     /* invalid session handle */
+#define ERR_RSRC_NFOUND (-2)         /* resource not found */
+#define ERR_ATTR_NOT_SUPPORTED (-3)  /* attribute not supported */
+#define ERR_FILE_NOT_FOUND (-4)      /* waveform file could not be opened */
+#define ERR_INVALID_WAVEFORM (-5)    /* unknown waveform handle */
+#define ERR_INVALID_VALUE (-6)       /* value out of range */
 
 /* Attribute IDs, as in StimulusControl.NIFGenInterop.niFgenProperties. */
-#define ATTR_OUTPUT_MODE 1250001
-#define ATTR_REF_CLOCK_SOURCE 1250002
-#define ATTR_OUTPUT_ENABLED 1250003
-#define ATTR_OUTPUT_IMPEDANCE 1250004
-#define ATTR_FUNC_WAVEFORM 1250101
-#define ATTR_FUNC_AMPLITUDE 1250102
-#define ATTR_FUNC_DC_OFFSET 1250103
-#define ATTR_FUNC_FREQUENCY 1250104
-#define ATTR_FUNC_START_PHASE 1250105
+#define ATTR_OUTPUT_MODE 1
+#define ATTR_REF_CLOCK_SOURCE 2
+#define ATTR_OUTPUT_ENABLED 3
+#define ATTR_OUTPUT_IMPEDANCE 4
+#define ATTR_FUNC_WAVEFORM 5
+#define ATTR_FUNC_AMPLITUDE 6
+#define ATTR_FUNC_DC_OFFSET 7
+#define ATTR_FUNC_FREQUENCY 8
+#define ATTR_FUNC_START_PHASE 9
 
 typedef struct {
     char name[256];

@@ -8,12 +8,12 @@
 
 #define MAX_DEVICES 16
 #define MAX_SESSIONS 64
-#define ERR_INVALID_SESSION (-1074130544)   /* invalid session handle */
-#define ERR_RSRC_NFOUND (-1073807343)       /* resource not found */
-#define ERR_FILE_NOT_FOUND (-1074118652)    /* waveform file could not be opened */
-#define ERR_NO_WAVEFORM (-1074118651)       /* named waveform not written */
-#define ERR_INVALID_VALUE (-1074135024)     /* value out of range */
-#define VAL_CONTINUOUS 17
+#define ERR_INVALID_SESSION (-1)   /* invalid session handle */
+#define ERR_RSRC_NFOUND (-2)       /* resource not found */
+#define ERR_FILE_NOT_FOUND (-3)    /* waveform file could not be opened */
+#define ERR_NO_WAVEFORM (-4)       /* named waveform not written */
+#define ERR_INVALID_VALUE (-5)     /* value out of range */
+#define VAL_CONTINUOUS 1
 
 typedef struct {
     char name[256];

@@ -9,17 +9,17 @@
 #define MAX_DEVICES 16
 #define MAX_SESSIONS 64
 #define CHANNELS 3
-#define ERR_INVALID_SESSION (-1074130544)     /* invalid session handle */
-#define ERR_RSRC_NFOUND (-1073807343)         /* resource not found */
-#define ERR_ATTR_NOT_SUPPORTED (-1074135022)  /* attribute not supported */
-#define ERR_INVALID_VALUE (-1074135024)       /* value out of range */
-#define ERR_BAD_CHANNEL (-1074134969)         /* unknown channel name */
+#define ERR_INVALID_SESSION (-1)     /* invalid session handle */
+#define ERR_RSRC_NFOUND (-2)         /* resource not found */
+#define ERR_ATTR_NOT_SUPPORTED (-3)  /* attribute not supported */
+#define ERR_INVALID_VALUE (-4)       /* value out of range */
+#define ERR_BAD_CHANNEL (-5)         /* unknown channel name */
 
-#define VAL_DC_VOLTAGE 1006
-#define VAL_DC_CURRENT 1007
-#define ATTR_VOLTAGE_LEVEL 1250001
-#define ATTR_CURRENT_LIMIT 1250005
-#define ATTR_OUTPUT_ENABLED 1250006
+#define VAL_DC_VOLTAGE 1
+#define VAL_DC_CURRENT 2
+#define ATTR_VOLTAGE_LEVEL 1
+#define ATTR_CURRENT_LIMIT 2
+#define ATTR_OUTPUT_ENABLED 3
 
 typedef struct {
     int32_t function, sense, currentLimitBehavior;

@@ -1967,14 +1967,14 @@ End Class
 ''' driver.
 ''' </summary>
 Public Enum niFgenProperties
-    OutputMode = 1250001
-    ReferenceClockSource = 1250002
-    OutputEnabled = 1250003
-    OutputImpedance = 1250004
-    FuncWaveform = 1250101
-    FuncAmplitude = 1250102
-    FuncDCOffset = 1250103
-    FuncFrequency = 1250104
-    FuncStartPhase = 1250105
+    OutputMode = 1
+    ReferenceClockSource = 2
+    OutputEnabled = 3
+    OutputImpedance = 4
+    FuncWaveform = 5
+    FuncAmplitude = 6
+    FuncDCOffset = 7
+    FuncFrequency = 8
+    FuncStartPhase = 9
 End Enum
 End Namespace

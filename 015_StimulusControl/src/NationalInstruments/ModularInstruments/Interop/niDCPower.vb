@@ -9,15 +9,15 @@ Namespace NationalInstruments.ModularInstruments.Interop
         Implements IDisposable
 
         ' Driver values for the output function, the sense and the current limit behaviour.
-        Public Const DCVoltage As Int32 = 1006
-        Public Const DCCurrent As Int32 = 1007
-        Public Const SenseLocal As Int32 = 1008
-        Public Const SenseRemote As Int32 = 1009
+        Public Const DCVoltage As Int32 = 1
+        Public Const DCCurrent As Int32 = 2
+        Public Const SenseLocal As Int32 = 1
+        Public Const SenseRemote As Int32 = 2
         Public Const CurrentRegulate As Int32 = 0
         ' Attribute IDs read back through GetAttributeViBoolean / GetAttributeViReal64.
-        Public Const AttrVoltageLevel As Int32 = 1250001
-        Public Const AttrCurrentLimit As Int32 = 1250005
-        Public Const AttrOutputEnabled As Int32 = 1250006
+        Public Const AttrVoltageLevel As Int32 = 1
+        Public Const AttrCurrentLimit As Int32 = 2
+        Public Const AttrOutputEnabled As Int32 = 3
 
         Private Class PInvoke
 
