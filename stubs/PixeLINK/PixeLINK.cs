@@ -1,6 +1,6 @@
 // Stand-in for the PixeLINK camera .NET API (PixeLINK.Api over the native PxL library), written from
 // 026_GarviRia's calls: one idle, healthy camera (serial 1) that keeps the features set on it and
-// returns them. No image is produced.
+// returns them; while it streams, each frame is a plain grey 8-bit frame of its ROI's size.
 using System;
 using System.Collections.Generic;
 using System.Runtime.InteropServices;
@@ -13,6 +13,7 @@ namespace PixeLINK
         Success = 0,
         InvalidHandle = 1,
         NotSupported = 2,
+        StreamStopped = 3,
         InvalidParameter = 0x80000003,
     }
 
@@ -160,6 +161,7 @@ namespace PixeLINK
             public CameraInformation Info;
             public CameraIdInformation Id;
             public bool Streaming;
+            public uint FrameNumber;
             public readonly Dictionary<Feature, FeatureFlags> Flags = new Dictionary<Feature, FeatureFlags>();
             public readonly Dictionary<Feature, float[]> Values = new Dictionary<Feature, float[]>();
             public Dictionary<Feature, float[]> User1;
@@ -249,6 +251,27 @@ namespace PixeLINK
             var c = Find(hCamera);
             if (c == null) return ReturnCode.InvalidHandle;
             c.Streaming = state == StreamState.Start;
+            return ReturnCode.Success;
+        }
+
+        /// <summary>
+        /// The next frame of the stream, at the camera's frame rate: plain grey, one byte a pixel, of the
+        /// size the ROI feature holds.
+        /// </summary>
+        public static ReturnCode GetNextFrame(int hCamera, int bufferSize, byte[] frameBuffer, ref FrameDescriptor frameDesc)
+        {
+            var c = Find(hCamera);
+            if (c == null) return ReturnCode.InvalidHandle;
+            if (!c.Streaming) return ReturnCode.StreamStopped;
+            float[] roi = c.Values[Feature.Roi];
+            int size = (int)roi[2] * (int)roi[3];
+            if (frameBuffer == null || Math.Min(bufferSize, frameBuffer.Length) < size) return ReturnCode.InvalidParameter;
+            System.Threading.Thread.Sleep((int)(1000 / c.Values[Feature.FrameRate][0]));
+            for (int i = 0; i < size; i++) frameBuffer[i] = 128;
+            frameDesc.RoiWidth = roi[2];
+            frameDesc.RoiHeight = roi[3];
+            frameDesc.PixelFormat = c.Values[Feature.PixelFormat][0];
+            frameDesc.FrameNumber = ++c.FrameNumber;
             return ReturnCode.Success;
         }
 

@@ -235,9 +235,11 @@ namespace GarviRia.Views
         }
 
         private System.Windows.Threading.DispatcherTimer frameTimer;
+        private System.Threading.Thread frameGrabThread;
 
         /// <summary>
-        /// Starts the camera's stream (which starts the display of the frames).
+        /// Starts the camera's stream (which starts the display of the frames and, for a camera,
+        /// the thread that grabs them).
         /// </summary>
         public void StartFrameGrabThread()
         {
@@ -246,11 +248,49 @@ namespace GarviRia.Views
         }
 
         /// <summary>
-        /// Shows the newest image about 30 times a second: an imported image once it is loaded.
-        /// The camera stand-in delivers no frames, so a camera's still keeps its last image.
+        /// The frame grab thread: while the camera streams, each frame it gives is copied into
+        /// cam.transfer, which the display reads under the same lock.
+        /// </summary>
+        private void GrabFrames()
+        {
+            byte[] frame = new byte[0];
+            FrameDescriptor desc = new FrameDescriptor();
+            while (cam.bIsStream)
+            {
+                if (frame.Length != cam.getBufferSize())
+                {
+                    frame = new byte[cam.getBufferSize()];
+                }
+                if (!Api.IsSuccess(Api.GetNextFrame(cam.hCamera, frame.Length, frame, ref desc)))
+                {
+                    continue;
+                }
+                lock (cam.transfer)
+                {
+                    if (cam.transfer.bits == null || cam.transfer.bits.Length != frame.Length)
+                    {
+                        cam.transfer.bits = new byte[frame.Length];
+                    }
+                    Array.Copy(frame, cam.transfer.bits, frame.Length);
+                    cam.transfer.hCamera = cam.hCamera;
+                    cam.transfer.frameDesc = desc;
+                    updateStill = true;
+                }
+            }
+        }
+
+        /// <summary>
+        /// Shows the newest image about 30 times a second: an imported image once it is loaded, or
+        /// the camera's newest frame (8 bits a pixel, of its ROI's size), which the frame grab
+        /// thread fetches while the camera streams.
         /// </summary>
         public void StartFrameDisplay()
         {
+            if (cam.IsCamera && (frameGrabThread == null || !frameGrabThread.IsAlive))
+            {
+                frameGrabThread = new System.Threading.Thread(GrabFrames) { IsBackground = true };
+                frameGrabThread.Start();
+            }
             if (frameTimer == null)
             {
                 frameTimer = new System.Windows.Threading.DispatcherTimer { Interval = TimeSpan.FromMilliseconds(33) };
@@ -259,6 +299,15 @@ namespace GarviRia.Views
                     if (!cam.IsCamera && bitmap != null && (updateStill || still.Source != bitmap))
                     {
                         still.Source = bitmap;
+                        updateStill = false;
+                    }
+                    else if (cam.IsCamera && updateStill && cam.transfer.frameDesc.FrameNumber != 0)
+                    {
+                        lock (cam.transfer)
+                        {
+                            int width = (int)cam.transfer.frameDesc.RoiWidth;
+                            still.Source = System.Windows.Media.Imaging.BitmapSource.Create(width, (int)cam.transfer.frameDesc.RoiHeight, 96, 96, PixelFormats.Gray8, null, cam.transfer.bits, width);
+                        }
                         updateStill = false;
                     }
                 };
