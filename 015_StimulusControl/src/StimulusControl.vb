@@ -21,8 +21,8 @@ Public Class StimulusControl
     End Enum
 
     ' Generation repeat modes of the pattern generator.
-    Private Const HSDIO_Finite As Int32 = 16
-    Private Const HSDIO_Continuous As Int32 = 17
+    Private Const HSDIO_Finite As Int32 = 0
+    Private Const HSDIO_Continuous As Int32 = 1
     ' The name under which the pattern generator keeps the waveform of the file.
     Private Const HSDIO_WaveformName As String = "StimulusWaveform"
 
@@ -239,9 +239,10 @@ Public Class StimulusControl
             hsdio = niHSDIO.InitGenerationSession(xeInstrument.GetAttribute("ConnectionString"), False, False, "")
             mSessions(xeInstrument.Name) = hsdio
         End If
-        ' Stop any generation and let every data channel go to high impedance.
+        ' Stop any generation, let every data channel go to high impedance and set the PFI lines low.
         hsdio.Abort()
         hsdio.TristateChannels("0-31", True)
+        hsdio.WriteStaticPFIU32(0, &HFUI)
         CloseSession(xeInstrument.Name)
     End Sub
 

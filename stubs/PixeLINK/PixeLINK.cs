@@ -1,21 +1,24 @@
 // Stand-in for the PixeLINK camera .NET API (PixeLINK.Api over the native PxL library), written from
 // 026_GarviRia's calls: one idle, healthy camera (serial 1) that keeps the features set on it and
-// returns them. No image is produced.
+// returns them; while it streams, each frame is a plain grey 8-bit frame of its ROI's size.
 using System;
 using System.Collections.Generic;
 using System.Runtime.InteropServices;
 
 namespace PixeLINK
 {
+    // InvalidParameter has the number that 026's frame rate setting compares (-2147483645).
     public enum ReturnCode : uint
     {
         Success = 0,
-        InvalidHandle = 0x80000001,
+        InvalidHandle = 1,
+        NotSupported = 2,
+        StreamStopped = 3,
         InvalidParameter = 0x80000003,
-        NotSupported = 0x80000010,
     }
 
-    // Both naming styles that the callers use (Exposure and EXPOSURE and FEATURE_SHUTTER) are one value.
+    // Both naming styles that the callers use (Exposure and EXPOSURE and FEATURE_SHUTTER) are one value. The
+    // ids are those of 026's Features; auto frame timing, which Features lacks, follows its last id.
     public enum Feature
     {
         Brightness = 0, BRIGHTNESS = 0, FEATURE_BRIGHTNESS = 0,
@@ -39,7 +42,7 @@ namespace PixeLINK
         MemoryChannel = 26, MEMORY_CHANNEL = 26,
         WhiteShading = 27, WHITE_SHADING = 27, FEATURE_WHITE_SHADING = 27, WHITE_BALANCE = 27,
         Rotate = 28, ROTATE = 28,
-        AutoFrameTiming = 30, FEATURE_AUTO_FRAME_TIMING = 30,
+        AutoFrameTiming = 43, FEATURE_AUTO_FRAME_TIMING = 43,
         MaxPacketSize = 33, MAX_PACKET_SIZE = 33,
         Bandwidth = 34, BandwidthLimit = 34, BANDWIDTH_LIMIT = 34,
         ActualFrameRate = 35, ACTUAL_FRAME_RATE = 35,
@@ -158,6 +161,7 @@ namespace PixeLINK
             public CameraInformation Info;
             public CameraIdInformation Id;
             public bool Streaming;
+            public uint FrameNumber;
             public readonly Dictionary<Feature, FeatureFlags> Flags = new Dictionary<Feature, FeatureFlags>();
             public readonly Dictionary<Feature, float[]> Values = new Dictionary<Feature, float[]>();
             public Dictionary<Feature, float[]> User1;
@@ -239,7 +243,7 @@ namespace PixeLINK
 
         public static bool IsSuccess(ReturnCode rc)
         {
-            return ((uint)rc & 0x80000000) == 0;
+            return rc == ReturnCode.Success;
         }
 
         public static ReturnCode SetStreamState(int hCamera, StreamState state)
@@ -247,6 +251,27 @@ namespace PixeLINK
             var c = Find(hCamera);
             if (c == null) return ReturnCode.InvalidHandle;
             c.Streaming = state == StreamState.Start;
+            return ReturnCode.Success;
+        }
+
+        /// <summary>
+        /// The next frame of the stream, at the camera's frame rate: plain grey, one byte a pixel, of the
+        /// size the ROI feature holds.
+        /// </summary>
+        public static ReturnCode GetNextFrame(int hCamera, int bufferSize, byte[] frameBuffer, ref FrameDescriptor frameDesc)
+        {
+            var c = Find(hCamera);
+            if (c == null) return ReturnCode.InvalidHandle;
+            if (!c.Streaming) return ReturnCode.StreamStopped;
+            float[] roi = c.Values[Feature.Roi];
+            int size = (int)roi[2] * (int)roi[3];
+            if (frameBuffer == null || Math.Min(bufferSize, frameBuffer.Length) < size) return ReturnCode.InvalidParameter;
+            System.Threading.Thread.Sleep((int)(1000 / c.Values[Feature.FrameRate][0]));
+            for (int i = 0; i < size; i++) frameBuffer[i] = 128;
+            frameDesc.RoiWidth = roi[2];
+            frameDesc.RoiHeight = roi[3];
+            frameDesc.PixelFormat = c.Values[Feature.PixelFormat][0];
+            frameDesc.FrameNumber = ++c.FrameNumber;
             return ReturnCode.Success;
         }
 
