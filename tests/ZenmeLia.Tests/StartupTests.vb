@@ -70,4 +70,26 @@ Public Class StartupTests
         Assert.Contains("h18 board folder is missing", shown(0))
     End Sub
 
+    ''' <summary>
+    ''' The start's activation check on a Developer activation whose maintenance ended in 2020, before
+    ''' this build was made (the version's build number is the build's day since 2000-01-01): the
+    ''' tracker activation is taken away.
+    ''' </summary>
+    <Fact>
+    Public Sub ActivationExpiredBeforeThisBuildIsTakenAway()
+        ControlMode()
+        SetGlobal("g_OptGeneral", Split(New ClsDefaults().DefGeneral(), vbTab))
+        Dim activation As Type = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.Activation")
+        Dim mode As FieldInfo = activation.GetField("amTrackerMode", BindingFlags.NonPublic Or BindingFlags.Static)
+        mode.SetValue(Nothing, [Enum].Parse(mode.FieldType, "Developer"))
+        activation.GetField("dTrackerExpirationDate", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New Date(2020, 1, 1))
+        activation.GetField("dProberExpirationDate", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Today)
+        Try
+            activation.GetMethod("VerifyActivation").Invoke(Nothing, Nothing)
+            Assert.Equal("None", mode.GetValue(Nothing).ToString())
+        Finally
+            mode.SetValue(Nothing, [Enum].ToObject(mode.FieldType, 0))
+        End Try
+    End Sub
+
 End Class
