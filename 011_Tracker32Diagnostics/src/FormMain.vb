@@ -1153,7 +1153,7 @@ Public Class FormMain
         sFirmwarePath += "Firmware\"
 
 
-        sFirmwarePrefix = "cypress-32-v"
+        sFirmwarePrefix = "cypress-" & sFirmwareModel & "-v"
 
         ' Directory.GetFiles throws when the Firmware folder is missing, and the exception reaches
         ' the Catch in btnUpdateFirmware_Click. The first matching name in the returned order
@@ -1165,7 +1165,7 @@ Public Class FormMain
         For Each sFile In aFiles
             sExt = System.IO.Path.GetFileName(sFile).ToLower
             ' The length test guarantees at least one character between prefix and extension and
-            ' keeps Substring in range. With the 12-character prefix a name needs 17 or more
+            ' keeps Substring in range. With 011's 12-character prefix a name needs 17 or more
             ' characters, so the prefix followed directly by .bix (16 characters) is skipped.
             If sExt.Length > sFirmwarePrefix.Length + 4 AndAlso (sExt.Substring(0, sFirmwarePrefix.Length) = sFirmwarePrefix And sExt.Substring(sExt.Length - 4) = ".bix") Then
                 sFirmwareFile = sFile
@@ -1300,7 +1300,7 @@ Public Class FormMain
 
         Select Case Tracker.giInterfaceType
             Case 0
-                sFirmwarePrefix = "cypress-32-v".ToLower
+                sFirmwarePrefix = ("cypress-" & sFirmwareModel & "-v").ToLower
                 sFirmwareExtension = ".iic"
             Case 1
                 sFirmwarePrefix = "TrackerBoot-v".ToLower
@@ -1478,7 +1478,7 @@ Public Class FormMain
 
         Select Case Tracker.giInterfaceType
             Case 0
-                sFirmwarePrefix = "nxp-32-v".ToLower
+                sFirmwarePrefix = ("nxp-" & sFirmwareModel & "-v").ToLower
                 sFirmwareExtension = ".hex"
             Case 1
                 sFirmwarePrefix = "TrackerMain-v".ToLower
@@ -1624,7 +1624,7 @@ Public Class FormMain
 
         Select Case Tracker.giInterfaceType
             Case 0
-                sFirmwarePrefix = "xilinx-32-v".ToLower
+                sFirmwarePrefix = ("xilinx-" & sFirmwareModel & "-v").ToLower
                 sFirmwareExtension = ".xsvf"
             Case 1
                 sFirmwarePrefix = "Efinix-v".ToLower

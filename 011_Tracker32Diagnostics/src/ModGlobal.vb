@@ -19,6 +19,10 @@ Module ModGlobal
     Public sTrackerName As String = "Tracker Model 32"
 #End If
 
+    ''' <summary>The model in the names of the form's firmware files (cypress-32-v…); 012 sets its own
+    ''' at its start.</summary>
+    Public sFirmwareModel As String = "32"
+
     ''' <summary>Factory mode: /Mfg is one of the words on the command line.</summary>
     Public bMfgMode As Boolean = (Array.IndexOf(Split(Command()), "/Mfg") >= 0)
 

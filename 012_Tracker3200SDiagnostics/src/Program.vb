@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Start of the Tracker 3200S (and Access DH2) diagnostics: the Model 32 diagnostics form (011's FormMain,
 ''' built here as linked files) over this part's Tracker module, with what differs set here: the model's
-''' name, the model (through this part's Tracker.Init) and the DH2 choice (/DH2 on the command line).
+''' name and its firmware files' names, the model (through this part's Tracker.Init) and the DH2 choice
+''' (/DH2 on the command line).
 ''' </summary>
 Module Program
 
@@ -10,6 +11,7 @@ Module Program
     Public Sub Main()
         bDH2 = (Array.IndexOf(Split(Command()), "/DH2") >= 0)
         sTrackerName = If(bDH2, "Access DH2 Tracker", "Tracker Model 3200S")
+        sFirmwareModel = "3200s"
         Application.EnableVisualStyles()
         Application.Run(New FormMain)
     End Sub

@@ -181,6 +181,42 @@ Public Class DiagnosticsJobTests
         Assert.True(bFactory)
     End Sub
 
+    ''' <summary>012's own start on a 3200S in factory mode, then Update Firmware: it programs the 3200S's files.</summary>
+    <Fact>
+    Public Sub Tracker3200S_UpdatesFirmwareFromThe3200SFiles()
+        StandIn.Configure("Open")
+        Dim saOld() As String = Environment.GetCommandLineArgs()
+        StandIn.SetCommandLine({GetType(Tracker_3200S_Diagnostics.FormMain).Assembly.Location, "/Mfg"})
+        Dim sFolder As String = Path.Combine(Application.StartupPath, "Firmware")
+        Dim saFiles() As String = {"cypress-3200s-v1.05.bix", "cypress-3200s-v1.05.iic", "nxp-3200s-v1.05.hex", "xilinx-3200s-v1.05.xsvf"}
+        Directory.CreateDirectory(sFolder)
+        Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Dorrovel", "Hardware"))
+        For Each sFile As String In saFiles
+            File.WriteAllText(Path.Combine(sFolder, sFile), ":00000001FF")
+        Next
+        Dim sVersion As String = ""
+        Using oOperator As New BenchOperator(), tmrUpdate As New Timer With {.Interval = 100}
+            AddHandler tmrUpdate.Tick, Sub()
+                                           Dim fMain As Form = Application.OpenForms.OfType(Of Tracker_3200S_Diagnostics.FormMain)().FirstOrDefault()
+                                           If fMain Is Nothing OrElse Not fMain.Controls.Find("btnClose", True)(0).Enabled OrElse Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal) Then Return
+                                           tmrUpdate.Stop()
+                                           CType(fMain.Controls.Find("btnUpdateFirmware", True)(0), Button).PerformClick()
+                                           sVersion = fMain.Controls.Find("txtVersion", True)(0).Text
+                                           fMain.BeginInvoke(New MethodInvoker(AddressOf fMain.Close))
+                                       End Sub
+            tmrUpdate.Start()
+            Try
+                GetType(Tracker_3200S_Diagnostics.FormMain).Assembly.EntryPoint.Invoke(Nothing, Nothing)
+            Finally
+                StandIn.SetCommandLine(saOld)
+                For Each sFile As String In saFiles
+                    File.Delete(Path.Combine(sFolder, sFile))
+                Next
+            End Try
+        End Using
+        Assert.Equal("IF 1.05 OS 1.05 FW 1.05 BR: B", sVersion)
+    End Sub
+
     <Fact>
     Public Sub SetLCD_IsReadBack()
         Connect("Open")
