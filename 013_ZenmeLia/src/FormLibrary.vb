@@ -69,8 +69,9 @@ Public Class FormLibrary
 
     Private Sub AddComponent()
         If g_Component Is Nothing Or m_CompNetId < 0 Then Exit Sub
-        Dim dtComp As New DataTable("Components")
-        If Not g_Component.ExecuteQuery("SELECT * FROM Components WHERE CompNetId = " & ConvertToString(m_CompNetId), dtComp) Then Exit Sub
+        Dim dsComp As New DataSet
+        Dim dtComp As DataTable = dsComp.Tables.Add("Components")
+        If Not g_Component.GetDataSet("Components", "SELECT * FROM Components WHERE CompNetId = @Data1", dsComp, New Object() {m_CompNetId}) Then Exit Sub
         If dtComp.Rows.Count = 0 Then Exit Sub
         If Not m_Library.Tables.Contains("Components") Then
             m_Library.Tables.Add(dtComp.Clone())
