@@ -1,7 +1,4 @@
 ' Stand-in for the report library's object model (DevExpress.XtraReports.UI) as ZenmeLia names it: controls, bands, tables and bindings as plain properties; only the members it uses.
-Imports System.ComponentModel
-Imports System.Drawing
-Imports DevExpress.XtraPrinting
 
 Namespace DevExpress.XtraReports.UI
 

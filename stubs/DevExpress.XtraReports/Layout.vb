@@ -1,7 +1,4 @@
 ' Stand-in for the report library's printing engine: a plain walk of a report's bands and controls that puts each control's text where it stands, page by page; shared by the preview, the print dialog and the PDF export.
-Imports System.Drawing
-Imports System.Drawing.Printing
-Imports DevExpress.XtraPrinting
 
 Namespace DevExpress.XtraReports.UI
 

@@ -1,10 +1,4 @@
 ' Stand-in for the report library's PDF export: writes the laid-out report pages with the PDFsharp package, text as text, fonts taken from the machine's font files.
-Imports System.Drawing
-Imports System.IO
-Imports DevExpress.XtraPrinting
-Imports PdfSharp.Drawing
-Imports PdfSharp.Fonts
-Imports PdfSharp.Pdf
 
 Namespace DevExpress.XtraReports.UI
 

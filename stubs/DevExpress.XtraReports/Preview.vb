@@ -1,6 +1,4 @@
 ' Stand-in for the report library's preview window: the laid-out pages drawn with System.Drawing onto page pictures, one under the other, with Print, PDF export and page buttons.
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace DevExpress.XtraReports.UI
 

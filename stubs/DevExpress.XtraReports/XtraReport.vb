@@ -1,8 +1,4 @@
 ' Stand-in for the report class of the report library (DevExpress.XtraReports.UI.XtraReport) as ZenmeLia uses it: data source rows, BeforePrint and DataSourceRowChanged as a printed report raises them, and a plain preview, print and PDF export.
-Imports System.ComponentModel
-Imports System.Drawing
-Imports System.Drawing.Printing
-Imports System.Windows.Forms
 
 Namespace DevExpress.XtraReports.UI
 

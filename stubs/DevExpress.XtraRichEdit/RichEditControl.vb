@@ -1,5 +1,4 @@
 ' Stand-in for the rich-text editor control (DevExpress.XtraRichEdit.RichEditControl) over the Windows Forms RichTextBox; only the members ZenmeLia calls.
-Imports System.Windows.Forms
 
 Namespace DevExpress.XtraRichEdit
 

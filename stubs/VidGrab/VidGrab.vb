@@ -1,6 +1,4 @@
 ' Stand-in for the frame-grabber control (VidGrab.VideoGrabber): a plain control for one video device, the camera of the camera stand-in (DorrovelCamera), that shows its frames while previewing and writes the shown frame to the clipboard or a BMP file; only the members ZenmeLia calls or its designer sets.
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace VidGrab
 

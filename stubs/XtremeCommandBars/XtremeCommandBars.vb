@@ -1,6 +1,4 @@
 ' Stand-in for the command-bars ActiveX control (XtremeCommandBars / AxXtremeCommandBars): tool bars as Windows Forms tool strips raising Execute and Update with their control ids, with only the members ZenmeLia calls.
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace XtremeCommandBars
 

@@ -1,6 +1,4 @@
 ' Stand-in for the docking-pane ActiveX control (XtremeDockingPane / AxXtremeDockingPane): a plain pane manager over Windows Forms panels and floating forms, with only the members ZenmeLia calls.
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace XtremeDockingPane
 
