@@ -24,12 +24,8 @@ Partial Public Class HWDatabase
         Try
 
             'Create the table objects
-            Dim typ As Type
-            ' Every ADOX object here is made the same way: the COM class is looked up by its
-            ' registered CLSID and built with Activator.CreateInstance, instead of with New. The
-            ' returned Object is implicitly converted to the variable's ADOX type. A failed
-            ' lookup, creation or conversion throws and ends in the Catch with False.
-            typ = Type.GetTypeFromCLSID(New Guid("00000609-0000-0010-8000-00AA006D2EA4"))
+            ' Every ADOX object here is made the same way, with New of its ADOX class. A failed
+            ' creation throws and ends in the Catch with False.
             t = New ADOX.Table
             ' This name appears again as a literal in the Tables.Item lookup and in the primary
             ' key's RelatedTable, so all three must change together.
@@ -46,7 +42,6 @@ Partial Public Class HWDatabase
             t = catDatabase.Tables.Item("CompExternal")
 
             'Create the column objects
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             ' A fresh column object is created for each column rather than reconfiguring one that
             ' has already been appended; the same create, set, append, clear pattern holds for
             ' every column below.
@@ -69,8 +64,7 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, , 0)
 
             'Primary Key
-            typ = Type.GetTypeFromCLSID(New Guid("00000621-0000-0010-8000-00AA006D2EA4"))
-            ' A key object is created the same way, by CLSID. This variable first holds the
+            ' A key object is created the same way, with New. This variable first holds the
             ' primary key and later, after being cleared, the foreign key.
             idxPrimaryKey = New ADOX.Key
 
@@ -98,7 +92,6 @@ Partial Public Class HWDatabase
             idxPrimaryKey = Nothing
 
             'Create the foreign key to link to the component table
-            typ = Type.GetTypeFromCLSID(New Guid("00000621-0000-0010-8000-00AA006D2EA4"))
             idxPrimaryKey = New ADOX.Key
 
             'Write the foreign key of the table
@@ -128,9 +121,8 @@ Partial Public Class HWDatabase
             idxPrimaryKey = Nothing 'Releases the object
 
             ' We can now add the extra fields
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             ' From here on the extra fields are added one at a time in four steps: create a column
-            ' object by CLSID, set its name and type, append it to the table, clear the reference.
+            ' object with New, set its name and type, append it to the table, clear the reference.
             ' External1Setting0 becomes column 2 of 73.
             clmId = New ADOX.Column
 
@@ -147,10 +139,9 @@ Partial Public Class HWDatabase
 
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
-            ' Clearing clmId before the next CreateInstance means each Append receives a new
+            ' Clearing clmId before the next New means each Append receives a new
             ' column object, never one that is already in the table.
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -163,7 +154,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -178,7 +168,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -191,7 +180,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -204,7 +192,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -219,7 +206,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -234,7 +220,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -247,7 +232,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -260,7 +244,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -273,7 +256,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -286,7 +268,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -300,7 +281,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -313,7 +293,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -324,7 +303,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -335,7 +313,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -347,7 +324,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -358,7 +334,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -371,7 +346,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -387,7 +361,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -400,7 +373,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -413,7 +385,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -426,7 +397,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -439,7 +409,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -453,7 +422,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -467,7 +435,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -480,7 +447,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -493,7 +459,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -506,7 +471,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -519,7 +483,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -532,7 +495,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -545,7 +507,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -556,7 +517,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -567,7 +527,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -578,7 +537,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -589,7 +547,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -600,7 +557,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -615,7 +571,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -628,7 +583,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -641,7 +595,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -654,7 +607,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -667,7 +619,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -680,7 +631,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -694,7 +644,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -707,7 +656,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -720,7 +668,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -733,7 +680,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -746,7 +692,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -759,7 +704,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -772,7 +716,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -783,7 +726,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -794,7 +736,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -805,7 +746,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -816,7 +756,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -827,7 +766,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -843,7 +781,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -856,7 +793,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -869,7 +805,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -882,7 +817,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -895,7 +829,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -908,7 +841,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -922,7 +854,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -935,7 +866,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -948,7 +878,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -961,7 +890,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -974,7 +902,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -987,7 +914,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -999,7 +925,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -1010,7 +935,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -1021,7 +945,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -1032,7 +955,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -1043,7 +965,6 @@ Partial Public Class HWDatabase
             t.Columns.Append(clmId, DataTypeEnum.adVarWChar, 0)
 
             clmId = Nothing 'Releases the object
-            typ = Type.GetTypeFromCLSID(New Guid("0000061B-0000-0010-8000-00AA006D2EA4"))
             clmId = New ADOX.Column
 
             With clmId
@@ -1063,7 +984,7 @@ Partial Public Class HWDatabase
             Return True
 
         Catch ex As Exception
-            ' Any exception from any step ends here: the CLSID lookup, object creation, the
+            ' Any exception from any step ends here: object creation, the
             ' Tables.Item lookup, or an Append the catalog refuses. The references are cleared and
             ' False is returned. The exception is neither logged nor rethrown, so the caller sees
             ' only False.

@@ -11,7 +11,7 @@ Partial Public Class HWDatabase
     ''' <summary>
     ''' Builds two tables of the results schema inside an ADOX Catalog the caller has already
     ''' opened: Scan here, and Signature in the function below. Each function creates a Table object
-    ''' from a CLSID, appends it to the catalog, then fetches it back by name. It then adds an
+    ''' with New, appends it to the catalog, then fetches it back by name. It then adds an
     ''' autoincrement integer primary key, integer link columns tied by cascading foreign keys to
     ''' their parent tables, and finally the data columns. The parents must already exist, so
     ''' Component must be built before Scan, and Scan and Range before Signature. Each function
@@ -30,8 +30,6 @@ Partial Public Class HWDatabase
         Dim objGuid As Guid = New Guid("00000609-0000-0010-8000-00AA006D2EA4")
 
         Try
-            ' The late-bound instance is stored in a Table variable, so the created object must
-            ' support the ADOX Table interface or this assignment throws into the Catch.
             objTable = New ADOX.Table
             objTable.Name = "Scan"
 
@@ -46,7 +44,7 @@ Partial Public Class HWDatabase
 
             'Created column
             objGuid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-            ' Every column in this function is created from this one CLSID; only the properties
+            ' Every column in this function is created with New ADOX.Column; only the properties
             ' set in each With block differ.
             objColumn = New ADOX.Column
 
@@ -64,7 +62,7 @@ Partial Public Class HWDatabase
             objTable.Columns.Append(objColumn, DataTypeEnum.adVarWChar, 0)
 
             objGuid = New Guid("00000621-0000-0010-8000-00AA006D2EA4")
-            ' Keys use a different CLSID from columns; the instance is stored as an ADOX Key.
+            ' Keys are created with New ADOX.Key, as columns are with New ADOX.Column.
             objKey = New ADOX.Key
             With objKey
                 .Name = "PrimaryKey"

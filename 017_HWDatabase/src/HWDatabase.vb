@@ -17,10 +17,8 @@ Partial Public Class HWDatabase
     Dim catID As System.Guid
 
     Try
-      ' The Catalog is created late-bound from its class ID rather than with New. A wrong class
-      ' makes the cast throw InvalidCastException, which lands in the Catch and yields False.
       catID = New System.Guid("00000602-0000-0010-8000-00AA006D2EA4")
-      'Create an ADOX Catalog object based on the class ID.
+      'Create an ADOX Catalog object.
       catDatabase = New ADOX.Catalog
       'BE carful of spaces in the string
       catDatabase.Create("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _
@@ -73,8 +71,7 @@ Partial Public Class HWDatabase
     Dim key As ADOX.Key
 
     Try
-      ' Class ID whose instance is cast to ADOX.Table, created late-bound the same way as the
-      ' Catalog.
+      ' Class ID of ADOX.Table; the table itself is made with New, as the Catalog is.
       catID = New System.Guid("00000609-0000-0010-8000-00AA006D2EA4")
 
       tblTemp = New ADOX.Table
@@ -103,7 +100,7 @@ Partial Public Class HWDatabase
       End With
       tblTemp.Columns.Append(column, ADOX.DataTypeEnum.adVarWChar, 0)
 
-      ' Class ID whose instance is cast to ADOX.Key.
+      ' Class ID of ADOX.Key; the key itself is made with New.
       catID = New System.Guid("00000621-0000-0010-8000-00AA006D2EA4")
       key = New ADOX.Key
 
