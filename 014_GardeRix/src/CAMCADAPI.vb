@@ -1000,22 +1000,25 @@ Module CAMCADAPI
 #End Region ' END OF CAMCAD API CONSTANTS
 
     ''' <summary>
-    ''' CAMCAD menu command numbers sent through IssueCommand by the view buttons and pin offsetting.
+    ''' Menu command numbers sent through IssueCommand by the view buttons and pin offsetting. The
+    ''' view commands are the CC_ID_ZOOM_ commands above; no constant above names the break-direction
+    ''' command, so it takes a number that no named command holds.
     ''' </summary>
     Public Enum CAMCADCommands
         cmdViewBoard = 32800
         cmdViewZoomIn = 33416
         cmdViewZoomOut = 32776
         cmdViewZoomWindow = 32799
-        cmdAutoFixtureBreakDirections = 33431
+        cmdAutoFixtureBreakDirections = 34001
     End Enum
 
     ''' <summary>
-    ''' CAMCAD command numbers of the layer steps.
+    ''' Command numbers of the layer steps; no constant above names them, so they take numbers that
+    ''' no named command holds.
     ''' </summary>
     Public Class CCAPIObject
-        Public Const iCmdLayerEditDlg As Integer = 33432
-        Public Const iCmdLayerSetEntityDisplay As Integer = 33433
+        Public Const iCmdLayerEditDlg As Integer = 34002
+        Public Const iCmdLayerSetEntityDisplay As Integer = 34003
     End Class
 
     '-----------------------------------------------------------------------------------------
@@ -1083,8 +1086,6 @@ Module CAMCADAPI
                 CCLicenseActivation = False
                 Exit Function
             End If
-
-            Dim DorrovelGuid As New Guid("C3DB3A2D-0B71-11D2-BA40-0080ADB36DBB")
 
             objCAMCAD = New CAMCAD.Application
 

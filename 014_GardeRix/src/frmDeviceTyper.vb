@@ -4,9 +4,10 @@ Friend Class frmDeviceTyper
     Private visualControls() As String = New String() {"components", "ToolTipMain", "cmdWebHelp", "rtbDeviceTyper", "cmdClose", "Label1"}
 
     ''' <summary>
-    ''' The CAMCAD command that places its main window, and the window mode that restores it.
+    ''' The command that places CAMCAD's main window (named by no constant of CAMCADAPI, so it takes
+    ''' a number that no named command holds), and the window mode that restores it.
     ''' </summary>
-    Private Const IssueCommandSizeMainWindow As Integer = 33434
+    Private Const IssueCommandSizeMainWindow As Integer = 34004
     Private Enum displayMode
         Restore = 9
     End Enum

@@ -33,11 +33,13 @@ Friend Class frmMain
         modeSOLRAZOCreated
     End Enum
     ''' <summary>
-    ''' CAMCAD command numbers sent before a step's dialog opens.
+    ''' Command numbers sent before a step's dialog opens: component values is CAMCAD's 1011, as
+    ''' frmComponentValues sends it; the SOLRAZO export, which no constant of CAMCADAPI names, takes a
+    ''' number that no named command holds.
     ''' </summary>
     Private Enum eCommandCodes
         eCmdcomponentValues = 1011
-        eCmdwriteSOLRAZO = 33430
+        eCmdwriteSOLRAZO = 34000
     End Enum
     ''' <summary>
     ''' How ShowMainWindow and ShowActiveDocument show CAMCAD's window.
