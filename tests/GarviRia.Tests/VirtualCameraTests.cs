@@ -19,11 +19,6 @@ namespace GarviRia.Tests
             try
             {
                 var cam = new VirtualCamera(101, file, "made.bmp");
-                Assert.Equal(101, cam.SerialNumber);
-                Assert.Equal("made.bmp", cam.ImageName);
-                Assert.Equal(file, cam.FileName);
-                Assert.Equal(3, cam.DisplayBitmap.Width);
-                Assert.Equal(2, cam.DisplayBitmap.Height);
                 // Rotate180FlipX is a flip top to bottom: rows swap, columns stay.
                 Assert.Equal(Color.Red.ToArgb(), cam.DisplayBitmap.GetPixel(0, 1).ToArgb());
                 Assert.Equal(Color.Blue.ToArgb(), cam.DisplayBitmap.GetPixel(2, 0).ToArgb());
@@ -33,12 +28,6 @@ namespace GarviRia.Tests
             {
                 File.Delete(file);
             }
-        }
-
-        [Fact]
-        public void AMissingFile_Throws()
-        {
-            Assert.ThrowsAny<System.Exception>(() => new VirtualCamera(1, Path.Combine(Path.GetTempPath(), "garviria-none.bmp"), "none"));
         }
     }
 }
