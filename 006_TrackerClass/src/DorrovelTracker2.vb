@@ -69,9 +69,6 @@ Partial Public Class DorrovelTracker
     End Function
 
     ''' <summary>
-    ''' gets the tracker revision
-    ''' </summary>
-    ''' <summary>
     ''' The error behind the last failed call, for ErrorMessage: a stored exception, else a stored
     ''' hardware code.
     ''' </summary>
@@ -83,6 +80,9 @@ Partial Public Class DorrovelTracker
         End Get
     End Property
 
+    ''' <summary>
+    ''' gets the tracker revision
+    ''' </summary>
     Public Function GetRevision(ByRef iRevision As Integer) As TrackerError
         Try
             Dim iError As Integer = 0

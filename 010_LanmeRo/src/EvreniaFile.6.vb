@@ -1,16 +1,6 @@
 Partial Class EvreniaFile
 
     ''' <summary>
-    ''' Writes a CAD board's test data into the tester workstation database, for one chosen board or
-    ''' for the whole panel. CreateNets picks the side order from ExportSide and the category order
-    ''' from ExportNetPriority. It then calls the per-category net builders for the first side and
-    ''' again for the other side, stopping at the first builder that reports failure.
-    ''' CreateTopSequence adds the top sequence row, then uses the ID it gets back to add an RTF
-    ''' instructions record and four alignment records, logging each step to the given text stream.
-    ''' Both methods read the export settings held on this class and on EvreniaFileClass, and the
-    ''' constant is used as the index of sequence column 22.
-    ''' </summary>
-    ''' <summary>
     ''' Returns True when every enabled builder succeeds, and also when ExportNetPriority is outside
     ''' 0 to 3, in which case no builder runs. Each builder gets the same board number and a side
     ''' string. A False from any builder returns at once, so later categories and the second side

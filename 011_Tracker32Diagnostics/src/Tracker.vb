@@ -25,10 +25,10 @@ Module Tracker
     ''' </summary>
     Public giInterfaceType As Integer = 0
     ''' <summary>
-    ''' Returns True when a device is opened. It first tries TrackerModel (the program's model, Tracker_32 here) over USB with the caller's
-    ''' interface type, and any nonzero TrackerError makes it retry as TrackerCypress with interface
-    ''' 0. Only if both opens fail does it show the error and return False. An exception anywhere
-    ''' falls through to False.
+    ''' Returns True when a device is opened. It first tries TrackerModel (the program's model,
+    ''' Tracker_32 here) over USB with the caller's interface type, and any nonzero TrackerError
+    ''' makes it retry as TrackerCypress with interface 0. Only if both opens fail does it show the
+    ''' error and return False. An exception anywhere falls through to False.
     ''' </summary>
     Public Function Init(ByVal iScanners As Short, Optional ByRef iInterfaceType As Integer = 0) As Boolean
         Dim iTemp As Integer

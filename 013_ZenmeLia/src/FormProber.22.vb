@@ -532,8 +532,9 @@ Partial Public Class FormProber
 
     ''' <summary>
     ''' Moves one head to a target while holding the other at its queried position, then refreshes
-    ''' the camera view and records the target for the Acquire and Teach tabs. Returns True only when both the position query and the move succeed;
-    ''' errors are shown in a dialog rather than thrown.
+    ''' the camera view and records the target for the Acquire and Teach tabs. Returns True only
+    ''' when both the position query and the move succeed; errors are shown in a dialog rather than
+    ''' thrown.
     ''' </summary>
     Public Function MoveXY(ByVal PointX As Double,
                            ByVal PointY As Double,

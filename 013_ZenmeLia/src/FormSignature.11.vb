@@ -3,10 +3,6 @@ Option Explicit On
 Imports System.Threading
 Partial Public Class FormSignature
     Inherits System.Windows.Forms.Form
-    ''' <summary>
-    ''' Height-to-width ratio of a signature cell or external panel, used by both sizing methods; a
-    ''' width of 300 gives a height of 198, and a height of 264 gives a width of 400.
-    ''' </summary>
 
     ''' <summary>
     ''' Draws signature trace from databases signature array. To be used with
