@@ -1,26 +1,3 @@
-Public Class AlignTests
-    <Fact>
-    Public Sub AlignXY_TurnsAndMovesAPointWithTheBoard()
-        ' The board moved by (10, 5) and turned a quarter turn about its first point
-        Dim align As New DorrovelAlign.ProberBoardAlignment
-        Dim dX As Double = 2, dY As Double = 0
-        align.AlignXY(dX, dY, 10, 5, 10, 9, 0, 0, 4, 0, False)
-        Assert.Equal(10.0, dX, 9)
-        Assert.Equal(7.0, dY, 9)
-    End Sub
-
-    <Fact>
-    Public Sub AlignXY_ScalesOnlyWhenTheLengthIsAdjusted()
-        Dim align As New DorrovelAlign.ProberBoardAlignment
-        Dim dX As Double = 2, dY As Double = 0
-        align.AlignXY(dX, dY, 0, 0, 8, 0, 0, 0, 4, 0, True)
-        Assert.Equal(4.0, dX, 9)
-        dX = 2
-        align.AlignXY(dX, dY, 0, 0, 8, 0, 0, 0, 4, 0, False)
-        Assert.Equal(2.0, dX, 9)
-    End Sub
-End Class
-
 Public Class CompressTests
     <Fact>
     Public Sub DeCompress_ExtractsABackupAndRefusesAMissingOne()

@@ -118,6 +118,25 @@ Public Class ProberJobTests
                             Assert.InRange(after(0) - before(0), -1010, -990)
                             Assert.InRange(after(1) - before(1), 490, 510)
                             Assert.True(client.GetAligned())
+                            ' U22's pins 1 and 2 lie 100 mils apart along the board's X. Aligned, the probe steps
+                            ' from one to the other along that line turned as the measured points are turned from
+                            ' the stored ones, stretched by the ratio of their spacings where Align\LengthAdjust is TRUE.
+                            Dim dTurn As Double = Math.Atan2(40000, 60000) - Math.Atan2(1600 - 800, 2400 - 800)
+                            Try
+                                For Each dScale As Double In {1, Math.Sqrt(60000 ^ 2 + 40000 ^ 2) / (Math.Sqrt(1600 ^ 2 + 800 ^ 2) * 25.4)}
+                                    ModRegistry.SetRegKey("LengthAdjust", If(dScale = 1, "FALSE", "TRUE"), "Align")
+                                    Assert.True(client.SelectPin("1"))
+                                    Assert.True(client.DHPinDown(True, False))
+                                    Dim pin1() As Double = ProbePosition()
+                                    Assert.True(client.SelectPin("2"))
+                                    Assert.True(client.DHPinDown(True, False))
+                                    Dim pin2() As Double = ProbePosition()
+                                    Assert.InRange(pin2(0) - pin1(0), dScale * 2540 * Math.Cos(dTurn) - 10, dScale * 2540 * Math.Cos(dTurn) + 10)
+                                    Assert.InRange(pin2(1) - pin1(1), dScale * 2540 * Math.Sin(dTurn) - 10, dScale * 2540 * Math.Sin(dTurn) + 10)
+                                Next
+                            Finally
+                                ModRegistry.SetRegKey("LengthAdjust", "FALSE", "Align")
+                            End Try
                             Dim dX, dY As Double
                             Assert.True(client.GetStoredAlignPoint(3, dX, dY, sImage))
                             Assert.Equal(800 * 25.4, dX)
