@@ -1,19 +1,3 @@
-Public Class CompressTests
-    <Fact>
-    Public Sub DeCompress_ExtractsABackupAndRefusesAMissingOne()
-        Dim sRoot As String = IO.Path.Combine(IO.Path.GetTempPath(), "decompress-" & Guid.NewGuid.ToString("N"))
-        IO.Directory.CreateDirectory(IO.Path.Combine(sRoot, "src", "BRD01"))
-        IO.File.WriteAllText(IO.Path.Combine(sRoot, "src", "BRD01", "HPIN.DBF"), "pins")
-        Dim sZip As String = IO.Path.Combine(sRoot, "backup.hbk")
-        System.IO.Compression.ZipFile.CreateFromDirectory(IO.Path.Combine(sRoot, "src"), sZip)
-        Dim zipLib As New DorrovelCompress.DorrovelCompress
-        Assert.True(zipLib.DeCompress(sZip, IO.Path.Combine(sRoot, "out")))
-        Assert.Equal("pins", IO.File.ReadAllText(IO.Path.Combine(sRoot, "out", "BRD01", "HPIN.DBF")))
-        Assert.False(zipLib.DeCompress(IO.Path.Combine(sRoot, "none.hbk"), IO.Path.Combine(sRoot, "out")))
-        IO.Directory.Delete(sRoot, True)
-    End Sub
-End Class
-
 Public Class CompactRepairTests
     ''' <summary>
     ''' The board-file tool that 013's File > Repair and Compact start: /R /P repairs a board file

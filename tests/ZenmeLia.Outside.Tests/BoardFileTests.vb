@@ -8,6 +8,12 @@ Public Class BoardFileTests
         Return f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm"
     End Function
 
+    ''' <summary>Types the file's path into an open-file dialog and opens it.</summary>
+    Private Shared Sub ChooseFile(ByVal f As Form, ByVal sFile As String)
+        AllControls(f).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*")).Text = sFile
+        AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+    End Sub
+
     Private Shared Function Count(ByVal sBoard As String, ByVal sTable As String) As Integer
         Dim db As New HWVDBDatabase.HWDatabase
         db.Open(sBoard)
@@ -50,15 +56,37 @@ Public Class BoardFileTests
         Dim main As Form = StartMainWindow(True)
         Try
             Dim sLog As String = LoggedWhile(
-                Sub() Answer(AddressOf IsFileDialog,
-                             Sub(f)
-                                 AllControls(f).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*")).Text = sBoard
-                                 AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
-                             End Sub,
+                Sub() Answer(AddressOf IsFileDialog, Sub(f) ChooseFile(f, sBoard),
                              Sub() CType(Field(main, "mnuCompact"), MenuItem).PerformClick()))
             Assert.Contains("Before performing", sLog)
             Assert.DoesNotContain("Could not find a part of the path", sLog)
             Assert.False(IO.File.Exists(IO.Path.ChangeExtension(sBoard, ".hwbk")))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' File > Open of a backup (.hbk): the archive is unpacked and its board list read, so the load
+    ''' goes on to the converter (which is not beside the test host, so no board comes back).
+    ''' </summary>
+    <Fact>
+    Public Sub OpenUnpacksABackup()
+        Dim sContent As String = IO.Path.Combine(IO.Path.GetTempPath(), "i23b-backup")
+        If IO.Directory.Exists(sContent) Then IO.Directory.Delete(sContent, True)
+        IO.Directory.CreateDirectory(sContent)
+        IO.File.WriteAllBytes(IO.Path.Combine(sContent, "DORROVEL.INF"), New Byte(31) {})
+        IO.File.WriteAllBytes(IO.Path.Combine(sContent, "HBOARD.DBF"), New Byte(545) {})
+        Dim sBackup As String = IO.Path.Combine(IO.Path.GetTempPath(), "i23b-backup.hbk")
+        IO.File.Delete(sBackup)
+        IO.Compression.ZipFile.CreateFromDirectory(sContent, sBackup)
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim sLog As String = LoggedWhile(
+                Sub() Answer(AddressOf IsFileDialog, Sub(f) ChooseFile(f, sBackup),
+                             Sub() CType(Field(main, "mnuOpen"), MenuItem).PerformClick()))
+            Assert.DoesNotContain("HBK Directories invalid", sLog)
+            Assert.Contains("Conversion canceled, failed or file not found.", sLog)
         Finally
             CloseMainWindow(main)
         End Try
