@@ -42,13 +42,13 @@ Friend Class frmMoreInfo
 	Private Shared m_vb6FormDefInstance As frmMoreInfo
 	Private Shared m_InitializingDefInstance As Boolean
 #End Region
-	Private Sub frmMoreInfo_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+	Private Sub frmMoreInfo_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
 		On Error GoTo CatchError
 		Dim sPath, sTitle As String
-		' Tag must hold a file path before the form activates. LoadFile reads it as rich text each
-		' time the form activates, so the box's contents are replaced by the file each time. A
-		' missing path or a file that is not valid RTF raises an error, which is handled at
-		' CatchError.
+		' Tag must hold a file path before the form is shown. LoadFile reads it as rich text when the
+		' form is shown and each time it activates, so the box's contents are replaced by the file
+		' each time. A missing path or a file that is not valid RTF raises an error, which is handled
+		' at CatchError.
 		sPath = Me.Tag
 		RichTextBox1.LoadFile(sPath)
 		Exit Sub

@@ -8,12 +8,12 @@ Friend Class frmViewEdit
 		InitializeComponent()
 	End Sub
 #End Region
-    Private Sub frmViewEdit_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmViewEdit_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
         On Error GoTo CatchError
         Dim sTitle As String
-        ' Tag must hold the file path. The file is reloaded as RTF on every activation, which
-        ' replaces any text typed into the box since the last load.
-        RichTextBox1.LoadFile(Me.Tag, RichTextBoxStreamType.RichText)
+        ' Tag must hold the file path. The file is reloaded as plain text when shown and on every
+        ' activation, which replaces any text typed into the box since the last load.
+        RichTextBox1.LoadFile(Me.Tag, RichTextBoxStreamType.PlainText)
         Exit Sub
 CatchError:
         sTitle = "View Edit Form Activate"
@@ -26,7 +26,7 @@ CatchError:
         ' The question is asked after the form has closed. Yes writes the box back over the same
         ' path in Tag, No leaves the file as it was, and a failed save is reported at CatchError.
         If MsgBox("Do you want to save the changes to the Evrenia File?", MsgBoxStyle.YesNo, "Evrenia File Save") = MsgBoxResult.Yes Then
-            RichTextBox1.SaveFile(Me.Tag, RichTextBoxStreamType.RichText)
+            RichTextBox1.SaveFile(Me.Tag, RichTextBoxStreamType.PlainText)
         End If
         Exit Sub
 CatchError:

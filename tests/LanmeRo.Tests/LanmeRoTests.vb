@@ -136,19 +136,52 @@ Public Class LanmeRoTests
     End Sub
 
     <Fact>
-    Public Sub Wizard_ViewEditAndHelp_ShowTheFiles()
-        Dim ve As Object = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.frmViewEdit"), True)
-        ve.Tag = Path.Combine(AppContext.BaseDirectory, "board.xml")
-        Click(ve, "frmViewEdit_Activated")
-        Assert.Contains("<evrenia", CStr(ve.RichTextBox1.Text))
-        ' Not disposed here: its Closed handler asks with a message box whether to save.
+    Public Sub Wizard_ViewEditAndHelp_ShowTheFilesAndKeepTheXml()
+        ' The wizard's own View/Edit and Help buttons; a timer reads each window as it is shown,
+        ' closes it, and answers View/Edit's save question with Yes.
+        Dim sXml As String = Path.Combine(m_sDir, "board.xml")
+        File.Copy(Path.Combine(AppContext.BaseDirectory, "board.xml"), sXml)
+        Dim wiz As Object = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.frmWizard"), True)
+        Click(wiz, "frmWizard_Load")
+        wiz.txt1.Text = sXml
+        Dim lstShown As New List(Of String)
+        Dim lstSeen As New List(Of Form)
+        Dim iTicks As Integer = 0
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        If f.GetType().Name = "MessageBoxForm" Then
+                                            lstShown.Add(CStr(f.GetType().GetField("msgbox_text", AllFlags).GetValue(f)))
+                                            f.Controls.OfType(Of Button)().OrderBy(Function(b) b.Text.Replace("&", "") <> "Yes").First().PerformClick()
+                                        ElseIf f.Visible AndAlso f.Name <> "frmWizard" AndAlso Not lstSeen.Contains(f) Then
+                                            ' Read a tick after it shows; closed after that tick, so the
+                                            ' save question is answered by the next.
+                                            iTicks += 1
+                                            If iTicks > 1 Then
+                                                iTicks = 0
+                                                lstSeen.Add(f)
+                                                lstShown.Add(DirectCast(Ctl("RichTextBox1", f), RichTextBox).Text)
+                                                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                                            End If
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        Click(wiz, "cmdMiddle_Click")
+        Click(wiz, "cmdLeftMiddle_Click")
+        wiz.txt1.Text = Path.Combine(AppContext.BaseDirectory, "board.f2b")
+        Click(wiz, "cmdLeftMiddle_Click")
+        Click(wiz, "cmdRightMiddle_Click")
+        answer.Stop()
+        Dim saResults() As String = DirectCast(wiz.lst1, ListBox).Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray()
+        DirectCast(wiz, Form).Dispose()
 
-        ' The help file of the first step, from the Documents folder beside the program.
-        Dim help As Object = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.frmMoreInfo"), True)
-        help.Tag = Path.Combine(AppContext.BaseDirectory, "Documents", "LanmeRoFindEvreniaHelp.RTF")
-        Click(help, "frmMoreInfo_Activated")
-        Assert.Contains("Evrenia File", DirectCast(Ctl("RichTextBox1", help), RichTextBox).Text)
-        DirectCast(help, Form).Dispose()
+        Assert.True(lstShown.Count = 3, String.Join(" | ", lstShown))
+        Assert.Contains("<evrenia", lstShown(0))
+        Assert.Equal("Do you want to save the changes to the Evrenia File?", lstShown(1))
+        Assert.Contains("Pre-Scan", lstShown(2))
+        Assert.Contains("PreScan Complete!", saResults)
+        Assert.Contains("COMPONENT RECORDS: 3", saResults)
     End Sub
 
     <Fact>
