@@ -15,9 +15,9 @@ Partial Public Class Prober
         ProberAccessII1Pin = 5
         ProberAccessNMC = 6
         ProberAccess3 = 7
-        ProberAccessHF = 8
-        ProberDH2 = 9
-        ProberAccess2NMC = 10
+        ProberDH2 = 8
+        ProberAccess2NMC = 9
+        ProberAccessHF = 10
 
         ' Names of the same models in the callers (the serial-number prefixes of each model are
         ' in its settings routine: Prober.5, Prober.13, Prober.21).

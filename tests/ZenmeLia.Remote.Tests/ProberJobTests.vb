@@ -20,7 +20,7 @@ Public Class ProberJobTests
         SetActivation("sProberSerialNumber", "522-00001")
         Dim defaults As Object = GetGlobal("g_Defaults")
         Dim h() As String = Split(CStr(CallByName(defaults, "GetHardwareDefaults", CallType.Method)), vbTab)
-        h(0) = CType(GetGlobal("Tracker"), String())(8) : h(1) = "None" : h(2) = "6" : h(3) = "2" : h(4) = "1" : h(5) = "0"
+        h(0) = CType(GetGlobal("Tracker"), String())(8) : h(1) = "None" : h(2) = "7" : h(3) = "2" : h(4) = "1" : h(5) = "0"
         CallByName(defaults, "SetHardwareDefaults", CallType.Method, New Object() {h})
         SetGlobal("g_OptHardware", h)
         Dim connect As MethodInfo = main.GetType().GetMethod("ConnectHardware")
@@ -149,6 +149,15 @@ Public Class ProberJobTests
                             Dim sFailed As String = Nothing, daDeviations() As Double = Nothing, daAreas() As Double = Nothing
                             Assert.True(client.GetFailedComponents(sFailed, daDeviations, daAreas))
                             Assert.True(client.ProberInitHome())
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PinDown_AfterAligningTheTwoHeads()
+        Dim sBoard As String = MakeProberBoard()
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            Assert.True(client.DHPinDown(True, True))
                         End Sub)
     End Sub
 
