@@ -311,6 +311,9 @@ Friend Class ProberControllerDevice
                     If IsNumeric(saParams(iSlot)) Then
                         Dim iTarget As Integer = CInt(saParams(iSlot))
                         If sSub.ToString <> "P" Then iTarget += miPosition(iController, iSlot)
+                        ' A travel distance towards home stops at the home sensor (at 0) when its
+                        ' home or counter-clockwise limit is enabled, as the homing travels expect.
+                        If sSub.ToString = "D" AndAlso iTarget < 0 AndAlso miPosition(iController, iSlot) >= 0 AndAlso (GetSlots(iController, "L", "H")(iSlot) = "Y" Or GetSlots(iController, "L", "CCW")(iSlot) = "Y") Then iTarget = 0
                         If WithinLimits(iController, iSlot, iTarget) Then
                             miSteps(iController, iSlot) += iTarget - miPosition(iController, iSlot)
                             miPosition(iController, iSlot) = iTarget

@@ -153,6 +153,17 @@ Public Class ProberJobTests
     End Sub
 
     <Fact>
+    Public Sub ProberHome_LeavesBothHeadsAtHome()
+        RunWithHardware(Sub(client)
+                            Assert.True(client.ProberInitHome())
+                            Assert.True(client.ProberInitHome())
+                            Dim x1, y1, x2, y2 As Double
+                            GetGlobal("g_Prober").QueryXYXY(x1, y1, x2, y2, True)
+                            Assert.Equal({0.0, 0.0, 0.0, 0.0}, {x1, y1, x2, y2})
+                        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PinDown_AfterAligningTheTwoHeads()
         Dim sBoard As String = MakeProberBoard()
         RunWithHardware(Sub(client)
