@@ -386,11 +386,13 @@ Friend Class ProberControllerDevice
         Dim sMaximum As String = GetSlots(iController, "M", "X")(iSlot)
         If Not IsNumeric(sMinimum) Or Not IsNumeric(sMaximum) Then Return True
         ' A bound of LimitOverride or more is the bound with the host's override added (the
-        ' DH2 and HF windows are the NMC ones plus 1000000); the motor is checked against the bound.
+        ' DH2 and HF windows are the NMC ones plus 1000000). A positive minimum is the room below
+        ' home (the XY tolerance, so home and the hosts' targets of 0 lie inside), a negative one
+        ' the signed bottom (Z); the motor is checked against the bounds.
         Dim iMinimum As Integer = CInt(sMinimum) - If(CInt(sMinimum) >= LimitOverride, LimitOverride, 0)
         Dim iMaximum As Integer = CInt(sMaximum) - If(CInt(sMaximum) >= LimitOverride, LimitOverride, 0)
         If iMaximum <= iMinimum Then Return True
-        Return iTarget >= iMinimum And iTarget <= iMaximum
+        Return iTarget >= -Math.Abs(iMinimum) And iTarget <= iMaximum
     End Function
 
     ''' <summary>The four slots of one setting, with the idle controller's values until set.</summary>

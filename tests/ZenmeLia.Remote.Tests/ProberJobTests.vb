@@ -173,6 +173,19 @@ Public Class ProberJobTests
     End Sub
 
     <Fact>
+    Public Sub CameraPicture_MovesToThePinAfterAHome()
+        Dim sBoard As String = MakeProberBoard()
+        Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-pin-camera.bmp")
+        IO.File.Delete(sPicture)
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            Assert.True(client.ProberInitHome())
+                            Assert.True(client.CameraPicture(sPicture, "BMP", 1))
+                        End Sub)
+        Assert.True(IO.File.Exists(sPicture))
+    End Sub
+
+    <Fact>
     Public Sub CameraPicture_IsSavedInTheFormatAsked()
         Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-camera.png")
         IO.File.Delete(sPicture)
