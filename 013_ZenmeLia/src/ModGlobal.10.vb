@@ -164,8 +164,8 @@ Partial Module ModGlobal
     End Enum
 
     Public Enum OptionalComponents
-        UpCamera = 0
-        DownCamera = 1
+        UpCamera = 20
+        DownCamera = 21
     End Enum
 
     Public Enum CameraIndex

@@ -186,6 +186,22 @@ Public Class ProberJobTests
     End Sub
 
     <Fact>
+    Public Sub TeachHeightTab_LeavesOnlyTheEnabledHead()
+        Dim sBoard As String = MakeProberBoard()
+        RunWithHardware(Sub(client)
+                            Assert.True(client.OpenFile(sBoard))
+                            Assert.True(client.SelectSequence("SEQ-2"))
+                            Assert.True(client.SelectComponentNet("U22"))
+                            CType(GetGlobal("g_OptHardware"), String())(21) = "False"
+                            Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+                            Dim init As IAsyncResult = prober.BeginInvoke(Sub() prober.GetType().GetMethod("InitTeachHeightTab", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(prober, Nothing))
+                            Assert.True(init.AsyncWaitHandle.WaitOne(10000))
+                            Assert.True(CType(Field(prober, "rbTeachHeightRight"), RadioButton).Checked)
+                            Assert.False(CType(Field(prober, "rbTeachHeightLeft"), RadioButton).Enabled)
+                        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CameraPicture_IsSavedInTheFormatAsked()
         Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-camera.png")
         IO.File.Delete(sPicture)
