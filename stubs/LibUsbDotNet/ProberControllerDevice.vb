@@ -313,6 +313,9 @@ Friend Class ProberControllerDevice
                     If IsNumeric(saParams(iSlot)) Then
                         Dim iTarget As Integer = CInt(saParams(iSlot))
                         If sSub.ToString <> "P" Then iTarget += miPosition(iController, iSlot)
+                        ' A travel distance towards home stops at the home sensor (at 0) when its
+                        ' home or counter-clockwise limit is enabled, as the homing travels expect.
+                        If sSub.ToString = "D" AndAlso iTarget < 0 AndAlso miPosition(iController, iSlot) >= 0 AndAlso (GetSlots(iController, "L", "H")(iSlot) = "Y" Or GetSlots(iController, "L", "CCW")(iSlot) = "Y") Then iTarget = 0
                         If WithinLimits(iController, iSlot, iTarget) Then
                             miSteps(iController, iSlot) += iTarget - miPosition(iController, iSlot)
                             miPosition(iController, iSlot) = iTarget
@@ -385,11 +388,13 @@ Friend Class ProberControllerDevice
         Dim sMaximum As String = GetSlots(iController, "M", "X")(iSlot)
         If Not IsNumeric(sMinimum) Or Not IsNumeric(sMaximum) Then Return True
         ' A bound of LimitOverride or more is the bound with the host's override added (the
-        ' DH2 and HF windows are the NMC ones plus 1000000); the motor is checked against the bound.
+        ' DH2 and HF windows are the NMC ones plus 1000000). A positive minimum is the room below
+        ' home (the XY tolerance, so home and the hosts' targets of 0 lie inside), a negative one
+        ' the signed bottom (Z); the motor is checked against the bounds.
         Dim iMinimum As Integer = CInt(sMinimum) - If(CInt(sMinimum) >= LimitOverride, LimitOverride, 0)
         Dim iMaximum As Integer = CInt(sMaximum) - If(CInt(sMaximum) >= LimitOverride, LimitOverride, 0)
         If iMaximum <= iMinimum Then Return True
-        Return iTarget >= iMinimum And iTarget <= iMaximum
+        Return iTarget >= -Math.Abs(iMinimum) And iTarget <= iMaximum
     End Function
 
     ''' <summary>The four slots of one setting, with the idle controller's values until set.</summary>

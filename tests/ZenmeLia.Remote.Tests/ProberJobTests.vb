@@ -20,7 +20,7 @@ Public Class ProberJobTests
         SetActivation("sProberSerialNumber", "522-00001")
         Dim defaults As Object = GetGlobal("g_Defaults")
         Dim h() As String = Split(CStr(CallByName(defaults, "GetHardwareDefaults", CallType.Method)), vbTab)
-        h(0) = CType(GetGlobal("Tracker"), String())(8) : h(1) = "None" : h(2) = "6" : h(3) = "2" : h(4) = "1" : h(5) = "0"
+        h(0) = CType(GetGlobal("Tracker"), String())(8) : h(1) = "None" : h(2) = "7" : h(3) = "2" : h(4) = "1" : h(5) = "0"
         CallByName(defaults, "SetHardwareDefaults", CallType.Method, New Object() {h})
         SetGlobal("g_OptHardware", h)
         Dim connect As MethodInfo = main.GetType().GetMethod("ConnectHardware")
@@ -168,6 +168,55 @@ Public Class ProberJobTests
                             Dim sFailed As String = Nothing, daDeviations() As Double = Nothing, daAreas() As Double = Nothing
                             Assert.True(client.GetFailedComponents(sFailed, daDeviations, daAreas))
                             Assert.True(client.ProberInitHome())
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProberHome_LeavesBothHeadsAtHome()
+        RunWithHardware(Sub(client)
+                            Assert.True(client.ProberInitHome())
+                            Assert.True(client.ProberInitHome())
+                            Dim x1, y1, x2, y2 As Double
+                            GetGlobal("g_Prober").QueryXYXY(x1, y1, x2, y2, True)
+                            Assert.Equal({0.0, 0.0, 0.0, 0.0}, {x1, y1, x2, y2})
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PinDown_AfterAligningTheTwoHeads()
+        Dim sBoard As String = MakeProberBoard()
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            Assert.True(client.DHPinDown(True, True))
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CameraPicture_MovesToThePinAfterAHome()
+        Dim sBoard As String = MakeProberBoard()
+        Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-pin-camera.bmp")
+        IO.File.Delete(sPicture)
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            Assert.True(client.ProberInitHome())
+                            Assert.True(client.CameraPicture(sPicture, "BMP", 1))
+                        End Sub)
+        Assert.True(IO.File.Exists(sPicture))
+    End Sub
+
+    <Fact>
+    Public Sub TeachHeightTab_LeavesOnlyTheEnabledHead()
+        Dim sBoard As String = MakeProberBoard()
+        RunWithHardware(Sub(client)
+                            Assert.True(client.OpenFile(sBoard))
+                            Assert.True(client.SelectSequence("SEQ-2"))
+                            Assert.True(client.SelectComponentNet("U22"))
+                            CType(GetGlobal("g_OptHardware"), String())(21) = "False"
+                            Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+                            Dim init As IAsyncResult = prober.BeginInvoke(Sub() prober.GetType().GetMethod("InitTeachHeightTab", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(prober, Nothing))
+                            Assert.True(init.AsyncWaitHandle.WaitOne(10000))
+                            Assert.True(CType(Field(prober, "rbTeachHeightRight"), RadioButton).Checked)
+                            Assert.False(CType(Field(prober, "rbTeachHeightLeft"), RadioButton).Enabled)
                         End Sub)
     End Sub
 
