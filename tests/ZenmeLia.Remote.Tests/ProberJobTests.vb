@@ -18,6 +18,8 @@ Public Class ProberJobTests
         SetActivation("amProberMode", 1)
         SetActivation("dProberExpirationDate", Today.AddYears(1))
         SetActivation("sProberSerialNumber", "522-00001")
+        ' The tracker the licence names: the serial in the tracker stand-in's state file.
+        SetActivation("sTrackerSerialNumber", "530-00001")
         Dim defaults As Object = GetGlobal("g_Defaults")
         Dim h() As String = Split(CStr(CallByName(defaults, "GetHardwareDefaults", CallType.Method)), vbTab)
         h(0) = CType(GetGlobal("Tracker"), String())(8) : h(1) = "None" : h(2) = "6" : h(3) = "2" : h(4) = "1" : h(5) = "0"
@@ -44,6 +46,7 @@ Public Class ProberJobTests
                 SetGlobal(sDevice, Nothing)
             Next
             SetActivation("amProberMode", 0)
+            SetActivation("sTrackerSerialNumber", "")
         End Try
     End Sub
 
