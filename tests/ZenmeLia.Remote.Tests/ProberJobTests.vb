@@ -72,9 +72,13 @@ Public Class ProberJobTests
                                New Object() {Nothing, iSeq, point.Name, point.X, point.Y, ms.ToArray()}, iRows)
         Next
         dt = New DataTable
+        ' As 013's defaults make them: a components sequence probed from the top at its taught heights, components
+        ' on the prober, pins scanned.
+        db.ExecuteNonQuery("UPDATE Sequences SET Type = 'Components', Side = 'Top', TopZUp = 50, TopZDown = 100 WHERE SeqId = @Data1", New Object() {Nothing, iSeq}, iRows)
+        db.ExecuteNonQuery("UPDATE Components SET ConnectionType = 'Prober' WHERE SeqId = @Data1", New Object() {Nothing, iSeq}, iRows)
         db.ExecuteQuery("SELECT PinId, PinNumber FROM Pins INNER JOIN Components ON Pins.CompNetId = Components.CompNetId WHERE Components.SeqId = " & iSeq, dt)
         For Each dr As DataRow In dt.Rows
-            db.ExecuteNonQuery("UPDATE Pins SET Z1X = @Data1, Z1Y = 3000, Z1Z = 100, Z2X = 2000, Z2Y = 3000, Z2Z = 100 WHERE PinId = @Data2",
+            db.ExecuteNonQuery("UPDATE Pins SET ScanPin = 1, Z1X = @Data1, Z1Y = 3000, Z1Z = 100, Z2X = 2000, Z2Y = 3000, Z2Z = 100 WHERE PinId = @Data2",
                                New Object() {Nothing, 1500 + 100 * CInt(dr("PinNumber")), dr("PinId")}, iRows)
             db.ExecuteNonQuery("INSERT INTO Ranges (PinId, RangeNumber, Enable, Voltage, Resistance, Frequency, MaxSamples, Tolerance, Delay) VALUES (@Data1, 1, 1, '5', '500', '20', 5, 7, '0')",
                                New Object() {Nothing, dr("PinId")}, iRows)
@@ -151,6 +155,9 @@ Public Class ProberJobTests
                             Assert.True(client.ScanList("SN1", "op", sList, iFailed))
                             Dim sFailed As String = Nothing, daDeviations() As Double = Nothing, daAreas() As Double = Nothing
                             Assert.True(client.GetFailedComponents(sFailed, daDeviations, daAreas))
+                            ' The list scan is stored: the selected pin's signature of its one range reads back.
+                            Assert.True(client.GetPinSignatures(baSignatures, iRanges))
+                            Assert.Equal(1, iRanges)
                             Assert.True(client.ProberInitHome())
                         End Sub)
     End Sub
