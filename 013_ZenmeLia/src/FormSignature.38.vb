@@ -85,7 +85,9 @@ Partial Public Class FormSignature
             ' The scale group sits 10 pixels above that row and the scan list fills everything
             ' above it, so the list is what grows or shrinks with the window.
             gbSigScale.Top = btnPrint.Top - gbSigScale.Height - 10
-            lstScans.Height = gbSigScale.Top - 10
+            ' It keeps at least one row: under Mono a list shorter than a row scrolls past its last scan and
+            ' fails each time it is filled again (BuildScanList).
+            lstScans.Height = Math.Max(gbSigScale.Top - 10, lstScans.ItemHeight + 4)
 
             PanelTS.Height = Me.Height - 30
 
