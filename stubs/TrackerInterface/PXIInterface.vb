@@ -536,8 +536,14 @@ Public Module PXIInterface
     ''' there now is read from the settings file (an operator who fits other cables mid-test changes Load).</summary>
     Public Function SetScannerTest(ByVal iRelay As Integer) As Integer
         iScannerTest = iRelay
+        If iRelay <> 0 Then ReadLoad()
+        Return Ready()
+    End Function
+
+    ''' <summary>The load fitted now, from the settings file (Load, LoadValue).</summary>
+    Private Sub ReadLoad()
         Dim sIni As String = Path.Combine(If(sSettingsFolder, ""), "TrackerStandIn.ini")
-        If iRelay <> 0 AndAlso File.Exists(sIni) Then
+        If File.Exists(sIni) Then
             For Each sLine As String In File.ReadAllLines(sIni)
                 Dim iPos As Integer = sLine.IndexOf("="c)
                 If sLine.TrimStart.StartsWith(";") OrElse iPos < 1 Then Continue For
@@ -547,8 +553,7 @@ Public Module PXIInterface
                 End Select
             Next
         End If
-        Return Ready()
-    End Function
+    End Sub
 
     Public Function SetScannerCommon(ByVal iCommon1 As Integer, ByVal iCommon2 As Integer) As Integer
         iScannerCommon1 = iCommon1 : iScannerCommon2 = iCommon2
@@ -733,6 +738,8 @@ Public Module PXIInterface
         ElseIf Not (bChannelOn OrElse bBNCA OrElse bBNCB OrElse bBananaA OrElse bBananaB OrElse bScannerOn) OrElse (bScanner AndAlso iScannerTest = 0) Then
             bOpenLoad = True
         Else
+            ' The load across the outputs is the one fitted now, so a signature follows a change of Load.
+            ReadLoad()
             Select Case sLoad.ToLowerInvariant
                 Case "short" : dZr = 0 : dZi = 0
                 Case "resistor" : dZr = Math.Max(dLoadValue, 0)

@@ -57,6 +57,11 @@ Public Class TrackerRulesTests
         Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oUnit.QuerySignature2000(iaFixed, 0, bSetFix:=True))
         Assert.True(iaFixed.Take(1000).Max() <= iaRaw.Take(1000).Max())
         Assert.NotEqual(iaRaw, iaFixed)
+
+        ' A short fitted while the tracker stays connected: the next signature has no voltage swing.
+        File.WriteAllText(Path.Combine(StandIn.Folder, "TrackerStandIn.ini"), "Load=Short" & vbLf & "StateFile=TrackerStandIn.test.state" & vbLf)
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oUnit.QuerySignature2000(iaRaw, 0))
+        Assert.InRange(iaRaw.Take(1000).Max() - iaRaw.Take(1000).Min(), 0, 50)
     End Sub
 
     <Fact>
