@@ -132,16 +132,12 @@ Namespace XtremeDockingPane
         Public Sub SetHandle(ByVal hWnd As Integer)
             Dim child As Control = Control.FromHandle(New IntPtr(hWnd))
             If child Is Nothing Then Exit Sub
-            PendingChild = Nothing
-            ' Under Mono a form put into a window that is not on the screen yet keeps re-showing
-            ' itself; such a form goes into the pane once the frame window is shown.
-            If Manager.FrameShown Then Attach(child) Else PendingChild = child
+            Attach(child)
         End Sub
 
-        Friend PendingChild As Control
+        Private Const HolderTag As String = "pane window"
 
         Friend Sub Attach(ByVal child As Control)
-            PendingChild = Nothing
             Dim frm As Form = TryCast(child, Form)
             If frm IsNot Nothing Then
                 ' A form the program showed on its own before its pane was on the screen leaves the desktop first.
@@ -151,9 +147,17 @@ Namespace XtremeDockingPane
                 frm.FormBorderStyle = FormBorderStyle.None
                 frm.TopLevel = False
             End If
-            child.Dock = DockStyle.Fill
+            ' Under Mono a form whose window moves to another parent is loaded again, so the form
+            ' stays in a panel of its own, which moves from pane to pane.
+            Dim holder As Control = child.Parent
+            If holder Is Nothing OrElse Not Equals(holder.Tag, HolderTag) Then
+                holder = New Panel With {.Dock = DockStyle.Fill, .Tag = HolderTag}
+                child.Dock = DockStyle.Fill
+                holder.Controls.Add(child)
+            End If
             Client.Controls.Clear()
-            Client.Controls.Add(child)
+            Client.Controls.Add(holder)
+            holder.Visible = True
             child.Visible = True
         End Sub
 
@@ -254,26 +258,16 @@ Namespace AxXtremeDockingPane
             RecalcLayout()
         End Sub
 
-        ''' <summary>True once the frame window is on the screen.</summary>
-        Friend ReadOnly Property FrameShown As Boolean
-            Get
-                Return m_Shown AndAlso m_HostForm IsNot Nothing AndAlso m_HostForm.Visible
-            End Get
-        End Property
-
         Private m_Shown As Boolean
 
         Private Sub HostVisibleChanged(ByVal sender As Object, ByVal e As EventArgs)
             If m_HostForm Is Nothing OrElse Not m_HostForm.Visible OrElse m_Shown Then Exit Sub
-            ' The windows waiting for their panes go in after the frame has been drawn.
-            m_HostForm.BeginInvoke(New MethodInvoker(AddressOf AttachPending))
+            ' The panes are laid out again after the frame has been drawn.
+            m_HostForm.BeginInvoke(New MethodInvoker(AddressOf LayoutShown))
         End Sub
 
-        Private Sub AttachPending()
+        Private Sub LayoutShown()
             m_Shown = True
-            For Each p As XtremeDockingPane.Pane In m_Panes.ToList()
-                If p.PendingChild IsNot Nothing Then p.Attach(p.PendingChild)
-            Next
             RecalcLayout()
         End Sub
 
@@ -297,8 +291,6 @@ Namespace AxXtremeDockingPane
             For Each other As XtremeDockingPane.Pane In m_Panes
                 If other.Neighbour Is pane Then other.Neighbour = pane.Neighbour
             Next
-            If pane.PendingChild IsNot Nothing Then pane.PendingChild.Visible = False
-            pane.PendingChild = Nothing
             For Each child As Control In pane.Client.Controls.Cast(Of Control).ToList()
                 child.Visible = False
                 pane.Client.Controls.Remove(child)

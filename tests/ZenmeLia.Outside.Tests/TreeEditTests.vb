@@ -38,6 +38,21 @@ Public Class TreeEditTests
     End Sub
 
     ''' <summary>
+    ''' A pin chosen by its id, as the prober and image panes choose one, becomes the tree's current
+    ''' pin: the tree form is loaded once, so its pin grid keeps the columns that hold the ids.
+    ''' </summary>
+    <Fact>
+    Public Sub PinIsSelectedById()
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Try
+            Assert.True(CBool(CallByName(Tree(main), "PinSelectById", CallType.Method, 2L)))
+            Assert.Equal(1, CType(Field(Tree(main), "dgPin"), DataGrid).CurrentRowIndex)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Adding to a sequence without components first commits the component grid's edit: on the
     ''' empty grid that commits nothing and adds no row.
     ''' </summary>
