@@ -66,23 +66,18 @@ Public Module PXIInterface
     Private Sub LoadSettings()
         sSettingsFolder = Path.GetDirectoryName(GetType(PXIInterface).Assembly.Location)
         Dim sStateName As String = "TrackerStandIn.state"
-        Dim sIni As String = Path.Combine(sSettingsFolder, "TrackerStandIn.ini")
-        If File.Exists(sIni) Then
-            For Each sLine As String In File.ReadAllLines(sIni)
-                Dim iPos As Integer = sLine.IndexOf("="c)
-                If sLine.TrimStart.StartsWith(";") OrElse iPos < 1 Then Continue For
-                Dim sValue As String = sLine.Substring(iPos + 1).Trim
-                Select Case sLine.Substring(0, iPos).Trim.ToLowerInvariant
-                    Case "load" : sLoad = sValue
-                    Case "loadvalue" : dLoadValue = Val(sValue)
-                    Case "model" : iModelNumber = CInt(Val(sValue))
-                    Case "interface" : iInterface = CInt(Val(sValue))
-                    Case "auxloopback" : bAuxLoopback = (sValue.ToLowerInvariant = "true")
-                    Case "pulsegain" : dPulseGain = Val(sValue)
-                    Case "statefile" : sStateName = sValue
-                End Select
-            Next
-        End If
+        For Each oEntry As KeyValuePair(Of String, String) In SettingsEntries()
+            Dim sValue As String = oEntry.Value
+            Select Case oEntry.Key
+                Case "load" : sLoad = sValue
+                Case "loadvalue" : dLoadValue = Val(sValue)
+                Case "model" : iModelNumber = CInt(Val(sValue))
+                Case "interface" : iInterface = CInt(Val(sValue))
+                Case "auxloopback" : bAuxLoopback = (sValue.ToLowerInvariant = "true")
+                Case "pulsegain" : dPulseGain = Val(sValue)
+                Case "statefile" : sStateName = sValue
+            End Select
+        Next
         sStateFile = Path.Combine(sSettingsFolder, sStateName)
         State.Clear()
         If File.Exists(sStateFile) Then
@@ -542,18 +537,24 @@ Public Module PXIInterface
 
     ''' <summary>The load fitted now, from the settings file (Load, LoadValue).</summary>
     Private Sub ReadLoad()
-        Dim sIni As String = Path.Combine(If(sSettingsFolder, ""), "TrackerStandIn.ini")
-        If File.Exists(sIni) Then
-            For Each sLine As String In File.ReadAllLines(sIni)
-                Dim iPos As Integer = sLine.IndexOf("="c)
-                If sLine.TrimStart.StartsWith(";") OrElse iPos < 1 Then Continue For
-                Select Case sLine.Substring(0, iPos).Trim.ToLowerInvariant
-                    Case "load" : sLoad = sLine.Substring(iPos + 1).Trim
-                    Case "loadvalue" : dLoadValue = Val(sLine.Substring(iPos + 1).Trim)
-                End Select
-            Next
-        End If
+        For Each oEntry As KeyValuePair(Of String, String) In SettingsEntries()
+            Select Case oEntry.Key
+                Case "load" : sLoad = oEntry.Value
+                Case "loadvalue" : dLoadValue = Val(oEntry.Value)
+            End Select
+        Next
     End Sub
+
+    ''' <summary>The settings file's entries (name in lower case, value); none while it is missing.</summary>
+    Private Iterator Function SettingsEntries() As IEnumerable(Of KeyValuePair(Of String, String))
+        Dim sIni As String = Path.Combine(If(sSettingsFolder, ""), "TrackerStandIn.ini")
+        If Not File.Exists(sIni) Then Return
+        For Each sLine As String In File.ReadAllLines(sIni)
+            Dim iPos As Integer = sLine.IndexOf("="c)
+            If sLine.TrimStart.StartsWith(";") OrElse iPos < 1 Then Continue For
+            Yield New KeyValuePair(Of String, String)(sLine.Substring(0, iPos).Trim.ToLowerInvariant, sLine.Substring(iPos + 1).Trim)
+        Next
+    End Function
 
     Public Function SetScannerCommon(ByVal iCommon1 As Integer, ByVal iCommon2 As Integer) As Integer
         iScannerCommon1 = iCommon1 : iScannerCommon2 = iCommon2
