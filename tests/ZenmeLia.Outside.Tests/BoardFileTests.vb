@@ -9,7 +9,7 @@ Public Class BoardFileTests
     End Function
 
     ''' <summary>Types the file's path into an open-file dialog and opens it.</summary>
-    Private Shared Sub ChooseFile(ByVal f As Form, ByVal sFile As String)
+    Friend Shared Sub ChooseFile(ByVal f As Form, ByVal sFile As String)
         AllControls(f).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*")).Text = sFile
         AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
     End Sub

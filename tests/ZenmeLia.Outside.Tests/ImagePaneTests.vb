@@ -32,6 +32,34 @@ Public Class ImagePaneTests
     End Sub
 
     ''' <summary>
+    ''' Load File on the Instructions tab reads the RTF file chosen (under All Files) through the
+    ''' pane's one file dialog, and gives that dialog back with the filter the File tab's Open left.
+    ''' </summary>
+    <Fact>
+    Public Sub InstructionsLoadFileLeavesTheDialogsFilter()
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "h10-outside-note.rtf")
+        IO.File.WriteAllText(sFile, "{\rtf1\ansi Note: check fuse F2\par}")
+        Dim main As Form = StartWithOptions(MakeBoard())
+        Try
+            Dim image As Form = CType(Field(main, "m_ImageForm"), Form)
+            CType(Field(image, "TabControl"), TabControl).SelectedTab = CType(Field(image, "tabInstructions"), TabPage)
+            Dim dialog As OpenFileDialog = CType(Field(image, "OpenFileDialog"), OpenFileDialog)
+            Dim before() As Object = {dialog.Filter, dialog.FilterIndex}
+            Answer(Function(f) f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm",
+                   Sub(f)
+                       AllControls(f).OfType(Of ComboBox)().First(Function(c) c.Text.Contains("(*")).SelectedIndex = 1
+                       BoardFileTests.ChooseFile(f, sFile)
+                   End Sub,
+                   Sub() CType(Field(image, "btnInstructionsLoadFile"), Button).PerformClick())
+            Assert.Contains("check fuse F2", CType(Field(image, "rtbInstructions"), RichTextBox).Text)
+            Assert.Equal(before, New Object() {dialog.Filter, dialog.FilterIndex})
+        Finally
+            CloseWithOptions(main)
+            IO.File.Delete(sFile)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The live camera tab: the camera chosen with Select is previewed by Start, and Save BMP writes
     ''' the frame shown to the file named in the save dialog.
     ''' </summary>
