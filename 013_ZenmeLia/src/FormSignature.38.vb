@@ -97,7 +97,9 @@ Partial Public Class FormSignature
             btnMergeTS.Top = PanelScan.Height - btnMergeTS.Height - 5
 
             gbTSScale.Top = btnMergeTS.Top - gbTSScale.Height - 5
-            tcTroublesheet.Height = gbTSScale.Top - 5
+            ' Its lists (32 less high, tabs and margins) keep at least one row: under Mono a list shorter than a row fails
+            ' each time it is filled again.
+            tcTroublesheet.Height = Math.Max(gbTSScale.Top - 5, lstFailedItems.ItemHeight + 36)
 
             ' The resize event passes True, so every tab is re-laid out on each resize. With False
             ' only the tab at the selected index is adjusted.

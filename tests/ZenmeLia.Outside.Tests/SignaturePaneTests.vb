@@ -18,4 +18,32 @@ Public Class SignaturePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The Troublesheet tab lists a passed scan's component each time the tree's scan selection fills it, at the
+    ''' pane's size on a fresh start (where its lists are laid out shorter than one row).
+    ''' </summary>
+    <Fact>
+    Public Sub TroublesheetListIsFilledAgain()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim sBoard As String = MakeBoard()
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim iScan As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "ScanDateTime", New Date(2026, 12, 2, 9, 0, 0), "SerialNumber", "SN-4712", "Operator", "h10", "Passed", True, "Compare", False, "Merged", False, "MinMax", False})
+            db.Dispose()
+            OpenBoard(main, sBoard)
+            CType(Field(Field(main, "m_SignatureForm"), "TabControl"), TabControl).SelectedIndex = 2
+            Dim log As String = LoggedWhile(Sub()
+                                                For i As Integer = 1 To 2
+                                                    CallByName(Field(main, "m_TreeForm"), "ChangeScanSelection", CallType.Method, "0", CStr(iScan))
+                                                    Pump(500)
+                                                Next
+                                            End Sub)
+            Assert.DoesNotContain("Exception", log)
+            Assert.Equal(1, CType(Field(Field(main, "m_SignatureForm"), "lstPassedItems"), ListBox).Items.Count)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
 End Class
