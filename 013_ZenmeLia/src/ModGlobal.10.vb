@@ -103,7 +103,7 @@ Partial Module ModGlobal
     End Enum
 
     Public Enum SystemType
-        Tracker = HardwareUsed.Tracker
+        Tracker = HardwareUsed.TrackerAccess
         TrackerScanner = HardwareUsed.Tracker30AndScanner
         AnalogSignatureAnalyzer = 60
         OpticalSignatureAnalyzer
