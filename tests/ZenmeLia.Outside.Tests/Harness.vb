@@ -41,7 +41,17 @@ Friend Module Harness
         End While
     End Sub
 
+    ''' <summary>
+    ''' Runs the finalizers while no window draws: Mono's finalizer thread deleting GDI+ objects while the UI
+    ''' thread draws corrupts libgdiplus's heap (a test host then dies or hangs in Mono's crash report).
+    ''' </summary>
+    Friend Sub RunFinalizers()
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+    End Sub
+
     Friend Function StartMainWindow(ByVal bFirstTime As Boolean, Optional ByVal sBoard As String = Nothing) As Form
+        RunFinalizers()
         SetGlobal("g_SoftwareMode", 6)
         Dim defaults As New ClsDefaults
         defaults.VerifyFixOptions()
@@ -71,6 +81,7 @@ Friend Module Harness
         main.Dispose()
         SetGlobal("g_Dorrovel", Nothing)
         Pump(500)
+        RunFinalizers()
     End Sub
 
     ''' <summary>Does what a click starts and answers the modal dialog it opens with the given action.</summary>

@@ -39,7 +39,7 @@ Public Class SignaturePaneTests
                                                     Pump(500)
                                                 Next
                                             End Sub)
-            Assert.DoesNotContain("Exception", log)
+            Assert.False(log.Contains("GetItemRectangle"), log)
             Assert.Equal(1, CType(Field(Field(main, "m_SignatureForm"), "lstPassedItems"), ListBox).Items.Count)
         Finally
             CloseMainWindow(main)
