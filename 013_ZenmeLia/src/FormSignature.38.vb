@@ -97,7 +97,7 @@ Partial Public Class FormSignature
             btnMergeTS.Top = PanelScan.Height - btnMergeTS.Height - 5
 
             gbTSScale.Top = btnMergeTS.Top - gbTSScale.Height - 5
-            ' Its lists (32 less high, tabs and margins) keep at least one row: under Mono a list shorter than a row fails
+            ' At least one row of its lists plus its tabs and margins (36): under Mono a list shorter than a row fails
             ' each time it is filled again.
             tcTroublesheet.Height = Math.Max(gbTSScale.Top - 5, lstFailedItems.ItemHeight + 36)
 
