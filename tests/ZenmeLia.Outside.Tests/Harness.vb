@@ -7,7 +7,7 @@
 ''' </summary>
 Friend Module Harness
 
-    Private ReadOnly m_ModGlobal As Type = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.ModGlobal")
+    Friend ReadOnly m_ModGlobal As Type = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.ModGlobal")
 
     Friend Function GetGlobal(ByVal sName As String) As Object
         Return m_ModGlobal.GetField(sName, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)

@@ -53,10 +53,9 @@ Public Class SignaturePaneTests
     <Fact>
     Public Sub TrackerAccessEnablesTheScanTab()
         Dim main As Form = StartMainWindow(True)
-        Dim mg As Type = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.ModGlobal")
         Try
-            SetGlobal("g_Tracker", Activator.CreateInstance(mg.GetField("g_Tracker").FieldType))
-            SetGlobal("g_HardwareUsed", CInt([Enum].Parse(mg.GetNestedType("HardwareUsedType"), "TRACKERACCESS")))
+            SetGlobal("g_Tracker", Activator.CreateInstance(m_ModGlobal.GetField("g_Tracker").FieldType))
+            SetGlobal("g_HardwareUsed", CInt([Enum].Parse(m_ModGlobal.GetNestedType("HardwareUsedType"), "TRACKERACCESS")))
             Dim sig As Object = Field(main, "m_SignatureForm")
             Assert.Contains("Tracker: ", CStr(CallByName(sig, "SetFormTitle", CallType.Method)))
             Assert.True(CType(Field(sig, "tabTracker"), TabPage).Enabled)
