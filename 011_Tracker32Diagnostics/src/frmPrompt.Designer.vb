@@ -28,12 +28,12 @@ Partial Class frmPrompt
         '
         Me.lblPrompt.Location = New System.Drawing.Point(12, 9)
         Me.lblPrompt.Name = "lblPrompt"
-        Me.lblPrompt.Size = New System.Drawing.Size(360, 60)
+        Me.lblPrompt.Size = New System.Drawing.Size(360, 120)
         Me.lblPrompt.TabIndex = 0
         '
         'txtPrompt
         '
-        Me.txtPrompt.Location = New System.Drawing.Point(12, 75)
+        Me.txtPrompt.Location = New System.Drawing.Point(12, 135)
         Me.txtPrompt.Name = "txtPrompt"
         Me.txtPrompt.Size = New System.Drawing.Size(270, 20)
         Me.txtPrompt.TabIndex = 1
@@ -41,7 +41,7 @@ Partial Class frmPrompt
         'cmdOk
         '
         Me.cmdOk.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.cmdOk.Location = New System.Drawing.Point(297, 73)
+        Me.cmdOk.Location = New System.Drawing.Point(297, 133)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(75, 23)
         Me.cmdOk.TabIndex = 2
@@ -53,7 +53,7 @@ Partial Class frmPrompt
         Me.AcceptButton = Me.cmdOk
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(384, 108)
+        Me.ClientSize = New System.Drawing.Size(384, 168)
         Me.Controls.Add(Me.cmdOk)
         Me.Controls.Add(Me.txtPrompt)
         Me.Controls.Add(Me.lblPrompt)

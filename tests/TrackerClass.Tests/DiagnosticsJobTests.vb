@@ -102,6 +102,18 @@ Public Class DiagnosticsJobTests
         End Using
     End Sub
 
+    ''' <summary>The meter prompt shows its whole instruction, which ends with the reading's format.</summary>
+    <Fact>
+    Public Sub VerifyHardware_MeterPromptShowsItsWholeText()
+        Connect("Open")
+        Dim sResults As String = "", bShown As Boolean
+        Using oOperator As New BenchOperator("0.4243")
+            oOperator.BeforeAnswer = Sub(f) bShown = TextRenderer.MeasureText(f.lblPrompt.Text, f.lblPrompt.Font, New Drawing.Size(f.lblPrompt.Width, Integer.MaxValue), TextFormatFlags.WordBreak).Height <= f.lblPrompt.Height
+            Tracker.SineMeterTest(sResults)
+        End Using
+        Assert.True(bShown)
+    End Sub
+
     <Fact>
     Public Sub VerifyHardware_SineFrequencyAndZeroCrossing()
         Connect("Open")

@@ -38,6 +38,8 @@ Friend Class BenchOperator
     Friend ReadOnly Seen As New List(Of String)
     ''' <summary>What the operator does before pressing OK on a message box (Seen then holds its title).</summary>
     Friend BeforeOk As Action
+    ''' <summary>What the operator reads on a prompt before typing the answer.</summary>
+    Friend BeforeAnswer As Action(Of frmPrompt)
 
     Friend Sub New(ByVal ParamArray sAnswers() As String)
         qAnswers = New Queue(Of String)(sAnswers)
@@ -50,6 +52,7 @@ Friend Class BenchOperator
             If TypeOf fOpen Is frmPrompt Then
                 Dim fPrompt As frmPrompt = DirectCast(fOpen, frmPrompt)
                 Seen.Add(fPrompt.Text)
+                If BeforeAnswer IsNot Nothing Then BeforeAnswer(fPrompt)
                 fPrompt.txtPrompt.Text = If(qAnswers.Count > 0, qAnswers.Dequeue(), "")
                 fPrompt.cmdOk.PerformClick()
             ElseIf fOpen.Modal Then
