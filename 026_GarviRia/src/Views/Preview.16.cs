@@ -249,7 +249,9 @@ namespace GarviRia.Views
 
         /// <summary>
         /// The frame grab thread: while the camera streams, each frame it gives is copied into
-        /// cam.transfer, which the display reads under the same lock.
+        /// cam.transfer, which the display reads under the same lock. While the stream is stopped
+        /// with bIsStream kept (around a setting), the frame call fails at once, so the thread
+        /// waits 10 ms before it asks again.
         /// </summary>
         private void GrabFrames()
         {
@@ -263,6 +265,7 @@ namespace GarviRia.Views
                 }
                 if (!Api.IsSuccess(Api.GetNextFrame(cam.hCamera, frame.Length, frame, ref desc)))
                 {
+                    System.Threading.Thread.Sleep(10);
                     continue;
                 }
                 lock (cam.transfer)
