@@ -301,7 +301,7 @@ Partial Public Class frmDorrovel
             ' Determine the proposed file path
             Dim rgP() As String
             ' The full path is split on the platform's separator. Every part but the last is rejoined as the
-            ' folder, keeping a trailing backslash. For example, C:\Boards\A.mdb gives the folder
+            ' folder, keeping a trailing separator. For example, C:\Boards\A.mdb gives the folder
             ' C:\Boards\ and the file name A.mdb. A name with no backslash gives an empty folder,
             ' because the loop runs from 0 to -1.
             rgP = Split(m_dbName, IO.Path.DirectorySeparatorChar)
@@ -309,7 +309,7 @@ Partial Public Class frmDorrovel
 
             Dim i As Integer
             For i = 0 To rgP.Length - 2
-                FilePath = FilePath & rgP(i) & "\"
+                FilePath = FilePath & rgP(i) & IO.Path.DirectorySeparatorChar
             Next
             ' The dialog opens in the current board's folder with its current file name already
             ' filled in.

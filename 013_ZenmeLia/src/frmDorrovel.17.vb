@@ -504,7 +504,7 @@ Partial Public Class frmDorrovel
             Dim sa() As String = Split(m_dbName, IO.Path.DirectorySeparatorChar)
             Dim dir As String = ""
             For x As Integer = 0 To sa.Length - 2
-                dir = dir & sa(x) & "\"
+                dir = dir & sa(x) & IO.Path.DirectorySeparatorChar
             Next
 
             SaveFileDialog1.Title = "File Save Copy"

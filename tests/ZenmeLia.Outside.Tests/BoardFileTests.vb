@@ -8,10 +8,10 @@ Public Class BoardFileTests
         Return f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm"
     End Function
 
-    ''' <summary>Types the file's path into an open-file dialog and opens it.</summary>
-    Friend Shared Sub ChooseFile(ByVal f As Form, ByVal sFile As String)
+    ''' <summary>Types the file's path (or a name in its folder) into a file dialog and opens (or saves) it.</summary>
+    Friend Shared Sub ChooseFile(ByVal f As Form, ByVal sFile As String, Optional ByVal sButton As String = "Open")
         AllControls(f).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*")).Text = sFile
-        AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+        AllControls(f).OfType(Of Button)().First(Function(b) b.Text = sButton).PerformClick()
     End Sub
 
     Private Shared Function Count(ByVal sBoard As String, ByVal sTable As String) As Integer
@@ -40,6 +40,42 @@ Public Class BoardFileTests
             Assert.NotNull(GetGlobal("g_Board"))
         Finally
             CloseMainWindow(main)
+            IO.File.Delete(sCopy)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Save As (answered Yes) opens the new file; a Save Copy after it still writes "Copy of" the
+    ''' new file beside it.
+    ''' </summary>
+    <Fact>
+    Public Sub SaveCopyAfterSaveAsWritesBesideTheNewBoard()
+        Dim sBoard As String = MakeBoard()
+        Dim sNew As String = IO.Path.Combine(IO.Path.GetDirectoryName(sBoard), "Saved As.hwdb")
+        Dim sCopy As String = IO.Path.Combine(IO.Path.GetDirectoryName(sBoard), "Copy of Saved As.hwdb")
+        IO.File.Delete(sNew)
+        IO.File.Delete(sCopy)
+        Dim main As Form = StartMainWindow(True, sBoard)
+        Dim yes As New Timer With {.Interval = 200}
+        AddHandler yes.Tick, Sub()
+                                 For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                                     AllControls(box).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")?.PerformClick()
+                                 Next
+                             End Sub
+        Try
+            SetGlobal("g_SoftwareMode", 4)
+            yes.Start()
+            Answer(AddressOf IsFileDialog, Sub(f) ChooseFile(f, IO.Path.GetFileName(sNew), "Save"),
+                   Sub() CType(Field(main, "mnuSaveAs"), MenuItem).PerformClick())
+            yes.Stop()
+            SetGlobal("g_SoftwareMode", 6)
+            Answer(AddressOf IsFileDialog, Sub(f) SaveButton(f).PerformClick(),
+                   Sub() CType(Field(main, "mnuFileSaveCopy"), MenuItem).PerformClick())
+            Assert.True(IO.File.Exists(sCopy))
+        Finally
+            yes.Dispose()
+            CloseMainWindow(main)
+            IO.File.Delete(sNew)
             IO.File.Delete(sCopy)
         End Try
     End Sub
