@@ -280,25 +280,25 @@ Namespace Visatype_Renamed
             Return dVolts
         End Function
 
+        'The voltage measurements are of the points on the screen, as the scope's own are
         Private Function ScopeMeasurement(ByVal oInstrument As Instrument, ByVal sMeasurement As String) As Double
-            Dim dAmplitude As Double = Signal("Scope.Amplitude", 1)
-            Dim dOffset As Double = Signal("Scope.Offset", 0)
+            Dim daVolts As Double() = ScreenVolts(oInstrument)
             Dim dFrequency As Double = Signal("Scope.Frequency", 1000)
             Select Case sMeasurement
                 Case "VRMS"
-                    Return Math.Sqrt(dOffset * dOffset + dAmplitude * dAmplitude / 2)
+                    Return Math.Sqrt(daVolts.Average(Function(v) v * v))
                 Case "FREQ"
                     Return dFrequency
                 Case "PER"
                     Return 1 / dFrequency
                 Case "VAV"
-                    Return dOffset
+                    Return daVolts.Average()
                 Case "VPP", "VAMP"
-                    Return 2 * dAmplitude
+                    Return daVolts.Max() - daVolts.Min()
                 Case "VMAX"
-                    Return dOffset + dAmplitude
+                    Return daVolts.Max()
                 Case "VMIN"
-                    Return dOffset - dAmplitude
+                    Return daVolts.Min()
                 Case "PWID", "NWID"
                     Return 1 / (2 * dFrequency)
                 Case "PDUT", "NDUT"
@@ -308,18 +308,33 @@ Namespace Visatype_Renamed
             End Select
         End Function
 
-        'Screen bytes: centre 100, 25 counts a division, across ten divisions of the time base
-        Private Function ScopeWaveform(ByVal oInstrument As Instrument) As Byte()
+        'The channel's voltage at each point across ten divisions of the time base, as far as the
+        'screen reaches (bytes 0 to 255, centre 100, 25 counts a division)
+        Private Function ScreenVolts(ByVal oInstrument As Instrument) As Double()
             Dim sChannel As String = If(oInstrument.Settings.ContainsKey("WAV:SOUR"), oInstrument.Settings("WAV:SOUR").ToUpper, "CHAN1")
             Dim iPoints As Integer = CInt(Setting(oInstrument, "WAV:POIN", 600))
             Dim dScale As Double = Setting(oInstrument, sChannel & ":SCAL", 1)
             Dim dChannelOffset As Double = Setting(oInstrument, sChannel & ":OFFS", 0)
             Dim dTimeScale As Double = Setting(oInstrument, "TIM:MAIN:SCAL", 0.001)
             Dim dTimeOffset As Double = Setting(oInstrument, "TIM:MAIN:OFFS", 0)
-            Dim baData(iPoints - 1) As Byte
+            Dim daVolts(iPoints - 1) As Double
             For i As Integer = 0 To iPoints - 1
                 Dim dTime As Double = dTimeOffset + (i - iPoints / 2) * 10 * dTimeScale / iPoints
-                Dim dCounts As Double = 100 - (ScopeVoltage(oInstrument, dTime) + dChannelOffset) / dScale * 25
+                daVolts(i) = Math.Max(-155 * dScale / 25, Math.Min(100 * dScale / 25, ScopeVoltage(oInstrument, dTime) + dChannelOffset)) - dChannelOffset
+            Next
+            Return daVolts
+        End Function
+
+        'The points on the screen as bytes
+        Private Function ScopeWaveform(ByVal oInstrument As Instrument) As Byte()
+            Dim sChannel As String = If(oInstrument.Settings.ContainsKey("WAV:SOUR"), oInstrument.Settings("WAV:SOUR").ToUpper, "CHAN1")
+            Dim iPoints As Integer = CInt(Setting(oInstrument, "WAV:POIN", 600))
+            Dim dScale As Double = Setting(oInstrument, sChannel & ":SCAL", 1)
+            Dim dChannelOffset As Double = Setting(oInstrument, sChannel & ":OFFS", 0)
+            Dim daVolts As Double() = ScreenVolts(oInstrument)
+            Dim baData(iPoints - 1) As Byte
+            For i As Integer = 0 To iPoints - 1
+                Dim dCounts As Double = 100 - (daVolts(i) + dChannelOffset) / dScale * 25
                 baData(i) = CByte(Math.Max(0, Math.Min(255, Math.Round(dCounts))))
             Next
             Dim sLength As String = iPoints.ToString("00000000")

@@ -128,6 +128,23 @@ Public Class ExternalJobsTests
         End Try
     End Sub
 
+    ''' <summary>At 2 mV and 5 nS a division the screen holds 50 ns of the 1 kHz sine: the Pk-Pk reading is that of the wave shown, within a count.</summary>
+    <Fact>
+    Public Sub ExternalTab_ReadsThePkPkOfTheWaveOnTheScreen()
+        Try
+            Assert.True(InitExternal(3, "0x0957::0x0588", "USB", "CN12345678"))
+            ChooseSettings(3, {"Pk-Pk", "2 mV", "5 nS", "Channel 1", "DC", "Nominal"}, {"0", "0", "0", "0|0|Rise", "CHAN1|DC", ""}, New Boolean(5) {})
+            Assert.True(CBool(Run(m_Signature, "GetExternal3Reading", Nothing)))
+            Dim sReading As String = CType(Field(m_Signature, "txtExternal3"), TextBox).Text
+            Run(m_Signature, "GetExternal3Wave", Nothing)
+            Dim daWave() As Double = CType(Field(m_Signature, "m_External3Waveform"), Double())
+            Assert.EndsWith("uVPP", sReading)
+            Assert.InRange(Val(sReading) / 1000000.0, daWave.Max - daWave.Min - 0.00008, daWave.Max - daWave.Min + 0.00008)
+        Finally
+            CloseSlots()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ExternalTab_RfAnalyserReadsTheCarrierInItsSpan()
         Try
