@@ -94,6 +94,18 @@ Public Class RemoteControlTests
                        End Sub)
     End Sub
 
+    ''' <summary>Started minimized (/Control, 021's default), the command loop outlives the size change of minimizing.</summary>
+    <Fact>
+    Public Sub Minimized_TheCommandLoopAnswers()
+        Dim sBoard As String = MakeBoard()
+        SetGlobal("g_Minimize", True)
+        Try
+            RunWorkstation(Sub(client) Assert.True(client.OpenFile(sBoard)))
+        Finally
+            SetGlobal("g_Minimize", False)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub OpenFile_LoadsTheBoardAndGetFileLoadedNamesIt()
         Dim sBoard As String = MakeBoard()
