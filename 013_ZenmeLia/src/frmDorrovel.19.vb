@@ -157,7 +157,7 @@ Partial Public Class frmDorrovel
 
                 ' Reopens tester 1 with option entries 0, 1 and 3. Entry 2 is the connection kind
                 ' that SetTHPTrackerConnection reads, and it is not passed to Init.
-                If bExternalDisabled Then g_External.Init(1, g_OptExternal1(0), g_OptExternal1(1), g_OptExternal1(3))
+                If bExternalDisabled Then g_External.Init(1, g_OptExternal1(1), g_OptExternal1(0), g_OptExternal1(3))
 
             End If
 
@@ -226,7 +226,7 @@ Partial Public Class frmDorrovel
                     DisplayMessage("Diagnostics Path: " & sExePath & " Not Found", MsgBoxStyle.OkOnly, "Maintenance", False)
                 End If
 
-                If bExternalDisabled Then g_External.Init(2, g_OptExternal2(0), g_OptExternal2(1), g_OptExternal2(3))
+                If bExternalDisabled Then g_External.Init(2, g_OptExternal2(1), g_OptExternal2(0), g_OptExternal2(3))
 
             End If
 
@@ -292,7 +292,7 @@ Partial Public Class frmDorrovel
                     DisplayMessage("Diagnostics Path: " & sExePath & " Not Found", MsgBoxStyle.OkOnly, "Maintenance", False)
                 End If
 
-                If bExternalDisabled Then g_External.Init(3, g_OptExternal3(0), g_OptExternal3(1), g_OptExternal3(3))
+                If bExternalDisabled Then g_External.Init(3, g_OptExternal3(1), g_OptExternal3(0), g_OptExternal3(3))
 
             End If
 
@@ -358,7 +358,7 @@ Partial Public Class frmDorrovel
                     DisplayMessage("Diagnostics Path: " & sExePath & " Not Found", MsgBoxStyle.OkOnly, "Maintenance", False)
                 End If
 
-                If bExternalDisabled Then g_External.Init(4, g_OptExternal4(0), g_OptExternal4(1), g_OptExternal4(3))
+                If bExternalDisabled Then g_External.Init(4, g_OptExternal4(1), g_OptExternal4(0), g_OptExternal4(3))
 
             End If
 

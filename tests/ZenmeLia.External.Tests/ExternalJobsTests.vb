@@ -12,8 +12,10 @@ Public Class ExternalJobsTests
 
     Private Shared ReadOnly m_ModGlobal As Type = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.ModGlobal")
     Private ReadOnly m_Signature As Form
+    Private ReadOnly m_Main As Form
 
     Public Sub New(ByVal window As MainWindow)
+        m_Main = window.Main
         m_Signature = CType(Field(window.Main, "m_SignatureForm"), Form)
         ' The dispatcher and the slots' names, as Startup makes them.
         Dim ext As New DorrovelExternal.clsExternal
@@ -91,6 +93,24 @@ Public Class ExternalJobsTests
         Run(m_Signature, sRoutine, args)
         Return CDbl(args(args.Length - 5))
     End Function
+
+    ''' <summary>
+    ''' Tools > Maintenance > the scope's diagnostics: the slot is closed while its program runs
+    ''' (here one that ends at once) and connected again with its options afterwards.
+    ''' </summary>
+    <Fact>
+    Public Sub MaintenanceDiagnostics_ConnectsTheSlotAgainAfterItsProgram()
+        Try
+            Assert.True(InitExternal(3, "0x0957::0x0588", "USB", "CN12345678"))
+            SetGlobal("g_OptExternal3", New String() {"0x0957::0x0588", "USB", "", "CN12345678"})
+            ModRegistry.SetRegKey("Path", "/bin", External.GetName(3))
+            ModRegistry.SetRegKey("Exe", "true", External.GetName(3))
+            Click(m_Main, "mnuToolsMaintenanceExternal3Diagnostics_Click")
+            Assert.True(External.GetInit(3))
+        Finally
+            CloseSlots()
+        End Try
+    End Sub
 
     Private Sub CloseSlots()
         For i As Integer = 1 To 3
