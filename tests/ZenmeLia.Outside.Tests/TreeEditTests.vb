@@ -91,4 +91,25 @@ Public Class TreeEditTests
             CloseMainWindow(main)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Moving to another sequence and back gives the component grid new columns: the edit boxes of
+    ''' the columns it had before leave the grid, so no earlier cell's text stays drawn over its rows.
+    ''' </summary>
+    <Fact>
+    Public Sub ComponentGridKeepsOnlyTheEditBoxesOfItsColumns()
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Try
+            Dim sequences As DataGrid = CType(Field(Tree(main), "dgSequence"), DataGrid)
+            sequences.CurrentRowIndex = 1
+            Pump(300)
+            sequences.CurrentRowIndex = 0
+            Pump(300)
+            Dim components As DataGrid = CType(Field(Tree(main), "dgComponent"), DataGrid)
+            Dim columns = components.TableStyles(0).GridColumnStyles.OfType(Of DataGridTextBoxColumn)().Select(Function(c) c.TextBox)
+            Assert.All(components.Controls.OfType(Of DataGridTextBox)(), Sub(box) Assert.Contains(box, columns))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
 End Class
