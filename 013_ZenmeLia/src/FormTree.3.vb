@@ -570,7 +570,10 @@ Partial Public Class FormTree
             ' The style left by the previous call is emptied and disposed before a new one
             ' replaces it in the field.
             If m_tsNet IsNot Nothing Then
-                For Each c As DataGridTextBoxColumn In m_tsNet.GridColumnStyles.OfType(Of DataGridTextBoxColumn)() : c.TextBox.Parent = Nothing : Next ' Mono leaves a dropped column's edit box on the grid, its text drawn over the rows
+                ' Mono leaves a dropped column's edit box on the grid, its text drawn over the rows.
+                For Each c As DataGridTextBoxColumn In m_tsNet.GridColumnStyles.OfType(Of DataGridTextBoxColumn)()
+                    c.TextBox.Parent = Nothing
+                Next
                 m_tsNet.GridColumnStyles.Clear()
                 m_tsNet.Dispose()
             End If

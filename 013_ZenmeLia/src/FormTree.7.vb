@@ -679,7 +679,10 @@ Partial Public Class FormTree
 
             Dim lRowCount As Long
 
-            For Each c As DataGridTextBoxColumn In dgScan.TableStyles.Cast(Of DataGridTableStyle)().SelectMany(Function(t) t.GridColumnStyles.OfType(Of DataGridTextBoxColumn)()) : c.TextBox.Parent = Nothing : Next ' Mono leaves the old style's edit boxes on the grid
+            ' Mono leaves the old style's edit boxes on the grid.
+            For Each c As DataGridTextBoxColumn In dgScan.TableStyles.Cast(Of DataGridTableStyle)().SelectMany(Function(t) t.GridColumnStyles.OfType(Of DataGridTextBoxColumn)())
+                c.TextBox.Parent = Nothing
+            Next
             dgScan.TableStyles.Clear()
             ' Must run before row 0 is read below, because it assigns m_ScanIdColIdx for the
             ' current edition's layout.
