@@ -551,6 +551,16 @@ Partial Public Class FormTree
     End Sub
 
     ''' <summary>
+    ''' Takes the edit boxes of a style's text columns off the grid before the style is dropped:
+    ''' Mono leaves a dropped column's edit box on the grid, its text drawn over the rows.
+    ''' </summary>
+    Private Shared Sub RemoveEditBoxes(ByVal ts As DataGridTableStyle)
+        For Each c As DataGridTextBoxColumn In ts.GridColumnStyles.OfType(Of DataGridTextBoxColumn)()
+            c.TextBox.Parent = Nothing
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Builds a new "Components" table style into m_tsNet. The pin columns depend on the side of
     ''' the sequence selected in g_Sequence; all other columns are fixed. Only the name and net ID
     ''' positions are recorded.
@@ -570,10 +580,7 @@ Partial Public Class FormTree
             ' The style left by the previous call is emptied and disposed before a new one
             ' replaces it in the field.
             If m_tsNet IsNot Nothing Then
-                ' Mono leaves a dropped column's edit box on the grid, its text drawn over the rows.
-                For Each c As DataGridTextBoxColumn In m_tsNet.GridColumnStyles.OfType(Of DataGridTextBoxColumn)()
-                    c.TextBox.Parent = Nothing
-                Next
+                RemoveEditBoxes(m_tsNet)
                 m_tsNet.GridColumnStyles.Clear()
                 m_tsNet.Dispose()
             End If

@@ -21,10 +21,7 @@ Partial Public Class FormTree
 			' cleared and is disposed before a new one replaces it, so columns from a previous
 			' call never pile up in the new style.
 			If m_tsComponent IsNot Nothing Then
-				' Mono leaves a dropped column's edit box on the grid, its text drawn over the rows.
-				For Each c As DataGridTextBoxColumn In m_tsComponent.GridColumnStyles.OfType(Of DataGridTextBoxColumn)()
-					c.TextBox.Parent = Nothing
-				Next
+				RemoveEditBoxes(m_tsComponent)
 				m_tsComponent.GridColumnStyles.Clear()
 				m_tsComponent.Dispose()
 			End If

@@ -34,10 +34,7 @@ Partial Public Class FormTree
             ' The old style's column list is emptied before it is disposed; the next statement
             ' then replaces the reference with a fresh, empty style.
             If m_tsPin IsNot Nothing Then
-                ' Mono leaves a dropped column's edit box on the grid, its text drawn over the rows.
-                For Each c As DataGridTextBoxColumn In m_tsPin.GridColumnStyles.OfType(Of DataGridTextBoxColumn)()
-                    c.TextBox.Parent = Nothing
-                Next
+                RemoveEditBoxes(m_tsPin)
                 m_tsPin.GridColumnStyles.Clear()
                 m_tsPin.Dispose()
             End If

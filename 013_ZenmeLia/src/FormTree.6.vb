@@ -99,10 +99,7 @@ Partial Public Class FormTree
             If Not m_tsRange Is Nothing Then
                 ' The previous style is emptied and disposed before being replaced, so nothing
                 ' from an earlier row's layout is carried into the new one.
-                ' Mono leaves a dropped column's edit box on the grid, its text drawn over the rows.
-                For Each c As DataGridTextBoxColumn In m_tsRange.GridColumnStyles.OfType(Of DataGridTextBoxColumn)()
-                    c.TextBox.Parent = Nothing
-                Next
+                RemoveEditBoxes(m_tsRange)
                 m_tsRange.GridColumnStyles.Clear()
                 m_tsRange.Dispose()
             End If

@@ -679,9 +679,8 @@ Partial Public Class FormTree
 
             Dim lRowCount As Long
 
-            ' Mono leaves the old style's edit boxes on the grid.
-            For Each c As DataGridTextBoxColumn In dgScan.TableStyles.Cast(Of DataGridTableStyle)().SelectMany(Function(t) t.GridColumnStyles.OfType(Of DataGridTextBoxColumn)())
-                c.TextBox.Parent = Nothing
+            For Each ts As DataGridTableStyle In dgScan.TableStyles
+                RemoveEditBoxes(ts)
             Next
             dgScan.TableStyles.Clear()
             ' Must run before row 0 is read below, because it assigns m_ScanIdColIdx for the
