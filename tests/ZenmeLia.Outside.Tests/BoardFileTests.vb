@@ -1,6 +1,6 @@
 ''' <summary>
-''' The File and Edit menus' jobs on a whole board file, from the main window: Save Copy, Compact
-''' and Delete Board Non-Reference Scans.
+''' The File and Edit menus' jobs on a whole board file, from the main window: Save Copy, Compact,
+''' Repair and Delete Board Non-Reference Scans.
 ''' </summary>
 Public Class BoardFileTests
 
@@ -80,6 +80,30 @@ Public Class BoardFileTests
         End Try
     End Sub
 
+    <Runtime.InteropServices.DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv() As String) As Integer
+    End Function
+
+    ''' <summary>
+    ''' Copies the test board into a folder named with capitals and chooses it for a File menu job, with
+    ''' the program started from its own folder (where the board-file tool lies); returns what it logged.
+    ''' </summary>
+    Private Shared Function LoggedOnChosenBoardFile(ByVal sMenu As String, ByVal sBoard As String) As String
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sBoard))
+        IO.File.Copy(MakeBoard(), sBoard, True)
+        Dim main As Form = StartMainWindow(True)
+        Dim saArgs() As String = Environment.GetCommandLineArgs()
+        mono_runtime_set_main_args(1, {GetType(ClsDefaults).Assembly.Location})
+        Try
+            Return LoggedWhile(
+                Sub() Answer(AddressOf IsFileDialog, Sub(f) ChooseFile(f, sBoard),
+                             Sub() CType(Field(main, sMenu), MenuItem).PerformClick()))
+        Finally
+            mono_runtime_set_main_args(saArgs.Length, saArgs)
+            CloseMainWindow(main)
+        End Try
+    End Function
+
     ''' <summary>
     ''' File > Compact on a board file in a folder named with capitals: the backup is taken beside
     ''' the file and removed again once the board-file tool has run.
@@ -87,19 +111,23 @@ Public Class BoardFileTests
     <Fact>
     Public Sub CompactBacksUpBesideTheChosenBoardFile()
         Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "I18B Boards", "Packed Board.hwdb")
-        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sBoard))
-        IO.File.Copy(MakeBoard(), sBoard, True)
-        Dim main As Form = StartMainWindow(True)
-        Try
-            Dim sLog As String = LoggedWhile(
-                Sub() Answer(AddressOf IsFileDialog, Sub(f) ChooseFile(f, sBoard),
-                             Sub() CType(Field(main, "mnuCompact"), MenuItem).PerformClick()))
-            Assert.Contains("Before performing", sLog)
-            Assert.DoesNotContain("Could not find a part of the path", sLog)
-            Assert.False(IO.File.Exists(IO.Path.ChangeExtension(sBoard, ".hwbk")))
-        Finally
-            CloseMainWindow(main)
-        End Try
+        Dim sLog As String = LoggedOnChosenBoardFile("mnuCompact", sBoard)
+        Assert.Contains("Before performing", sLog)
+        Assert.DoesNotContain("Could not find a part of the path", sLog)
+        Assert.False(IO.File.Exists(IO.Path.ChangeExtension(sBoard, ".hwbk")))
+    End Sub
+
+    ''' <summary>
+    ''' File > Repair, past its warning, on a chosen board file: the program starts the board-file tool
+    ''' from its own folder on the file (no exception shown), and the backup beside it is removed again.
+    ''' </summary>
+    <Fact>
+    Public Sub RepairRunsTheBoardFileToolOnTheChosenFile()
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "I18B Boards", "Repaired Board.hwdb")
+        Dim sLog As String = LoggedOnChosenBoardFile("mnuRepair", sBoard)
+        Assert.Contains("Before performing", sLog)
+        Assert.DoesNotContain("Exception Error", sLog)
+        Assert.False(IO.File.Exists(IO.Path.ChangeExtension(sBoard, ".hwbk")))
     End Sub
 
     ''' <summary>
@@ -138,7 +166,7 @@ Public Class BoardFileTests
         Dim db As New HWVDBDatabase.HWDatabase
         db.Open(sBoard)
         Dim iSeqScan As Integer = AddRow(db, "SequenceScans", "SeqScanId", {"SeqId", 1, "SerialNumber", SerialNumber, "Compare", False})
-        db.ExecuteNonQuery("UPDATE ComponentScans SET MinMax = 0, SequenceScanId = " & iSeqScan, 0, True)
+        db.ExecuteNonQuery("UPDATE ComponentScans SET MinMax = 0, SequenceScanId = @Data1", New Object() {Nothing, iSeqScan}, 0)
         db.Dispose()
         Dim main As Form = StartMainWindow(True, sBoard)
         Try
