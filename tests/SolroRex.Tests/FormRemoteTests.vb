@@ -148,14 +148,19 @@ Public Class FormRemoteTests
         For Each sFile As String In {".exe", ".exe.config"}
             IO.File.Copy(IO.Path.Combine(sDir, "SolroRex" & sFile), IO.Path.Combine(sDir, "ZenmeLia" & sFile), True)
         Next
+        Dim sRegistry As String = Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH")
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", IO.Path.Combine(IO.Path.GetTempPath(), "remote-registry-" & Workstation.FreePort()))
-        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Dorrovel, Inc.\Dorrovel Workstation 4.3\").SetValue("InstallDir", sDir)
-        Using ws As New Workstation
-            Using frm = Connected(ws)
-                Click(frm, "btnStartWorkstation_Click")
-                Assert.True(Ctl(Of CheckBox)(frm, "chkStartWorkstation").Checked)
+        Try
+            Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Dorrovel, Inc.\Dorrovel Workstation 4.3\").SetValue("InstallDir", sDir)
+            Using ws As New Workstation
+                Using frm = Connected(ws)
+                    Click(frm, "btnStartWorkstation_Click")
+                    Assert.True(Ctl(Of CheckBox)(frm, "chkStartWorkstation").Checked)
+                End Using
             End Using
-        End Using
+        Finally
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", sRegistry)
+        End Try
         Threading.Thread.Sleep(4000)
         Dim started = IO.Directory.GetDirectories("/proc").Where(Function(d)
                                                                      Try
