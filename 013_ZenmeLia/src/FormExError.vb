@@ -16,7 +16,7 @@ Public Class FormExError
         ' The report is built in a fixed order: message, time, product version, support note,
         ' source, target method, then the stack trace with its leading spaces trimmed. The parts
         ' are joined by CRLF so the multiline box shows one item per line.
-        Dim msg As String = "Message:  " & ex.Message & vbCrLf & "This Error occurred at " & ConvertToString(Now()) & vbCrLf & "Exit ZenmeLia Version (" & Application.ProductVersion & ") and restart." & vbCrLf & "If the error is displayed again contact Dorrovel Technical Support." & vbCrLf & "Source:   " & ex.Source & vbCrLf & "Target:   " & ex.TargetSite?.Name & vbCrLf & "Stack:   " & LTrim(ex.StackTrace)
+        Dim msg As String = "Message:  " & ex.Message & vbCrLf & "This Error occurred at " & ConvertToString(Now()) & vbCrLf & "Exit ZenmeLia Version (" & Application.ProductVersion & ") and restart." & vbCrLf & "If the error is displayed again contact Dorrovel Technical Support." & vbCrLf & "Source:   " & ex.Source & vbCrLf & "Target:   " & If(ex.TargetSite Is Nothing, "", ex.TargetSite.Name) & vbCrLf & "Stack:   " & LTrim(ex.StackTrace)
         txtMsg.AppendText(msg)
         txtMsg.Update()
 

@@ -297,7 +297,8 @@ Partial Public Class FormTree
     Public Sub UnloadTree()
         Try
             ApplyTableChanges(-1, 0, True)
-            TabControl.Focus() ' a grid leaves focus while still bound (Mono's DataGrid needs its list then)
+            ' A grid leaves focus while still bound (Mono's DataGrid needs its list then).
+            TabControl.Focus()
             If Not (dgScan.DataSource Is Nothing) Then dgScan.DataSource = Nothing
             If Not (dgRange.DataSource Is Nothing) Then dgRange.DataSource = Nothing
             If Not (dgPin.DataSource Is Nothing) Then dgPin.DataSource = Nothing

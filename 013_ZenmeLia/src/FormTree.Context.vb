@@ -116,7 +116,8 @@ Partial Public Class FormTree
                     ' failed query leaves the grid empty rather than showing the previous
                     ' sequence's rows.
                     dgComponent.DataSource = g_Component.GetDataView
-                    dgComponent.TableStyles.Clear() : dgComponent.TableStyles.Add(If(IsComponent(), m_tsComponent, m_tsNet)) ' Mono takes a grid's style only while it is bound
+                    ' Mono takes a grid's style only while it is bound.
+                    dgComponent.TableStyles.Clear() : dgComponent.TableStyles.Add(If(IsComponent(), m_tsComponent, m_tsNet))
 
                     Dim DefaultView = CType(dgComponent.DataSource, DataView)
                     ' Giving the view the same sort string keeps its row order equal to the SQL
@@ -259,7 +260,8 @@ Partial Public Class FormTree
 
                     ' associate a datasource to the grid
                     dgPin.DataSource = g_Pin.GetDataView
-                    dgPin.TableStyles.Clear() : dgPin.TableStyles.Add(m_tsPin) ' Mono takes a grid's style only while it is bound
+                    ' Mono takes a grid's style only while it is bound.
+                    dgPin.TableStyles.Clear() : dgPin.TableStyles.Add(m_tsPin)
 
                     ' The view gets the same sort as the SQL so that grid row 0, read below, is
                     ' the first pin by that order.
@@ -417,7 +419,8 @@ Partial Public Class FormTree
                 ' The grid is bound before the row count is known; the zero-row branch below
                 ' unbinds it again.
                 dgRange.DataSource = g_Range.GetDataView()
-                dgRange.TableStyles.Clear() : dgRange.TableStyles.Add(m_tsRange) ' Mono takes a grid's style only while it is bound
+                ' Mono takes a grid's style only while it is bound.
+                dgRange.TableStyles.Clear() : dgRange.TableStyles.Add(m_tsRange)
 
                 'populate the number of records found. you may need it
                 If g_Range.GetRowCount(CountOfRecords) Then

@@ -462,13 +462,13 @@ Partial Module ModGlobal
             msg &= " : " & ex.Message
             msg &= " in version: " & Application.ProductVersion
             msg &= "Source: " & ex.Source
-            msg &= "Target: " & ex.TargetSite?.Name()
+            msg &= "Target: " & If(ex.TargetSite Is Nothing, "", ex.TargetSite.Name())
             msg &= "Stack: " & LTrim(ex.StackTrace())
-            g_LogFile?.WriteString(msg)
+            If g_LogFile IsNot Nothing Then g_LogFile.WriteString(msg)
         Catch ex1 As Exception
             MsgBox(ex1.Message & " Program Will Exit", MsgBoxStyle.Critical, "Error displaying Exception")
-            g_LogFile?.WriteString(ex1.Message & " Program Will Exit")
-            g_Dorrovel?.Close()
+            If g_LogFile IsNot Nothing Then g_LogFile.WriteString(ex1.Message & " Program Will Exit")
+            If g_Dorrovel IsNot Nothing Then g_Dorrovel.Close()
         End Try
     End Sub
 

@@ -6,7 +6,7 @@ Public Class clsRemote
     Private m_Remote As DorrovelRemote.DorrovelRemote
     Private m_bCompUp As Boolean
 
-    'How long a command may take before the workstation is taken as not answering (milliseconds)
+    ' How long a command may take before the workstation is taken as not answering (milliseconds)
     Public Property Timeout As Integer = 600000
 
     Public Function Connect(ByVal sAddress As String, ByVal sPort As String) As Boolean
@@ -17,16 +17,18 @@ Public Class clsRemote
             End If
             m_Remote = Nothing
             m_Remote = CType(Activator.GetObject(GetType(DorrovelRemote.DorrovelRemote), "tcp://" & sAddress & ":" & CInt(sPort) & "/DorrovelInvoke"), DorrovelRemote.DorrovelRemote)
-            'The proxy contacts nothing until it is called: the first call fails where no workstation listens.
-            'The proxy stays, for Start Workstation waits on it for the workstation it starts.
-            Dim bActive As Boolean = m_Remote.Active
+            ' The proxy contacts nothing until it is called: the first call fails where no
+            ' workstation listens. The proxy stays, for Start Workstation waits on it for the
+            ' workstation it starts.
+            If m_Remote.Active Then
+            End If
             Return True
         Catch
             Return False
         End Try
     End Function
 
-    'Tell the workstation that this client goes, and let go of it
+    ' Tell the workstation that this client goes, and let go of it
     Public Function Disconnect() As Boolean
         If m_Remote Is Nothing Then Return False
         If IsWorkstationActive() Then Send("Close")
@@ -42,7 +44,7 @@ Public Class clsRemote
         End Try
     End Function
 
-    'The workstation ends its command loop without an answer: wait until it is no longer active
+    ' The workstation ends its command loop without an answer: wait until it is no longer active
     Public Function CloseWorkstation() As Boolean
         If Not IsWorkstationActive() Then Return False
         Try
@@ -58,7 +60,7 @@ Public Class clsRemote
         Return True
     End Function
 
-    'Post a command, wait until the workstation has done it and return its result
+    ' Post a command, wait until the workstation has done it and return its result
     Private Function Send(ByVal sCommand As String, ByVal ParamArray oSettings As Object()) As Boolean
         Dim oAll As Object() = NewSettings()
         Dim bResult As Boolean
@@ -84,7 +86,7 @@ Public Class clsRemote
         End Try
     End Function
 
-    'A result of the last command, an empty one where the workstation set none
+    ' A result of the last command, an empty one where the workstation set none
     Private Function Result(ByVal sName As String, ByVal iValues As Integer) As Object()
         Dim oValues As Object() = Nothing
         Try
@@ -218,7 +220,7 @@ Public Class clsRemote
         Return bResult
     End Function
 
-    'The workstation sends the images as their bytes
+    ' The workstation sends the images as their bytes
     Private Sub ExternalSignatures(ByVal oValues As Object(), ByRef daWaveforms As Double(), ByRef iaXSizes As Integer(), ByRef iaYSizes As Integer(), ByRef daXMins As Double(), ByRef daXMaxs As Double(),
                                    ByRef daYMins As Double(), ByRef daYMaxs As Double(), ByRef baOvertimes As Boolean(), ByRef daReadings As Double(), ByRef daReadings2 As Double(),
                                    ByRef daReadings3 As Double(), ByRef msaImages As MemoryStream(), ByRef iRanges As Integer)
@@ -264,7 +266,7 @@ Public Class clsRemote
         Return Send("DHPinDown", Setting.PinDown, bZ1, Setting.PinDownAll, bZ2)
     End Function
 
-    'Later pin-down commands leave the component up (no load) while this is set
+    ' Later pin-down commands leave the component up (no load) while this is set
     Public Function PinDownCompUp(ByVal bCompUp As Boolean) As Boolean
         m_bCompUp = bCompUp
         Return Send("PinDownCompUp")

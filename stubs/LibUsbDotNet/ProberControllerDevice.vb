@@ -140,10 +140,12 @@ Friend Class ProberControllerDevice
                 Dim sHex As String = Encoding.ASCII.GetString(mlInput.ToArray, iPos, 3)
                 If Not Integer.TryParse(sHex, Globalization.NumberStyles.AllowHexSpecifier, Nothing, iLength) Then iLength = -1
             ElseIf mlInput.Count - iPos < 3 Then
-                Exit Do ' the length digits are still on their way
+                ' The length digits are still on their way.
+                Exit Do
             End If
             If iLength >= 0 AndAlso iLength >= 6 AndAlso iPos + iLength > mlInput.Count Then
-                Exit Do ' the rest of the command is still on their way
+                ' The rest of the command is still on their way.
+                Exit Do
             End If
             Dim baCommand() As Byte
             Dim bCode As Byte
