@@ -85,8 +85,8 @@ Partial Public Class FormSignature
             ' The scale group sits 10 pixels above that row and the scan list fills everything
             ' above it, so the list is what grows or shrinks with the window.
             gbSigScale.Top = btnPrint.Top - gbSigScale.Height - 10
-            ' It keeps at least one row: under Mono a list shorter than a row scrolls past its last scan and
-            ' fails each time it is filled again (BuildScanList).
+            ' It keeps at least one row: under Mono a list shorter than a row scrolls past its last
+            ' scan and fails each time it is filled again (BuildScanList).
             lstScans.Height = Math.Max(gbSigScale.Top - 10, lstScans.ItemHeight + 4)
 
             PanelTS.Height = Me.Height - 30
@@ -97,8 +97,8 @@ Partial Public Class FormSignature
             btnMergeTS.Top = PanelScan.Height - btnMergeTS.Height - 5
 
             gbTSScale.Top = btnMergeTS.Top - gbTSScale.Height - 5
-            ' At least one row of its lists plus its tabs and margins (36): under Mono a list shorter than a row fails
-            ' each time it is filled again.
+            ' At least one row of its lists plus its tabs and margins (36): under Mono a list
+            ' shorter than a row fails each time it is filled again.
             tcTroublesheet.Height = Math.Max(gbTSScale.Top - 5, lstFailedItems.ItemHeight + 36)
 
             ' The resize event passes True, so every tab is re-laid out on each resize. With False

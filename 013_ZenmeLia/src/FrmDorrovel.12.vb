@@ -300,10 +300,10 @@ Partial Public Class frmDorrovel
         Try
             ' Determine the proposed file path
             Dim rgP() As String
-            ' The full path is split on the platform's separator. Every part but the last is rejoined as the
-            ' folder, keeping a trailing separator. For example, C:\Boards\A.mdb gives the folder
-            ' C:\Boards\ and the file name A.mdb. A name with no backslash gives an empty folder,
-            ' because the loop runs from 0 to -1.
+            ' The full path is split on the platform's separator. Every part but the last is
+            ' rejoined as the folder, keeping a trailing separator. For example, C:\Boards\A.mdb
+            ' gives the folder C:\Boards\ and the file name A.mdb. A name with no separator gives an
+            ' empty folder, because the loop runs from 0 to -1.
             rgP = Split(m_dbName, IO.Path.DirectorySeparatorChar)
             Dim FilePath As String = ""
 

@@ -100,7 +100,8 @@ Partial Module ModGlobal
             ' keys, so Hashtable.Add never meets a duplicate. Any later exception leaves a partly
             ' filled or empty table, not the previous one.
             Resistance_Voltages = New Hashtable
-            ' Each resistance offers the tracker's whole voltage list (Voltage, or Voltage2800 for the 2800 list).
+            ' Each resistance offers the tracker's whole voltage list (Voltage, or Voltage2800 for
+            ' the 2800 list).
             str10 = Join(Voltage, vbTab) : str20 = str10 : str50 = str10 : str100 = str10 : str200 = str10
             str500 = str10 : str1K = str10 : str2K = str10 : str5K = str10 : str10K = str10 : str20K = str10
             str50K = str10 : str100K = str10 : str200K = str10 : str500K = str10 : str1M = str10

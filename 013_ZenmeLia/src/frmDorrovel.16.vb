@@ -94,7 +94,8 @@ Partial Public Class frmDorrovel
             If g_Minimize = True Then
                 Me.WindowState = FormWindowState.Minimized
                 Me.ShowInTaskbar = False
-                ' Minimizing's size change (SizeChanged ends the command loop) is taken here, before the loop starts: under Mono it comes queued
+                ' Minimizing's size change (SizeChanged ends the command loop) is taken here, before
+                ' the loop starts: under Mono it comes queued
                 Application.DoEvents()
             End If
 

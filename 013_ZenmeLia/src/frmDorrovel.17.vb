@@ -498,9 +498,9 @@ Partial Public Class frmDorrovel
             Dim msg As String
             Dim newFile As String
 
-            ' Rebuilds the folder by joining every part (split on the platform's separator) except the last.
-            ' Example: C:\Boards\A.mdb gives the folder C:\Boards\ and the default name Copy of
-            ' A.mdb.
+            ' Rebuilds the folder by joining every part (split on the platform's separator) except
+            ' the last. Example: C:\Boards\A.mdb gives the folder C:\Boards\ and the default name
+            ' Copy of A.mdb.
             Dim sa() As String = Split(m_dbName, IO.Path.DirectorySeparatorChar)
             Dim dir As String = ""
             For x As Integer = 0 To sa.Length - 2

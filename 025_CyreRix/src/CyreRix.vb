@@ -181,7 +181,8 @@ Public Class CyreRix
         dMinY = dMaxY - 100
         iWaveformValuesX = 0
         iWaveformValuesY = TracePoints
-        'The trace holds its values only, evenly spaced over the span: 013 draws it in order as a waveform over time
+        'The trace holds its values only, evenly spaced over the span: 013 draws it in order as a
+        'waveform over time
         bWaveformOverTime = True
         iVerticalDivisions = 10
         iHorizontalDivisions = 10
