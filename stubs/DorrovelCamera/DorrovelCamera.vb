@@ -387,7 +387,7 @@ Public Class DorrovelCamera
 
     ''' <summary>
     ''' Finds the template image in the source image (no rotation). XPos/YPos give the centre of the match, dReturnScore its
-    ''' score 0 to 100; NumberOfMatches is 1 when the score reaches iScore and the template has at least iMinContrast.
+    ''' score 0 to 1000; NumberOfMatches is 1 when the score reaches iScore and the template has at least iMinContrast.
     ''' </summary>
     Public Function ColorPatternMatch(ByVal TemplatePath As String, ByVal SourcePath As String, ByRef NumberOfMatches As Integer, ByRef XPos As Double, ByRef YPos As Double, ByVal iMinContrast As Integer, ByVal iScore As Integer, ByVal bSubPixel As Boolean, ByRef dReturnScore As Double) As CameraError
         Dim eError As CameraError = Match(SourcePath, TemplatePath, 0, 0, 1, XPos, YPos, dReturnScore, 1, 100, 200)
@@ -403,7 +403,7 @@ Public Class DorrovelCamera
 
     ''' <summary>
     ''' Finds the template image in the source image over a rotation sweep (brute force). XPos/YPos give the centre of the
-    ''' match, dReturnScore its score 0 to 100, and NumberOfMatches is 1 when one was found. A match closer than
+    ''' match, dReturnScore its score 0 to 1000, and NumberOfMatches is 1 when one was found. A match closer than
     ''' iExclusionBorder pixels to the edge of the source is not taken.
     ''' </summary>
     Public Function ColorPatternMatchMN(ByVal SourcePath As String, ByVal TemplatePath As String, ByRef NumberOfMatches As Integer, ByRef XPos As Double, ByRef YPos As Double, ByRef dReturnScore As Double, ByVal dMinDegrees As Double, ByVal dMaxDegrees As Double, ByVal dStepDegrees As Double, ByVal fittingMethod As Integer, ByVal lowerEdgeThreshold As Integer, ByVal upperEdgeThreshold As Integer, ByVal iExclusionBorder As Integer, ByVal iCompareMethod As Integer) As CameraError
@@ -425,7 +425,7 @@ Public Class DorrovelCamera
             If msiBruteForceTemplateMatchGetCenterOffset(SourcePath, TemplatePath, CSng(dMinDegrees), CSng(dMaxDegrees), CSng(dStepDegrees), fX, fY, fConfidence, dScore, fittingMethod, lowerEdgeThreshold, upperEdgeThreshold) <> 0 Then Return CameraError.FAILED_PATTERN_MATCH
             XPos = fX
             YPos = fY
-            dReturnScore = Math.Round(Math.Max(0, dScore) * 100, 3)
+            dReturnScore = Math.Round(Math.Max(0, dScore) * 1000, 3)
             Return CameraError.CError_No_Error
         Catch ex As Exception
             Return CameraError.FAILED_PATTERN_MATCH

@@ -242,4 +242,48 @@ Public Class ProberJobTests
             Assert.True(img.Width > 0)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Gives SEQ-2 the slot Top and the prober's offsets for that slot (both heads), as the Offset tab saves them, and
+    ''' its stored alignment pictures the camera picture in sPicture. Returns the slot's offset keys.
+    ''' </summary>
+    Private Shared Function SetSlotOffsetsAndPictures(ByVal sBoard As String, ByVal sPicture As String) As String()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iRows As Integer
+        db.ExecuteNonQuery("UPDATE Sequences SET Slot = 'Top' WHERE Name = 'SEQ-2'", New Object() {Nothing}, iRows)
+        db.ExecuteNonQuery("UPDATE SequenceAlignments SET Picture = @Data1", New Object() {Nothing, IO.File.ReadAllBytes(sPicture)}, iRows)
+        db.Dispose()
+        Dim sType As String = CStr(CallByName(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), "GetProberType", CallType.Method))
+        ModRegistry.SetRegKey("Top", "1000" & vbTab & "-1000" & vbTab & "-1000", sType)
+        ModRegistry.SetRegKey("Top2", "1000" & vbTab & "1000" & vbTab & "-1000", sType)
+        Return {sType, "Top", "Top2"}
+    End Function
+
+    ''' <summary>
+    ''' Align from the client at the default Auto Align score (800 of 1000): the stored pictures are the camera's own, so
+    ''' each point matches where it was taken.
+    ''' </summary>
+    <Fact>
+    Public Sub ProberAlign_FindsBothPointsAtTheDefaultScore()
+        Dim sBoard As String = MakeProberBoard()
+        Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-align-picture.bmp")
+        Dim sKeys() As String = Nothing
+        Try
+            RunWithHardware(Sub(client)
+                                Assert.True(client.CurrentCameraPicture(sPicture, "BMP", 1))
+                                sKeys = SetSlotOffsetsAndPictures(sBoard, sPicture)
+                                Assert.True(client.ProberInitHome())
+                                Assert.True(client.OpenFile(sBoard))
+                                Assert.True(client.SelectSequence("SEQ-2"))
+                                Assert.True(client.ProberAlign())
+                                Assert.True(client.GetAligned())
+                            End Sub)
+        Finally
+            If sKeys IsNot Nothing Then
+                ModRegistry.SetRegKey(sKeys(1), "", sKeys(0))
+                ModRegistry.SetRegKey(sKeys(2), "", sKeys(0))
+            End If
+        End Try
+    End Sub
 End Class
