@@ -504,7 +504,9 @@ Partial Public Class FormProber
                     lLastY = ImgWidth
                 End If
             Next
-            picImage.Image = bmpTarget
+            ' The box shows its own copy: bmpTarget is disposed below, and the box still paints
+            ' until the caller loads the stored picture (ClsBase.Dispose pumps messages).
+            picImage.Image = New Bitmap(bmpTarget)
             picImage.Update()
             ' Encoded as BMP into the memory stream. The byte array taken from that stream is what
             ' gets stored in the picture row.

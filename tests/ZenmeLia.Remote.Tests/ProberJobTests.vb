@@ -242,4 +242,21 @@ Public Class ProberJobTests
             Assert.True(img.Width > 0)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Create Image's scan (frmDorrovel.CreateImage, as the Image pane calls it) leaves the picture box a
+    ''' picture it can still paint after the scan's own bitmap is disposed and its row stored.
+    ''' </summary>
+    <Fact>
+    Public Sub CreateImage_LeavesTheBoxAPictureItCanPaint()
+        Dim sBoard As String = MakeProberBoard()
+        Dim box As New PictureBox
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            Dim main As Form = CType(GetGlobal("g_Dorrovel"), Form)
+                            Dim scan As IAsyncResult = main.BeginInvoke(Sub() CallByName(main, "CreateImage", CallType.Method, 52800.0, 30240.0, 40000.0, 20000.0, 10.0, 10.0, 2, 2, 2560, 2048, True, box))
+                            Assert.True(scan.AsyncWaitHandle.WaitOne(30000))
+                        End Sub)
+        Assert.Equal(640, box.Image.Width)
+    End Sub
 End Class
