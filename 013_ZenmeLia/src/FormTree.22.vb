@@ -27,7 +27,9 @@ Partial Public Class FormTree
                         ' column number. shouldAbort is False, so the edited value is kept rather
                         ' than discarded.
                         .EndEdit(.TableStyles(0).GridColumnStyles(.CurrentCell.ColumnNumber), .CurrentCell.RowNumber, False)
-                        dg.CurrentRowIndex = iRowNumber
+                        ' Mono's grid raises CurrentCellChanged even for the row it is on (.NET's
+                        ' does not), which reloads the sequence and clears the prober's alignment.
+                        If dg.CurrentRowIndex <> iRowNumber Then dg.CurrentRowIndex = iRowNumber
                     End If
                 End With
             End If

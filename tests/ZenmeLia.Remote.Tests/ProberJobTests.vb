@@ -36,7 +36,7 @@ Public Class ProberJobTests
     End Sub
 
     ''' <summary>Runs the job against 013 with the hardware, then lets go of the devices and the licence state.</summary>
-    Private Shared Sub RunWithHardware(ByVal job As Action(Of DorrovelClientDLL.clsRemote))
+    Friend Shared Sub RunWithHardware(ByVal job As Action(Of DorrovelClientDLL.clsRemote))
         Try
             RemoteControlTests.RunWorkstation(job, connect:=AddressOf ConnectHardware)
         Finally
@@ -54,7 +54,7 @@ Public Class ProberJobTests
     ''' The test board with what the prober jobs read: SEQ-2's two stored alignment points (Top1, Top2, in
     ''' the board's mils, with their pictures), its pins' probe positions and one range on each pin.
     ''' </summary>
-    Private Shared Function MakeProberBoard() As String
+    Friend Shared Function MakeProberBoard() As String
         Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-prober-board.hwdb")
         IO.File.Copy(MakeBoard(), sBoard, True)
         Dim db As New HWVDBDatabase.HWDatabase
@@ -88,7 +88,7 @@ Public Class ProberJobTests
     End Function
 
     ''' <summary>Homes, selects SEQ-2's U22 pin 2 and aligns it by setting alignment points 1 and 2 at the places the probe is moved to.</summary>
-    Private Shared Sub OpenAndAlign(ByVal client As DorrovelClientDLL.clsRemote, ByVal sBoard As String)
+    Friend Shared Sub OpenAndAlign(ByVal client As DorrovelClientDLL.clsRemote, ByVal sBoard As String)
         Assert.True(client.ProberInitHome())
         Assert.True(client.OpenFile(sBoard))
         Assert.True(client.SelectSequence("SEQ-2"))
