@@ -322,7 +322,7 @@ Namespace VistaDB.Provider
 
         ''' <summary>
         ''' Rewrites the VistaDB (T-SQL) forms that SQLite can't read: IDENTITY(1,1) keys, (MAX) sizes,
-        ''' @@IDENTITY, the [DATABASE SCHEMA] view, DROP INDEX … ON, SELECT TOP n, DELETE t FROM t JOIN, LEN() and + between texts. Text columns
+        ''' @@IDENTITY, the [DATABASE SCHEMA] view, DROP INDEX … ON, SELECT TOP n, DELETE t FROM t JOIN, UPDATE t … FROM t, LEN() and + between texts. Text columns
         ''' compare without case, as the files are made with CASE SENSITIVE FALSE.
         ''' </summary>
         Friend Shared Function Translate(ByVal sSQL As String) As String
@@ -343,6 +343,11 @@ Namespace VistaDB.Provider
             m = Regex.Match(s, "^\s*DELETE\s+(\w+)\s+FROM\s+(\1\b.*?)\s*;?\s*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             If m.Success Then
                 s = "DELETE FROM " & m.Groups(1).Value & " WHERE rowid IN (SELECT " & m.Groups(1).Value & ".rowid FROM " & m.Groups(2).Value & ")"
+            End If
+            ' UPDATE t SET t.c = … FROM t, … WHERE …: the same rows of t, its columns named without t.
+            m = Regex.Match(s, "^\s*UPDATE\s+(\w+)\s+SET\s+(.*?)\s+FROM\s+(\1\b.*?)\s*;?\s*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+            If m.Success Then
+                s = "UPDATE " & m.Groups(1).Value & " SET " & Regex.Replace(m.Groups(2).Value, "\b" & m.Groups(1).Value & "\.", "", RegexOptions.IgnoreCase) & " WHERE rowid IN (SELECT " & m.Groups(1).Value & ".rowid FROM " & m.Groups(3).Value & ")"
             End If
             s = Regex.Replace(s, "\bLEN\s*\(", "LENGTH(", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "('|\])\s*\+\s*('|IIF\s*\(|\w)", "$1 || $2", RegexOptions.IgnoreCase)

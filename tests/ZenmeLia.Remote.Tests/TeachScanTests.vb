@@ -17,4 +17,32 @@ Public Class TeachScanTests
                                            Assert.True(client.GetAligned())
                                        End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SaveSequenceZDown_UpdatesThePinsOfTheSequence()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(MakeBoard())
+        ' The statement that Save of the Sequence Z Down runs for both heads, through the pin table object;
+        ' a database error's message box is answered with OK.
+        Dim answer As New Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        box.Close()
+                                    Next
+                                End Sub
+        answer.Start()
+        Dim pins As New ClsBase(db, "Pins", "PinId")
+        pins.ExecuteNonQuery("UPDATE Pins SET Pins.Z1Z = 1397.56, Pins.Z2Z = 1397.56 FROM Pins, Components, Sequences " &
+                             "WHERE Pins.CompNetId = Components.CompNetId AND Components.SeqId = Sequences.SeqId AND Sequences.Name = 'SEQ-2'", False)
+        answer.Dispose()
+        Dim dt As New DataTable
+        db.ExecuteQuery("SELECT Sequences.Name, Pins.Z1Z, Pins.Z2Z FROM Pins, Components, Sequences WHERE Pins.CompNetId = Components.CompNetId AND Components.SeqId = Sequences.SeqId", dt)
+        db.Dispose()
+        Assert.Equal(8, dt.Rows.Count)
+        For Each dr As DataRow In dt.Rows
+            Dim dZ As Double = If(CStr(dr("Name")) = "SEQ-2", 1397.56, 0)
+            Assert.Equal(dZ, If(IsDBNull(dr("Z1Z")), 0, CDbl(dr("Z1Z"))))
+            Assert.Equal(dZ, If(IsDBNull(dr("Z2Z")), 0, CDbl(dr("Z2Z"))))
+        Next
+    End Sub
 End Class
