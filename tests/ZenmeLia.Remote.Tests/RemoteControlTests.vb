@@ -19,17 +19,21 @@ Public Class RemoteControlTests
         Return p
     End Function
 
+    ''' <summary>While set, a message box of the workstation with a Yes button is answered with Yes.</summary>
+    Friend Shared AnswerYes As Boolean
+
     ''' <summary>
     ''' Starts the main window behind activation (with the remote-control feature, as a licence that
     ''' holds it leaves it) on a free port, and shows it: its command loop runs on this thread until
     ''' the workstation is closed. The client runs the job from another thread and then closes the
-    ''' workstation. Message boxes that the workstation shows are answered with OK.
+    ''' workstation. Message boxes that the workstation shows are answered with OK (or Yes, see AnswerYes).
     ''' </summary>
     Friend Shared Sub RunWorkstation(ByVal job As Action(Of DorrovelClientDLL.clsRemote), Optional ByVal bCloseAfterJob As Boolean = True, Optional ByVal connect As Action(Of Form) = Nothing)
         Dim answer As New Timer With {.Interval = 200}
         AddHandler answer.Tick, Sub()
                                     For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
-                                        box.Close()
+                                        Dim yes As Button = box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Yes")
+                                        If AnswerYes AndAlso yes IsNot Nothing Then yes.PerformClick() Else box.Close()
                                     Next
                                 End Sub
         answer.Start()

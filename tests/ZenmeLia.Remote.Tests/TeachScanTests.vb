@@ -18,29 +18,46 @@ Public Class TeachScanTests
                                        End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Teach Height > Save of the Sequence Z Down (both heads), answered Yes to update the Z Down of the pins of
+    ''' the sequence: outside Control mode, so that the question is asked.
+    ''' </summary>
     <Fact>
     Public Sub SaveSequenceZDown_UpdatesThePinsOfTheSequence()
+        Dim sBoard As String = ProberJobTests.MakeProberBoard()
+        ProberJobTests.RunWithHardware(Sub(client)
+                                           ProberJobTests.OpenAndAlign(client, sBoard)
+                                           Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+                                           Dim mode As Object = GetGlobal("g_SoftwareMode")
+                                           Dim save As IAsyncResult = prober.BeginInvoke(
+                                               Sub()
+                                                   Try
+                                                       CType(Field(prober, "TabControl"), TabControl).SelectedIndex = 3
+                                                       CType(Field(prober, "cboPinHeight"), ComboBox).SelectedIndex = 1
+                                                       Assert.True(CType(Field(prober, "rbTeachHeightBoth"), RadioButton).Checked)
+                                                       ' Developer: the question is asked (Control mode answers Ok).
+                                                       SetGlobal("g_SoftwareMode", 4)
+                                                       RemoteControlTests.AnswerYes = True
+                                                       prober.GetType().GetMethod("btnSaveSeqZDown_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(prober, New Object() {Nothing, EventArgs.Empty})
+                                                   Finally
+                                                       RemoteControlTests.AnswerYes = False
+                                                       SetGlobal("g_SoftwareMode", mode)
+                                                   End Try
+                                               End Sub)
+                                           Assert.True(save.AsyncWaitHandle.WaitOne(30000))
+                                           prober.EndInvoke(save)
+                                       End Sub)
         Dim db As New HWVDBDatabase.HWDatabase
-        db.Open(MakeBoard())
-        ' The statement that Save of the Sequence Z Down runs for both heads, through the pin table object;
-        ' a database error's message box is answered with OK.
-        Dim answer As New Timer With {.Interval = 200}
-        AddHandler answer.Tick, Sub()
-                                    For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                        box.Close()
-                                    Next
-                                End Sub
-        answer.Start()
-        Dim pins As New ClsBase(db, "Pins", "PinId")
-        pins.ExecuteNonQuery("UPDATE Pins SET Pins.Z1Z = 1397.56, Pins.Z2Z = 1397.56 FROM Pins, Components, Sequences " &
-                             "WHERE Pins.CompNetId = Components.CompNetId AND Components.SeqId = Sequences.SeqId AND Sequences.Name = 'SEQ-2'", False)
-        answer.Dispose()
+        db.Open(sBoard)
         Dim dt As New DataTable
-        db.ExecuteQuery("SELECT Sequences.Name, Pins.Z1Z, Pins.Z2Z FROM Pins, Components, Sequences WHERE Pins.CompNetId = Components.CompNetId AND Components.SeqId = Sequences.SeqId", dt)
+        db.ExecuteQuery("SELECT Sequences.Name, Sequences.TopZDown, Pins.Z1Z, Pins.Z2Z FROM Pins, Components, Sequences WHERE Pins.CompNetId = Components.CompNetId AND Components.SeqId = Sequences.SeqId", dt)
         db.Dispose()
         Assert.Equal(8, dt.Rows.Count)
+        ' The sequence's Z Down (100 on the board, as are its pins') is the head's height now.
+        Dim dDown As Double = CDbl(dt.Select("Name = 'SEQ-2'")(0)("TopZDown"))
+        Assert.NotEqual(100, dDown)
         For Each dr As DataRow In dt.Rows
-            Dim dZ As Double = If(CStr(dr("Name")) = "SEQ-2", 1397.56, 0)
+            Dim dZ As Double = If(CStr(dr("Name")) = "SEQ-2", dDown, 0)
             Assert.Equal(dZ, If(IsDBNull(dr("Z1Z")), 0, CDbl(dr("Z1Z"))))
             Assert.Equal(dZ, If(IsDBNull(dr("Z2Z")), 0, CDbl(dr("Z2Z"))))
         Next
