@@ -41,25 +41,13 @@ Partial Public Class FormImage
     ''' stored by the last MouseMove, not to e.X/e.Y.
     ''' </summary>
     Private Sub picGrid_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picGrid.MouseUp
-        Dim sTAssoc As String
-        Dim dRowSeq As DataRow = Nothing
-
         Try
             If Not e.Button = Windows.Forms.MouseButtons.Left Then Exit Sub
             If picGrid.Image Is Nothing Then Exit Sub
-            ' The side flag picks the column prefix, so the calibration columns read are either
-            ' TopImageRightX and its siblings or BottomImageRightX and its siblings on the current
-            ' sequence row.
-            If m_ImageTop = True Then
-                sTAssoc = "Top"
-            Else
-                sTAssoc = "Bottom"
-            End If
-            g_Sequence.GetCurrentDataRow(dRowSeq)
-            ' The click is ignored only when all four calibration values for that side are zero or
-            ' negative. If any one of them is positive, the move goes ahead. Because And is not
-            ' short-circuiting, all four columns are always read and converted.
-            If ConvertToDouble(dRowSeq(sTAssoc & "ImageRightX")) <= 0 And ConvertToDouble(dRowSeq(sTAssoc & "ImageBackY")) <= 0 And ConvertToDouble(dRowSeq(sTAssoc & "ImagePixelX")) <= 0 And ConvertToDouble(dRowSeq(sTAssoc & "ImagePixelY")) <= 0 Then Exit Sub
+            ' The calibration values are those of the sequence picture of the m_ImageTop side, as
+            ' LoadImageSide read them from SequencePictures. The click is ignored only when all
+            ' four are zero or negative. If any one of them is positive, the move goes ahead.
+            If (m_dImageRightX <= 0) And (m_dImageBackY <= 0) And (m_dXPixelImage <= 0) And (m_dYPixelImage <= 0) Then Exit Sub
 
             ' Hands over the mirrored X, Y, the image pixel size and the side flag. Turning these
             ' into prober coordinates is left to MoveProberFromGrid.

@@ -7,8 +7,9 @@ Partial Public Class FormProber
     ''' Grabs NumOfPicInColumn rows by NumOfPicInRow columns of camera frames in serpentine order,
     ''' starting at the back-right corner. Each frame becomes a tile of an ImgWidth by ImgHeight
     ''' image drawn at 0.25 scale, which is shown in picImage and written with its corner and scaled
-    ''' pixel size into the Components row whose CompNetId is lCompId. A failed move, a missing
-    ''' component or sequence row, or a cancel returns without saving.
+    ''' pixel size into the ComponentPictures row whose CompNetId is lCompId, updated where there is
+    ''' one and added where there is none. A failed move, a missing component or sequence row, or a
+    ''' cancel returns without saving.
     ''' </summary>
     Public Sub CreateComponentImage(ByVal FrontLeftX As Double, ByVal FrontLeftY As Double, ByVal BackRightX As Double, ByVal BackRightY As Double, ByVal XTravel As Double, ByVal YTravel As Double, ByVal NumOfPicInRow As Integer, ByVal NumOfPicInColumn As Integer, ByVal ImgWidth As Integer, ByVal ImgHeight As Integer, ByVal bTopSide As Boolean, ByRef picImage As PictureBox, ByVal lCompId As Long)
         Dim ImgBuffer As System.Drawing.Bitmap
@@ -235,7 +236,7 @@ Partial Public Class FormProber
                 ' only drops the local reference.
                 picImage.Image = bmpThumb
                 picImage.Update()
-                ' The thumbnail is encoded as BMP into memory, and those bytes are what CompImage
+                ' The thumbnail is encoded as BMP into memory, and those bytes are what Picture
                 ' stores.
                 bmpThumb.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
 
@@ -264,7 +265,19 @@ Partial Public Class FormProber
                         PixelsizeY = ConvertToDouble(Split(g_Measurement, vbTab)(7))
                 End Select
 
-                CompRow.Item("CompImage") = byt
+                ' From here CompRow is the component's first ComponentPictures row, or a new one
+                ' for lCompId where it has none; the values below go into it.
+                Dim CompPics As New ClsBase(gDatabaseObject, "ComponentPictures", "PictureId")
+                Dim PicSet As New DataSet()
+                PicSet.Tables.Add("ComponentPictures")
+                CompPics.GetDataSet("ComponentPictures", "SELECT * FROM ComponentPictures WHERE CompNetId = @Data1", PicSet, New Object() {lCompId})
+                If PicSet.Tables(0).Rows.Count > 0 Then
+                    CompRow = PicSet.Tables(0).Rows(0)
+                Else
+                    CompRow = PicSet.Tables(0).NewRow()
+                    CompRow.Item("CompNetId") = lCompId
+                End If
+                CompRow.Item("Picture") = byt
                 ' Corner and pixel size are converted from the current unit of measure to microns
                 ' before storage, the reverse of the conversion the move methods apply when
                 ' reading them back.
@@ -281,13 +294,12 @@ Partial Public Class FormProber
                 varDataRowArray = CompRow.ItemArray
                 varDataRowArray(0) = Nothing
 
-                ' The shared g_Component is pointed at lCompId for the update and then set back to
-                ' the id it had, so its current record is unchanged for other callers.
-                Dim sCurrId As String = g_Component.GetId()
-
-                g_Component.SetId(lCompId.ToString())
-                g_Component.UpdateDataRow(lCompId.ToString(), varDataRowArray)
-                g_Component.SetId(sCurrId)
+                Dim iNewId As Integer
+                If PicSet.Tables(0).Rows.Count > 0 Then
+                    CompPics.UpdateDataRow(ConvertToString(CompRow.Item("PictureId")), varDataRowArray)
+                Else
+                    CompPics.AddDataRow(varDataRowArray, iNewId)
+                End If
 
                 varDataRow = Nothing
 
@@ -613,9 +625,9 @@ Partial Public Class FormProber
 
     ''' <summary>
     ''' Uses the same click-to-position conversion as MoveProberFromImagePane, but the corner and
-    ''' pixel size come from the current component row. The picture is always treated as same-side
-    ''' and bImageSide is not read. The Y half-frame shift uses the slot's Y pixel size, held in
-    ''' PixelbaseY.
+    ''' pixel size come from the current component's first ComponentPictures row, which
+    ''' CreateComponentImage writes. The picture is always treated as same-side and bImageSide is
+    ''' not read. The Y half-frame shift uses the slot's Y pixel size, held in PixelbaseY.
     ''' </summary>
     Public Sub MoveProberFromGrid(ByVal MouseX As Integer, ByVal MouseY As Integer, ByVal PBWidth As Integer, ByVal PBHeight As Integer, ByVal bImageSide As Boolean)
 
@@ -659,13 +671,19 @@ Partial Public Class FormProber
                 Exit Sub
             End If
 
-            ' A current component row is required because it supplies the corner and pixel size in
-            ' place of SequencePictures.
+            ' A current component with a ComponentPictures row is required because that row
+            ' supplies the corner and pixel size in place of SequencePictures.
             If g_Component Is Nothing Then
                 Exit Sub
             End If
 
-            g_Component.GetCurrentDataRow(ComponentRow)
+            Dim CompPics As New ClsBase(gDatabaseObject, "ComponentPictures", "PictureId")
+            Dim PicSet As New DataSet()
+            PicSet.Tables.Add("ComponentPictures")
+            CompPics.GetDataSet("ComponentPictures", "SELECT * FROM ComponentPictures WHERE CompNetId = @Data1", PicSet, New Object() {ConvertToLong(g_Component.GetId())})
+            If PicSet.Tables(0).Rows.Count > 0 Then
+                ComponentRow = PicSet.Tables(0).Rows(0)
+            End If
 
             If ComponentRow Is Nothing Then
                 Exit Sub

@@ -303,4 +303,58 @@ Public Class ProberJobTests
                         End Sub)
         Assert.Equal(640, box.Image.Width)
     End Sub
+
+    ''' <summary>
+    ''' The grid's scan of a component (frmDorrovel.CreateComponentImage, as the Image pane's Create Grid calls it)
+    ''' stores its picture in the component's ComponentPictures row, the row the grid reads it from.
+    ''' </summary>
+    <Fact>
+    Public Sub CreateComponentImage_StoresAComponentPicturesRow()
+        Dim sBoard As String = MakeProberBoard()
+        Dim lCompId As Long
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            lCompId = CLng(CallByName(GetGlobal("g_Component"), "GetId", CallType.Method))
+                            Dim main As Form = CType(GetGlobal("g_Dorrovel"), Form)
+                            Dim scan As IAsyncResult = main.BeginInvoke(Sub() CallByName(main, "CreateComponentImage", CallType.Method, 52800.0, 30240.0, 40000.0, 20000.0, 10.0, 10.0, 2, 2, 2560, 2048, True, New PictureBox, lCompId))
+                            Assert.True(scan.AsyncWaitHandle.WaitOne(30000))
+                        End Sub)
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim dt As New DataTable
+        db.ExecuteQuery("SELECT Picture FROM ComponentPictures WHERE CompNetId = @Data1", dt, New Object() {lCompId})
+        db.Dispose()
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.IsType(Of Byte())(dt.Rows(0)(0))
+    End Sub
+
+    ''' <summary>
+    ''' A click on the Grid tab's picture (FormImage.picGrid_MouseUp, after the board picture and the component's
+    ''' grid picture are made) moves the prober by the corner and pixel size the component's picture was stored with.
+    ''' </summary>
+    <Fact>
+    Public Sub GridPictureClick_MovesTheProber()
+        Dim sBoard As String = MakeProberBoard()
+        Dim dScanned() As Double = Nothing
+        Dim dClicked() As Double = Nothing
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            Dim lCompId As Long = CLng(CallByName(GetGlobal("g_Component"), "GetId", CallType.Method))
+                            Dim main As Form = CType(GetGlobal("g_Dorrovel"), Form)
+                            Dim f As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                            Dim pane As Form = CType(main.GetType().GetProperty("m_ImageForm", f).GetValue(main), Form)
+                            Dim grid As PictureBox = CType(pane.GetType().GetProperty("picGrid", f).GetValue(pane), PictureBox)
+                            Dim scan As IAsyncResult = main.BeginInvoke(Sub()
+                                                                            CallByName(main, "CreateImage", CallType.Method, 52800.0, 30240.0, 40000.0, 20000.0, 10.0, 10.0, 2, 2, 2560, 2048, True, New PictureBox)
+                                                                            pane.GetType().GetMethod("LoadImage", f).Invoke(pane, New Object() {pane.GetType().GetProperty("picImage", f).GetValue(pane), False})
+                                                                            CallByName(main, "CreateComponentImage", CallType.Method, 52800.0, 30240.0, 40000.0, 20000.0, 10.0, 10.0, 2, 2, 2560, 2048, True, grid, lCompId)
+                                                                        End Sub)
+                            Assert.True(scan.AsyncWaitHandle.WaitOne(60000))
+                            dScanned = ProbePosition()
+                            Dim click As IAsyncResult = main.BeginInvoke(Sub() pane.GetType().GetMethod("picGrid_MouseUp", f).Invoke(pane, New Object() {grid, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)}))
+                            Assert.True(click.AsyncWaitHandle.WaitOne(30000))
+                            dClicked = ProbePosition()
+                        End Sub)
+        Assert.NotEqual(dScanned, dClicked)
+    End Sub
 End Class
