@@ -255,7 +255,8 @@ Partial Public Class FormTree
                     ' matched row stays highlighted. Its row number and id are stored as strings
                     ' in the sequence multi-select entry.
                     dgSequence.UnSelect(dgSequence.CurrentRowIndex)
-                    dgSequence.CurrentRowIndex = iRow
+                    ' As in EndCellEdit: Mono's grid would reload the sequence (and clear the alignment) for the row it is on.
+                    If dgSequence.CurrentRowIndex <> iRow Then dgSequence.CurrentRowIndex = iRow
                     m_MultiSel(TREE_SEQUENCE).SelectedRows = ConvertToString(iRow)
                     m_MultiSel(TREE_SEQUENCE).SelectedIds = ConvertToString(dgSequence.Item(dgSequence.CurrentRowIndex, m_SeqIdColIdx))
                     dgSequence.Select(iRow)

@@ -278,6 +278,11 @@ Public Class ProberJobTests
                                 Assert.True(client.SelectSequence("SEQ-2"))
                                 Assert.True(client.ProberAlign())
                                 Assert.True(client.GetAligned())
+                                ' 021's flow goes on with a component and a pin: the tree's change of tab keeps the alignment.
+                                Assert.True(client.SelectComponentNet("U22"))
+                                Assert.True(client.GetAligned())
+                                Assert.True(client.SelectPin("2"))
+                                Assert.True(client.DHPinDown(True, False))
                             End Sub)
         Finally
             If sKeys IsNot Nothing Then
