@@ -60,7 +60,7 @@ Friend Module Board
         Pump(1000)
     End Sub
 
-    ''' <summary>Clicks a report screen's button and returns the text of the preview that opens, page by page.</summary>
+    ''' <summary>Clicks a report screen's button and returns the text of the preview that opens, page by page, its lines joined by spaces (wraps follow the fonts).</summary>
     Friend Function PreviewText(ByVal screen As Form, ByVal sButton As String) As String
         screen.Show()
         Pump(500)
@@ -84,7 +84,7 @@ Friend Module Board
         Assert.NotNull(preview)
         Dim pages As New List(Of String)
         For Each pic As PictureBox In AllControls(preview).OfType(Of PictureBox)()
-            pages.Add(pic.AccessibleDescription)
+            pages.Add(pic.AccessibleDescription.Replace(vbCrLf, " "))
         Next
         preview.Close()
         screen.Close()
