@@ -262,10 +262,10 @@ Public Class ProberJobTests
 
     ''' <summary>
     ''' Align from the client at the default Auto Align score (800 of 1000): the stored pictures are the camera's own, so
-    ''' each point matches where it was taken.
+    ''' each point matches where it was taken; the alignment then holds through Select Component/Net to a pin down.
     ''' </summary>
     <Fact>
-    Public Sub ProberAlign_FindsBothPointsAtTheDefaultScore()
+    Public Sub ProberAlign_FindsBothPointsAtTheDefaultScoreAndHoldsToAPinDown()
         Dim sBoard As String = MakeProberBoard()
         Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-align-picture.bmp")
         Dim sKeys() As String = Nothing
