@@ -262,10 +262,10 @@ Public Class ProberJobTests
 
     ''' <summary>
     ''' Align from the client at the default Auto Align score (800 of 1000): the stored pictures are the camera's own, so
-    ''' each point matches where it was taken.
+    ''' each point matches where it was taken; the alignment then holds through Select Component/Net to a pin down.
     ''' </summary>
     <Fact>
-    Public Sub ProberAlign_FindsBothPointsAtTheDefaultScore()
+    Public Sub ProberAlign_FindsBothPointsAtTheDefaultScoreAndHoldsToAPinDown()
         Dim sBoard As String = MakeProberBoard()
         Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-align-picture.bmp")
         Dim sKeys() As String = Nothing
@@ -278,6 +278,11 @@ Public Class ProberJobTests
                                 Assert.True(client.SelectSequence("SEQ-2"))
                                 Assert.True(client.ProberAlign())
                                 Assert.True(client.GetAligned())
+                                ' 021's flow goes on with a component and a pin: the tree's change of tab keeps the alignment.
+                                Assert.True(client.SelectComponentNet("U22"))
+                                Assert.True(client.GetAligned())
+                                Assert.True(client.SelectPin("2"))
+                                Assert.True(client.DHPinDown(True, False))
                             End Sub)
         Finally
             If sKeys IsNot Nothing Then
