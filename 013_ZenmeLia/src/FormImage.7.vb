@@ -397,9 +397,9 @@ Partial Public Class FormImage
 
     ''' <summary>
     ''' This draws one translucent, colour-coded square with its value onto picGrid. The position is
-    ''' measured from the back-right corner of the component m_GridCompId and mirrored across the
-    ''' image width. It returns True when there is no image or no component row, and False only when
-    ''' an exception is caught.
+    ''' measured from the back-right corner of the grid picture of the component m_GridCompId, as its
+    ''' ComponentPictures row holds it, and mirrored across the image width. It returns True when there
+    ''' is no image or no such row, and False only when an exception is caught.
     ''' </summary>
     Public Function DrawGridSquare(ByVal iSystemNumber As Integer, ByVal dXPosition As Double, ByVal dYPosition As Double, ByVal dValue As Double, ByVal dMicronSpacing As Double, ByVal bDifference As Boolean, ByVal bConvert As Boolean, ByVal bSecondImage As Boolean, ByVal iImageNumber As Integer) As Boolean
         Dim Color As Color
@@ -410,10 +410,9 @@ Partial Public Class FormImage
                 Return True
             End If
 
-            Dim dtComponent As New DataTable
             ' If no row matches m_GridCompId, nothing is drawn and the function still returns
             ' True.
-            g_Component.ExecuteQuery("SELECT * FROM Components WHERE CompNetId = " + m_GridCompId.ToString, dtComponent)
+            Dim dtComponent As DataTable = FormProber.GetComponentPictures(m_GridCompId)
             If dtComponent IsNot Nothing Then
                 If dtComponent.Rows.Count > 0 Then
                     Dim drComponent As DataRow = dtComponent.Rows(0)

@@ -624,6 +624,18 @@ Partial Public Class FormProber
     End Sub
 
     ''' <summary>
+    ''' The ComponentPictures rows of the component lCompId: its grid picture with the picture's corner
+    ''' and pixel size, as CreateComponentImage writes them.
+    ''' </summary>
+    Public Shared Function GetComponentPictures(ByVal lCompId As Long) As DataTable
+        Dim CompPics As New ClsBase(gDatabaseObject, "ComponentPictures", "PictureId")
+        Dim PicSet As New DataSet()
+        PicSet.Tables.Add("ComponentPictures")
+        CompPics.GetDataSet("ComponentPictures", "SELECT * FROM ComponentPictures WHERE CompNetId = @Data1", PicSet, New Object() {lCompId})
+        Return PicSet.Tables(0)
+    End Function
+
+    ''' <summary>
     ''' Uses the same click-to-position conversion as MoveProberFromImagePane, but the corner and
     ''' pixel size come from the current component's first ComponentPictures row, which
     ''' CreateComponentImage writes. The picture is always treated as same-side and bImageSide is
@@ -677,12 +689,9 @@ Partial Public Class FormProber
                 Exit Sub
             End If
 
-            Dim CompPics As New ClsBase(gDatabaseObject, "ComponentPictures", "PictureId")
-            Dim PicSet As New DataSet()
-            PicSet.Tables.Add("ComponentPictures")
-            CompPics.GetDataSet("ComponentPictures", "SELECT * FROM ComponentPictures WHERE CompNetId = @Data1", PicSet, New Object() {ConvertToLong(g_Component.GetId())})
-            If PicSet.Tables(0).Rows.Count > 0 Then
-                ComponentRow = PicSet.Tables(0).Rows(0)
+            Dim PicTable As DataTable = GetComponentPictures(ConvertToLong(g_Component.GetId()))
+            If PicTable.Rows.Count > 0 Then
+                ComponentRow = PicTable.Rows(0)
             End If
 
             If ComponentRow Is Nothing Then

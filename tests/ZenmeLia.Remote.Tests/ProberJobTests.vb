@@ -73,9 +73,9 @@ Public Class ProberJobTests
         Next
         dt = New DataTable
         ' As 013's defaults make them: a components sequence probed from the top at its taught heights, components
-        ' on the prober, pins scanned.
+        ' on the prober and not grids, pins scanned.
         db.ExecuteNonQuery("UPDATE Sequences SET Type = 'Components', Side = 'Top', TopZUp = 50, TopZDown = 100 WHERE SeqId = @Data1", New Object() {Nothing, iSeq}, iRows)
-        db.ExecuteNonQuery("UPDATE Components SET ConnectionType = 'Prober' WHERE SeqId = @Data1", New Object() {Nothing, iSeq}, iRows)
+        db.ExecuteNonQuery("UPDATE Components SET ConnectionType = 'Prober', Grid = 0 WHERE SeqId = @Data1", New Object() {Nothing, iSeq}, iRows)
         db.ExecuteQuery("SELECT PinId, PinNumber FROM Pins INNER JOIN Components ON Pins.CompNetId = Components.CompNetId WHERE Components.SeqId = " & iSeq, dt)
         For Each dr As DataRow In dt.Rows
             db.ExecuteNonQuery("UPDATE Pins SET ScanPin = 1, Z1X = @Data1, Z1Y = 3000, Z1Z = 100, Z2X = 2000, Z2Y = 3000, Z2Z = 100 WHERE PinId = @Data2",
@@ -356,5 +356,44 @@ Public Class ProberJobTests
                             dClicked = ProbePosition()
                         End Sub)
         Assert.NotEqual(dScanned, dClicked)
+    End Sub
+
+    ''' <summary>
+    ''' Pin #s on the Grid tab (FormImage.rbPinGrid_Click), after Create Grid's scan of the component, draws the pin
+    ''' numbers where the corner and pixel size of the component's ComponentPictures row put U22's pins.
+    ''' </summary>
+    <Fact>
+    Public Sub GridPinNumbers_AreDrawnAtThePinsOnTheGridPicture()
+        Dim sBoard As String = MakeProberBoard()
+        ' The slot gives the scan its pixel size.
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        db.ExecuteNonQuery("UPDATE Sequences SET Slot = 'Top' WHERE Name = 'SEQ-2'", New Object() {Nothing}, 0)
+        db.Dispose()
+        Dim iDrawn As Integer
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            Dim lCompId As Long = CLng(CallByName(GetGlobal("g_Component"), "GetId", CallType.Method))
+                            Dim main As Form = CType(GetGlobal("g_Dorrovel"), Form)
+                            Dim f As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                            Dim pane As Form = CType(main.GetType().GetProperty("m_ImageForm", f).GetValue(main), Form)
+                            Dim grid As PictureBox = CType(pane.GetType().GetProperty("picGrid", f).GetValue(pane), PictureBox)
+                            ' The pane shows the component as a pick of it in the tree does; then Create Grid and Pin #s.
+                            Dim draw As IAsyncResult = main.BeginInvoke(Sub()
+                                                                            CallByName(main, "UpdateImagePane", CallType.Method, True)
+                                                                            CallByName(main, "CreateComponentImage", CallType.Method, 52800.0, 80240.0, 40000.0, 70000.0, 10.0, 10.0, 2, 2, 2560, 2048, True, grid, lCompId)
+                                                                            Dim before As New Drawing.Bitmap(grid.Image)
+                                                                            pane.GetType().GetMethod("rbPinGrid_Click", f).Invoke(pane, New Object() {Nothing, EventArgs.Empty})
+                                                                            ' Pin 1 (1600, 3000 mils) lies 640 and 6200 microns from the corner, 16 and 155 pixels of
+                                                                            ' 40 microns, its number drawn that far plus the margins (160, 120) from the right and the top.
+                                                                            For x As Integer = 440 To 490
+                                                                                For y As Integer = 260 To 300
+                                                                                    If CType(grid.Image, Drawing.Bitmap).GetPixel(x, y) <> before.GetPixel(x, y) Then iDrawn += 1
+                                                                                Next
+                                                                            Next
+                                                                        End Sub)
+                            Assert.True(draw.AsyncWaitHandle.WaitOne(60000))
+                        End Sub)
+        Assert.True(iDrawn > 0)
     End Sub
 End Class
