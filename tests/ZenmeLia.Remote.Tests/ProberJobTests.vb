@@ -401,4 +401,37 @@ Public Class ProberJobTests
                         End Sub)
         Assert.True(iDrawn > 0)
     End Sub
+
+    ''' <summary>
+    ''' Create Grid with Comp checked (FormImage.btnCreateGridComponent_Click, after Set Back Right and Set Front Left at
+    ''' two probe positions) adds a grid component named Grid to the sequence, its pins each at a grid position of its own.
+    ''' </summary>
+    <Fact>
+    Public Sub CreateGrid_WithComp_AddsTheGridComponentWithItsPins()
+        Dim sBoard As String = MakeProberBoard()
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            Dim main As Form = CType(GetGlobal("g_Dorrovel"), Form)
+                            Dim f As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                            Dim pane As Form = CType(main.GetType().GetProperty("m_ImageForm", f).GetValue(main), Form)
+                            Dim click As Action(Of String) = Sub(sButton) Assert.True(main.BeginInvoke(Sub() pane.GetType().GetMethod(sButton, f).Invoke(pane, New Object() {Nothing, EventArgs.Empty})).AsyncWaitHandle.WaitOne(60000))
+                            Assert.True(client.MoveXYPoint(40000, 20000, True))
+                            click("btnGridSetBackRight_Click")
+                            Assert.True(client.MoveXYPoint(42000, 21000, True))
+                            click("btnGridSetFrontLeft_Click")
+                            CType(pane.GetType().GetProperty("txtGridSpacing", f).GetValue(pane), TextBox).Text = "40"
+                            click("btnCreateGridComponent_Click")
+                        End Sub)
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim dt As New DataTable
+        db.ExecuteQuery("SELECT CompNetId, NumberOfPins, Grid, Test FROM Components WHERE Name = 'Grid'", dt)
+        Dim pins As New DataTable
+        If dt.Rows.Count = 1 Then db.ExecuteQuery("SELECT DISTINCT Z1X, Z1Y FROM Pins WHERE CompNetId = @Data1", pins, New Object() {dt.Rows(0)("CompNetId")})
+        db.Dispose()
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.True(CBool(dt.Rows(0)("Grid")) AndAlso CBool(dt.Rows(0)("Test")))
+        Assert.True(pins.Rows.Count > 1)
+        Assert.Equal(CInt(dt.Rows(0)("NumberOfPins")), pins.Rows.Count)
+    End Sub
 End Class
