@@ -19,21 +19,11 @@ Public Class TwoPinProberTests
         Dim settings As Dictionary(Of String, String) = CType(t.GetField("msSettings", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(t.GetProperty("Attached", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)), Dictionary(Of String, String))
         Dim sFrames As String = IO.Path.Combine(IO.Path.GetTempPath(), "two-pin-frames")
         IO.Directory.CreateDirectory(sFrames)
-        ' Auto Offset reads the template beside the running program, here the test host (shared by parallel runs): the
-        ' build's copy is put there when it is not, renamed into place whole, and stays as a program's data file does.
+        ' Auto Offset reads the template beside the running program, here the test host: the build's copy goes there.
         Dim sShipped As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location), "AutoOffset", "OffsetPost1.bmp")
         Dim sTemplate As String = IO.Path.Combine(Application.StartupPath, "AutoOffset", "OffsetPost1.bmp")
-        If Not IO.File.Exists(sTemplate) OrElse Not IO.File.ReadAllBytes(sTemplate).SequenceEqual(IO.File.ReadAllBytes(sShipped)) Then
-            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sTemplate))
-            Dim sPart As String = sTemplate & "." & Process.GetCurrentProcess().Id
-            IO.File.Copy(sShipped, sPart, True)
-            IO.File.Delete(sTemplate)
-            Try
-                IO.File.Move(sPart, sTemplate)
-            Catch ex As IO.IOException
-                IO.File.Delete(sPart)
-            End Try
-        End If
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sTemplate))
+        IO.File.Copy(sShipped, sTemplate, True)
         Using post As New Drawing.Bitmap(sShipped), frame As New Drawing.Bitmap(1280, 960), g As Drawing.Graphics = Drawing.Graphics.FromImage(frame)
             g.Clear(post.GetPixel(0, 0))
             g.DrawImageUnscaled(post, 640 - post.Width \ 2, 480 - post.Height \ 2)
@@ -50,6 +40,7 @@ Public Class TwoPinProberTests
                                                job(client)
                                            End Sub)
         Finally
+            IO.Directory.Delete(IO.Path.GetDirectoryName(sTemplate), True)
             ProberJobTests.ProberEntry = "7"
             Environment.SetEnvironmentVariable("DORROVELCAMERA_FRAMES", Nothing)
             settings.Remove("OffsetPost")
