@@ -187,8 +187,8 @@ Partial Public Class Prober
     ''' <summary>
     ''' The factory microns-per-pixel lists of the prober's cameras: sSizes for the first camera
     ''' and sSizes2 for the second camera of the two-camera models (empty for the others). Each
-    ''' holds an X and a Y value for every Z stop, tab-separated. False for a type this class
-    ''' does not drive.
+    ''' holds an X and a Y value for every Z stop, tab-separated. A type with no list of its own
+    ''' gets the default sizes.
     ''' </summary>
     Public Function GetImagePixelSizes(ByVal ptType As ProberType, ByVal bColor As Boolean, ByVal bZoom As Boolean, ByRef sSizes As String, ByRef sSizes2 As String, Optional ByVal sCamera As String = "") As Boolean
         Dim asSizes(Defaults.PixelSizes.Length - 1) As String
@@ -203,8 +203,8 @@ Partial Public Class Prober
                 sSizes = String.Join(vbTab, asSizes)
                 sSizes2 = sSizes
             Case Else
-                gLastErrorInfo = "Get Image Pixel Sizes: no camera sizes for prober type " & ptType.ToString()
-                Return False
+                sSizes = String.Join(vbTab, asSizes)
+                sSizes2 = ""
         End Select
         Return True
     End Function
