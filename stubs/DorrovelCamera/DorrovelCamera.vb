@@ -435,7 +435,8 @@ Public Class DorrovelCamera
     ''' <summary>Difference of the brightest and darkest grey level of an image file.</summary>
     Private Shared Function Contrast(ByVal sPath As String) As Integer
         Dim iMin As Integer = 255, iMax As Integer = 0
-        Using bmp As New Bitmap(sPath)
+        ' A Windows path is read through File, which takes its backslashes as separators (GDI+ takes the name as it is).
+        Using bmp As Bitmap = If(File.Exists(sPath), New Bitmap(New MemoryStream(File.ReadAllBytes(sPath))), New Bitmap(sPath))
             For y As Integer = 0 To bmp.Height - 1
                 For x As Integer = 0 To bmp.Width - 1
                     Dim c As Color = bmp.GetPixel(x, y)

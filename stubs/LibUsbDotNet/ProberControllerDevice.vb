@@ -241,7 +241,9 @@ Friend Class ProberControllerDevice
                 mbLastError = MessageOk
             Case "C DCI"
                 If Not bQuery Then Return ParameterInvalid
-                baParams = Fields(Setting("DigitalInputs", "000000000000000"))
+                ' An Access HF's continuity test answers from where its probes are: the top input off (shorted) or on.
+                Dim iShorted As Integer = ContinuityTest()
+                baParams = Fields(If(iShorted < 0, Setting("DigitalInputs", "000000000000000"), If(iShorted = 1, "0", "80")))
             Case "C E"
                 If bQuery Then
                     baParams = Fields(If(mbEcho, "Y", "N"))
@@ -383,6 +385,32 @@ Friend Class ProberControllerDevice
                 End If
         End Select
         Return CommandOk
+    End Function
+
+    ''' <summary>
+    ''' The continuity test that an Access HF sets on controller 2's first output bank, with the camera offset post
+    ''' fitted (OffsetPost=X,Y,diameter,top Z,touch,tips: the stage's X and Y with the probes' rotation centre over the
+    ''' post's centre, the spacing position at which the two probes touch and their tips' distance there): 1 shorted,
+    ''' 0 open, -1 no such test or no post.
+    ''' </summary>
+    Private Function ContinuityTest() As Integer
+        Dim saPost() As String = Setting("OffsetPost", "").Split(","c)
+        If saPost.Length < 6 OrElse Setting("Model", "") <> "Access HF" Then Return -1
+        Dim dGap As Double = miPosition(1, 3) - Val(saPost(4))
+        Select Case GetSlots(2, "C", "DCO")(0)
+            Case "YNYYNYNN", "YYNNYYNN"
+                ' The two probes against each other.
+                Return If(dGap <= 0, 1, 0)
+            Case "YNYYYYNY", "YYNYYYNY"
+                ' Probe 1 (channel A) or 2 against the post: its tip half the tips' distance from the rotation centre,
+                ' turned with the rotation (thousandths of a degree), at or below the post's top.
+                Dim dTurn As Double = miPosition(1, 2) / 1000 * Math.PI / 180
+                Dim dSide As Double = If(GetSlots(2, "C", "DCO")(0) = "YNYYYYNY", -0.5, 0.5) * (Val(saPost(5)) + Math.Max(0, dGap))
+                Dim dX As Double = miPosition(1, 0) - Val(saPost(0)) + dSide * Math.Cos(dTurn)
+                Dim dY As Double = miPosition(1, 1) - Val(saPost(1)) - dSide * Math.Sin(dTurn)
+                Return If(miPosition(2, 0) <= Val(saPost(3)) AndAlso dX * dX + dY * dY <= (Val(saPost(2)) / 2) ^ 2, 1, 0)
+        End Select
+        Return -1
     End Function
 
     Private Function WithinLimits(ByVal iController As Integer, ByVal iSlot As Integer, ByVal iTarget As Integer) As Boolean

@@ -1,7 +1,8 @@
 /* Stand-in for MsiImageLibrary.dll (native image-matching library of the prober squaring program), built as
  * libMsiImageLibrary.so. Only the called entry is here: msiBruteForceTemplateMatchGetCenterOffset, a template match
- * that reads the reference and template image files (BMP or PNG, as GDI+ writes them), turns the template through the
- * rotation sweep and scores every position by normalized correlation (OpenCV's CCOEFF_NORMED, -1 to 1).
+ * that reads the reference and template image files (BMP or PNG, as GDI+ writes them; a name that is not there is
+ * read with its backslashes as separators), turns the template through the rotation sweep and scores every position
+ * by normalized correlation (OpenCV's CCOEFF_NORMED, -1 to 1).
  * Templates big enough are first searched exhaustively at a reduced scale, then refined at full scale.
  * The fitting method and edge thresholds are accepted and not used. Plain C, no libraries beyond libm. */
 #include <stdio.h>
@@ -19,6 +20,11 @@ static unsigned char *read_all(const char *path, long *len)
 {
     FILE *f = fopen(path, "rb");
     unsigned char *buf;
+    if (!f) {                                      /* a Windows path: its backslashes as separators */
+        char *p = strdup(path), *q;
+        for (q = p; *q; q++) if (*q == '\\') *q = '/';
+        f = fopen(p, "rb"); free(p);
+    }
     if (!f) return NULL;
     fseek(f, 0, SEEK_END); *len = ftell(f); fseek(f, 0, SEEK_SET);
     buf = (unsigned char *)malloc(*len > 0 ? *len : 1);

@@ -13,6 +13,9 @@ Public Class ProberJobTests
         f.SetValue(Nothing, oValue)
     End Sub
 
+    ''' <summary>The hardware options' prober entry: 7 the Access DH2, 9 the Access HF.</summary>
+    Friend Shared ProberEntry As String = "7"
+
     ''' <summary>Hardware options as Tools > Options > Hardware saves them, then Connect for the prober and for the tracker.</summary>
     Private Shared Sub ConnectHardware(ByVal main As Form)
         SetActivation("amProberMode", 1)
@@ -22,7 +25,7 @@ Public Class ProberJobTests
         SetActivation("sTrackerSerialNumber", "530-00001")
         Dim defaults As Object = GetGlobal("g_Defaults")
         Dim h() As String = Split(CStr(CallByName(defaults, "GetHardwareDefaults", CallType.Method)), vbTab)
-        h(0) = CType(GetGlobal("Tracker"), String())(8) : h(1) = "None" : h(2) = "7" : h(3) = "2" : h(4) = "1" : h(5) = "0"
+        h(0) = CType(GetGlobal("Tracker"), String())(8) : h(1) = "None" : h(2) = ProberEntry : h(3) = "2" : h(4) = "1" : h(5) = "0"
         CallByName(defaults, "SetHardwareDefaults", CallType.Method, New Object() {h})
         SetGlobal("g_OptHardware", h)
         Dim connect As MethodInfo = main.GetType().GetMethod("ConnectHardware")

@@ -1,0 +1,82 @@
+' 013 on the two-pin prober (Access HF, hardware option prober entry 9) with the device stand-ins of ProberJobTests:
+' the USB controller stand-in as an Access HF with the camera offset post fitted, the camera stand-in's frames
+' showing the post at their centre.
+Public Class TwoPinProberTests
+
+    ''' <summary>
+    ''' The post as the controller stand-in's OffsetPost setting places it: the stage's X and Y with the probes'
+    ''' rotation centre over it, its diameter and top, the spacing at which the probes touch and their tips' distance.
+    ''' </summary>
+    Friend Const OffsetPost As String = "425300,40300,1575,-42000,-23150,1143"
+
+    ''' <summary>
+    ''' Runs the job against 013 connected to the Access HF with the post fitted, its camera's frames the post's picture
+    ''' (bin\AutoOffset\OffsetPost1.bmp) at their centre. The HF's settling delay of half a second before each position
+    ''' query is left out, so that Auto Offset's few hundred touches take a minute instead of a quarter of an hour.
+    ''' </summary>
+    Friend Shared Sub RunWithTwoPinProber(ByVal job As Action(Of DorrovelClientDLL.clsRemote))
+        Dim t As Type = Type.GetType("ProberControllerDevice, LibUsbDotNet")
+        Dim settings As Dictionary(Of String, String) = CType(t.GetField("msSettings", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(t.GetProperty("Attached", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)), Dictionary(Of String, String))
+        Dim sFrames As String = IO.Path.Combine(IO.Path.GetTempPath(), "two-pin-frames")
+        IO.Directory.CreateDirectory(sFrames)
+        ' Auto Offset reads the template beside the running program, here the test host: the build's copy goes there.
+        Dim sShipped As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location), "AutoOffset", "OffsetPost1.bmp")
+        Dim sTemplate As String = IO.Path.Combine(Application.StartupPath, "AutoOffset", "OffsetPost1.bmp")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sTemplate))
+        IO.File.Copy(sShipped, sTemplate, True)
+        Using post As New Drawing.Bitmap(sShipped), frame As New Drawing.Bitmap(1280, 960), g As Drawing.Graphics = Drawing.Graphics.FromImage(frame)
+            g.Clear(post.GetPixel(0, 0))
+            g.DrawImageUnscaled(post, 640 - post.Width \ 2, 480 - post.Height \ 2)
+            frame.Save(IO.Path.Combine(sFrames, "post.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim sModel As String = settings("Model")
+        Try
+            settings("Model") = "Access HF"
+            settings("OffsetPost") = OffsetPost
+            Environment.SetEnvironmentVariable("DORROVELCAMERA_FRAMES", sFrames)
+            ProberJobTests.ProberEntry = "9"
+            ProberJobTests.RunWithHardware(Sub(client)
+                                               GetType(TaltaRio.Prober).GetField("miQueryDelay", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(GetGlobal("g_Prober"), 0)
+                                               job(client)
+                                           End Sub)
+        Finally
+            IO.Directory.Delete(IO.Path.GetDirectoryName(sTemplate), True)
+            ProberJobTests.ProberEntry = "7"
+            Environment.SetEnvironmentVariable("DORROVELCAMERA_FRAMES", Nothing)
+            settings.Remove("OffsetPost")
+            settings("Model") = sModel
+        End Try
+    End Sub
+
+    ''' <summary>Runs the prober pane's DoAutoOffset (the Offset tab's Auto Offset button) and gives its result.</summary>
+    Friend Shared Function AutoOffset() As Boolean
+        Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+        Dim bDone As Boolean
+        Dim run As IAsyncResult = prober.BeginInvoke(Sub() bDone = CBool(CallByName(prober, "DoAutoOffset", CallType.Method, False)))
+        Assert.True(run.AsyncWaitHandle.WaitOne(300000))
+        Return bDone
+    End Function
+
+    ''' <summary>
+    ''' Auto Offset finds the post in the camera's frame with the shipped template, centres on it, touches it with each
+    ''' probe at rotation 0 and 180 and saves the offsets of both heads for the two-pin prober's one slot (Middle): the
+    ''' camera's from the probes' rotation centre (the camera's start point, 492300/102300, less the post's place), and
+    ''' each probe's from that centre, half the tips' distance (1143 and the 30 left between the probes) either side.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoOffset_FindsThePostAndSavesTheOffsetsOfBothHeads()
+        RunWithTwoPinProber(Sub(client)
+                                Assert.True(client.ProberInitHome())
+                                Assert.True(AutoOffset())
+                            End Sub)
+        Dim saCamera() As String = Split(ModRegistry.GetRegKey("Middle", "", "Access HF"), vbTab)
+        Dim saProbe1() As String = Split(ModRegistry.GetRegKey("Middle2", "", "Access HF"), vbTab)
+        Dim saProbe2() As String = Split(ModRegistry.GetRegKey("MiddleDelta", "", "Access HF"), vbTab)
+        Assert.InRange(CDbl(saCamera(0)), 66985, 67015)
+        Assert.InRange(CDbl(saCamera(1)), 61985, 62015)
+        Assert.InRange(CDbl(saProbe1(0)), 580, 595)
+        Assert.InRange(CDbl(saProbe1(1)), -10, 10)
+        Assert.InRange(CDbl(saProbe2(0)), -595, -580)
+        Assert.InRange(CDbl(saProbe2(1)), -10, 10)
+    End Sub
+End Class
