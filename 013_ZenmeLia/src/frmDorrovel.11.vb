@@ -358,7 +358,7 @@ Partial Public Class frmDorrovel
                         Else
                             ' bInitSwitch marks the prober types whose serial must match the
                             ' activation. Prober(1) to Prober(4) always need it. Prober(7) needs
-                            ' it with the prototype or two-headed feature, Prober(10) only when
+                            ' it with the prototype or two-headed feature, Prober(9) only when
                             ' both prototype and Variable2Pin are set, Prober(5) with two-headed,
                             ' and option value 6 with AccessRF. Any other type connects without a
                             ' serial check.
@@ -380,7 +380,7 @@ Partial Public Class frmDorrovel
                                 End Select
                                 If Activation.GetVariable2PinFeature() Then
                                     Select Case Prober(ConvertToInteger(OptHardware(2)))
-                                        Case Prober(10)
+                                        Case Prober(9)
                                             bInitSwitch = True
                                     End Select
                                 End If

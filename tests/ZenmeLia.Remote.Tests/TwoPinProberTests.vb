@@ -79,4 +79,24 @@ Public Class TwoPinProberTests
         Assert.InRange(CDbl(saProbe2(0)), -595, -580)
         Assert.InRange(CDbl(saProbe2(1)), -10, 10)
     End Sub
+
+    ''' <summary>
+    ''' Options > Hardware > Connect of the Access HF under a licence with the Prototype and Variable 2 Pin features: the
+    ''' prober's serial number is held against the licence's and the prober connects and homes (Connect stopped on an
+    ''' entry past the end of the prober list, "Index was outside the bounds of the array").
+    ''' </summary>
+    <Fact>
+    Public Sub Connect_UnderTheVariable2PinFeature_ConnectsTheAccessHF()
+        Dim activation As Type = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.Activation")
+        Try
+            For Each sFeature As String In {"bPrototype", "bVariable2Pin"}
+                activation.GetField(sFeature, BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, True)
+            Next
+            RunWithTwoPinProber(Sub(client) Assert.Equal("&Prober Disconnect", CType(Field(GetGlobal("g_Dorrovel"), "mnuActionsProberDisable"), MenuItem).Text))
+        Finally
+            For Each sFeature As String In {"bPrototype", "bVariable2Pin"}
+                activation.GetField(sFeature, BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
+            Next
+        End Try
+    End Sub
 End Class
