@@ -169,9 +169,9 @@ Partial Public Class FormProber
                 dGet2X = StringToDouble(g_Dorrovel.ConvertUOM(ConvertToDouble(PinRow("Z2X")), "Microns", g_Dorrovel.m_UnitOfMeasure))
                 dGet2Y = StringToDouble(g_Dorrovel.ConvertUOM(ConvertToDouble(PinRow("Z2Y")), "Microns", g_Dorrovel.m_UnitOfMeasure))
 
-                ' Down heights come from the pin row, one per probe.
-                Dim dDownZ As Double = StringToDouble(g_Dorrovel.ConvertUOM(ConvertToDouble(PinRow("Z1Z")), "Microns", g_Dorrovel.m_UnitOfMeasure))
-                Dim dDown2Z As Double = StringToDouble(g_Dorrovel.ConvertUOM(ConvertToDouble(PinRow("Z2Z")), "Microns", g_Dorrovel.m_UnitOfMeasure))
+                ' Down heights come from the pin row, one per probe, and are converted below.
+                Dim dDownZ As Double = ConvertToDouble(PinRow("Z1Z"))
+                Dim dDown2Z As Double = ConvertToDouble(PinRow("Z2Z"))
                 Dim dUpZ As Double
 
                 ' The up height comes from the component row and depends on its side. When

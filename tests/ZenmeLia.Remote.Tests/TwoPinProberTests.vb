@@ -99,4 +99,47 @@ Public Class TwoPinProberTests
             Next
         End Try
     End Sub
+
+
+    ''' <summary>
+    ''' The Acquire tab's From Pin on U22-2 of SEQ-2 (slot Middle) once Auto Offset has saved the offsets and Auto Align
+    ''' has aligned the sequence (its points, as the pins, beyond the camera's offset of about 67000/62000 microns): the
+    ''' probes' targets are the pin's (Z1 at 5100, 3500 mils, Z2 100 mils to the right) and their Down height is the
+    ''' pin's Z (100 mils) above the slot's deepest travel (-46500) less the offsets' Z (-1200), as Teach Height stores
+    ''' it (the pin's Z was converted from mils twice: 19216).
+    ''' </summary>
+    <Fact>
+    Public Sub AcquireFromPin_TakesThePinsPlaceAndDownHeight()
+        Dim sBoard As String = ProberJobTests.MakeProberBoard()
+        Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "two-pin-align.bmp")
+        Dim dAcquired() As Double = Nothing
+        RunWithTwoPinProber(Sub(client)
+                                Assert.True(client.ProberInitHome())
+                                Assert.True(AutoOffset())
+                                Assert.True(client.CurrentCameraPicture(sPicture, "BMP", 1))
+                                Dim db As New HWVDBDatabase.HWDatabase
+                                db.Open(sBoard)
+                                Dim iRows As Integer
+                                db.ExecuteNonQuery("UPDATE Sequences SET Slot = 'Middle' WHERE Name = 'SEQ-2'", New Object() {Nothing}, iRows)
+                                db.ExecuteNonQuery("UPDATE SequenceAlignments SET Picture = @Data1, X = X + 3200, Y = Y + 2200", New Object() {Nothing, IO.File.ReadAllBytes(sPicture)}, iRows)
+                                db.ExecuteNonQuery("UPDATE Pins SET Z1X = 4900 + 100 * PinNumber, Z1Y = 3500, Z2X = 5000 + 100 * PinNumber, Z2Y = 3500", New Object() {Nothing}, iRows)
+                                db.Dispose()
+                                Assert.True(client.OpenFile(sBoard))
+                                Assert.True(client.SelectSequence("SEQ-2"))
+                                Assert.True(client.SelectComponentNet("U22"))
+                                Assert.True(client.SelectPin("2"))
+                                Assert.True(client.ProberAlign())
+                                Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+                                Dim fromPin As IAsyncResult = prober.BeginInvoke(Sub()
+                                                                                     CType(Field(prober, "TabControl"), TabControl).SelectedIndex = 4
+                                                                                     prober.GetType().GetMethod("btnAcquireFromPin_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(prober, New Object() {Nothing, EventArgs.Empty})
+                                                                                     dAcquired = {"m_dAcquireZ1X", "m_dAcquireZ1Y", "m_dAcquireZ2X", "m_dAcquireZ1Down"}.Select(Function(n) CDbl(Field(prober, n))).ToArray()
+                                                                                 End Sub)
+                                Assert.True(fromPin.AsyncWaitHandle.WaitOne(30000))
+                            End Sub)
+        Assert.InRange(dAcquired(0), 5100 * 25.4 - 10, 5100 * 25.4 + 10)
+        Assert.InRange(dAcquired(1), 3500 * 25.4 - 10, 3500 * 25.4 + 10)
+        Assert.InRange(dAcquired(2), 5200 * 25.4 - 10, 5200 * 25.4 + 10)
+        Assert.Equal(-46500 + 1200 + 100 * 25.4, dAcquired(3))
+    End Sub
 End Class
