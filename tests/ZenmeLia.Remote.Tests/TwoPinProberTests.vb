@@ -19,11 +19,21 @@ Public Class TwoPinProberTests
         Dim settings As Dictionary(Of String, String) = CType(t.GetField("msSettings", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(t.GetProperty("Attached", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)), Dictionary(Of String, String))
         Dim sFrames As String = IO.Path.Combine(IO.Path.GetTempPath(), "two-pin-frames")
         IO.Directory.CreateDirectory(sFrames)
-        ' Auto Offset reads the template beside the running program, here the test host: the build's copy goes there.
+        ' Auto Offset reads the template beside the running program, here the test host (shared by parallel runs): the
+        ' build's copy is put there when it is not, renamed into place whole, and stays as a program's data file does.
         Dim sShipped As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location), "AutoOffset", "OffsetPost1.bmp")
         Dim sTemplate As String = IO.Path.Combine(Application.StartupPath, "AutoOffset", "OffsetPost1.bmp")
-        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sTemplate))
-        IO.File.Copy(sShipped, sTemplate, True)
+        If Not IO.File.Exists(sTemplate) OrElse Not IO.File.ReadAllBytes(sTemplate).SequenceEqual(IO.File.ReadAllBytes(sShipped)) Then
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sTemplate))
+            Dim sPart As String = sTemplate & "." & Process.GetCurrentProcess().Id
+            IO.File.Copy(sShipped, sPart, True)
+            IO.File.Delete(sTemplate)
+            Try
+                IO.File.Move(sPart, sTemplate)
+            Catch ex As IO.IOException
+                IO.File.Delete(sPart)
+            End Try
+        End If
         Using post As New Drawing.Bitmap(sShipped), frame As New Drawing.Bitmap(1280, 960), g As Drawing.Graphics = Drawing.Graphics.FromImage(frame)
             g.Clear(post.GetPixel(0, 0))
             g.DrawImageUnscaled(post, 640 - post.Width \ 2, 480 - post.Height \ 2)
@@ -40,7 +50,6 @@ Public Class TwoPinProberTests
                                                job(client)
                                            End Sub)
         Finally
-            IO.Directory.Delete(IO.Path.GetDirectoryName(sTemplate), True)
             ProberJobTests.ProberEntry = "7"
             Environment.SetEnvironmentVariable("DORROVELCAMERA_FRAMES", Nothing)
             settings.Remove("OffsetPost")
@@ -58,6 +67,22 @@ Public Class TwoPinProberTests
     End Function
 
     ''' <summary>
+    ''' The prober test board with SEQ-2 in the two-pin prober's one slot (Middle), its alignment points (and pins: Z1
+    ''' at 5000/5100, 3500 mils, Z2 100 mils to the right) beyond the camera's offset of about 67000/62000 microns.
+    ''' </summary>
+    Friend Shared Function MakeTwoPinBoard() As String
+        Dim sBoard As String = ProberJobTests.MakeProberBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iRows As Integer
+        db.ExecuteNonQuery("UPDATE Sequences SET Slot = 'Middle' WHERE Name = 'SEQ-2'", New Object() {Nothing}, iRows)
+        db.ExecuteNonQuery("UPDATE SequenceAlignments SET X = X + 3200, Y = Y + 2200", New Object() {Nothing}, iRows)
+        db.ExecuteNonQuery("UPDATE Pins SET Z1X = 4900 + 100 * PinNumber, Z1Y = 3500, Z2X = 5000 + 100 * PinNumber, Z2Y = 3500", New Object() {Nothing}, iRows)
+        db.Dispose()
+        Return sBoard
+    End Function
+
+    ''' <summary>
     ''' Auto Offset finds the post in the camera's frame with the shipped template, centres on it, touches it with each
     ''' probe at rotation 0 and 180 and saves the offsets of both heads for the two-pin prober's one slot (Middle): the
     ''' camera's from the probes' rotation centre (the camera's start point, 492300/102300, less the post's place), and
@@ -65,8 +90,11 @@ Public Class TwoPinProberTests
     ''' </summary>
     <Fact>
     Public Sub AutoOffset_FindsThePostAndSavesTheOffsetsOfBothHeads()
+        Dim sBoard As String = MakeTwoPinBoard()
         RunWithTwoPinProber(Sub(client)
                                 Assert.True(client.ProberInitHome())
+                                Assert.True(client.OpenFile(sBoard))
+                                Assert.True(client.SelectSequence("SEQ-2"))
                                 Assert.True(AutoOffset())
                             End Sub)
         Dim saCamera() As String = Split(ModRegistry.GetRegKey("Middle", "", "Access HF"), vbTab)
@@ -100,7 +128,6 @@ Public Class TwoPinProberTests
         End Try
     End Sub
 
-
     ''' <summary>
     ''' The Acquire tab's From Pin on U22-2 of SEQ-2 (slot Middle) once Auto Offset has saved the offsets and Auto Align
     ''' has aligned the sequence (its points, as the pins, beyond the camera's offset of about 67000/62000 microns): the
@@ -110,22 +137,21 @@ Public Class TwoPinProberTests
     ''' </summary>
     <Fact>
     Public Sub AcquireFromPin_TakesThePinsPlaceAndDownHeight()
-        Dim sBoard As String = ProberJobTests.MakeProberBoard()
+        Dim sBoard As String = MakeTwoPinBoard()
         Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "two-pin-align.bmp")
         Dim dAcquired() As Double = Nothing
         RunWithTwoPinProber(Sub(client)
                                 Assert.True(client.ProberInitHome())
-                                Assert.True(AutoOffset())
+                                ' The alignment points' stored pictures are the camera's (its frames show the post).
                                 Assert.True(client.CurrentCameraPicture(sPicture, "BMP", 1))
                                 Dim db As New HWVDBDatabase.HWDatabase
                                 db.Open(sBoard)
                                 Dim iRows As Integer
-                                db.ExecuteNonQuery("UPDATE Sequences SET Slot = 'Middle' WHERE Name = 'SEQ-2'", New Object() {Nothing}, iRows)
-                                db.ExecuteNonQuery("UPDATE SequenceAlignments SET Picture = @Data1, X = X + 3200, Y = Y + 2200", New Object() {Nothing, IO.File.ReadAllBytes(sPicture)}, iRows)
-                                db.ExecuteNonQuery("UPDATE Pins SET Z1X = 4900 + 100 * PinNumber, Z1Y = 3500, Z2X = 5000 + 100 * PinNumber, Z2Y = 3500", New Object() {Nothing}, iRows)
+                                db.ExecuteNonQuery("UPDATE SequenceAlignments SET Picture = @Data1", New Object() {Nothing, IO.File.ReadAllBytes(sPicture)}, iRows)
                                 db.Dispose()
                                 Assert.True(client.OpenFile(sBoard))
                                 Assert.True(client.SelectSequence("SEQ-2"))
+                                Assert.True(AutoOffset())
                                 Assert.True(client.SelectComponentNet("U22"))
                                 Assert.True(client.SelectPin("2"))
                                 Assert.True(client.ProberAlign())
