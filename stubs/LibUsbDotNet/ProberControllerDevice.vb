@@ -397,7 +397,8 @@ Friend Class ProberControllerDevice
         Dim saPost() As String = Setting("OffsetPost", "").Split(","c)
         If saPost.Length < 6 OrElse Setting("Model", "") <> "Access HF" Then Return -1
         Dim dGap As Double = miPosition(1, 3) - Val(saPost(4))
-        Select Case GetSlots(2, "C", "DCO")(0)
+        Dim sTest As String = GetSlots(2, "C", "DCO")(0)
+        Select Case sTest
             Case "YNYYNYNN", "YYNNYYNN"
                 ' The two probes against each other.
                 Return If(dGap <= 0, 1, 0)
@@ -405,7 +406,7 @@ Friend Class ProberControllerDevice
                 ' Probe 1 (channel A) or 2 against the post: its tip half the tips' distance from the rotation centre,
                 ' turned with the rotation (thousandths of a degree), at or below the post's top.
                 Dim dTurn As Double = miPosition(1, 2) / 1000 * Math.PI / 180
-                Dim dSide As Double = If(GetSlots(2, "C", "DCO")(0) = "YNYYYYNY", -0.5, 0.5) * (Val(saPost(5)) + Math.Max(0, dGap))
+                Dim dSide As Double = If(sTest = "YNYYYYNY", -0.5, 0.5) * (Val(saPost(5)) + Math.Max(0, dGap))
                 Dim dX As Double = miPosition(1, 0) - Val(saPost(0)) + dSide * Math.Cos(dTurn)
                 Dim dY As Double = miPosition(1, 1) - Val(saPost(1)) - dSide * Math.Sin(dTurn)
                 Return If(miPosition(2, 0) <= Val(saPost(3)) AndAlso dX * dX + dY * dY <= (Val(saPost(2)) / 2) ^ 2, 1, 0)
