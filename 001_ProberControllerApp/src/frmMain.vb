@@ -954,6 +954,9 @@ Public Class frmMain
                 eError = pcProber.SendMessage(gbaMessage, Val(txtWriteTimeOut.Text), Val(txtReadTimeout.Text), baReturn, eaErrors)
                 If eError = clsProberController.ErrorCode.Good Then
                     DisplayReturn(baReturn, eaErrors)
+                Else
+                    txtError.Text = pcProber.ErrorMessage(eError)
+                    Exit Sub
                 End If
 
                 ReDim gbaMessage(-1)
@@ -1037,6 +1040,7 @@ Public Class frmMain
                     eError = pcProber.SendMessage(gbaMessage, Val(txtWriteTimeOut.Text), Val(txtReadTimeout.Text), baReturn, eaErrors)
                     If eError <> clsProberController.ErrorCode.Good Then
                         txtError.Text = pcProber.ErrorMessage(eError)
+                        Exit For
                     Else
                         txtError.Text = ""
                         DisplayReturn(baReturn, eaErrors)
@@ -1155,7 +1159,7 @@ Public Class frmMain
                         iRead = 0
                         bFailed = True
                     End If
-                    iRead = baFile.Length 'If EndOfTransimission Then -1 (null = 0 included)
+                    If baFile IsNot Nothing Then iRead = baFile.Length 'If EndOfTransimission Then -1 (null = 0 included)
                     If iRead > 0 Then
                         iRead -= 1 ' remove null
                         txtReturn.Text &= "Block: " & iBlock.ToString() & "  Size: " & iRead.ToString() & vbCrLf
@@ -1285,7 +1289,7 @@ Public Class frmMain
             End If
 
             ReDim gbaMessage(-1)
-            txtSent.Text &= "File Deleted" & vbCrLf
+            If eError = clsProberController.ErrorCode.Good Then txtSent.Text &= "File Deleted" & vbCrLf
 
             Exit Sub
         Catch ex As Exception

@@ -140,6 +140,22 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Job4_SDFileOnAClosedController_ReportsNothingDeleted()
+        Dim sPC As String = Path.Combine(Path.GetTempPath, "h2-job4-closed.bin")
+        File.WriteAllBytes(sPC, New Byte() {1, 2, 3})
+        Using d As New MainFormDriver
+            d.SetText("txtFWFilename", "job4.bin")
+            d.SetText("txtFilename", sPC)
+            d.Click("btnWriteSDFile_Click")
+            Assert.DoesNotContain("File Deleted", d.Text("txtSent"))
+            Assert.Equal("USB.Net: Prober controller is not open", d.Text("txtError"))
+            d.Click("btnDeleteSDFile_Click")
+            Assert.DoesNotContain("File Deleted", d.Text("txtSent"))
+        End Using
+        File.Delete(sPC)
+    End Sub
+
+    <Fact>
     Public Sub Job5_CannedEncoderAndMotorQueries()
         Using d As New MainFormDriver
             d.Click("btnInit_Click")
