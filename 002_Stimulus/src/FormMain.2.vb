@@ -566,7 +566,7 @@ Partial Public Class FormMain
         Me.nud4110_1CH1CurrentLimit.DecimalPlaces = 4
         Me.nud4110_1CH1CurrentLimit.Increment = New Decimal(New Integer() {1, 0, 0, 262144})
         Me.nud4110_1CH1CurrentLimit.Location = New System.Drawing.Point(92, 64)
-        Me.nud4110_1CH1CurrentLimit.Maximum = New Decimal(New Integer() {2, 0, 0, 131072})
+        Me.nud4110_1CH1CurrentLimit.Maximum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nud4110_1CH1CurrentLimit.Name = "nud4110_1CH1CurrentLimit"
         Me.nud4110_1CH1CurrentLimit.Size = New System.Drawing.Size(85, 20)
         Me.nud4110_1CH1CurrentLimit.TabIndex = 25
