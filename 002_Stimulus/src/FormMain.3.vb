@@ -159,7 +159,7 @@ Partial Public Class FormMain
             'Destroy the tab source object
             gtpSourceTab = Nothing
             'Revert to the default icon
-            Me.Cursor = Cursors.Default
+            tcInstruments.Cursor = Cursors.Default
         Catch ex As Exception
             ' If an error occurs before the clearing above, gtpSourceTab stays set and later mouse
             ' moves still show the drag cursors.
@@ -202,8 +202,8 @@ Partial Public Class FormMain
             ' converts back.
             xmlCHANNEL.SetAttribute("Enabled", chk4110_1CH0OutputEnabled.Checked.ToString)
             xmlCHANNEL.SetAttribute("Mode", cb4110_1CH0OutputFunction.Text.ToString)
-            xmlCHANNEL.SetAttribute("Volts", nud4110_1CH0VoltageLevel.Value.ToString)
-            xmlCHANNEL.SetAttribute("Amps", nud4110_1CH0CurrentLimit.Value.ToString)
+            xmlCHANNEL.SetAttribute("Volts", nud4110_1CH0VoltageLevel.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            xmlCHANNEL.SetAttribute("Amps", nud4110_1CH0CurrentLimit.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
             ' Mode and both ranges are saved as the combo boxes' displayed text, so the loader
             ' restores them by text, not by list index.
             xmlCHANNEL.SetAttribute("VoltageRange", cb4110_1CH0VoltageRange.Text.ToString)
@@ -217,8 +217,8 @@ Partial Public Class FormMain
             ' from their own combo boxes.
             xmlCHANNEL1.SetAttribute("Enabled", chk4110_1CH1OutputEnabled.Checked.ToString)
             xmlCHANNEL1.SetAttribute("Mode", cb4110_1CH1OutputFunction.Text.ToString)
-            xmlCHANNEL1.SetAttribute("Volts", nud4110_1CH1VoltageLevel.Value.ToString)
-            xmlCHANNEL1.SetAttribute("Amps", nud4110_1CH1CurrentLimit.Value.ToString)
+            xmlCHANNEL1.SetAttribute("Volts", nud4110_1CH1VoltageLevel.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            xmlCHANNEL1.SetAttribute("Amps", nud4110_1CH1CurrentLimit.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
             xmlCHANNEL1.SetAttribute("VoltageRange", cb4110_1CH1VoltageRange.Text.ToString)
             xmlCHANNEL1.SetAttribute("CurrentRange", cb4110_1CH1CurrentRange.Text.ToString)
             xmlCHANNEL1.SetAttribute("Sense", cb4110_1CH1Sense.Text.ToString)
@@ -226,8 +226,8 @@ Partial Public Class FormMain
             Dim xmlCHANNEL2 As XmlElement = xmlCHANNELS.AppendChild(xDoc.CreateElement("Channel2"))
             xmlCHANNEL2.SetAttribute("Enabled", chk4110_1CH2OutputEnabled.Checked.ToString)
             xmlCHANNEL2.SetAttribute("Mode", cb4110_1CH2OutputFunction.Text.ToString)
-            xmlCHANNEL2.SetAttribute("Volts", nud4110_1CH2VoltageLevel.Value.ToString)
-            xmlCHANNEL2.SetAttribute("Amps", nud4110_1CH2CurrentLimit.Value.ToString)
+            xmlCHANNEL2.SetAttribute("Volts", nud4110_1CH2VoltageLevel.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            xmlCHANNEL2.SetAttribute("Amps", nud4110_1CH2CurrentLimit.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
             xmlCHANNEL2.SetAttribute("VoltageRange", cb4110_1CH2VoltageRange.Text.ToString)
             xmlCHANNEL2.SetAttribute("CurrentRange", cb4110_1CH2CurrentRange.Text.ToString)
             xmlCHANNEL2.SetAttribute("Sense", cb4110_1CH2Sense.Text.ToString)
@@ -269,8 +269,8 @@ Partial Public Class FormMain
             Dim xmlCHANNEL As XmlElement = xmlCHANNELS.AppendChild(xDoc.CreateElement("Channel0"))
             xmlCHANNEL.SetAttribute("Enabled", chk4110_2CH0OutputEnabled.Checked.ToString)
             xmlCHANNEL.SetAttribute("Mode", cb4110_2CH0OutputFunction.Text.ToString)
-            xmlCHANNEL.SetAttribute("Volts", nud4110_2CH0VoltageLevel.Value.ToString)
-            xmlCHANNEL.SetAttribute("Amps", nud4110_2CH0CurrentLimit.Value.ToString)
+            xmlCHANNEL.SetAttribute("Volts", nud4110_2CH0VoltageLevel.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            xmlCHANNEL.SetAttribute("Amps", nud4110_2CH0CurrentLimit.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
             xmlCHANNEL.SetAttribute("VoltageRange", cb4110_2CH0VoltageRange.Text.ToString)
             xmlCHANNEL.SetAttribute("CurrentRange", cb4110_2CH0CurrentRange.Text.ToString)
             ' As for the first supply, Channel0 gets an empty Sense that the loader does not read
@@ -280,8 +280,8 @@ Partial Public Class FormMain
             Dim xmlCHANNEL1 As XmlElement = xmlCHANNELS.AppendChild(xDoc.CreateElement("Channel1"))
             xmlCHANNEL1.SetAttribute("Enabled", chk4110_2CH1OutputEnabled.Checked.ToString)
             xmlCHANNEL1.SetAttribute("Mode", cb4110_2CH1OutputFunction.Text.ToString)
-            xmlCHANNEL1.SetAttribute("Volts", nud4110_2CH1VoltageLevel.Value.ToString)
-            xmlCHANNEL1.SetAttribute("Amps", nud4110_2CH1CurrentLimit.Value.ToString)
+            xmlCHANNEL1.SetAttribute("Volts", nud4110_2CH1VoltageLevel.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            xmlCHANNEL1.SetAttribute("Amps", nud4110_2CH1CurrentLimit.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
             xmlCHANNEL1.SetAttribute("VoltageRange", cb4110_2CH1VoltageRange.Text.ToString)
             xmlCHANNEL1.SetAttribute("CurrentRange", cb4110_2CH1CurrentRange.Text.ToString)
             xmlCHANNEL1.SetAttribute("Sense", cb4110_2CH1Sense.Text.ToString)
@@ -289,8 +289,8 @@ Partial Public Class FormMain
             Dim xmlCHANNEL2 As XmlElement = xmlCHANNELS.AppendChild(xDoc.CreateElement("Channel2"))
             xmlCHANNEL2.SetAttribute("Enabled", chk4110_2CH2OutputEnabled.Checked.ToString)
             xmlCHANNEL2.SetAttribute("Mode", cb4110_2CH2OutputFunction.Text.ToString)
-            xmlCHANNEL2.SetAttribute("Volts", nud4110_2CH2VoltageLevel.Value.ToString)
-            xmlCHANNEL2.SetAttribute("Amps", nud4110_2CH2CurrentLimit.Value.ToString)
+            xmlCHANNEL2.SetAttribute("Volts", nud4110_2CH2VoltageLevel.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            xmlCHANNEL2.SetAttribute("Amps", nud4110_2CH2CurrentLimit.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
             xmlCHANNEL2.SetAttribute("VoltageRange", cb4110_2CH2VoltageRange.Text.ToString)
             xmlCHANNEL2.SetAttribute("CurrentRange", cb4110_2CH2CurrentRange.Text.ToString)
             xmlCHANNEL2.SetAttribute("Sense", cb4110_2CH2Sense.Text.ToString)
@@ -357,7 +357,7 @@ Partial Public Class FormMain
                     ' Val reads the leading number of the string and stops at the first character
                     ' it cannot parse. So "2.5" gives 2.5, "2.5V" also gives 2.5, and text with no
                     ' leading number gives 0.
-                    fVal = Val(xnCHANNEL.Attributes("Volts").Value)
+                    fVal = Val(xnCHANNEL.Attributes("Volts").Value.Replace(",", "."))
                     ' Setting Value outside Minimum to Maximum throws ArgumentOutOfRangeException,
                     ' so an out-of-range level is skipped and the control keeps its current value.
                     ' Example: with Minimum 0 and Maximum 6, a saved "7.5" is ignored and "3.3" is
@@ -368,7 +368,7 @@ Partial Public Class FormMain
                     End If
                 End If
                 If xnCHANNEL.Attributes("Amps") IsNot Nothing Then
-                    fVal = Val(xnCHANNEL.Attributes("Amps").Value)
+                    fVal = Val(xnCHANNEL.Attributes("Amps").Value.Replace(",", "."))
                     ' The current limit follows the same range rule: a saved value outside the
                     ' control's limits is skipped rather than clamped.
                     If fVal >= Convert.ToDouble(nud4110_1CH0CurrentLimit.Minimum) And fVal <= Convert.ToDouble(nud4110_1CH0CurrentLimit.Maximum) Then
@@ -395,13 +395,13 @@ Partial Public Class FormMain
                 ' voltage and current checks that follow.
                 OutputChange4110_1CH1()
                 If xnCHANNEL.Attributes("Volts") IsNot Nothing Then
-                    fVal = Val(xnCHANNEL.Attributes("Volts").Value)
+                    fVal = Val(xnCHANNEL.Attributes("Volts").Value.Replace(",", "."))
                     If fVal >= Convert.ToDouble(nud4110_1CH1VoltageLevel.Minimum) And fVal <= Convert.ToDouble(nud4110_1CH1VoltageLevel.Maximum) Then
                         nud4110_1CH1VoltageLevel.Value = fVal
                     End If
                 End If
                 If xnCHANNEL.Attributes("Amps") IsNot Nothing Then
-                    fVal = Val(xnCHANNEL.Attributes("Amps").Value)
+                    fVal = Val(xnCHANNEL.Attributes("Amps").Value.Replace(",", "."))
                     If fVal >= Convert.ToDouble(nud4110_1CH1CurrentLimit.Minimum) And fVal <= Convert.ToDouble(nud4110_1CH1CurrentLimit.Maximum) Then
                         nud4110_1CH1CurrentLimit.Value = fVal
                     End If
@@ -429,13 +429,13 @@ Partial Public Class FormMain
                 End If
                 OutputChange4110_1CH2()
                 If xnCHANNEL.Attributes("Volts") IsNot Nothing Then
-                    fVal = Val(xnCHANNEL.Attributes("Volts").Value)
+                    fVal = Val(xnCHANNEL.Attributes("Volts").Value.Replace(",", "."))
                     If fVal >= Convert.ToDouble(nud4110_1CH2VoltageLevel.Minimum) And fVal <= Convert.ToDouble(nud4110_1CH2VoltageLevel.Maximum) Then
                         nud4110_1CH2VoltageLevel.Value = fVal
                     End If
                 End If
                 If xnCHANNEL.Attributes("Amps") IsNot Nothing Then
-                    fVal = Val(xnCHANNEL.Attributes("Amps").Value)
+                    fVal = Val(xnCHANNEL.Attributes("Amps").Value.Replace(",", "."))
                     If fVal >= Convert.ToDouble(nud4110_1CH2CurrentLimit.Minimum) And fVal <= Convert.ToDouble(nud4110_1CH2CurrentLimit.Maximum) Then
                         nud4110_1CH2CurrentLimit.Value = fVal
                     End If
@@ -492,7 +492,7 @@ Partial Public Class FormMain
                 ' compare against.
                 OutputChange4110_2CH0()
                 If xnCHANNEL.Attributes("Volts") IsNot Nothing Then
-                    fval = Val(xnCHANNEL.Attributes("Volts").Value)
+                    fval = Val(xnCHANNEL.Attributes("Volts").Value.Replace(",", "."))
                     ' The out-of-range rule applies: a value beyond the control's Minimum or
                     ' Maximum leaves the control as it was.
                     If fval >= Convert.ToDouble(nud4110_2CH0VoltageLevel.Minimum) And fval <= Convert.ToDouble(nud4110_2CH0VoltageLevel.Maximum) Then
@@ -500,7 +500,7 @@ Partial Public Class FormMain
                     End If
                 End If
                 If xnCHANNEL.Attributes("Amps") IsNot Nothing Then
-                    fval = Val(xnCHANNEL.Attributes("Amps").Value)
+                    fval = Val(xnCHANNEL.Attributes("Amps").Value.Replace(",", "."))
                     If fval >= Convert.ToDouble(nud4110_2CH0CurrentLimit.Minimum) And fval <= Convert.ToDouble(nud4110_2CH0CurrentLimit.Maximum) Then
                         nud4110_2CH0CurrentLimit.Value = fval
                     End If
@@ -521,13 +521,13 @@ Partial Public Class FormMain
                 End If
                 OutputChange4110_2CH1()
                 If xnCHANNEL.Attributes("Volts") IsNot Nothing Then
-                    fval = Val(xnCHANNEL.Attributes("Volts").Value)
+                    fval = Val(xnCHANNEL.Attributes("Volts").Value.Replace(",", "."))
                     If fval >= Convert.ToDouble(nud4110_2CH1VoltageLevel.Minimum) And fval <= Convert.ToDouble(nud4110_2CH1VoltageLevel.Maximum) Then
                         nud4110_2CH1VoltageLevel.Value = fval
                     End If
                 End If
                 If xnCHANNEL.Attributes("Amps") IsNot Nothing Then
-                    fval = Val(xnCHANNEL.Attributes("Amps").Value)
+                    fval = Val(xnCHANNEL.Attributes("Amps").Value.Replace(",", "."))
                     If fval >= Convert.ToDouble(nud4110_2CH1CurrentLimit.Minimum) And fval <= Convert.ToDouble(nud4110_2CH1CurrentLimit.Maximum) Then
                         nud4110_2CH1CurrentLimit.Value = fval
                     End If
@@ -554,13 +554,13 @@ Partial Public Class FormMain
                 ' OutputChange4110_2CH2, then voltage and current.
                 OutputChange4110_2CH2()
                 If xnCHANNEL.Attributes("Volts") IsNot Nothing Then
-                    fval = Val(xnCHANNEL.Attributes("Volts").Value)
+                    fval = Val(xnCHANNEL.Attributes("Volts").Value.Replace(",", "."))
                     If fval >= Convert.ToDouble(nud4110_2CH2VoltageLevel.Minimum) And fval <= Convert.ToDouble(nud4110_2CH2VoltageLevel.Maximum) Then
                         nud4110_2CH2VoltageLevel.Value = fval
                     End If
                 End If
                 If xnCHANNEL.Attributes("Amps") IsNot Nothing Then
-                    fval = Val(xnCHANNEL.Attributes("Amps").Value)
+                    fval = Val(xnCHANNEL.Attributes("Amps").Value.Replace(",", "."))
                     If fval >= Convert.ToDouble(nud4110_2CH2CurrentLimit.Minimum) And fval <= Convert.ToDouble(nud4110_2CH2CurrentLimit.Maximum) Then
                         nud4110_2CH2CurrentLimit.Value = fval
                     End If

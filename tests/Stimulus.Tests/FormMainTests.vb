@@ -280,6 +280,31 @@ Public Class FormMainTests
     End Sub
 
     <Fact>
+    Public Sub SaveThenOpen_KeepsFractionsWhereTheCultureWritesADecimalComma()
+        RunSta(Sub()
+                   Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                   Dim f As FormMain = ShowForm()
+                   Dim sPath As String = TempXml("comma.xml")
+                   NewFile(f, sPath)
+                   Member(Of NumericUpDown)(f, "nud4110_1CH0VoltageLevel").Value = 2.5D
+                   Member(Of NumericUpDown)(f, "nud4110_2CH0CurrentLimit").Value = 0.25D
+                   Member(Of NumericUpDown)(f, "nud5412Amplitude").Value = 2.5D
+                   Member(Of NumericUpDown)(f, "nud5412DCOffset").Value = -1.25D
+                   ClickOn(f, "SaveToolStripMenuItem")
+                   ClickOn(f, "CloseToolStripMenuItem")
+
+                   AnswerFileDialog(Member(Of OpenFileDialog)(f, "OpenFileDialog1"), sPath)
+                   ClickOn(f, "OpenToolStripMenuItem")
+
+                   Assert.Equal(2.5D, Member(Of NumericUpDown)(f, "nud4110_1CH0VoltageLevel").Value)
+                   Assert.Equal(0.25D, Member(Of NumericUpDown)(f, "nud4110_2CH0CurrentLimit").Value)
+                   Assert.Equal(2.5D, Member(Of NumericUpDown)(f, "nud5412Amplitude").Value)
+                   Assert.Equal(-1.25D, Member(Of NumericUpDown)(f, "nud5412DCOffset").Value)
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EachInstrumentButton_SwitchesOnlyItsOwnInstrument()
         RunSta(Sub()
                    Dim f As FormMain = ShowForm()
