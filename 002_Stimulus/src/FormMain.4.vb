@@ -178,12 +178,9 @@ Partial Public Class FormMain
 
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                ' The path is stored before reading. If the read or a later step throws, the
-                ' message box shows, but gsFilePath already names the chosen file and the title is
-                ' not updated.
-                gsFilePath = OpenFileDialog1.FileName
-
-                XmlDocument = clsXML.FileRead(gsFilePath)
+                ' The path is stored only after reading and loading succeed. If the read or a later
+                ' step throws, the message box shows, and gsFilePath and the title are not updated.
+                XmlDocument = clsXML.FileRead(OpenFileDialog1.FileName)
 
                 ' FileGetInstrument is given only an instrument name, so it depends on the
                 ' FileRead call above having run first. Each XmlGet routine receives the matching
@@ -197,6 +194,8 @@ Partial Public Class FormMain
                 ' Enabled only after all four instruments have loaded. A failure in any XmlGet
                 ' call jumps to the catch block and leaves the tabs in their previous state.
                 tcInstruments.Enabled = True
+
+                gsFilePath = OpenFileDialog1.FileName
 
                 Me.Text = "Dorrovel Stimulus Control" & " - " & gsFilePath
 

@@ -14,9 +14,7 @@ Partial Public Class FormMain
 
             Dim sArgs() As String = Environment.GetCommandLineArgs()
             If sArgs.Length > 1 AndAlso System.IO.File.Exists(sArgs(1)) Then
-                gsFilePath = System.IO.Path.GetFullPath(sArgs(1))
-
-                XmlDocument = clsXML.FileRead(gsFilePath)
+                XmlDocument = clsXML.FileRead(System.IO.Path.GetFullPath(sArgs(1)))
 
                 XmlGet4110_1(clsXML.FileGetInstrument("NIPXI4110_1"), XmlDocument)
                 XmlGet4110_2(clsXML.FileGetInstrument("NIPXI4110_2"), XmlDocument)
@@ -24,6 +22,8 @@ Partial Public Class FormMain
                 XmlGet5412(clsXML.FileGetInstrument("NIPXI5412"), XmlDocument)
 
                 tcInstruments.Enabled = True
+
+                gsFilePath = System.IO.Path.GetFullPath(sArgs(1))
 
                 Me.Text = "Dorrovel Stimulus Control" & " - " & gsFilePath
             End If
