@@ -153,7 +153,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
                 Dim XmlDocumentCurrent As XmlDocument
                 ' FileCreate supplies the document that the XmlCreate helpers build their nodes
                 ' in. FileWrite takes only a path, so the instruments added through
@@ -197,7 +197,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
                 Dim XmlDocumentCurrent As XmlDocument
                 XmlDocumentCurrent = clsXML.FileCreate
                 clsXML.FileAddInstrument(XmlCreate4110_1(XmlDocumentCurrent, True))
@@ -289,7 +289,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
                 Dim XmlDocumentCurrent As XmlDocument
                 XmlDocumentCurrent = clsXML.FileCreate
                 clsXML.FileAddInstrument(XmlCreate4110_1(XmlDocumentCurrent, False))
@@ -317,7 +317,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
                 Dim XmlDocumentCurrent As XmlDocument
                 XmlDocumentCurrent = clsXML.FileCreate
                 clsXML.FileAddInstrument(XmlCreate4110_1(XmlDocumentCurrent, True))
@@ -440,7 +440,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
                 Dim XmlDocumentCurrent As XmlDocument
                 XmlDocumentCurrent = clsXML.FileCreate
                 clsXML.FileAddInstrument(XmlCreate4110_2(XmlDocumentCurrent, False))
@@ -468,7 +468,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
 
                 Dim XmlDocumentCurrent As XmlDocument
                 XmlDocumentCurrent = clsXML.FileCreate

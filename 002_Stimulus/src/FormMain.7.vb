@@ -104,7 +104,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
                 Dim XmlDocumentCurrent As XmlDocument
                 XmlDocumentCurrent = clsXML.FileCreate
                 clsXML.FileAddInstrument(XmlCreate6541(XmlDocumentCurrent, False))
@@ -128,7 +128,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
                 Dim XmlDocumentCurrent As XmlDocument
                 XmlDocumentCurrent = clsXML.FileCreate
                 clsXML.FileAddInstrument(XmlCreate6541(XmlDocumentCurrent, True))
@@ -200,7 +200,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
                 Dim XmlDocumentCurrent As XmlDocument
                 XmlDocumentCurrent = clsXML.FileCreate
                 clsXML.FileAddInstrument(XmlCreate5412(XmlDocumentCurrent, False))
@@ -224,7 +224,7 @@ Partial Public Class FormMain
         sCurrentFilePath = gsFilePath
         Try
             If Not sCurrentFilePath = "" Then
-                sCurrentFilePath = sCurrentFilePath.Replace(".xml", "~.xml")
+                sCurrentFilePath = System.IO.Path.ChangeExtension(sCurrentFilePath, Nothing) & "~" & System.IO.Path.GetExtension(sCurrentFilePath)
                 Dim XmlDocumentCurrent As XmlDocument
                 XmlDocumentCurrent = clsXML.FileCreate
                 clsXML.FileAddInstrument(XmlCreate5412(XmlDocumentCurrent, True))

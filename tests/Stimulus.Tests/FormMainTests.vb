@@ -280,6 +280,28 @@ Public Class FormMainTests
     End Sub
 
     <Fact>
+    Public Sub ActivateAll_KeepsASetupFileWithAnUpperCaseExtension()
+        RunSta(Sub()
+                   Dim f As FormMain = ShowForm()
+                   Dim sPath As String = TempXml("BENCH.XML")
+                   NewFile(f, sPath)
+                   Assert.Equal(sPath, Member(Of String)(f, "gsFilePath"))
+                   SetUpInstruments(f, "upper")
+                   ClickOn(f, "SaveToolStripMenuItem")
+                   Dim sSaved As String = File.ReadAllText(sPath)
+
+                   ClickOn(f, "ActivateToolStripMenuItem")
+                   Assert.True(DCPowerOutput("DC1-upper", "0"))
+                   ' Only the setup file is left, as it was saved.
+                   Assert.Equal(New String() {sPath}, Directory.GetFiles(Path.GetDirectoryName(sPath)))
+                   Assert.Equal(sSaved, File.ReadAllText(sPath))
+                   ClickOn(f, "DeactivateAllToolStripMenuItem")
+                   Assert.False(DCPowerOutput("DC1-upper", "0"))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SaveThenOpen_KeepsFractionsWhereTheCultureWritesADecimalComma()
         RunSta(Sub()
                    Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
