@@ -74,8 +74,8 @@ Partial Public Class FormMain
             elemPXI6541.SetAttribute("Waveform", txt6541WaveformFile.Text)
             elemPXI6541.SetAttribute("OutputLevel", cb6541OutputLevel.Text)
             elemPXI6541.SetAttribute("Continuous", CStr(chk6541ContinuousWaveform.Checked))
-            ' Only the 32-channel radio button is stored. Loading restores it alone, so the other
-            ' option in that group is left to the radio group to switch.
+            ' Only the 32-channel radio button is stored. Loading restores it, and checks the other
+            ' option in that group when it is cleared.
             elemPXI6541.SetAttribute("Channel32", CStr(rbPXI6541WC32.Checked))
             ' AppendChild returns the node it was given, so the element can be filled in after it
             ' is attached. XmlGet6541 expects this Ports element to be the first child, and Port0,
@@ -160,7 +160,10 @@ Partial Public Class FormMain
                 ' unknown saved level is shown as is.
                 If Not xnXml.Attributes("OutputLevel") Is Nothing Then cb6541OutputLevel.Text = xnXml.Attributes("OutputLevel").Value.ToString
                 If Not xnXml.Attributes("Continuous") Is Nothing Then chk6541ContinuousWaveform.Checked = xnXml.Attributes("Continuous").Value
-                If Not xnXml.Attributes("Channel32") Is Nothing Then rbPXI6541WC32.Checked = xnXml.Attributes("Channel32").Value
+                If Not xnXml.Attributes("Channel32") Is Nothing Then
+                    rbPXI6541WC32.Checked = xnXml.Attributes("Channel32").Value
+                    rbPXI6541WC16.Checked = Not rbPXI6541WC32.Checked
+                End If
                 'Read ports
                 Dim xnodePorts As XmlNode = xnXml.ChildNodes(0)
                 'Port 0
@@ -256,14 +259,12 @@ Partial Public Class FormMain
             elemChannel0.SetAttribute("Channel", "0")
             elemChannel0.SetAttribute("Enabled", CStr(chk5412OutputEnabled.Checked))
             elemChannel0.SetAttribute("Type", cb5412WaveformType.Text)
-            ' Frequency and amplitude are stored from the numeric Value through CStr, using the
-            ' current culture's number format.
-            elemChannel0.SetAttribute("Frequency", CStr(nud5412Frequency.Value))
-            elemChannel0.SetAttribute("Amplitude", CStr(nud5412Amplitude.Value))
-            ' Start phase and DC offset are stored from the control's displayed Text instead, so
-            ' they keep the control's formatting.
-            elemChannel0.SetAttribute("StartPhase", nud5412StartPhase.Text)
-            elemChannel0.SetAttribute("DCOffset", nud5412DCOffset.Text)
+            ' Frequency, amplitude, start phase and DC offset are stored from the numeric Value,
+            ' using the invariant number format with "." as the decimal point.
+            elemChannel0.SetAttribute("Frequency", nud5412Frequency.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            elemChannel0.SetAttribute("Amplitude", nud5412Amplitude.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            elemChannel0.SetAttribute("StartPhase", nud5412StartPhase.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            elemChannel0.SetAttribute("DCOffset", nud5412DCOffset.Value.ToString(System.Globalization.CultureInfo.InvariantCulture))
             elemChannel0.SetAttribute("OutputImpedance", cb5412OutputImpedance.Text)
             ' As in XmlCreate6541, the root is added to the fragment only once complete.
             fragPXI5412.AppendChild(elemPXI5412)
