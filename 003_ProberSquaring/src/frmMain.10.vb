@@ -74,9 +74,11 @@ Partial Public Class frmMain
                     IcImagingControl1.DeviceFrameFilters.Add(gRotateFlipFilter)
                 End If
                 ' The current angle is read, then overwritten, so rotation always ends at zero.
-                iRotation = gRotateFlipFilter.GetIntParameter("Rotation Angle")
-                iRotation = 0
-                gRotateFlipFilter.SetIntParameter("Rotation Angle", iRotation)
+                If gRotateFlipFilter IsNot Nothing Then
+                    iRotation = gRotateFlipFilter.GetIntParameter("Rotation Angle")
+                    iRotation = 0
+                    gRotateFlipFilter.SetIntParameter("Rotation Angle", iRotation)
+                End If
                 ' Zoom is reset before ResizeControls, and the form is then forced to a fixed
                 ' size.
                 giZoomFactor = 0
@@ -85,6 +87,8 @@ Partial Public Class frmMain
                 Me.Height = 1003
                 ' Each device's serial number is gathered while the devices whose Name starts with
                 ' "D" fill giCamera1 first, then giCamera2. Any further matches are ignored.
+                giCamera1 = -1
+                giCamera2 = -1
                 ReDim serials(IcImagingControl1.Devices.GetLength(0))
                 For iCount = 0 To IcImagingControl1.Devices.GetLength(0) - 1
                     IcImagingControl1.Devices(iCount).GetSerialNumber(serials(iCount))
@@ -770,11 +774,11 @@ Partial Public Class frmMain
                 Else
                     aPen.Width = 1
                 End If
-                ' Both lines are placed at half of the clip bounds rather than the control size.
-                ' For example, a 640x480 clip puts the horizontal line at y=240 and the vertical
+                ' Both lines are placed at half of the control's client size.
+                ' For example, a 640x480 control puts the horizontal line at y=240 and the vertical
                 ' line at x=320.
-                e.Graphics.DrawLine(aPen, 0, e.Graphics.ClipBounds.Height / 2, e.Graphics.ClipBounds.Width - 1, e.Graphics.ClipBounds.Height / 2)
-                e.Graphics.DrawLine(aPen, e.Graphics.ClipBounds.Width / 2, 0, e.Graphics.ClipBounds.Width / 2, e.Graphics.ClipBounds.Height - 1)
+                e.Graphics.DrawLine(aPen, 0, CSng(picImage.ClientSize.Height / 2), CSng(picImage.ClientSize.Width - 1), CSng(picImage.ClientSize.Height / 2))
+                e.Graphics.DrawLine(aPen, CSng(picImage.ClientSize.Width / 2), 0, CSng(picImage.ClientSize.Width / 2), CSng(picImage.ClientSize.Height - 1))
                 ' The pen is disposed after each paint, since a new one is created every time.
                 aPen.Dispose()
                 aPen = Nothing
