@@ -515,9 +515,9 @@ Partial Public Class frmMain
 
 
             End While
-            ' The result counts as inaccurate only when both axes are 15 or more counts off; a
-            ' large error on one axis alone still returns True.
-            If Math.Abs(dLastDeltaX) >= 15 And Math.Abs(dLastDeltaY) >= 15 Then
+            ' The result counts as inaccurate when either axis is 15 or more counts off; a
+            ' large error on one axis alone returns False.
+            If Math.Abs(dLastDeltaX) >= 15 Or Math.Abs(dLastDeltaY) >= 15 Then
                 DisplayMessage("Not Accurate X: " & dLastDeltaX.ToString() & " Y: " & dLastDeltaY.ToString(), MsgBoxStyle.OkOnly, "HF Distance")
                 Return False
             End If
