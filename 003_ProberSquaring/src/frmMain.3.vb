@@ -148,8 +148,7 @@ Partial Public Class frmMain
             If sDocsPath = "" Then sDocsPath = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
 
             ' The UserProfile fallback is the only branch that appends \Documents and creates the
-            ' calibration subfolders; the Prober Calibration folder is created only when its
-            ' parent folder was missing as well.
+            ' calibration subfolders.
             If sDocsPath = "" Then
                 sDocsPath = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile)
                 If sDocsPath <> "" Then
@@ -157,12 +156,12 @@ Partial Public Class frmMain
 
                     If System.IO.Directory.Exists(sDocsPath & "\Dorrovel") = False Then
                         System.IO.Directory.CreateDirectory((sDocsPath & "\Dorrovel"))
+                    End If
+                    If System.IO.Directory.Exists(sDocsPath & "\Dorrovel\Prober Calibration") = False Then
+                        System.IO.Directory.CreateDirectory((sDocsPath & "\Dorrovel\Prober Calibration"))
                         If System.IO.Directory.Exists(sDocsPath & "\Dorrovel\Prober Calibration") = False Then
-                            System.IO.Directory.CreateDirectory((sDocsPath & "\Dorrovel\Prober Calibration"))
-                            If System.IO.Directory.Exists(sDocsPath & "\Dorrovel\Prober Calibration") = False Then
-                                MsgBox("Unable to Create Prober Calibration folder. Program will exit.")
-                                Me.Close()
-                            End If
+                            MsgBox("Unable to Create Prober Calibration folder. Program will exit.")
+                            Me.Close()
                         End If
                     End If
                 End If
@@ -237,10 +236,10 @@ Partial Public Class frmMain
 
                     IcImagingControl1.Update()
 
-                    ' When the flag is 0 the factor is 1 whether or not a device is valid;
+                    ' When the flag is nonzero the factor is 1 whether or not a device is valid;
                     ' otherwise the fit-to-width ratio is used only with a valid device, because
                     ' LiveDisplayOutputWidth is the divisor.
-                    If giZoomFactor = 0 Then
+                    If giZoomFactor <> 0 Then
                         If IcImagingControl1.DeviceValid = True Then
                             IcImagingControl1.LiveDisplayZoomFactor = 1
                         Else
@@ -338,6 +337,7 @@ Partial Public Class frmMain
                 ' Failures before ClearStop clear gProberController; failures after it return
                 ' False but leave the controller assigned.
                 MsgBox("Prober Controller Boot Loader Not Installed", , "Prober Squaring Error")
+                gProberController.Close()
                 gProberController = Nothing
                 Return False
             End If
