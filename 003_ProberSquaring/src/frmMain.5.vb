@@ -72,7 +72,7 @@ Partial Public Class frmMain
                         Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
-                            Return True
+                            Return False
                     End Select
 
                     ' After the short travel, each motor's rate goes from 150000 to 400000,
@@ -201,7 +201,7 @@ Partial Public Class frmMain
                         Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
-                            Return True
+                            Return False
                     End Select
 
                     ' Rate goes from 25000 to 200000 on motors 0 and 1 before the 2 s pause.
