@@ -65,9 +65,9 @@ Partial Public Class frmMain
 
                 ' A low cell outside the arrays skips all interpolation and leaves iXLoc and iYLoc
                 ' as the caller passed them.
-                If iLowRow >= giCalX.GetLength(0) Or iLowColumn >= giCalX.GetLength(0) Then
+                If iLowRow >= giCalX.GetLength(0) Or iLowColumn >= giCalX.GetLength(1) Then
                     MsgBox("Cal position Error Cal Row: " & iLowRow.ToString & " Cal Column: " & iLowColumn.ToString)
-                ElseIf iLowRow >= giCalY.GetLength(0) Or iLowColumn >= giCalY.GetLength(0) Then
+                ElseIf iLowRow >= giCalY.GetLength(0) Or iLowColumn >= giCalY.GetLength(1) Then
                     MsgBox("Cal position Error Cal Row: " & iLowRow.ToString & " Cal Column: " & iLowColumn.ToString)
                 Else
 
@@ -92,7 +92,7 @@ Partial Public Class frmMain
                             CalXLowRowLowColLoc = CInt(giCalX(iLowRow, iHighColumn) * dYOff)
                         Else
                             CalXLowRowHighColLoc = CInt(giCalX(iHighRow, iLowColumn) * dXOff)
-                            CalXHighRowHighColLoc = CInt(CInt((giCalX(iHighRow, iHighColumn) - giCalX(iLowRow, iHighColumn))) * dXOff)
+                            CalXHighRowHighColLoc = CInt(CInt((giCalX(iHighRow, iHighColumn) - giCalX(iLowRow, iHighColumn))) * dXOff) + giCalX(iLowRow, iHighColumn)
 
                             If dYOff = 0 Then
                                 CalXLowRowLowColLoc = CalXLowRowHighColLoc
@@ -110,7 +110,7 @@ Partial Public Class frmMain
                             CalYLowRowLowColLoc = CInt(giCalY(iHighRow, iLowColumn) * dXOff)
                         Else
                             CalYHighRowLowColLoc = CInt(giCalY(iLowRow, iHighColumn) * dYOff)
-                            CalYHighRowHighColLoc = CInt((giCalY(iHighRow, iHighColumn) - giCalY(iHighRow, iLowColumn)) * dYOff)
+                            CalYHighRowHighColLoc = CInt((giCalY(iHighRow, iHighColumn) - giCalY(iHighRow, iLowColumn)) * dYOff) + giCalY(iHighRow, iLowColumn)
 
                             If dXOff = 0 Then
                                 CalYLowRowLowColLoc = CalYHighRowLowColLoc
@@ -240,17 +240,19 @@ Partial Public Class frmMain
 
             sStatus = sStatus & ":RXRY|" & iRow.ToString & "|" & iColumn.ToString & "|" & dXOff.ToString & "|" & dYOff.ToString
 
-            ' The low cell is always logged; the neighbour sections that follow are added only
-            ' when their indices are inside both arrays.
-            sStatus = sStatus & ":X11Y11|" & iRow.ToString & "|" & iColumn.ToString & "|" & giCalX(iLowRow, iLowColumn).ToString & "|" & giCalY(iLowRow, iLowColumn).ToString
-            If iHighRow < giCalX.GetLength(0) And iHighRow < giCalY.GetLength(0) Then
-                sStatus = sStatus & ":X21Y21|" & iRow.ToString & "|" & iColumn.ToString & "|" & giCalX(iHighRow, iLowColumn).ToString & "|" & giCalY(iHighRow, iLowColumn).ToString
-            End If
-            If iHighColumn < giCalX.GetLength(1) And iHighColumn < giCalY.GetLength(1) Then
-                sStatus = sStatus & ":X12Y12|" & iRow.ToString & "|" & iColumn.ToString & "|" & giCalX(iLowRow, iHighColumn).ToString & "|" & giCalY(iLowRow, iHighColumn).ToString
-            End If
-            If iHighRow < giCalX.GetLength(0) And iHighRow < giCalY.GetLength(0) And iHighColumn < giCalX.GetLength(1) And iHighColumn < giCalY.GetLength(1) Then
-                sStatus = sStatus & ":X22Y22|" & iRow.ToString & "|" & iColumn.ToString & "|" & giCalX(iHighRow, iHighColumn).ToString & "|" & giCalY(iHighRow, iHighColumn).ToString
+            ' The low cell is logged when it is inside both arrays; the neighbour sections that
+            ' follow are added only when their indices are inside both arrays.
+            If iLowRow < giCalX.GetLength(0) And iLowColumn < giCalX.GetLength(1) And iLowRow < giCalY.GetLength(0) And iLowColumn < giCalY.GetLength(1) Then
+                sStatus = sStatus & ":X11Y11|" & iRow.ToString & "|" & iColumn.ToString & "|" & giCalX(iLowRow, iLowColumn).ToString & "|" & giCalY(iLowRow, iLowColumn).ToString
+                If iHighRow < giCalX.GetLength(0) And iHighRow < giCalY.GetLength(0) Then
+                    sStatus = sStatus & ":X21Y21|" & iRow.ToString & "|" & iColumn.ToString & "|" & giCalX(iHighRow, iLowColumn).ToString & "|" & giCalY(iHighRow, iLowColumn).ToString
+                End If
+                If iHighColumn < giCalX.GetLength(1) And iHighColumn < giCalY.GetLength(1) Then
+                    sStatus = sStatus & ":X12Y12|" & iRow.ToString & "|" & iColumn.ToString & "|" & giCalX(iLowRow, iHighColumn).ToString & "|" & giCalY(iLowRow, iHighColumn).ToString
+                End If
+                If iHighRow < giCalX.GetLength(0) And iHighRow < giCalY.GetLength(0) And iHighColumn < giCalX.GetLength(1) And iHighColumn < giCalY.GetLength(1) Then
+                    sStatus = sStatus & ":X22Y22|" & iRow.ToString & "|" & iColumn.ToString & "|" & giCalX(iHighRow, iHighColumn).ToString & "|" & giCalY(iHighRow, iHighColumn).ToString
+                End If
             End If
 
             ' Intermediates that the chosen branch never set are logged as 0.
@@ -397,6 +399,10 @@ Partial Public Class frmMain
                         Return (False)
 
                     End If
+                Else
+                    Me.Cursor = Cursors.Default
+                    MsgBox("Failed to get image")
+                    Return (False)
                 End If
 
                 ' Archives the reference under row, column and attempt number;

@@ -125,6 +125,34 @@ Public Class CalibrationTests
     End Sub
 
     <Fact>
+    Public Sub SetLocation_InterpolatesInsideTheCornerCell()
+        Dim calX(,) As Integer = CType(d.Field("giCalX"), Integer(,))
+        Dim calY(,) As Integer = CType(d.Field("giCalY"), Integer(,))
+        Dim savedX(,) As Integer = CType(calX.Clone(), Integer(,))
+        Dim savedY(,) As Integer = CType(calY.Clone(), Integer(,))
+        Dim iSpacing As Integer = CInt(d.Field("giGridSpacing"))
+        Try
+            ' Cal cells 40000 apart, grid points 20000: point (1, 1) lies halfway across the corner cell,
+            ' whose (0, 0) correction is zero.
+            d.Field("giGridSpacing") = 20000
+            d.Field("giCalGridSpacing") = 40000
+            d.Field("giStartXLoc") = 100000
+            d.Field("giStartYLoc") = 50000
+            calX(1, 0) = 8 : calX(0, 1) = 20 : calX(1, 1) = 40
+            calY(1, 0) = 20 : calY(0, 1) = 8 : calY(1, 1) = 40
+            Dim args() As Object = {0, 0, 1, 1, ""}
+            Assert.True(CBool(d.Call("SetLocation", args)))
+            ' The mean of the four corners, (0 + 8 + 20 + 40) / 4 = 17, on each axis.
+            Assert.Equal(100000 + 20000 + 17, CInt(args(0)))
+            Assert.Equal(50000 + 20000 + 17, CInt(args(1)))
+        Finally
+            Array.Copy(savedX, calX, calX.Length)
+            Array.Copy(savedY, calY, calY.Length)
+            d.Field("giGridSpacing") = iSpacing
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CalculateMiddleBottom_InterpolatesTwoSeventhsAndFiveSevenths()
         d.Field("gsSerialNumber") = "522-00001"
         For Each sHead As String In {"Z1", "Z2"}
