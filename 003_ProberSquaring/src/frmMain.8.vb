@@ -16,8 +16,8 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function GetTemplateImage(ByVal TemplatePath As String, ByVal bmp As Bitmap, ByVal iSizeX As Integer, ByVal iSizeY As Integer) As Boolean
 
-        Dim tmp As Bitmap
-        Dim g As Graphics
+        Dim tmp As Bitmap = Nothing
+        Dim g As Graphics = Nothing
         Try
             If bmp IsNot Nothing Then
                 tmp = New Bitmap(iSizeX, iSizeY)
@@ -43,6 +43,9 @@ Partial Public Class frmMain
             End If
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            If g IsNot Nothing Then g.Dispose()
+            If tmp IsNot Nothing Then tmp.Dispose()
         End Try
         Return False
 
@@ -56,8 +59,8 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function CropReferenceImage(ByVal ReferencePath As String, ByVal bmp As Bitmap, ByVal iSizeX As Integer, ByVal iSizeY As Integer) As Boolean
 
-        Dim tmp As Bitmap
-        Dim g As Graphics
+        Dim tmp As Bitmap = Nothing
+        Dim g As Graphics = Nothing
         Try
             If bmp IsNot Nothing Then
                 tmp = New Bitmap(iSizeX, iSizeY)
@@ -83,6 +86,9 @@ Partial Public Class frmMain
             End If
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            If g IsNot Nothing Then g.Dispose()
+            If tmp IsNot Nothing Then tmp.Dispose()
         End Try
         Return False
 
@@ -308,11 +314,11 @@ Partial Public Class frmMain
                 Next
                 sWriter.Close()
                 Dim x As ProberController.clsProberController.ErrorCode
-                ' The card copy is stored under the head's top-file name. Only results other than
-                ' ePassed and eFailed raise the message, so eFailed shows nothing.
+                ' The card copy is stored under the head's top-file name. Any result other than
+                ' ePassed raises the message.
                 If sDiskFilePath = "" Then
                     x = gProberController.SDWriteFile(SaveFileDialog1.FileName, sTopFilePath)
-                    If x <> ProberController.clsProberController.ErrorCode.ePassed And x <> ProberController.clsProberController.ErrorCode.eFailed Then
+                    If x <> ProberController.clsProberController.ErrorCode.ePassed Then
                         MsgBox("Cal File Write Failure")
                     End If
                 End If
@@ -356,8 +362,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Deletes, in the reference image's folder only, every file whose name starts with the
-    ''' reference base name followed by row-column. Example: Ref.bmp, row 2, column 3 gives the
-    ''' pattern Ref2-3*.*, which matches the copies made by ArchiveReferenceImage.
+    ''' reference base name followed by row-column-. Example: Ref.bmp, row 2, column 3 gives the
+    ''' pattern Ref2-3-*.*, which matches the copies made by ArchiveReferenceImage.
     ''' </summary>
     Private Sub DeleteReferenceImages(ByVal iRow As Integer, ByVal iCol As Integer)
 
@@ -369,7 +375,7 @@ Partial Public Class frmMain
         Try
             sDirectory = System.IO.Path.GetDirectoryName(gsReferencePath)
             sFileName = System.IO.Path.GetFileNameWithoutExtension(gsReferencePath)
-            sFileName = sFileName & iRow.ToString & "-" & iCol.ToString & "*.*"
+            sFileName = sFileName & iRow.ToString & "-" & iCol.ToString & "-*.*"
             sFiles = System.IO.Directory.GetFiles(sDirectory, sFileName, System.IO.SearchOption.TopDirectoryOnly)
             For Each sFile In sFiles
                 System.IO.File.Delete(sFile)
@@ -415,7 +421,7 @@ Partial Public Class frmMain
                 sTempFilePath = CreateFilePath(sFilePath)
             End If
             If sTempFilePath <> "" Then
-                Dim sReader As New System.IO.StreamReader(sTempFilePath)
+                Using sReader As New System.IO.StreamReader(sTempFilePath)
                 Dim i As Integer = -2
                 While Not sReader.EndOfStream
                     sReadLine = sReader.ReadLine
@@ -441,6 +447,7 @@ Partial Public Class frmMain
                 ' Set once the whole file has been read, even if it held no point lines.
                 gbCalLoaded = True
                 sReader.Close()
+                End Using
             End If
         Catch ex As Exception
             DisplayException(ex)

@@ -153,6 +153,16 @@ Public Class CalibrationTests
     End Sub
 
     <Fact>
+    Public Sub DeleteReferenceImages_RemovesOnlyThatPointsCopies()
+        File.WriteAllText(d.CalibrationFolder & "ReferenceCI.BMP", "")
+        d.Call("ArchiveReferenceImage", 1, 1, 0)
+        d.Call("ArchiveReferenceImage", 1, 12, 0)
+        d.Call("DeleteReferenceImages", 1, 1)
+        Assert.False(File.Exists(d.CalibrationFolder & "ReferenceCI1-1-0.BMP"))
+        Assert.True(File.Exists(d.CalibrationFolder & "ReferenceCI1-12-0.BMP"))
+    End Sub
+
+    <Fact>
     Public Sub CalculateMiddleBottom_InterpolatesTwoSeventhsAndFiveSevenths()
         d.Field("gsSerialNumber") = "522-00001"
         For Each sHead As String In {"Z1", "Z2"}
