@@ -706,10 +706,10 @@ Partial Public Class frmMain
         Dim sOutText2 As String
         Dim iLoopCount As Integer
         Dim iCount As Integer
-        Dim swInFileTop As StreamReader
-        Dim swInFileBase As StreamReader
-        Dim swOutFileMiddle As StreamWriter
-        Dim swOutFileBottom As StreamWriter
+        Dim swInFileTop As StreamReader = Nothing
+        Dim swInFileBase As StreamReader = Nothing
+        Dim swOutFileMiddle As StreamWriter = Nothing
+        Dim swOutFileBottom As StreamWriter = Nothing
 
         Try
             ' Pass 0 handles the Z1 files and pass 1 the Z2 files; all four inputs must exist, or
@@ -780,8 +780,8 @@ Partial Public Class frmMain
                 ' later fails.
                 gbCalLoaded = True
 
-                ' The files are closed only on the normal path; closing the writers is what
-                ' flushes the buffered lines to disk.
+                ' The files are closed at the end of each pass, and by the Finally block if a
+                ' pass stops early; closing the writers is what flushes the buffered lines to disk.
                 swInFileTop.Close()
                 swInFileBase.Close()
                 swOutFileMiddle.Close()
@@ -790,6 +790,11 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            If swInFileTop IsNot Nothing Then swInFileTop.Close()
+            If swInFileBase IsNot Nothing Then swInFileBase.Close()
+            If swOutFileMiddle IsNot Nothing Then swOutFileMiddle.Close()
+            If swOutFileBottom IsNot Nothing Then swOutFileBottom.Close()
         End Try
     End Sub
 
