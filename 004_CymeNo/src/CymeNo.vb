@@ -1101,7 +1101,7 @@ Public Class CymeNo
                                 dDeviation = Math.Abs(dRefMinReading - dNegativeTolerance - dTestReading)
                             End If
                             If dTestReading > dRefMinReading + dPositiveTolerance Then
-                                dDeviation = Math.Abs(dTestReading - (dRefMaxReading + dPositiveTolerance))
+                                dDeviation = Math.Abs(dTestReading - (dRefMinReading + dPositiveTolerance))
                             End If
                         End If
                     End If
@@ -1154,7 +1154,7 @@ Public Class CymeNo
                                 dDeviation = Math.Abs(dRefMinReading - (dRefMinReading * (dNegativeTolerance / 100)) - dTestReading)
                             End If
                             If dTestReading > dRefMinReading + (dRefMinReading * (dPositiveTolerance / 100)) Then
-                                dDeviation = Math.Abs(dTestReading - (dRefMaxReading + (dRefMinReading * (dPositiveTolerance / 100))))
+                                dDeviation = Math.Abs(dTestReading - (dRefMinReading + (dRefMinReading * (dPositiveTolerance / 100))))
                             End If
                         End If
                     End If
