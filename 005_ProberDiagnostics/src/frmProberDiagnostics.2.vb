@@ -32,6 +32,11 @@ Partial Public Class frmProberDiagnostics
                     Exit Sub
             End Select
 
+            If gcSerial Is Nothing Then
+                MsgBox("Serial Port Not Open")
+                Exit Sub
+            End If
+
             mError = gcSerial.SerialClearWriteBuffer
             If mError = SerialError.ERROR_SUCCESS Then
                 ' do the work
@@ -313,6 +318,7 @@ Partial Public Class frmProberDiagnostics
             Next
         Catch ex As Exception
             Dim mstr As String = ""
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace, vbOKOnly, "Exception Error")
         End Try
 
         If Not mregCurrentUser Is Nothing Then mregCurrentUser.Close()
@@ -375,6 +381,7 @@ Partial Public Class frmProberDiagnostics
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace, vbOKOnly, "Exception Error")
         End Try
 
         If Not mregCurrentUser Is Nothing Then
@@ -505,6 +512,7 @@ Partial Public Class frmProberDiagnostics
                         mError = gcSerial.SerialInit(mintPort, Val(cboBaudRate.Text))
                     Catch ex As Exception
                         MsgBox("Port Unavailable")
+                        Exit Sub
                     End Try
                     If mError <> SerialError.ERROR_SUCCESS Then
                         MsgBox("Serial Init " & gcSerial.ErrorMessage(mError) & vbCrLf & mstrReProgramLogFile)
@@ -525,7 +533,7 @@ Partial Public Class frmProberDiagnostics
 
                         '' we need to load it here
 
-                        mstream = System.IO.File.OpenWrite(mstrFilePath)
+                        mstream = System.IO.File.Create(mstrFilePath)
                         mbHPF = System.Text.UnicodeEncoding.Unicode.GetBytes(mstrData)
                         mstream.Write(mbHPF, 0, mbHPF.Length)
                         mstream.Close()

@@ -181,6 +181,34 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ReProgram_AfterAFailedSend_SendsOnlyTheNewProgram()
+        Using pty As New PtyPair, d As New FormDriver
+            pty.UseAsPort(51)
+            Dim lSent As New List(Of String)
+            pty.Respond(Function(c)
+                            SyncLock lSent
+                                lSent.Add(c)
+                            End SyncLock
+                            Return "OK" & vbCr
+                        End Function)
+            ' A failed send leaves its longer program behind in the working file.
+            Dim sWork As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Dorrovel", "Hardware")
+            Directory.CreateDirectory(sWork)
+            File.WriteAllBytes(Path.Combine(sWork, "ReProgram.txt"), Text.Encoding.Unicode.GetBytes("SV3,1.026,28900 " & vbCrLf & "MPY " & vbCrLf & "WC " & vbCrLf & "MPX "))
+            d.SetText("txtSerialNumber", "480-01234")
+            d.Ctl(Of ComboBox)("cboSerialPort").Items.Add("COM51")
+            d.Ctl(Of ComboBox)("cboSerialPort").SelectedItem = "COM51"
+            d.FileToPick = Path.Combine(Path.GetTempPath(), "prober-test-reprogram2.HPF")
+            File.WriteAllBytes(d.FileToPick, Hpf("SV3,1.026,28900 " & vbCrLf & "MPY ", "<ENCRYPTION_SECRET>"))
+            d.Click("btnReProgram")
+            SyncLock lSent
+                Assert.Equal(New String() {"SV3,1.026,28900 ", "MPY "}, lSent.ToArray())
+            End SyncLock
+            File.Delete(d.FileToPick)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CameraOffsets_SetGetAndClear()
         Using d As New FormDriver
             d.SetText("txtSerialNumber", "530-0001")
