@@ -38,6 +38,7 @@ Partial Public Class frmProberDiagnostics
                 serror = gcSerial.SerialInit(nCom, CInt(Val(Me.cboBaudRate.Text)))
             Catch exSerial As Exception
                 MsgBox("Port Unavailable")
+                Exit Sub
             End Try
 
             If serror Then
@@ -195,6 +196,8 @@ Partial Public Class frmProberDiagnostics
 
         Catch exCheckCommunications As Exception
             MsgBox(exCheckCommunications.Message + vbNewLine + exCheckCommunications.StackTrace, MsgBoxStyle.OkOnly, "Exception Error")
+        Finally
+            If gcSerial IsNot Nothing AndAlso gcSerial.SerialIsOpen Then gcSerial.SerialClose()
         End Try
 
     End Sub
@@ -229,6 +232,7 @@ Partial Public Class frmProberDiagnostics
                 serror = gcSerial.SerialInit(nCom, CInt(Val(cboBaudRate.Text)))
             Catch exSerial As Exception
                 MsgBox("Port Unavailable")
+                Exit Sub
             End Try
 
             If serror Then
@@ -348,6 +352,8 @@ Partial Public Class frmProberDiagnostics
 
         Catch exCheckVersion As Exception
             MsgBox(exCheckVersion.Message + vbNewLine + exCheckVersion.StackTrace, MsgBoxStyle.OkOnly, "Exception Error")
+        Finally
+            If gcSerial IsNot Nothing AndAlso gcSerial.SerialIsOpen Then gcSerial.SerialClose()
         End Try
     End Sub
 
@@ -413,9 +419,12 @@ Partial Public Class frmProberDiagnostics
                 If encFileData <> "" Then
                     If File.Exists(encFileData) Then File.Delete(encFileData)
                     encFile = File.OpenWrite(encFileData)
-                    encFileArray = Convert.FromBase64String(encByteString)
-                    encFile.Write(encFileArray, 0, encFileArray.Length)
-                    encFile.Close()
+                    Try
+                        encFileArray = Convert.FromBase64String(encByteString)
+                        encFile.Write(encFileArray, 0, encFileArray.Length)
+                    Finally
+                        encFile.Close()
+                    End Try
                     encFile = Nothing
                 End If
             End If
