@@ -70,7 +70,7 @@ Partial Public Class frmProberDiagnostics
                     Case "552-"
                         bNMCProber = True
                         txtProberType.Text = "Access 2 Prober"
-                        gptProber = Prober.ProberType.AccessProber
+                        gptProber = Prober.ProberType.Access2Prober
                     Case "555-"
                         cboBaudRate.SelectedIndex = 1
                         txtProberType.Text = "Access USB"
@@ -261,6 +261,7 @@ Partial Public Class frmProberDiagnostics
             End If
             regSoftware.DeleteSubKey(strKey, False)
         Catch ex As Exception
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace, MsgBoxStyle.OkOnly, "Exception Error")
         End Try
 
         ' Closing happens after the Try so that keys opened before a failure are still closed;
@@ -332,13 +333,13 @@ Partial Public Class frmProberDiagnostics
 
                     objProber = New Prober
                     ' The type comes from the displayed name, not from gptProber, so names not
-                    ' listed here, such as "Access RF", map to None.
+                    ' listed here map to None.
                     Select Case txtProberType.Text
                         Case "Access"
                             eType = Prober.ProberType.Access
                         Case "Access USB"
                             eType = Prober.ProberType.AccessUSB
-                        Case "Access 2 USB"
+                        Case "Access 2 USB", "Access RF"
                             eType = Prober.ProberType.Access2USB
                         Case "Custom"
                             eType = Prober.ProberType.Custom
