@@ -1099,6 +1099,7 @@ Partial Public Class frmProberDiagnostics
                         ' A failed query logs the error and unchecks the polling switch; the
                         ' indicators are not updated on this tick.
                         chkNMCUpdate.CheckState = CheckState.Unchecked
+                        Exit Sub
                     Else
                         'Determine Stop Status
                         If bStop Then

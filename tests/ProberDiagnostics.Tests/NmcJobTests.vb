@@ -66,5 +66,17 @@ Public Class NmcJobTests
             Assert.Equal("", d.Text("txtStatusNMC"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Polling_StopsWhenTheControllerNoLongerAnswers()
+        Using d As FormDriver = Connected("672-00001")
+            d.Click("chkNMCUpdate")
+            CallByName(d.Field("gProberController"), "Close", CallType.Method)
+            d.Tick()
+            Assert.Contains("Query Door Interlock Stop", d.Text("txtStatusNMC"))
+            Assert.False(d.Ctl(Of CheckBox)("chkNMCUpdate").Checked)
+            Assert.False(d.Ctl(Of Timer)("timerNMCUpdate").Enabled)
+        End Using
+    End Sub
 End Class
 
