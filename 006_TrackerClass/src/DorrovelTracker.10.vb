@@ -38,8 +38,8 @@ Partial Public Class DorrovelTracker
         ' picks the final "FAILED" or "successfully completed" log line.
         Dim SensorCheck As Boolean
         ' Failure flag for the current stage. Each stage sets it False on a miss, and the code
-        ' sets it back to True after logging the failure. It is also handed to PulseCal, and it
-        ' decides the return value.
+        ' sets it back to True after logging the failure. It is also handed to PulseCal, and
+        ' together with SensorCheck it decides the return value.
         Dim OverallResult As Boolean
         Dim CalibrationDone As Boolean
         ' Chooses the stepping direction in the Sine X offset loop. When True, a reading above
@@ -197,6 +197,11 @@ Partial Public Class DorrovelTracker
             ' later shift the offset-stage targets and correct the sample sums in the phase sweep.
             CreateADOffsets()
             hwErr = PXIInterface.GetADOffsets(iLowOffset, iHighOffset)
+            If hwErr <> 0 Then
+                iHardwareError = hwErr
+                Calibrate3200SHV = TrackerError.Hardware
+                Exit Function
+            End If
 
             ' Trim DACs and phase offsets go through their Default calls before the per-range Get
             ' calls below read the starting values for each search.
@@ -628,11 +633,13 @@ Partial Public Class DorrovelTracker
                         iToleranceDelta = 0
                         CalibrationDone = True
                     Else
-                        ' The error and best pair are overwritten on every miss, so when the loop
-                        ' stops they describe the last setting that was measured.
-                        iToleranceDelta = Math.Abs(iAlignValue - iTemp32)
-                        bestSineSIn = byteSineSIn
-                        bestSineSInAdj = byteSineSInAdj
+                        ' The error and best pair are replaced only by a closer reading, so when
+                        ' the loop stops they describe the closest setting that was measured.
+                        If Math.Abs(iAlignValue - iTemp32) < iToleranceDelta Then
+                            iToleranceDelta = Math.Abs(iAlignValue - iTemp32)
+                            bestSineSIn = byteSineSIn
+                            bestSineSInAdj = byteSineSInAdj
+                        End If
                         If iTemp32 > iAlignValue Then
                             If byteSineSInAdj > 0 Then
                                 byteSineSInAdj = byteSineSInAdj - 1
@@ -662,8 +669,7 @@ Partial Public Class DorrovelTracker
                             End If
                             iPositiveDelta = True
                         End If
-                        ' The crossing check uses the last error measured, because iToleranceDelta
-                        ' was overwritten on this pass.
+                        ' The crossing check uses the best error seen so far in this loop.
                         If iPositiveDelta And iNegativeDelta Then
                             If iToleranceDelta > iSignalDelta Then
                                 OverallResult = False
@@ -905,9 +911,9 @@ Partial Public Class DorrovelTracker
                         End If
                         iPositiveDelta = True
                     End If
-                    ' After the reading has crossed the target, the loop ends only if the best
-                    ' error is already within 16 counts. Otherwise it keeps stepping.
-                    If iPositiveDelta And iNegativeDelta And iToleranceDelta <= 16 Then
+                    ' Crossing the target ends the search, and the stage fails only if the best
+                    ' error exceeds 16.
+                    If iPositiveDelta And iNegativeDelta Then
                         If iToleranceDelta > iSignalDelta Then
                             OverallResult = False
                         End If
@@ -1200,9 +1206,9 @@ Partial Public Class DorrovelTracker
             ' its Enabled state as it was.
             sCalErrors.Enabled = True
 
-            ' The return follows OverallResult, which the stages reset after their reports. It
-            ' reflects whatever state it is in after the PulseCal call.
-            If OverallResult Then
+            ' The return follows SensorCheck, which records stage failures, and OverallResult as
+            ' it stands after the PulseCal call.
+            If OverallResult And SensorCheck Then
                 Calibrate3200SHV = TrackerError.None
             Else
                 Calibrate3200SHV = TrackerError.CalibrationFailed
