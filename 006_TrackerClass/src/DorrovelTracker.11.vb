@@ -147,7 +147,7 @@ Partial Public Class DorrovelTracker
 
 						' baResponse is not resized here, so the caller must pass an array large
 						' enough for the payload.
-						For lintIndex = 0 To lsiBytesToRead - 1
+						For lintIndex = 0 To lsiBytesToRead - 5
 							baResponse(lintIndex) = lbytTemp2(lintIndex + 4)
 						Next lintIndex
 
@@ -215,7 +215,7 @@ Partial Public Class DorrovelTracker
 							iStatus = lbytTemp1(2)
 							iError = lbytTemp1(3)
 
-							For lintIndex = 0 To lsiBytesToRead - 1
+							For lintIndex = 0 To lsiBytesToRead - 5
 								baResponse(lintIndex) = lbytTemp1(lintIndex + 4)
 							Next lintIndex
 
