@@ -90,7 +90,7 @@ Partial Public Class DorrovelTracker
                         Case VoltageHV(36) : iVoltageNumber = CShort(36)
                         Case VoltageHV(37) : iVoltageNumber = CShort(37)
                         Case VoltageHV(38) : iVoltageNumber = CShort(38)
-                        Case VoltageHV(38) : iVoltageNumber = CShort(39)
+                        Case VoltageHV(39) : iVoltageNumber = CShort(39)
                         Case Else
                             iVoltageNumber = CShort(0)
                     End Select
@@ -362,7 +362,8 @@ Partial Public Class DorrovelTracker
                 Next
                 ' Moves the edge one point before the break and the middle one point past it; the
                 ' values there become the start and end levels of the ramp. If no edge was marked,
-                ' iEdge becomes -2 here, the read throws, and the function returns SoftwareError.
+                ' the rest of this half is skipped.
+                If iEdge = -1 Then Continue For
                 iEdge -= 1
                 iLowLV = baSignature(iEdge)
                 iMid += 1
@@ -387,15 +388,15 @@ Partial Public Class DorrovelTracker
                     End If
 
                     'Replace part of the signature to smooth it.
-                    If (50 + (50 * iVar) - iMid) >= iEdge Then
+                    If (50 + (100 * iVar) - iMid) >= iEdge Then
                         ' In the first half this centres the window on point 25, using the farther
                         ' of the two bounds. Edge 10 with middle 35 gives 50−35 = 15 ≥ 10, so iMid
                         ' becomes 40; edge 20 with middle 35 takes the other branch, and iEdge
                         ' becomes 15.
-                        iMid = 50 + (50 * iVar) - iEdge
+                        iMid = 50 + (100 * iVar) - iEdge
                         iUpLV = baSignature(iMid)
                     Else
-                        iEdge = 50 + (50 * iVar) - iMid
+                        iEdge = 50 + (100 * iVar) - iMid
                         iLowLV = baSignature(iEdge)
                     End If
 
@@ -567,6 +568,7 @@ Partial Public Class DorrovelTracker
 
             Return TrackerError.None
         Catch ex As Exception
+            If iByteCount > 0 Then FileClose(iByteCount)
             exError = ex
             Return TrackerError.SoftwareError
         End Try
