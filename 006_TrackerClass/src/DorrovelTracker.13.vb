@@ -569,9 +569,8 @@ Partial Public Class DorrovelTracker
                     Return TrackerError.FunctionNotSupported
                 Case TrackerType.PXITracker, TrackerType.Tracker30, TrackerType.TrackerAccess, TrackerType.Tracker2800, TrackerType.Tracker32, TrackerType.Tracker3200S, TrackerType.Tracker3200SHV
                     iStatus = PXIInterface.WriteMfgDate(sSecure, sMfgDate)
-                    ' A failed write here returns TrackerError.Read rather than Write, so callers
-                    ' testing for a failed write must check for Read.
-                    If iStatus <> 0 Then Return TrackerError.Read
+                    ' A nonzero status is returned as TrackerError.Write.
+                    If iStatus <> 0 Then Return TrackerError.Write
                 Case TrackerType.Tracker5100DS
                     Return TrackerError.InvalidTacker
                 Case Else
@@ -599,8 +598,8 @@ Partial Public Class DorrovelTracker
                     Return TrackerError.FunctionNotSupported
                 Case TrackerType.PXITracker, TrackerType.Tracker30, TrackerType.TrackerAccess, TrackerType.Tracker2800, TrackerType.Tracker32, TrackerType.Tracker3200S, TrackerType.Tracker3200SHV
                     iStatus = PXIInterface.WriteMeterDate(sSecure, sMeterDate)
-                    ' As in WriteMfgDate, a nonzero status is returned as TrackerError.Read.
-                    If iStatus <> 0 Then Return TrackerError.Read
+                    ' As in WriteMfgDate, a nonzero status is returned as TrackerError.Write.
+                    If iStatus <> 0 Then Return TrackerError.Write
                 Case TrackerType.Tracker5100DS
                     Return TrackerError.InvalidTacker
                 Case Else
