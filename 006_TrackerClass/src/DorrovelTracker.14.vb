@@ -172,7 +172,8 @@ Partial Public Class DorrovelTracker
                     vsPXI = sVoltage
                     rsPXI = sResistance
                     If SetVoltageResistance(vsPXI, rsPXI, False, False) <> TrackerError.None Then SendSignatureSettings = TrackerError.InvalidRange : Exit Function
-                    SetFrequency(sFrequency)
+                    eError = SetFrequency(sFrequency)
+                    If eError <> TrackerError.None Then SendSignatureSettings = eError : Exit Function
                     ' These conversions run after the hardware has been configured. An error or -1
                     ' from any of them still fails the call, leaving the hardware settings in
                     ' place.
@@ -202,7 +203,8 @@ Partial Public Class DorrovelTracker
                     vs30 = sVoltage
                     rs30 = sResistance
                     If SetVoltageResistance(vs30, rs30, False, False) <> TrackerError.None Then SendSignatureSettings = TrackerError.InvalidRange : Exit Function
-                    SetFrequency(sFrequency)
+                    eError = SetFrequency(sFrequency)
+                    If eError <> TrackerError.None Then SendSignatureSettings = eError : Exit Function
                     eError = ConvertToResistanceNumber(sResistance, rl30)
                     If eError <> TrackerError.None Then SendSignatureSettings = eError : Exit Function
                     If rl30 = -1 Then SendSignatureSettings = TrackerError.InvalidRange : Exit Function
