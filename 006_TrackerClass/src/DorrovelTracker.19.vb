@@ -54,6 +54,7 @@ Partial Public Class DorrovelTracker
         Dim bDCOverRange As Boolean
         Dim sPulseV As String
         Dim sCheck As String
+        Dim bAnyStepFailed As Boolean
 
         Try
 
@@ -199,9 +200,9 @@ Partial Public Class DorrovelTracker
                             sDisplay = "Voltage = " & CStr(iP10V / 10) & "V Measured = " & dTotal & "V PosG1 = " & dPosG1Volt & "V NegG1 = " & dNegG1Volt & "V PosG2 = " & dPosG2Volt & "V NegG2 = " & dNegG2Volt & "V DAC = " & CStr(iPulseLevel)
                             DisplayStatusString(sStatus, sDisplay, swLogFile, "", "", "")
 
-                            ' A reading above the target moves the code down by one. If the code
-                            ' is already 0, the step ends as failed.
-                            If dTotal > (iP10V / 10) Then 'I need to increase the DC level
+                            ' A reading above the 1mV window moves the code down by one. If the
+                            ' code is already 0, the step ends as failed.
+                            If dTotal >= ((iP10V / 10) + 0.001) Then 'I need to increase the DC level
                                 If iPulseLevel > 0 Then
                                     iPulseLevel = iPulseLevel - 1
                                     bDCUnderRange = True
@@ -211,9 +212,9 @@ Partial Public Class DorrovelTracker
                                 End If
                             End If
 
-                            ' A reading below the target moves the code up by one, up to 4095. At
-                            ' 4095 the step ends as failed.
-                            If dTotal < (iP10V / 10) Then
+                            ' A reading below the 1mV window moves the code up by one, up to 4095.
+                            ' At 4095 the step ends as failed.
+                            If dTotal <= ((iP10V / 10) - 0.001) Then
                                 If iPulseLevel < 4095 Then
                                     iPulseLevel = iPulseLevel + 1
                                     bDCOverRange = True
@@ -225,7 +226,7 @@ Partial Public Class DorrovelTracker
 
                             ' Ends the search when the reading is within ±0.001V of the target, or
                             ' when both directions have been taken. For example, 3.7012V moves the
-                            ' code down, then 3.6995V moves it up: both flags are now set, so the
+                            ' code down, then 3.6985V moves it up: both flags are now set, so the
                             ' loop ends and the ±0.02V check decides the result.
                             If (dTotal < ((iP10V / 10) + 0.001) And dTotal > ((iP10V / 10) - 0.001)) Or (bDCOverRange = True And bDCUnderRange = True) Then
                                 bPassed = True
@@ -246,8 +247,10 @@ Partial Public Class DorrovelTracker
                             sDisplay = sPulseV & " Unable to Align - Failed ***"
                             bPassed = False
                             DisplayStatusString(sStatus, sDisplay, swLogFile, "", "", "")
-                            sStatus.Text = sDisplay & vbCrLf
-                            sStatus.Update()
+                            If sStatus IsNot Nothing Then
+                                sStatus.Text = sDisplay & vbCrLf
+                                sStatus.Update()
+                            End If
                         Else
                             ' Compares absolute values against the ±0.02V window. A reading of
                             ' 3.675V for a 3.7V target is below 3.680 and is reported as Failed,
@@ -255,13 +258,17 @@ Partial Public Class DorrovelTracker
                             If (Math.Abs(dTotal) < (Math.Abs(dPulseV) - dPulseADCRange)) Then
                                 sDisplay = sPulseV & " < " & sCheck & " Failed ***"
                                 bPassed = False
-                                sStatus.Text = sDisplay & vbCrLf
-                                sStatus.Update()
+                                If sStatus IsNot Nothing Then
+                                    sStatus.Text = sDisplay & vbCrLf
+                                    sStatus.Update()
+                                End If
                             ElseIf (Math.Abs(dTotal) > (Math.Abs(dPulseV) + dPulseADCRange)) Then
                                 sDisplay = sPulseV & " > " & sCheck & " Failed ***"
                                 bPassed = False
-                                sStatus.Text = sDisplay & vbCrLf
-                                sStatus.Update()
+                                If sStatus IsNot Nothing Then
+                                    sStatus.Text = sDisplay & vbCrLf
+                                    sStatus.Update()
+                                End If
                             Else
                                 sDisplay = sPulseV & " in " & sCheck & " Passed"
                                 bPassed = True
@@ -270,18 +277,24 @@ Partial Public Class DorrovelTracker
                             PXIInterface.SetPulseCalLevel(iP10V, iPulseLevel)
                         End If
 
+                        If bPassed = False Then bAnyStepFailed = True
                     Next iP10V
 
-                    ' The summary line replaces everything in sStatus and uses bPassed as it
-                    ' stands after the last step.
+                    ' The summary line replaces everything in sStatus and uses bPassed, which is
+                    ' False if any step failed.
+                    If bAnyStepFailed = True Then bPassed = False
                     If bPassed = True Then
                         sDisplay = "Pulse Alignment PASSED"
-                        sStatus.Text = sDisplay & vbCrLf
-                        sStatus.Update()
+                        If sStatus IsNot Nothing Then
+                            sStatus.Text = sDisplay & vbCrLf
+                            sStatus.Update()
+                        End If
                     Else
                         sDisplay = "Pulse Alignment FAILED ***"
-                        sStatus.Text = sDisplay & vbCrLf
-                        sStatus.Update()
+                        If sStatus IsNot Nothing Then
+                            sStatus.Text = sDisplay & vbCrLf
+                            sStatus.Update()
+                        End If
                     End If
 
                     ' Saves the levels stored by SetPulseCalLevel. It then returns the output to

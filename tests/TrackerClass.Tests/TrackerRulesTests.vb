@@ -73,4 +73,13 @@ Public Class TrackerRulesTests
         Assert.Equal("Hardware Error: File not found", oUnit.ErrorMessage(oUnit.LastError))
     End Sub
 
+    ''' <summary>The pulse alignment on its own, without a status box: every level is walked and the levels are saved.</summary>
+    <Fact>
+    Public Sub PulseCal_WithoutAStatusBox()
+        Open("Open")
+        Dim txtErrors As New TextBox, bPassed As Boolean
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oUnit.PulseCal(txtErrors, bPassed))
+        Assert.True(bPassed)
+    End Sub
+
 End Class
