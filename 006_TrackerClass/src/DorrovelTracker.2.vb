@@ -117,6 +117,8 @@ Partial Public Class DorrovelTracker
                             End If
 
                         Case Else
+                            ttTracker = TrackerType.None
+                            gbInit = False
                             Return TrackerError.InvalidPort
                     End Select
 
@@ -161,6 +163,8 @@ Partial Public Class DorrovelTracker
 
                             Return TrackerError.None
                         Case Else
+                            ttTracker = TrackerType.None
+                            gbInit = False
                             Return TrackerError.InvalidPort
 
                     End Select
@@ -198,6 +202,8 @@ Partial Public Class DorrovelTracker
 
                             Return TrackerError.None
                         Case Else
+                            ttTracker = TrackerType.None
+                            gbInit = False
                             Return TrackerError.InvalidPort
 
                     End Select
@@ -241,6 +247,8 @@ Partial Public Class DorrovelTracker
 
                             Return TrackerError.None
                         Case Else
+                            ttTracker = TrackerType.None
+                            gbInit = False
                             Return TrackerError.InvalidPort
 
                     End Select
@@ -278,6 +286,8 @@ Partial Public Class DorrovelTracker
 
                             Return TrackerError.None
                         Case Else
+                            ttTracker = TrackerType.None
+                            gbInit = False
                             Return TrackerError.InvalidPort
 
                     End Select
@@ -326,6 +336,8 @@ Partial Public Class DorrovelTracker
 
                             Return TrackerError.None
                         Case Else
+                            ttTracker = TrackerType.None
+                            gbInit = False
                             Return TrackerError.InvalidPort
 
                     End Select
@@ -362,6 +374,8 @@ Partial Public Class DorrovelTracker
 
                             Return TrackerError.None
                         Case Else
+                            ttTracker = TrackerType.None
+                            gbInit = False
                             Return TrackerError.InvalidPort
 
                     End Select
@@ -387,6 +401,8 @@ Partial Public Class DorrovelTracker
                             Return TrackerError.None
 
                         Case Else
+                            ttTracker = TrackerType.None
+                            gbInit = False
                             Return TrackerError.InvalidPort
 
                     End Select
@@ -412,17 +428,21 @@ Partial Public Class DorrovelTracker
                             Return TrackerError.None
 
                         Case Else
+                            ttTracker = TrackerType.None
+                            gbInit = False
                             Return TrackerError.InvalidPort
 
                     End Select
 
-                ' The 5100DS is rejected, but gbInit and ttTracker keep the values set above.
-                ' Close on this model also returns InvalidTacker without clearing them.
+                ' The 5100DS is rejected, and the values set above are rolled back.
                 Case TrackerType.Tracker5100DS
+                    ttTracker = TrackerType.None
+                    gbInit = False
                     Return TrackerError.InvalidTacker
                 Case Else
 
                     ttTracker = TrackerType.None
+                    gbInit = False
                     Return TrackerError.InvalidTacker
 
             End Select

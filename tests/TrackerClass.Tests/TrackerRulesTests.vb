@@ -73,6 +73,14 @@ Public Class TrackerRulesTests
         Assert.Equal("Hardware Error: File not found", oUnit.ErrorMessage(oUnit.LastError))
     End Sub
 
+    ''' <summary>A port the model has no link on is refused, and the unit stays free to connect on its own port.</summary>
+    <Fact>
+    Public Sub Init_AfterAnUnsupportedPortConnectsOnUSB()
+        StandIn.Configure("Open")
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.InvalidPort, oUnit.Init(TrackerClass.DorrovelTracker.TrackerType.Tracker32, TrackerClass.DorrovelTracker.TrackerPort.COM1, ""))
+        Assert.Equal(TrackerClass.DorrovelTracker.TrackerError.None, oUnit.Init(TrackerClass.DorrovelTracker.TrackerType.Tracker32, TrackerClass.DorrovelTracker.TrackerPort.USB, ""))
+    End Sub
+
     ''' <summary>The pulse alignment on its own, without a status box: every level is walked and the levels are saved.</summary>
     <Fact>
     Public Sub PulseCal_WithoutAStatusBox()
