@@ -622,7 +622,7 @@ Partial Public Class DorrovelTracker
                         End If
                     Else
                         'get the external signature
-                        GetSignature200(bSetLoopComp, bSetOffset, iOffsetPhase, iOffsetADC1, iOffsetADC2, iYOffsetADC1, iYOffsetPhase, tdSig1, iADOffsetX, iADOffsetY, bSetFix)
+                        talk = GetSignature200(bSetLoopComp, bSetOffset, iOffsetPhase, iOffsetADC1, iOffsetADC2, iYOffsetADC1, iYOffsetPhase, tdSig1, iADOffsetX, iADOffsetY, bSetFix)
                         If talk <> TrackerError.None Then Return talk
                     End If
 
@@ -917,7 +917,7 @@ Partial Public Class DorrovelTracker
                         End If
                     Else
                         'get the external signature
-                        GetSignature200(bSetLoopComp, bSetOffset, iOffsetPhase, iOffsetADC1, iOffsetADC2, iYOffsetADC1, iYOffsetPhase, tdSig1, iADOffsetX, iADOffsetY, bSetFix)
+                        talk = GetSignature200(bSetLoopComp, bSetOffset, iOffsetPhase, iOffsetADC1, iOffsetADC2, iYOffsetADC1, iYOffsetPhase, tdSig1, iADOffsetX, iADOffsetY, bSetFix)
                         If talk <> TrackerError.None Then Return talk
                     End If
 
@@ -1240,7 +1240,7 @@ Partial Public Class DorrovelTracker
                         End If
                     Else
                         'get the external signature
-                        GetSignature200(bSetLoopComp, bSetOffset, iOffsetPhase, iOffsetADC1, iOffsetADC2, iYOffsetADC1, iYOffsetPhase, tdSig1, iADOffsetX, iADOffsetY, bSetFix)
+                        talk = GetSignature200(bSetLoopComp, bSetOffset, iOffsetPhase, iOffsetADC1, iOffsetADC2, iYOffsetADC1, iYOffsetPhase, tdSig1, iADOffsetX, iADOffsetY, bSetFix)
                         If talk <> TrackerError.None Then Return talk
                     End If
 
