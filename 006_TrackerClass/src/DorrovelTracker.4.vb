@@ -20,7 +20,11 @@ Partial Public Class DorrovelTracker
         Try
             ' The buffer holds 1000 X samples at indices 0 to 999 followed by 1000 Y samples
             ' at 1000 to 1999, and the loop below relies on that layout.
-            Call PXIInterface.QuerySignature2000(iDelay, 1000, SigBuffer, 0)
+            iTemp = PXIInterface.QuerySignature2000(iDelay, 1000, SigBuffer, 0)
+            If iTemp <> 0 Then
+                iHardwareError = iTemp
+                Return TrackerError.Hardware
+            End If
             Call NormalizeSignature(SigBuffer)
 
             ' Takes every tenth sample to get 100 points. With loop compensation the start
