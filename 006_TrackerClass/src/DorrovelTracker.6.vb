@@ -72,9 +72,9 @@ Partial Public Class DorrovelTracker
             OffsetLimit = 96
         End If
 
-        ' The prompt appears only when an error box is supplied, so calls without a UI skip it.
+        ' The prompt appears only when an error box is supplied and prompts are enabled.
         ' Cancelling returns before any hardware is touched.
-        If sTestErrors IsNot Nothing Then
+        If sTestErrors IsNot Nothing AndAlso bPrompts Then
             result = MsgBox("Connect cables and other instruments that connected during Alignment." & vbCrLf & "Do not connect board under test.", MsgBoxStyle.OkCancel, "Alignment Verification")
             If result = vbCancel Then
                 Call DisplayResultsString(sTestErrors, "Alignment Verification Canceled FAILED***", swLogFile, "", "", "")
@@ -338,7 +338,7 @@ Partial Public Class DorrovelTracker
                 ' Unlike the earlier figure, this span is not halved. Example: a highest sample of
                 ' 3600 and a lowest of 400 give 3200, so the difference is 0.
                 ZCal = value - Math.Abs(ivalue)
-                ResultX = XAlign - ZCal
+                ResultX = Math.Abs(XAlign - ZCal)
 
                 If ResultX > OutOfRangeLimit Then
                     bPass = False

@@ -323,7 +323,7 @@ Partial Public Class DorrovelTracker
             ' and a trough of 150 give 3150, so dev is 50.
             y = MinTol - Math.Abs(MaxTol)
             dev = ExpectVolt - y
-            If dev > Ch1TempStartPeakTol Then
+            If Math.Abs(dev) > Ch1TempStartPeakTol Then
                 bv = False
                 DisplayResultsString(sTestErrors, "Sine SIn Verify", swLogFile, InputVolt & "V", "Difference = " & dev & " FAILED***", "")
             Else

@@ -253,10 +253,9 @@ Partial Public Class DorrovelTracker
                 If iTemp < iMinX Then iMinX = iTemp
             Next i
             iTemp = iMaxX - Math.Abs(iMinX)
-            ' This test fails when the swing falls short of 3200 by more than iVerifyTol. A swing
-            ' above 3200 gives a negative difference and passes.
+            ' This test fails when the swing misses 3200 by more than iVerifyTol either way.
             iDifference = iPhaseIndex - iTemp
-            If iDifference > iVerifyTol Then
+            If Math.Abs(iDifference) > iVerifyTol Then
                 bPassed = False
                 DisplayResultsString(sTestErrors, "Sine SIn Verify", swLogFile, sTemp & "V", "Difference = " & iDifference & " FAILED***", "")
             Else
