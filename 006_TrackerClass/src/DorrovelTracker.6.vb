@@ -286,7 +286,7 @@ Partial Public Class DorrovelTracker
                 XOffAlign = lngSumX / 1000
                 ResultX = ZCal - XAlign
 
-                If ResultX > tolerance Then
+                If Math.Abs(ResultX) > tolerance Then
                     bPass = False
                     Call DisplayResultsString(sTestErrors, "Sine X Verify", swLogFile, sVoltage & "V", "Difference = " & ResultX & " FAILED ***", "")
                 Else
@@ -297,7 +297,7 @@ Partial Public Class DorrovelTracker
                 ' Example: XOffset 48 gives a reference of 2000, and a mean of 2030 gives a
                 ' difference of 30.
                 ResultX = XOffAlign - calFacY
-                If ResultX > tolerance Then
+                If Math.Abs(ResultX) > tolerance Then
                     bPass = False
                     Call DisplayResultsString(sTestErrors, "Sine X Offset Verify", swLogFile, sVoltage & "V", "Difference = " & ResultX & " FAILED ***", "")
                 Else
@@ -385,7 +385,7 @@ Partial Public Class DorrovelTracker
                 ' XOffset. The Y offset check uses OffsetLimit rather than tolerance.
                 calFacY = 2048 - YOffset
                 ResultY = YOffAlign - calFacY
-                If ResultY > OffsetLimit Then
+                If Math.Abs(ResultY) > OffsetLimit Then
                     bPass = False
                     Call DisplayResultsString(sTestErrors, "Sine Y Offset Verify", swLogFile, sVoltage & "V", "Difference = " & ResultY & " FAILED ***", "")
                 Else

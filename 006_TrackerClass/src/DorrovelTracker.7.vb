@@ -278,7 +278,7 @@ Partial Public Class DorrovelTracker
             ' selected above.
             MeterF = CInt(MeterV / 1000)
             dev = y - ExpectVolt
-            If dev > samptol Then
+            If Math.Abs(dev) > samptol Then
                 bv = False
                 DisplayResultsString(sTestErrors, "Sine X Verify", swLogFile, InputVolt & "V", "Difference = " & dev & " FAILED ***", "")
             Else
@@ -286,7 +286,7 @@ Partial Public Class DorrovelTracker
             End If
 
             dev = MeterF - OffsetCenter
-            If dev > samptol Then
+            If Math.Abs(dev) > samptol Then
                 bv = False
                 DisplayResultsString(sTestErrors, "Sine X Offset Verify", swLogFile, InputVolt & "V", "Difference = " & dev & " FAILED ***", "")
             Else
@@ -357,7 +357,7 @@ Partial Public Class DorrovelTracker
             ' against OffsetTol instead of samptol.
             OffsetCenter = 2048 - MeterYOffset
             dev = MeterF - OffsetCenter
-            If dev > OffsetTol Then
+            If Math.Abs(dev) > OffsetTol Then
                 bv = False
                 DisplayResultsString(sTestErrors, "Sine Y Offset Verify", swLogFile, InputVolt & "V", "Difference = " & dev & " FAILED ***", "")
             Else

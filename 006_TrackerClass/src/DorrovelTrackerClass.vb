@@ -211,21 +211,21 @@ Partial Public Class DorrovelTracker
                 iTemp1 += iSignature(i)
             Next i
             ' The measured half-amplitude is (max - |min|) / 2. For example, max 2300 and min 1800
-            ' give 250. The test fails only when this exceeds the expected value by more than
+            ' give 250. The test fails when this differs from the expected value by more than
             ' iSineTol.
             iTemp = CInt((iMaxX - Math.Abs(iMinX)) / 2)
             ' The mean of the same 1000 samples is the offset. It is compared with the centre
-            ' chosen for this key, and again only an excess over iSineTol fails.
+            ' chosen for this key, and again a difference over iSineTol fails.
             iOffsetX = CInt(iTemp1 / 1000)
             iDifference = iTemp - iPhaseIndex
-            If iDifference > iSineTol Then
+            If Math.Abs(iDifference) > iSineTol Then
                 bPassed = False
                 DisplayResultsString(sTestErrors, "Sine X Verify", swLogFile, sTemp & "V", "Difference = " & iDifference & " FAILED ***", "")
             Else
                 DisplayStatusString(sStatus, "Sine X Verify", swLogFile, sTemp & "V", "Difference = " & iDifference & " Passed", "")
             End If
             iDifference = iOffsetX - iADCenter
-            If iDifference > iSineTol Then
+            If Math.Abs(iDifference) > iSineTol Then
                 bPassed = False
                 DisplayResultsString(sTestErrors, "Sine X Offset Verify", swLogFile, sTemp & "V", "Difference = " & iDifference & " FAILED ***", "")
             Else
@@ -286,7 +286,7 @@ Partial Public Class DorrovelTracker
             ' capture of this key read.
             iADCenter = 2048 - iSignatureY
             iDifference = iOffsetY - iADCenter
-            If iDifference > iPhaseTol Then
+            If Math.Abs(iDifference) > iPhaseTol Then
                 bPassed = False
                 DisplayResultsString(sTestErrors, "Sine Y Offset Verify", swLogFile, sTemp & "V", "Difference = " & iDifference & " FAILED ***", "")
             Else
