@@ -187,6 +187,11 @@ Partial Public Class DorrovelTracker
             ' just produced; ADOffsetP and ADOffsetN then stay fixed for the rest of the run.
             Call CreateADOffsets()
             RetFn = PXIInterface.GetADOffsets(ADOffsetP, ADOffsetN)
+            If RetFn <> 0 Then
+                iHardwareError = RetFn
+                CalibratePXIAnd30And2800 = TrackerError.Hardware
+                Exit Function
+            End If
             ' Each channel gets three searches in order: the level on trims 0 and 1, the centre on
             ' trim 2, and the swing on trims 6 and 7. Each search is reported as passed or failed
             ' before the next one starts.
@@ -950,11 +955,9 @@ Partial Public Class DorrovelTracker
                         End If
                         ScanSignFound = True
                     End If
-                    ' Unlike the other searches, a crossing alone does not end this one. It stops
-                    ' on a crossing only once the best error recorded is within 16; otherwise the
-                    ' loop goes on stepping trim 5, and it also ends on an exact match or at 0 or
-                    ' 255.
-                    If ScanSignFound And OffsetAlign And DeltaResistanceLoop <= 16 Then
+                    ' As in the other searches, a crossing ends this one and it is judged on the
+                    ' best error recorded; it also ends on an exact match or at 0 or 255.
+                    If ScanSignFound And OffsetAlign Then
                         'Two different values if high and low adjust
                         If DeltaResistanceLoop > TestTolerance Then
                             FreqFound = False
@@ -1029,8 +1032,8 @@ Partial Public Class DorrovelTracker
                                 End If
                         End Select
                     Case 1
-                        ' For scanner 1 the routing mirrors scanner 0 with the other flags. Of the
-                        ' Tracker32 family, only the Tracker32 itself is listed, and a type with
+                        ' For scanner 1 the routing mirrors scanner 0 with the other flags. The
+                        ' Tracker32 family is listed as for scanner 0, and a type with
                         ' no matching case makes no routing call in this pass.
                         Select Case ttTracker
                             Case TrackerType.PXITracker, TrackerType.Tracker30
@@ -1059,7 +1062,7 @@ Partial Public Class DorrovelTracker
                                         Exit Function
                                     End If
                                 End If
-                            Case TrackerType.Tracker32
+                            Case TrackerType.Tracker32, TrackerType.Tracker3200S, TrackerType.Tracker3200SHV
                                 RetFn = PXIInterface.SetChannel(False, False, True, True)
                                 If RetFn <> 0 Then
                                     iHardwareError = RetFn
