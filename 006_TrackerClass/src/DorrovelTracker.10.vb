@@ -419,6 +419,18 @@ Partial Public Class DorrovelTracker
                     DisplayStatusString(sStatus, "Sine X Offset ", swLogFile, sStatusString & "V", "byteSineXOffest = " & CStr(byteSineXOffset), "")
                     DisplayStatusString(sStatus, "Sine X Align ", swLogFile, sStatusString & "V", "Val = " & iAlignValue & " AlignVal = " & iTemp32 & " Difference = " & iToleranceDelta & " Tolerance: " & CStr(iSignalDelta), "")
                 Loop While Not CalibrationDone
+                hwErr = PXIInterface.SetTrimDACSetting(iAlignRange, TrimDACs.XDAC, bestSineX)
+                If hwErr <> 0 Then
+                    iHardwareError = hwErr
+                    Calibrate3200SHV = TrackerError.Hardware
+                    Exit Function
+                End If
+                hwErr = PXIInterface.SetTrimDACSetting(iAlignRange, TrimDACs.YDAC, bestSineXAdj)
+                If hwErr <> 0 Then
+                    iHardwareError = hwErr
+                    Calibrate3200SHV = TrackerError.Hardware
+                    Exit Function
+                End If
                 ' A failure is logged with FAILED and clears SensorCheck. OverallResult is then
                 ' set back to True, so later stages are judged on their own.
                 If Not OverallResult Then
@@ -559,6 +571,12 @@ Partial Public Class DorrovelTracker
                         DisplayStatusString(sStatus, "Sine X Offset ", swLogFile, sStatusString & "V", "byteSineXOffest = " & CStr(byteSineXOffset), "")
                     End If
                 Loop While Not CalibrationDone
+                hwErr = PXIInterface.SetTrimDACSetting(iAlignRange, TrimDACs.XOffset, bestSineXOffset)
+                If hwErr <> 0 Then
+                    iHardwareError = hwErr
+                    Calibrate3200SHV = TrackerError.Hardware
+                    Exit Function
+                End If
                 ' The failure line reports iToleranceDelta, which is the best error or the error
                 ' at the DAC limit. SensorCheck is cleared and OverallResult is reset as in the
                 ' other stages.
@@ -681,6 +699,18 @@ Partial Public Class DorrovelTracker
                     ' byteSineXAdj.
                     DisplayStatusString(sStatus, "Sine SIn Align ", swLogFile, sStatusString & "V", "byteSineSInAdj = " & CStr(byteSineSInAdj) & " byteSineSIn = " & CStr(byteSineSIn) & " byteSineX = " & CStr(byteSineXAdj), "")
                 Loop While Not CalibrationDone
+                hwErr = PXIInterface.SetTrimDACSetting(iAlignRange, TrimDACs.SineOffset, bestSineSIn)
+                If hwErr <> 0 Then
+                    iHardwareError = hwErr
+                    Calibrate3200SHV = TrackerError.Hardware
+                    Exit Function
+                End If
+                hwErr = PXIInterface.SetTrimDACSetting(iAlignRange, TrimDACs.SynthOffset, bestSineSInAdj)
+                If hwErr <> 0 Then
+                    iHardwareError = hwErr
+                    Calibrate3200SHV = TrackerError.Hardware
+                    Exit Function
+                End If
                 ' A failure clears SensorCheck and resets OverallResult before the next range
                 ' begins.
                 If Not OverallResult Then
@@ -830,6 +860,18 @@ Partial Public Class DorrovelTracker
                     DisplayStatusString(sStatus, "Sine Y Align ", swLogFile, sStatusString & "V", "byteSineYAdj = " & CStr(byteSineYAdj) & " byteSineY = " & CStr(byteSineY), "")
                 End If
             Loop While Not CalibrationDone
+            hwErr = PXIInterface.SetTrimDACSetting(iAlignRange, TrimDACs.YOffset, bestSineY)
+            If hwErr <> 0 Then
+                iHardwareError = hwErr
+                Calibrate3200SHV = TrackerError.Hardware
+                Exit Function
+            End If
+            hwErr = PXIInterface.SetTrimDACSetting(iAlignRange, TrimDACs.YOffsetSHV, bestSineYAdj)
+            If hwErr <> 0 Then
+                iHardwareError = hwErr
+                Calibrate3200SHV = TrackerError.Hardware
+                Exit Function
+            End If
             If Not OverallResult Then
                 DisplayResultsString(sCalErrors, "Sine Y Align", swLogFile, sStatusString & "V", "Difference = " & iToleranceDelta & " Tolerance: " & CStr(iSignalDelta) & " FAILED ***", "")
                 SensorCheck = False
@@ -924,6 +966,12 @@ Partial Public Class DorrovelTracker
                 ' offset.
                 DisplayStatusString(sStatus, "Sine Y Offset Align ", swLogFile, sStatusString & "V", "Val = " & CStr(iTemp32) & " AlignVal = " & iAlignValue & "byteSineYOffset = " & CStr(byteSineYOffset), "")
             Loop While Not CalibrationDone
+            hwErr = PXIInterface.SetTrimDACSetting(iAlignRange, TrimDACs.YDACSHV, bestSineYOffset)
+            If hwErr <> 0 Then
+                iHardwareError = hwErr
+                Calibrate3200SHV = TrackerError.Hardware
+                Exit Function
+            End If
             ' Here FAILED and Passed go in the last argument rather than being appended to the
             ' detail text.
             If Not OverallResult Then

@@ -422,6 +422,18 @@ Partial Public Class DorrovelTracker
                         ' per step in the log.
                         Call DisplayStatusString(sStatus, "Sine X ", swLogFile, CheckPointVoltage & "V", "byteSineX = " & byteSineX & " byteSineXAdj = " & byteSineXAdj, "")
                     Loop Until SinAdjFound
+                    RetFn = PXIInterface.SetTrimDACSetting(ChannelLoop, 0, tempByteSineX)
+                    If RetFn <> 0 Then
+                        iHardwareError = RetFn
+                        CalibratePXIAnd30And2800 = TrackerError.Hardware
+                        Exit Function
+                    End If
+                    RetFn = PXIInterface.SetTrimDACSetting(ChannelLoop, 1, tempByteSineXAdj)
+                    If RetFn <> 0 Then
+                        iHardwareError = RetFn
+                        CalibratePXIAnd30And2800 = TrackerError.Hardware
+                        Exit Function
+                    End If
                     ' A failed level search is reported through sCalErrors and clears
                     ' ScanAlignGood, and FreqFound is reset so that the centre search is judged on
                     ' its own.
@@ -572,6 +584,12 @@ Partial Public Class DorrovelTracker
                             Call DisplayStatusString(sStatus, "Sine X Offset ", swLogFile, CheckPointVoltage & "V", "byteSineXOffest = " & byteSineXOffset, "")
                         End If
                     Loop Until SinAdjFound
+                    RetFn = PXIInterface.SetTrimDACSetting(ChannelLoop, 2, tempByteSineXOffset)
+                    If RetFn <> 0 Then
+                        iHardwareError = RetFn
+                        CalibratePXIAnd30And2800 = TrackerError.Hardware
+                        Exit Function
+                    End If
                     ' Reporting is the same as for the level search: a failure clears
                     ' ScanAlignGood, and FreqFound is reset for the next search.
                     If Not FreqFound Then
@@ -707,6 +725,18 @@ Partial Public Class DorrovelTracker
                         End If
                         Call DisplayStatusString(sStatus, "Sine SIn Align ", swLogFile, CheckPointVoltage & "V", "byteSineSInAdj = " & byteSineSInAdj & "byteSineSIn = " & byteSineSIn & " byteSineX = " & byteSineXAdj, "")
                     Loop Until SinAdjFound
+                    RetFn = PXIInterface.SetTrimDACSetting(ChannelLoop, 6, tempByteSineSIn)
+                    If RetFn <> 0 Then
+                        iHardwareError = RetFn
+                        CalibratePXIAnd30And2800 = TrackerError.Hardware
+                        Exit Function
+                    End If
+                    RetFn = PXIInterface.SetTrimDACSetting(ChannelLoop, 7, tempByteSineSInAdj)
+                    If RetFn <> 0 Then
+                        iHardwareError = RetFn
+                        CalibratePXIAnd30And2800 = TrackerError.Hardware
+                        Exit Function
+                    End If
 
                     ' Failure handling is the same as in the two searches above.
                     If Not FreqFound Then
@@ -871,6 +901,18 @@ Partial Public Class DorrovelTracker
                     Call DisplayStatusString(sStatus, "Sine Y Align ", swLogFile, CheckPointVoltage & "V", "byteSineYAdj = " & byteSineYAdj & " byteSineY = " & byteSineY, "")
                 End If
             Loop Until SinAdjFound
+            RetFn = PXIInterface.SetTrimDACSetting(ChannelLoop, 3, tempByteSineY)
+            If RetFn <> 0 Then
+                iHardwareError = RetFn
+                CalibratePXIAnd30And2800 = TrackerError.Hardware
+                Exit Function
+            End If
+            RetFn = PXIInterface.SetTrimDACSetting(ChannelLoop, 4, tempByteSineYAdj)
+            If RetFn <> 0 Then
+                iHardwareError = RetFn
+                CalibratePXIAnd30And2800 = TrackerError.Hardware
+                Exit Function
+            End If
             ' Sine Y failures are reported and recorded in ScanAlignGood the same way as the
             ' channel searches.
             If Not FreqFound Then
@@ -967,6 +1009,12 @@ Partial Public Class DorrovelTracker
                 End If
                 Call DisplayStatusString(sStatus, "Sine Y Offset Align ", swLogFile, CheckPointVoltage & "V", "byteSineYOffset = " & byteSineYOffset, "")
             Loop Until SinAdjFound
+            RetFn = PXIInterface.SetTrimDACSetting(ChannelLoop, 5, tempByteSineYOffset)
+            If RetFn <> 0 Then
+                iHardwareError = RetFn
+                CalibratePXIAnd30And2800 = TrackerError.Hardware
+                Exit Function
+            End If
             ' Here the FAILED or Passed marker is passed as the last argument of the display call
             ' rather than inside the message text.
             If Not FreqFound Then

@@ -285,6 +285,16 @@ Partial Public Class DorrovelTracker
                         End If
                     End If
                 Loop Until bolExit
+                err_code = PXIInterface.SetTrimDACSetting(Ctr, 0, byteLowPreviousOfSineX)
+                If err_code <> 0 Then
+                    iHardwareError = err_code
+                    Return TrackerError.Hardware
+                End If
+                err_code = PXIInterface.SetTrimDACSetting(Ctr, 1, byteHighPreviousOfSineX)
+                If err_code <> 0 Then
+                    iHardwareError = err_code
+                    Return TrackerError.Hardware
+                End If
                 If Not bolPass Then
                     Me.DisplayResultsString(sCalErrors, "Sine X Align ", swLogFile, sVoltage & "V", "Val = " & nSignatureValue & " AlignVal = " & nADC & " Difference = " & nADCStart & " Tolerance: " & nADCStartOffSet.ToString & " FAILED ***")
                     bolPass1 = False
@@ -405,6 +415,11 @@ Partial Public Class DorrovelTracker
                         DisplayStatusString(sStatus, "Sine X Offset ", swLogFile, sVoltage & "V", "byteSineXOffest = " & byteSineXOffest)
                     End If
                 Loop Until bolExit
+                err_code = PXIInterface.SetTrimDACSetting(Ctr, 2, byteSineXOffsetPrev)
+                If err_code <> 0 Then
+                    iHardwareError = err_code
+                    Return TrackerError.Hardware
+                End If
                 If Not bolPass Then
                     Me.DisplayResultsString(sCalErrors, "Sine X Offset Align", swLogFile, sVoltage & "V", "Align Difference = " & nADCStart & " Tolerance: " & nADCStartOffSet.ToString & " FAILED ***")
                     bolPass1 = False
@@ -506,6 +521,16 @@ Partial Public Class DorrovelTracker
                     End If
                     Me.DisplayStatusString(sStatus, "Sine SIn Align ", swLogFile, sVoltage & "V", "byteSineSInAdj = " & byteSineSInAdj & " byteSineSIn = " & byteSineSIn & " Cal Value = " & nSignatureValue & " Value = " & nADC)
                 Loop Until bolExit
+                err_code = PXIInterface.SetTrimDACSetting(Ctr, 6, byteSineSInPrev)
+                If err_code <> 0 Then
+                    iHardwareError = err_code
+                    Return TrackerError.Hardware
+                End If
+                err_code = PXIInterface.SetTrimDACSetting(Ctr, 7, byteSineSInAdjPrev)
+                If err_code <> 0 Then
+                    iHardwareError = err_code
+                    Return TrackerError.Hardware
+                End If
                 If Not bolPass Then
                     Me.DisplayResultsString(sCalErrors, "Sine SIn Align", swLogFile, sVoltage & "V", "Difference = " & nADCStart & " Tolerance: " & nADCStartOffSet.ToString & " FAILED ***")
                     bolPass1 = False
@@ -640,6 +665,16 @@ Partial Public Class DorrovelTracker
                     Me.DisplayStatusString(sStatus, "Sine Y Align ", swLogFile, sVoltage & "V", "byteSineYAdj = " & byteSineYAdj & " byteSineY = " & byteSineY)
                 End If
             Loop Until bolExit
+            err_code = PXIInterface.SetTrimDACSetting(Ctr, 3, byteSineYPrev)
+            If err_code <> 0 Then
+                iHardwareError = err_code
+                Return TrackerError.Hardware
+            End If
+            err_code = PXIInterface.SetTrimDACSetting(Ctr, 4, byteSineYAdjPrev)
+            If err_code <> 0 Then
+                iHardwareError = err_code
+                Return TrackerError.Hardware
+            End If
             If Not bolPass Then
                 Me.DisplayResultsString(sCalErrors, "Sine Y Align", swLogFile, sVoltage & "V", "Difference = " & nADCStart & " Tolerance: " & nADCStartOffSet.ToString & " FAILED ***")
                 bolPass1 = False
@@ -712,7 +747,7 @@ Partial Public Class DorrovelTracker
                         End If
                         bolPocket1 = True
                     End If
-                    If bolPocket1 And bolPocket And nADCStart <= 16 Then
+                    If bolPocket1 And bolPocket Then
                         If nADCStart > nADCStartOffSet Then
                             bolPass = False
                         End If
@@ -721,6 +756,11 @@ Partial Public Class DorrovelTracker
                 End If
                 Me.DisplayStatusString(sStatus, "Sine Y Offset Align ", swLogFile, sVoltage & "V", "Val = " & nADC & " AlignVal = " & nAlignVal & "byteSineYOffset = " & byteSineYOffset)
             Loop Until bolExit
+            err_code = PXIInterface.SetTrimDACSetting(Ctr, 5, byteSineYOffsetPrev)
+            If err_code <> 0 Then
+                iHardwareError = err_code
+                Return TrackerError.Hardware
+            End If
             If Not bolPass Then
                 Me.DisplayResultsString(sCalErrors, "Sine Y Offset Align", swLogFile, sVoltage & "V", "Val = " & nADC & " AlignVal = " & nAlignVal & " Difference = " & nADCStart & "Tolerance: " & nADCStartOffSet.ToString, " FAILED ***")
                 bolPass1 = False
@@ -945,7 +985,7 @@ Partial Public Class DorrovelTracker
                 sStatus.Text = ""
             End If
             sCalErrors.Enabled = True
-            If bolPass Then
+            If bolPass And bolPass1 Then
                 Return TrackerError.None
             Else
                 Return TrackerError.CalibrationFailed
