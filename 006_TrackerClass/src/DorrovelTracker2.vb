@@ -105,10 +105,11 @@ Partial Public Class DorrovelTracker
     '       3 comp files
     'iType = 4 Software
     Public Function WriteSDCardFile(ByVal iType As Integer, ByVal sFilePath As String) As TrackerError
+        Dim strm As FileStream = Nothing
         Try
             ' Opening a missing or locked file throws, and the Catch turns that into
             ' SoftwareError.
-            Dim strm As New FileStream(sFilePath, FileMode.Open, FileAccess.Read)
+            strm = New FileStream(sFilePath, FileMode.Open, FileAccess.Read)
             Dim iChecksumTotal As Long
             Dim iFileLength As Long
             Dim i, k As Integer
@@ -139,7 +140,9 @@ Partial Public Class DorrovelTracker
                 Next
                 ' The checksum is the bitwise complement of the byte sum. For example, bytes 1, 2,
                 ' 3 give a sum of 6 and Not 6 = -7.
-                iCheckSum = Not iChecksumTotal
+                Dim lNotSum As Long = (Not iChecksumTotal) And &HFFFFFFFFL
+                If lNotSum > Integer.MaxValue Then lNotSum -= &H100000000L
+                iCheckSum = CInt(lNotSum)
 
                 ' The device learns the type, length and checksum before any packet arrives.
                 iError = PXIInterface.CreateSDCardFile(iType, iTotalBytes, iCheckSum)
@@ -182,6 +185,8 @@ Partial Public Class DorrovelTracker
             strm.Close()
         Catch ex As Exception
             Return TrackerError.SoftwareError
+        Finally
+            If strm IsNot Nothing Then strm.Close()
         End Try
 
         Return TrackerError.None
