@@ -139,7 +139,7 @@ Partial Public Class DorrovelTracker
         Next i
         iSignatureX = 2048 - CInt(iTemp1 / 1000)
         iSignatureY = 2048 - CInt(iTemp2 / 1000)
-        bPassed = True
+        If ttTracker <> TrackerType.Tracker32 Then bPassed = True
         ' The measured centres are checked against the stored offsets by absolute distance, using
         ' iPhaseTol as the limit.
         If Math.Abs(iSignatureX - iADOffsetX) > iPhaseTol Then
