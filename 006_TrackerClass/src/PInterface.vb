@@ -317,13 +317,13 @@ Public Class PInterface
             If (iStatus = PI_IF_OWNED) Then
                 HPISetAddress(ERR_PIAPI_NOTOPEN)
             End If
-            ' The first strobe carries the address masked to its low four bits; for &H1234 that is
-            ' &H4.
-            Out32(giDataPort, iAddress And &HF)
+            ' The first strobe carries the low byte of the address; for &H1234 that is
+            ' &H34.
+            Out32(giDataPort, iAddress And &HFF)
             Out32(giControlPort, CTL_NIBBLE1)
-            ' The second strobe carries the address shifted right by 8 and masked to its upper
-            ' four bits; for &H1234 that is &H12 masked to &H10.
-            Out32(giDataPort, (iAddress >> 8) And &HF0)
+            ' The second strobe carries the address shifted right by 8, its high byte; for &H1234
+            ' that is &H12.
+            Out32(giDataPort, (iAddress >> 8) And &HFF)
             Out32(giControlPort, CTL_NIBBLE2)
             Out32(giControlPort, CTL_REST)
             Return NO_ERR
@@ -492,7 +492,7 @@ Public Class PInterface
             iReturn = HPISetAddress(iAddress)
             If (iReturn <> NO_ERR) Then Return iReturn
             iReturn = HPIWriteMemory(baBuffer, iNbytes)
-            Return NO_ERR
+            Return iReturn
         Catch bad As Exception
             gException = bad
             Return ERR_SOFTWARE
