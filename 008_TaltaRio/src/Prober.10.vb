@@ -324,6 +324,8 @@ Partial Public Class Prober
                                 For Each sData In saData
                                     If sData = "" Then
                                         gLastErrorInfo = "Z Calibration Value Blank " & iPbc.ToString & " [" & sResponse & "]"
+                                        'Set Prober Controller Address back to 0
+                                        SetMotorController("0")
                                         GetCalibrationSettings = ProberError.Calibration
                                         Exit Function
                                     End If
@@ -676,6 +678,7 @@ Partial Public Class Prober
             'Set rotary motor homing direction.
             rc = SendSerialCommand("ANG1 ")
             If Not rc = ProberError.None Then
+                SendSerialCommand("@0 ")
                 SetProgramlocation0THP = rc
                 Exit Function
             End If
@@ -745,6 +748,7 @@ Partial Public Class Prober
             ' The D value is set before each LE/V2 step that follows: first 500, then 1000.
             rc = SendSerialCommand("D 500 ")
             If Not rc = ProberError.None Then
+                SendSerialCommand("@0 ")
                 SetProgramlocation0THP = rc
                 Exit Function
             End If
@@ -758,6 +762,7 @@ Partial Public Class Prober
 
             rc = SendSerialCommand("D 1000 ")
             If Not rc = ProberError.None Then
+                SendSerialCommand("@0 ")
                 SetProgramlocation0THP = rc
                 Exit Function
             End If
