@@ -794,6 +794,7 @@ Partial Public Class Prober
             End If
             ' Prober types not listed here, such as the NMC family handled in Close, match no
             ' case, so no command is sent for them.
+            peDoneFlag = ProberError.None
             Select Case ptProber
                 Case ProberType.ProberTHP
                     peDoneFlag = SetProgramlocation0THP()
@@ -809,7 +810,7 @@ Partial Public Class Prober
 
             End Select
 
-            SetProgramLocation0 = ProberError.None
+            SetProgramLocation0 = peDoneFlag
         Catch ex As Exception
             ' Catches only exceptions raised during the dispatch itself, because each routine
             ' already catches its own.
@@ -889,6 +890,7 @@ Partial Public Class Prober
 
             ' A nonzero SerialError is treated as failure, and the port's own message is stored
             ' alongside the command text.
+            iLength = Len(sCommand)
             eReturn = gSPort.SerialWriteData(sCommand)
             If (eReturn <> 0) Then
 
