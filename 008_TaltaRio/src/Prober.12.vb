@@ -170,6 +170,9 @@ Partial Public Class Prober
                     End If
                     lError = RecieveSerialData(1, sData, 10000)
                     If lError Then
+                        gLastErrorInfo = gLastErrorInfo & " AK~"
+                        Acknowledge = ProberError.Timeout
+                        Exit Function
                     Else
                         ' If the second reply is also wrong, for example "x", the call returns
                         ' ProberError.Timeout and the received character is included in
