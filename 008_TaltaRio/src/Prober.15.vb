@@ -455,7 +455,7 @@ Partial Public Class Prober
                         ' When validation fails, the probes stay at the up height with no XY
                         ' or down move. The modal box must be closed before InvalidPositions
                         ' is returned.
-                        MsgBox("X1: " & (dSx1 + dCurrentX1Location).ToString() & " Y1: " & (dSy1 + dCurrentY1Location).ToString() & " X2: " & (dCurrentX2Location + dSx2).ToString() & " Y2: " & (dCurrentY2Location + dSy2).ToString(), MsgBoxStyle.OkOnly, "Validate Positions")
+                        MsgBox("X1: " & (dSx1 + dCurrentX1Location).ToString() & " Y1: " & (dSy1 + dCurrentY1Location).ToString() & " X2: " & (dCurrentX2Location - dSx2).ToString() & " Y2: " & (dCurrentY2Location + dSy2).ToString(), MsgBoxStyle.OkOnly, "Validate Positions")
 
                         '---The Movent Must Be Done Using Segments(Sx1, Sy1, Sx2, Sy2)
 
@@ -606,12 +606,12 @@ Partial Public Class Prober
                     End If
 
                     '---Calculate The Move Distance For Z
-                    If dZ1UpMicrons < dTopOfYTravel Then
-                        ' The down target comes from testing dZ1UpMicrons against the limit
-                        ' and 0; dZ1DownMicrons is taken only in the last case.
+                    If dZ1DownMicrons < dTopOfYTravel Then
+                        ' The down target comes from clamping dZ1DownMicrons to the limit
+                        ' and 0, the same way as the up target.
                         dZ1DownLocation = dTopOfYTravel
 
-                    ElseIf dZ1UpMicrons > 0 Then
+                    ElseIf dZ1DownMicrons > 0 Then
                         dZ1DownLocation = 0
 
                     Else
@@ -753,15 +753,15 @@ Partial Public Class Prober
 
                         '---Calculate The Z1 And Z2 Up Distance To Move Down For Test Probe
                         If Not bMoveTestProbe Then
-                            ' The down targets test the up request against the limit and 0,
-                            ' taking the down request only in the last case. A probe that is
+                            ' The down targets clamp the down request to the limit and 0,
+                            ' as the up targets do. A probe that is
                             ' not moved goes back to its queried Z.
                             dZ1DownLocation = dCurrentZ1Location
                         Else
-                            If dZ1UpMicrons < dTopOfYTravel Then
+                            If dZ1DownMicrons < dTopOfYTravel Then
                                 dZ1DownLocation = dTopOfYTravel
 
-                            ElseIf dZ1UpMicrons > 0 Then
+                            ElseIf dZ1DownMicrons > 0 Then
                                 dZ1DownLocation = 0
 
                             Else
@@ -773,10 +773,10 @@ Partial Public Class Prober
                         If Not bMoveCommonProbe Then
                             dZ2DownLocation = dCurrentZ2Location
                         Else
-                            If dZ2UpMicrons < dTopOfYTravel Then
+                            If dZ2DownMicrons < dTopOfYTravel Then
                                 dZ2DownLocation = dTopOfYTravel
 
-                            ElseIf dZ2UpMicrons > 0 Then
+                            ElseIf dZ2DownMicrons > 0 Then
                                 dZ2DownLocation = 0
 
                             Else
