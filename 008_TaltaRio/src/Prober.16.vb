@@ -67,6 +67,10 @@ Partial Public Class Prober
                     lZ2Steps = MicronsToSteps(dZ2Distance, mdZ2ResolutionFactor)
 
                     Error1 = SetMotorRate(mgiZRate, -1)
+                    If Error1 <> ProberError.None Then
+                        SetMotorController("0")
+                        Return Error1
+                    End If
 
                     ' Move Z and Z2 the requested distance
                     ' Version 2 moves both ZZ axes
@@ -205,6 +209,10 @@ Partial Public Class Prober
                     lZ2Steps = MicronsToSteps(dZ2Distance, mdZ2ResolutionFactor)
 
                     Error1 = SetMotorRate(mgiZRate, -1)
+                    If Error1 <> ProberError.None Then
+                        SetMotorController("0")
+                        Return Error1
+                    End If
 
                     ' Move Z and Z2 the requested distance
                     ' Version 2 moves both ZZ axes
@@ -342,7 +350,7 @@ Partial Public Class Prober
                         HarwareErrorText(eStatus)
                         Return ProberError.QueryInvalid
                     End If
-                    eStatus = pcProber.MotorResolution(miZ2Motor, mdZResolutionFactor, True)
+                    eStatus = pcProber.MotorResolution(miZ2Motor, mdZ2ResolutionFactor, True)
                     If eStatus <> ErrorCode.Success Then
                         HarwareErrorText(eStatus)
                         Return ProberError.QueryInvalid
@@ -562,10 +570,10 @@ Partial Public Class Prober
                     Error1 = QueryZZ(dZ1Actual, dZ2Actual, miCorrectQueryDelay)
                     ' The final query runs whether the loop ended early or used up miZCorrections.
                     If Error1 <> ProberError.None Then Return Error1
-                    ' This check fails only when both axes miss by more than mgiZAccuracy, and its
+                    ' This check fails when either axis misses by more than mgiZAccuracy, and its
                     ' message reports the Z1 figures.
                     If gbAccuracyErrors Then
-                        If (Math.Abs(dZ1Actual - dZ1Position) > mgiZAccuracy) And _
+                        If (Math.Abs(dZ1Actual - dZ1Position) > mgiZAccuracy) Or _
                          (Math.Abs(dZ2Actual - dZ2Position) > mgiZAccuracy) Then
                             gLastErrorInfo = "Desired = " & dZ1Position.ToString & _
                              "  Actual = " & dZ1Actual.ToString
