@@ -709,7 +709,7 @@ Partial Public Class Prober
 
                 ' Other models handle only X1 and Y1, so the X2/Y2 flags have no effect there.
                 Case Else
-                    peError = MotorPowerXY(bX1Motor, bY1Motor)
+                    MotorPowerXYXY = MotorPowerXY(bX1Motor, bY1Motor)
             End Select
 
         Catch ex As Exception
@@ -741,8 +741,8 @@ Partial Public Class Prober
 
                 Case ProberType.ProberTHP
                     ' THP sends the Z commands only after SetMotorController("1") and calls
-                    ' SetMotorController("0") after Acknowledge. An error in between returns at
-                    ' once, so the "0" call is not made.
+                    ' SetMotorController("0") after Acknowledge. An error in between also calls
+                    ' SetMotorController("0") before returning.
                     peError = SetMotorController("1")
 
                     If peError <> ProberError.None Then
@@ -757,6 +757,7 @@ Partial Public Class Prober
                         peError = SendSerialCommand("MPN " & miZMotor & " ")
                     End If
                     If peError <> ProberError.None Then
+                        SetMotorController("0")
                         MotorPowerZZ = peError
                         Exit Function
                     End If
@@ -768,6 +769,7 @@ Partial Public Class Prober
                         peError = SendSerialCommand("MPN " & miZ2Motor & " ")
                     End If
                     If peError <> ProberError.None Then
+                        SetMotorController("0")
                         MotorPowerZZ = peError
                         Exit Function
                     End If
@@ -775,6 +777,7 @@ Partial Public Class Prober
                     peError = Acknowledge()
 
                     If peError <> ProberError.None Then
+                        SetMotorController("0")
                         MotorPowerZZ = peError
                         Exit Function
                     End If
@@ -805,7 +808,7 @@ Partial Public Class Prober
                     End If
 
                 Case Else
-                    peError = MotorPowerZ(bZ1Motor)
+                    MotorPowerZZ = MotorPowerZ(bZ1Motor)
 
             End Select
 
