@@ -275,6 +275,8 @@ Partial Public Class Prober
                                         Return ProberError.Timeout
                                     End If
                                 End If
+                            Else
+                                Return lErr
                             End If
 
                         End If
