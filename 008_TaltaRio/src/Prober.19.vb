@@ -134,12 +134,12 @@ Partial Public Class Prober
 
             ' Finishes by sending LD for the X motor and then the Y motor. A failure on either one
             ' closes the link and returns its error.
-            peErr = SendSerialCommand("LD" & CStr(miXMotor) & " WC ")
+            peErr = SendSerialCommand("LD " & CStr(miXMotor) & " WC ")
             If peErr <> ProberError.None Then
                 Close()
                 Return (peErr)
             End If
-            peErr = SendSerialCommand("LD" & CStr(miYMotor) & " WC ")
+            peErr = SendSerialCommand("LD " & CStr(miYMotor) & " WC ")
             If peErr <> ProberError.None Then
                 Close()
                 Return (peErr)
@@ -215,6 +215,7 @@ Partial Public Class Prober
             Select Case ptProber
                 Case ProberType.ProberAccessNMC, ProberType.ProberAccess3, ProberType.ProberAccess2NMC
                     peErr = LimitSwitchXY(bX1Switch, bY1Switch)
+                    If peErr <> ProberError.None Then Return (peErr)
                 Case ProberType.ProberTHP
                     ' With bSetResolution, all four axes get the same stored resolution before any
                     ' limit command. The first axis that fails ends the call, and no limits are
@@ -356,6 +357,7 @@ Partial Public Class Prober
                 ' bX2Switch and bY2Switch have no effect for them.
                 Case Else
                     peErr = LimitSwitchXY(bX1Switch, bY1Switch)
+                    If peErr <> ProberError.None Then Return (peErr)
             End Select
             Return (ProberError.None)
         Catch e As Exception
@@ -387,6 +389,10 @@ Partial Public Class Prober
                         peErr = SendSerialCommand("LE " & CStr(miZMotor) & " WC ")
                     Else
                         peErr = SendSerialCommand("LD " & CStr(miZMotor) & " WC ")
+                    End If
+                    If peErr <> ProberError.None Then
+                        SetMotorController("0")
+                        Return (peErr)
                     End If
                     If bZ2Switch Then
                         peErr = SendSerialCommand("LE " & CStr(miZ2Motor) & " WC ")
@@ -433,6 +439,7 @@ Partial Public Class Prober
                     End If
                 Case Else
                     peErr = LimitSwitchZ(bZ1Switch)
+                    If peErr <> ProberError.None Then Return (peErr)
             End Select
             Return (ProberError.None)
         Catch e As Exception
@@ -460,25 +467,33 @@ Partial Public Class Prober
             Select Case ptProber
                 Case ProberType.ProberTHP
                     ' The two fixed commands always go first. Then three commands are chosen by
-                    ' bInternal and two by bSignal and bChannelA. peErr keeps only the result of
-                    ' the most recent command.
+                    ' bInternal and two by bSignal and bChannelA. The first failing command
+                    ' returns its error at once.
                     peErr = SendSerialCommand("!OB 2 1 8 %FF ")
+                    If peErr <> ProberError.None Then Return (peErr)
                     peErr = SendSerialCommand("!OB 2 11 4 %FF ")
+                    If peErr <> ProberError.None Then Return (peErr)
                     If bInternal Then
                         peErr = SendSerialCommand("!OB 2 8 1 0 ")
+                        If peErr <> ProberError.None Then Return (peErr)
                         peErr = SendSerialCommand("!OB 2 7 1 0 ")
+                        If peErr <> ProberError.None Then Return (peErr)
                         peErr = SendSerialCommand("!OB 2 6 1 0 ")
                     Else
                         peErr = SendSerialCommand("!OB 2 3 1 0 ")
+                        If peErr <> ProberError.None Then Return (peErr)
                         peErr = SendSerialCommand("!OB 2 2 1 0 ")
+                        If peErr <> ProberError.None Then Return (peErr)
                         peErr = SendSerialCommand("!OB 2 1 1 0 ")
                     End If
+                    If peErr <> ProberError.None Then Return (peErr)
                     If bSignal Then
                         If bChannelA Then
                             peErr = SendSerialCommand("!OB 2 5 1 0 ")
                         Else
                             peErr = SendSerialCommand("!OB 2 13 1 0 ")
                         End If
+                        If peErr <> ProberError.None Then Return (peErr)
                         peErr = SendSerialCommand("!OB 2 12 1 0 ")
                     Else
                         If bChannelA Then
@@ -486,6 +501,7 @@ Partial Public Class Prober
                         Else
                             peErr = SendSerialCommand("!OB 2 11 1 0 ")
                         End If
+                        If peErr <> ProberError.None Then Return (peErr)
                         peErr = SendSerialCommand("!OB 2 14 1 0 ")
                     End If
                     ' Pauses 100 ms before returning, the THP counterpart of ControllerDelay(100)
