@@ -17,7 +17,7 @@ Partial Public Class Prober
             End If
 
             Select Case ptProber
-                Case ProberType.ProberAccessNMC, ProberType.ProberAccess3, ProberType.ProberAccess2NMC
+                Case ProberType.ProberAccessNMC, ProberType.ProberAccess3, ProberType.ProberAccess2NMC, ProberType.ProberAccessHF
                     Dim eDHC As ProberController.clsProberController.ErrorCode
 
                     ' CInt rounds to the nearest integer with ties to even, so 12.5 becomes 12 and
@@ -32,7 +32,7 @@ Partial Public Class Prober
                         MoveXYDistance = ProberError.Hardware
                         Exit Function
                     End If
-                Case ProberType.ProberDH2, ProberType.ProberAccessHF
+                Case ProberType.ProberDH2
                 Case ProberType.ProberAccess, ProberType.ProberAccessUSB, ProberType.ProberAccessII1Pin, ProberType.ProberCustom
                     ' Worked example with a short distance of 1000 and a correction distance of
                     ' 50: an X move of -1200 uses the long band, 300 uses the short band, and
