@@ -683,17 +683,17 @@ Partial Public Class Prober
         Return True
     End Function
     ''' <summary>
-    ''' Maps a head 1 coordinate into head 2's frame in place: the X offset is subtracted and Y is
-    ''' mirrored about the Y offset. The probe offsets are used when bProbe is True. With offsets
-    ''' 1000 and 50, (1200, 30) becomes (200, 20). Always returns True.
+    ''' Maps a head 1 coordinate into head 2's frame in place: X is mirrored about the X offset and
+    ''' the Y offset is subtracted from Y. The probe offsets are used when bProbe is True. With offsets
+    ''' 1000 and 50, (700, 70) becomes (300, 20). Always returns True.
     ''' </summary>
     Public Function ConvertXY1ToXY2(ByRef dX As Double, ByRef dY As Double, Optional ByVal bProbe As Boolean = False) As Boolean
         If bProbe Then
-            dX = dX - mdOffsetDeltaProbeX
-            dY = mdOffsetDeltaProbeY - dY
+            dX = mdOffsetDeltaProbeX - dX
+            dY = dY - mdOffsetDeltaProbeY
         Else
-            dX = dX - mdOffsetDeltaX
-            dY = mdOffsetDeltaY - dY
+            dX = mdOffsetDeltaX - dX
+            dY = dY - mdOffsetDeltaY
         End If
 
         Return True
