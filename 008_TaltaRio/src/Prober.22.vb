@@ -103,6 +103,7 @@ Partial Public Class Prober
       Next
     Catch ex As Exception
       MsgBox(ex.Message & vbCrLf & ex.StackTrace, MsgBoxStyle.OkOnly, "Exception Error")
+      Throw
     End Try
   End Sub
 #End Region
