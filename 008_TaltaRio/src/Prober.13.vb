@@ -571,14 +571,15 @@ Partial Public Class Prober
                     ' mgiXYRate.
                     SetMotorRate(mgiXYRate, -1)
 
-                    ' A final read after the loop; its positions are not used for the result, only
-                    ' its error code.
+                    ' A final read after the loop; a move made on the last pass is tested against
+                    ' the tolerance here.
                     ErrorCode = QueryXYXY(X1NowPosition, Y1NowPosition, X2NowPosition, Y2NowPosition, False, miCorrectQueryDelay, bProbe)
 
                     If ErrorCode <> ProberError.None Then
                         CorrectXYXY = ErrorCode
                         Exit Function
                     End If
+                    If Not bDone Then bDone = (Not bCorrectZ1 Or Math.Abs(dX1Position - X1NowPosition) <= mgiXYAccuracy And Math.Abs(dY1Position - Y1NowPosition) <= mgiXYAccuracy) And (Not bCorrectZ2 Or Math.Abs(X2NowPosition - dX2Position) <= mgiXYAccuracy And Math.Abs(dY2Position - Y2NowPosition) <= mgiXYAccuracy)
 
                     ' The reported deltas come from the last loop pass, not from the final read
                     ' above.

@@ -431,7 +431,7 @@ Partial Public Class Prober
                                                 If iArray(1) >= iArray(3) Then
                                                     sGroupCommand = "V4 " & sGroup(1) & sGroup(3) & sGroup(0) & sGroup(2) & "WC "
                                                 Else
-                                                    sGroupCommand = "V4 " & sGroup(3) & sGroup(1) & sGroup(0) & sGroup(2) & "WC"
+                                                    sGroupCommand = "V4 " & sGroup(3) & sGroup(1) & sGroup(0) & sGroup(2) & "WC "
                                                 End If
                                             End If
                                         Else
@@ -576,12 +576,16 @@ Partial Public Class Prober
                     Next iCorrectionIndex
                     ' The ByRef arguments are overwritten with the measured position, so the
                     ' caller gets where the stage ended rather than the target. A move made on the
-                    ' last pass is not tested against the tolerance, so bReturn stays False
-                    ' whenever the passes run out.
-                    eStatus = QueryXY(dXPosition, dYPosition, False) 'False since we do not want error
+                    ' last pass is tested against the tolerance here before the overwrite.
+                    eStatus = QueryXY(dQueryXPositionMicrons, dQueryYPositionMicrons, False) 'False since we do not want error
                     If eStatus <> ProberError.None Then
                         Return eStatus
                     End If
+                    If Abs(dXPosition - dQueryXPositionMicrons) <= mgiXYAccuracy And Abs(dYPosition - dQueryYPositionMicrons) <= mgiXYAccuracy Then
+                        bReturn = True
+                    End If
+                    dXPosition = dQueryXPositionMicrons
+                    dYPosition = dQueryYPositionMicrons
                     ' When gbAccuracyErrors is False, a stage that never came within tolerance
                     ' still returns None.
                     If gbAccuracyErrors = True And bReturn = False Then
