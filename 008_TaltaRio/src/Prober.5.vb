@@ -366,7 +366,7 @@ Partial Public Class Prober
             mgiXYRate = 150000
             mgiXYLowRate = 100
             mgiXYHomeRate = 150000
-            mgiXYCorrectionRate = 700000
+            mgiXYCorrectionRate = 70000
             mgbXLimitCW = False
             mgbXLimitCCW = True
             mgbXLimitHome = False
@@ -523,7 +523,7 @@ Partial Public Class Prober
     End Function
     ''' <summary>
     ''' Model with motors 0, 1 and 4. It sets miZResolution but skips stepper numbers, baud rate,
-    ''' the short resolution and its factors, rotation fields and mdXYMinimumSpacing, which all keep
+    ''' rotation fields and mdXYMinimumSpacing, which all keep
     ''' earlier values.
     ''' </summary>
     Private Function Access3Settings() As ProberError
@@ -546,12 +546,15 @@ Partial Public Class Prober
             mdXYShortDistanceMicrons = 15000
             mdXYCorrectionDistanceMicrons = 120
             miXYCorrectionResolution = 10
+            miXYShortResolution = 9
             miXYLongResolution = 0
             ' The only place miZResolution is assigned.
             miZResolution = 4
             mdXCorrectionResolutionFactor = 0.25
             mdYCorrectionResolutionFactor = 0.25
+            mdXShortResolutionFactor = 0.0999980000399992
             mdXLongResolutionFactor = 0.02
+            mdYShortResolutionFactor = 0.0999980000399992
             mdYLongResolutionFactor = 0.02
             mdZResolutionFactor = 0.004921259842519685
             mdEncoderXCorrection = 0
