@@ -596,9 +596,9 @@ Partial Public Class Prober
                         SetZResolution = ProberError.QueryInvalid
                         Exit Function
                     End If
-                    ' Takes its factor from mdZResolutionFactor and its motor from miXMotor. A
+                    ' Takes its factor from mdZResolutionFactor and its motor from miZMotor. A
                     ' controller failure maps to QueryInvalid.
-                    errorTHP = pcProber.MotorResolution(miXMotor, mdZResolutionFactor, False)
+                    errorTHP = pcProber.MotorResolution(miZMotor, mdZResolutionFactor, False)
                     If errorTHP <> clsProberController.ErrorCode.None Then
                         HarwareErrorText(errorTHP)
                         SetZResolution = ProberError.QueryInvalid
