@@ -295,18 +295,18 @@ Partial Public Class Prober
                         sVersion = Val(s.Substring(0, 2)).ToString & "." & Val(s.Substring(2, 2)).ToString
                     Else
 
-                        ' The retry clears the buffer, sends a second query and reads six
-                        ' characters, formatting the first four the same way; a second failure is
-                        ' returned and sVersion is left as passed.
+                        ' The retry clears the buffer, sends a second query and reads four
+                        ' characters, formatting them the same way; a second failure is returned
+                        ' and sVersion is left as passed.
                         ClearSerialReadBuffer()
 
-                        eResults = SendSerialCommand("!QL" & miZMotor)
+                        eResults = SendSerialCommand("!QV" & miZMotor)
                         If eResults <> ProberError.None Then
                             QueryVersion = eResults
                             Exit Function
                         End If
 
-                        eResults = RecieveSerialData(6, s, 2000)
+                        eResults = RecieveSerialData(4, s, 2000)
                         If eResults = ProberError.None Then
                             sVersion = Val(s.Substring(0, 2)).ToString & "." & Val(s.Substring(2, 2)).ToString
                         Else
