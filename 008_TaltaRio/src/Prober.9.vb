@@ -508,9 +508,9 @@ Partial Public Class Prober
             If iZCorrections > 0 Then miZCorrections = iZCorrections
             If iRSCorrections <> -1 Then miRSCorrections = iRSCorrections
 
-            ' The controller calls use the arguments as passed, not the stored fields, and add 10
-            ' (40 for DH2 Z). For example, iXYCorrections 5 sends 15 to both X and Y, and an
-            ' omitted iZCorrections sends 10 on Access3 and 40 on DH2.
+            ' The controller calls use the stored XY and RS counts and the Z argument as passed,
+            ' and add 10 (40 for DH2 Z). For example, a stored XY count of 5 sends 15 to both X and
+            ' Y, and an omitted iZCorrections sends 10 on Access3 and 40 on DH2.
             Select Case ptProber
 
                 ' The Access family and THP only store the values, with nothing sent to the
@@ -521,7 +521,7 @@ Partial Public Class Prober
                     'DONE NOTHING FOR NOW
                 Case ProberType.ProberAccessNMC, ProberType.ProberAccess2NMC
                     'SET CORRECTIONS STEPS VALUE FOR X AND Y MOTORS
-                    ec = pcProber.MotorCorrectionSteps(miXMotor, iXYCorrections + 10, miYMotor, iXYCorrections + 10)
+                    ec = pcProber.MotorCorrectionSteps(miXMotor, miXYCorrections + 10, miYMotor, miXYCorrections + 10)
                     ' With Option Strict Off the error code converts to Boolean, so any nonzero
                     ' code counts as failure.
                     If ec Then
@@ -530,7 +530,7 @@ Partial Public Class Prober
                     End If
                 Case ProberType.ProberAccess3
                     'SET CORRECTIONS STEPS VALUE FOR X,Y,Z MOTORS
-                    ec = pcProber.MotorCorrectionSteps(miXMotor, iXYCorrections + 10, miYMotor, iXYCorrections + 10, miZMotor, iZCorrections + 10)
+                    ec = pcProber.MotorCorrectionSteps(miXMotor, miXYCorrections + 10, miYMotor, miXYCorrections + 10, miZMotor, iZCorrections + 10)
                     If ec Then
                         HarwareErrorText(ec)
                         Return ProberError.Hardware
@@ -540,7 +540,7 @@ Partial Public Class Prober
                 Case ProberType.ProberAccessHF
 
                     'SET CORRECTIONS STEPS VALUE FOR X,Y,R,S MOTORS
-                    ec = pcProber.MotorCorrectionSteps(miXMotor, iXYCorrections + 10, miYMotor, iXYCorrections + 10, miRMotor, iRSCorrections + 10, miSMotor, iRSCorrections + 10)
+                    ec = pcProber.MotorCorrectionSteps(miXMotor, miXYCorrections + 10, miYMotor, miXYCorrections + 10, miRMotor, miRSCorrections + 10, miSMotor, miRSCorrections + 10)
                     If ec Then
                         HarwareErrorText(ec)
                         Return ProberError.Hardware
@@ -556,8 +556,8 @@ Partial Public Class Prober
                 ' X2 and Y2 receive the same XY count and offset as X and Y.
                 Case ProberType.ProberDH2
                     'SET CORRECTIONS STEPS VALUE FOR X,Y,X2,Y2 MOTORS
-                    ec = pcProber.MotorCorrectionSteps(miXMotor, iXYCorrections + 10, miYMotor, iXYCorrections + 10, _
-                                                       miX2Motor, iXYCorrections + 10, miY2Motor, iXYCorrections + 10)
+                    ec = pcProber.MotorCorrectionSteps(miXMotor, miXYCorrections + 10, miYMotor, miXYCorrections + 10, _
+                                                       miX2Motor, miXYCorrections + 10, miY2Motor, miXYCorrections + 10)
                     If ec Then
                         HarwareErrorText(ec)
                         Return ProberError.Hardware
