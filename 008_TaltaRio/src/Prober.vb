@@ -359,8 +359,8 @@ Partial Public Class Prober
     End Sub
 
     ''' <summary>
-    ''' Returns 11 if the controller library opens without a serial link, 1 if an exception occurs,
-    ''' 0 if no serial object could be made, and otherwise the port number that SerialFindProber
+    ''' Returns 11 if the controller library opens without a serial link, 0 if an exception occurs
+    ''' or no serial object could be made, and otherwise the port number that SerialFindProber
     ''' writes into iPort.
     ''' </summary>
     Public Function FindPort(iBaudRate As Integer) As Integer
@@ -400,6 +400,8 @@ Partial Public Class Prober
                 ceClearError = pcProber.Open(0, bEnableSerial)
 
                 pcProber.Close()
+
+                pcProber.Dispose()
 
                 pcProber = Nothing
 
@@ -446,7 +448,18 @@ Partial Public Class Prober
 
             gLastErrorInfo = "Find Prober Error: " & ex.Message
 
-            Return 1
+            If bCloseProberConnection AndAlso gSPort IsNot Nothing Then
+
+                Try
+                    gSPort.SerialClose()
+                Catch
+                End Try
+
+                gSPort = Nothing
+
+            End If
+
+            Return 0
         End Try
 
         Return iPort
