@@ -362,12 +362,12 @@ Partial Public Class Prober
             Select Case ptProber
                 Case ProberType.ProberAccessHF
                     ' Rotation above the X2 maximum is clamped to the maximum, and rotation below
-                    ' the minimum is set to 0. Spacing is clamped to the Y2 range at both ends;
+                    ' the minimum is raised to the minimum. Spacing is clamped to the Y2 range at both ends;
                     ' with limits 0 to 50000, a spacing of 60000 becomes 50000.
                     If dRotation > mdMaxX2TravelMicrons Then
                         dRotation = mdMaxX2TravelMicrons
                     ElseIf dRotation < mdMinX2TravelMicrons Then
-                        dRotation = 0
+                        dRotation = mdMinX2TravelMicrons
                     End If
                     If dSpacing > mdMaxY2TravelMicrons Then
                         dSpacing = mdMaxY2TravelMicrons
@@ -426,7 +426,7 @@ Partial Public Class Prober
     ''' re-reading the position after each step. Every failure appends the destination, last
     ''' location and last step to gLastErrorInfo and returns that step's error. The loop ends once
     ''' both remaining errors are below 10, or after 26 steps. XYPositionAccuracy is returned only
-    ''' when both final errors are 15 or more in size.
+    ''' when either final error is 15 or more in size.
     ''' </summary>
     Public Function MoveHFDistance(ByVal dX1Distance As Double, ByVal dY1Distance As Double) As ProberError
         Dim dLocX As Double = 0
@@ -521,10 +521,10 @@ Partial Public Class Prober
                     bLoop = False
                 End If
             Loop
-            ' Accuracy is reported only when both axes are off by at least 15 in magnitude, using
-            ' the last query's values; one axis off by 20 while the other is within 15 still
-            ' returns None.
-            If Math.Abs(dErrX) >= 15 And Math.Abs(dErrY) >= 15 Then
+            ' Accuracy is reported when either axis is off by at least 15 in magnitude, using
+            ' the last query's values; one axis off by 20 while the other is within 15 returns
+            ' XYPositionAccuracy.
+            If Math.Abs(dErrX) >= 15 Or Math.Abs(dErrY) >= 15 Then
                 gLastErrorInfo = gLastErrorInfo & "Accuracy Distance X:" & dX1Distance.ToString() & " Y:" & dY1Distance.ToString() & " Destination X:" & dDestX.ToString() & " Y:" & dDestY.ToString() & "Location X:" & dLocX.ToString() & " Y:" & dLocY.ToString() & " Error X:" & dErrX.ToString() & " Y:" & dErrY.ToString()
                 Return ProberError.XYPositionAccuracy
             End If
