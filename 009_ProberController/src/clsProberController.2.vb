@@ -41,7 +41,7 @@ Partial Public Class clsProberController
             ' geLastException, replacing any earlier one, and turns the failure into a return
             ' value instead of letting it propagate.
             geLastException = ex
-            ParseErrors = ErrorCode.Exception
+            ParseErrors = ErrorCode.Exception.ToString()
         End Try
     End Function
 
