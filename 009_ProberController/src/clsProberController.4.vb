@@ -844,8 +844,8 @@ Partial Public Class clsProberController
             'strMotorBoard = *unused, variable variable variable*
 
             'Does not require parsing, just send instruction to motor board
-            'Return encoder resolution
-            Return ProcessCommand(strMotorBoard, "E", "R", strVar1, strVar2, strVar3, strVar4, gWriteTimeout, gReadTimeout, responselist, bytesWritten)
+            'Return encoder index
+            Return ProcessCommand(strMotorBoard, "E", "I", strVar1, strVar2, strVar3, strVar4, gWriteTimeout, gReadTimeout, responselist, bytesWritten)
 
 
         Catch ex As Exception
