@@ -316,6 +316,10 @@ Partial Public Class clsProberController
                     gsLastError = ""
                     gsLastError = "Command Sent (" & vbCrLf & iAxis & "|" & "T" & "|" & "M" & "|" & sDistance1 & "|" & sDistance2 & "|" & sDistance3 & "|" & sDistance4 & ")" & ByteListToString(leResponses) & ParseErrors(ereMultiResponses)
                 End If
+            Else
+                ' When every motor argument is -1, no command is sent and CommandInvalid is
+                ' returned.
+                Return ErrorCode.CommandInvalid
             End If
             ' Returns either the raw ProcessCommand result or its accuracy-adjusted form.
             Return eeResponse
