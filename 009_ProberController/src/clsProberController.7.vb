@@ -567,14 +567,14 @@ Partial Public Class clsProberController
                 Case -1
                 ' Later motors set their own slot and their own channel directly. So iMotor1 = -1
                 ' with iMotor2 = 3 still sends a homing command for motor 3 on channel "1".
-                Case 0 : sChannel = "1" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
-                Case 1 : sChannel = "1" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
-                Case 2 : sChannel = "1" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
-                Case 3 : sChannel = "1" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
-                Case 4 : sChannel = "2" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
-                Case 5 : sChannel = "2" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
-                Case 6 : sChannel = "2" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
-                Case 7 : sChannel = "2" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
+                Case 0 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
+                Case 1 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
+                Case 2 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
+                Case 3 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
+                Case 4 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
+                Case 5 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
+                Case 6 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
+                Case 7 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
                 ' Any out-of-range second motor returns CommandInvalid, even if the first motor
                 ' was valid.
                 Case Else : Return ErrorCode.CommandInvalid ' Invalid reference ... should never occur from external calls.
@@ -586,14 +586,14 @@ Partial Public Class clsProberController
                 Case -1
                 ' No need for an update of sMotor1 or sMotor2 command letters (already set),
                 ' and no motor to be updated either.
-                Case 0 : sChannel = "1" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
-                Case 1 : sChannel = "1" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
-                Case 2 : sChannel = "1" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
-                Case 3 : sChannel = "1" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
-                Case 4 : sChannel = "2" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
-                Case 5 : sChannel = "2" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
-                Case 6 : sChannel = "2" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
-                Case 7 : sChannel = "2" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
+                Case 0 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
+                Case 1 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
+                Case 2 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
+                Case 3 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
+                Case 4 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
+                Case 5 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
+                Case 6 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
+                Case 7 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
                 ' Out-of-range values for the third motor are refused like the others.
                 Case Else : Return ErrorCode.CommandInvalid ' Invalid reference ... should never occur from external calls.
             End Select
@@ -604,14 +604,14 @@ Partial Public Class clsProberController
                 Case -1
                 ' No need for an update of sMotor1, sMotor2, or sMotor3 command letters (already set),
                 ' and no motor to be updated either.
-                Case 0 : sChannel = "1" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
-                Case 1 : sChannel = "1" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
-                Case 2 : sChannel = "1" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
-                Case 3 : sChannel = "1" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
-                Case 4 : sChannel = "2" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
-                Case 5 : sChannel = "2" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
-                Case 6 : sChannel = "2" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
-                Case 7 : sChannel = "2" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
+                Case 0 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
+                Case 1 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
+                Case 2 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
+                Case 3 : If sChannel = "2" Then Return ErrorCode.CommandInvalid Else sChannel = "1" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
+                Case 4 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor1 = "Y" Else sMotor1 = "N"
+                Case 5 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor2 = "Y" Else sMotor2 = "N"
+                Case 6 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor3 = "Y" Else sMotor3 = "N"
+                Case 7 : If sChannel = "1" Then Return ErrorCode.CommandInvalid Else sChannel = "2" : If bInit = True Then sMotor4 = "Y" Else sMotor4 = "N"
                 ' After this point every motor argument is known to be -1 or 0..7.
                 Case Else : Return ErrorCode.CommandInvalid ' Invalid reference ... should never occur from external calls.
             End Select

@@ -91,6 +91,26 @@ Public Class RulesTests
     End Sub
 
     <Fact>
+    Public Sub TravelHome_MotorsOfBothControllers_IsRefusedAndHomesNothing()
+        Dim pc As New clsProberController
+        Dim bBoot As Boolean
+        Dim iPosition As Integer = -1
+        Assert.Equal(clsProberController.ErrorCode.MessageOk, pc.Open(0, bBoot))
+        Try
+            Assert.Equal(clsProberController.ErrorCode.MessageOk, pc.TravelPosition(True, 6, 300))
+            ' Motor 2 is on controller 1 and motor 5 on controller 2: one homing command can't carry both.
+            Assert.Equal(clsProberController.ErrorCode.CommandInvalid, pc.TravelHome(False, True, 2, 5))
+            Assert.Equal(clsProberController.ErrorCode.MessageOk, pc.EncoderQuery(6, iPosition))
+            Assert.Equal(300, iPosition)
+            Assert.Equal(clsProberController.ErrorCode.MessageOk, pc.TravelHome(False, True, 6, 5))
+            pc.EncoderQuery(6, iPosition)
+            Assert.Equal(0, iPosition)
+        Finally
+            pc.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ErrorPath_NoReplyBeforeTheTimeout_IsAUsbError()
         Dim pc As New clsProberController
         Dim bBoot As Boolean
