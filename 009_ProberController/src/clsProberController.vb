@@ -38,11 +38,11 @@ Partial Public Class clsProberController
 
     Sub New()
         Try
-            ' If constructing the wrapper throws, the exception is discarded and gUSBIO stays
-            ' Nothing, so later calls that use it end in their Catch blocks.
+            ' If constructing the wrapper throws, the exception is kept in geLastException and
+            ' gUSBIO stays Nothing, so later calls that use it end in their Catch blocks.
             gUSBIO = New clsUSBIO
         Catch ex As Exception
-
+            geLastException = ex
         End Try
     End Sub
     Public Sub Dispose()
