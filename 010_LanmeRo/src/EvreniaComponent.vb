@@ -99,10 +99,9 @@ Friend Class EvreniaComponent
 	Public Property Test() As Boolean
 		Get 
 			Try
-                ' Before any value is set, mvarTest is Nothing, which CBool treats as an empty
-                ' string and cannot convert. A first read therefore lands in the Catch, reports an
-                ' error and returns False.
-                Test = CBool(mvarTest)
+                ' Before any value is set, mvarTest is Nothing, which is read as False without
+                ' attempting a conversion.
+                Test = mvarTest IsNot Nothing AndAlso CBool(mvarTest)
             Catch e As System.Exception
                 DisplayError("LanmeRo", "Boards Get Test")
                 Test = False
