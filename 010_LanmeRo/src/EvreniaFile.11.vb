@@ -385,6 +385,7 @@ Partial Friend Class EvreniaFile
     ''' </summary>
     Public Function PreScanFile() As Boolean
         Dim bLineGood As Boolean
+        Dim sr As XmlTextReader = Nothing
         Try 'Initialize the local variables
             bLineGood = True
             ResultsObject.Items.Clear()
@@ -415,8 +416,9 @@ Partial Friend Class EvreniaFile
                 Boards.Remove(Boards.Count)
             Loop
             scNets.Clear()
+            scComponents.Clear()
             scNodes.Clear()
-            Dim sr As New XmlTextReader(FilePath)
+            sr = New XmlTextReader(FilePath)
             Dim iLineNumber As Integer = 0
             m_TopAlign1Set = False 'Sets the top fiducial to False so that we can use the 1st occurance.
             m_BottomAlign1Set = False 'Sets the bottom fiducial to False so that we can use the 1st occurance.
@@ -475,6 +477,7 @@ Partial Friend Class EvreniaFile
         Catch ex As Exception
             Dim sErrorString As String
             sErrorString = "Evrenia File Pre Scan File"
+            If sr IsNot Nothing Then sr.Close()
             ' Shows a fixed title and context string rather than the exception's own message.
             DisplayError("LanmeRo", sErrorString)
             Return False
