@@ -345,9 +345,9 @@ CreatedComponent:
                                 ' Failures are logged to both logs and do not change bReturnValue.
                                 For iNetCount = 1 To BoardTypes.Item(Y).Vias.Count
                                     If CreateViaComponentAndPin(X, sTopSequenceName, sBottomSequenceName, BoardTypes.Item(Y).Vias(iNetCount), TopLogFile, BottomLogFile, sTopSequenceID, sBottomSequenceID, sSide, sComponentID, True) = True Then
-                                        OutputStatus("Created Via Component " & Boards.Item(X).RefDes & " B" & X & BoardTypes.Item(Y).Components(i).RefDes & " in " & sSide & " sequence", ResultsObject, Nothing, Nothing)
+                                        OutputStatus("Created Via Component " & Boards.Item(X).RefDes & " B" & X & BoardTypes.Item(Y).Vias(iNetCount).RefDes & " in " & sSide & " sequence", ResultsObject, Nothing, Nothing)
                                     Else
-                                        OutputStatus("ERROR Creating " & Boards.Item(X).RefDes & " B" & X & BoardTypes.Item(Y).Components(i).RefDes & " in " & sSide & " Sequence", ResultsObject, TopLogFile, BottomLogFile)
+                                        OutputStatus("ERROR Creating " & Boards.Item(X).RefDes & " B" & X & BoardTypes.Item(Y).Vias(iNetCount).RefDes & " in " & sSide & " Sequence", ResultsObject, TopLogFile, BottomLogFile)
                                     End If
                                 Next iNetCount
                             End If
@@ -382,9 +382,9 @@ CreatedComponent:
                                 ' Failures are logged only and do not change bReturnValue.
                                 For iNetCount = 1 To BoardTypes.Item(Y).TestPoints.Count
                                     If CreateTestpointComponentAndPin(X, sTopSequenceName, sBottomSequenceName, BoardTypes.Item(Y).TestPoints(iNetCount), TopLogFile, BottomLogFile, sTopSequenceID, sBottomSequenceID, sSide, sComponentID, True) = True Then
-                                        OutputStatus("Created Testpoint Component " & Boards.Item(X).RefDes & " B" & X & BoardTypes.Item(Y).Components(i).RefDes & " in " & sSide & " sequence", ResultsObject, Nothing, Nothing)
+                                        OutputStatus("Created Testpoint Component " & Boards.Item(X).RefDes & " B" & X & BoardTypes.Item(Y).TestPoints(iNetCount).RefDes & " in " & sSide & " sequence", ResultsObject, Nothing, Nothing)
                                     Else
-                                        OutputStatus("ERROR Creating " & Boards.Item(X).RefDes & " B" & X & BoardTypes.Item(Y).Components(i).RefDes & " in " & sSide & " Sequence", ResultsObject, TopLogFile, BottomLogFile)
+                                        OutputStatus("ERROR Creating " & Boards.Item(X).RefDes & " B" & X & BoardTypes.Item(Y).TestPoints(iNetCount).RefDes & " in " & sSide & " Sequence", ResultsObject, TopLogFile, BottomLogFile)
                                     End If
                                 Next iNetCount
                             End If
@@ -547,9 +547,9 @@ CreatedBoardComponent:
                             End If
                             For iNetCount = 1 To BoardTypes.Item(Y).TestPoints.Count
                                 If CreateTestpointComponentAndPin(ExportBoardNumber + 1, sTopSequenceName, sBottomSequenceName, BoardTypes.Item(Y).TestPoints(iNetCount), TopLogFile, BottomLogFile, sTopSequenceID, sBottomSequenceID, sSide, sComponentID, False) = True Then
-                                    OutputStatus("Created Testpoint Component " & Boards.Item(ExportBoardNumber + 1).RefDes & " B" & X & BoardTypes.Item(Y).Components(i).RefDes & " in " & sSide & " sequence", ResultsObject, Nothing, Nothing)
+                                    OutputStatus("Created Testpoint Component " & Boards.Item(ExportBoardNumber + 1).RefDes & " B" & ExportBoardNumber + 1 & BoardTypes.Item(Y).TestPoints(iNetCount).RefDes & " in " & sSide & " sequence", ResultsObject, Nothing, Nothing)
                                 Else
-                                    OutputStatus("ERROR Creating " & Boards.Item(ExportBoardNumber + 1).RefDes & " B" & X & BoardTypes.Item(Y).Components(i).RefDes & " in " & sSide & " Sequence", ResultsObject, TopLogFile, BottomLogFile)
+                                    OutputStatus("ERROR Creating " & Boards.Item(ExportBoardNumber + 1).RefDes & " B" & ExportBoardNumber + 1 & BoardTypes.Item(Y).TestPoints(iNetCount).RefDes & " in " & sSide & " Sequence", ResultsObject, TopLogFile, BottomLogFile)
                                 End If
                             Next iNetCount
                         End If
@@ -650,8 +650,8 @@ CreatedBoardComponent:
                                                 ' The array's upper bound becomes its old length,
                                                 ' which adds one entry: length 2 grows to indices 0
                                                 ' to 2, and the new net goes at index 2.
-                                                ReDim Preserve asNetData(asNetData.Length)
                                                 If CreateNetComponent(X, CommonNet, TopLogFile, BottomLogFile, sTopSequenceID, sBottomSequenceID, "TOP", sComponentID, True) = True Then
+                                                    ReDim Preserve asNetData(asNetData.Length)
                                                     OutputStatus("Created " & Boards.Item(X).RefDes & " B" & X & CommonNet.NetName & " Net in TOP Sequence", ResultsObject, TopLogFile, Nothing)
                                                     asNetData(asNetData.Length - 1).sId = sComponentID
                                                     asNetData(asNetData.Length - 1).sNetName = CommonNet.NetName
@@ -666,10 +666,12 @@ CreatedBoardComponent:
                                             ' capped at mvarNetNodeLimit. With a limit of 10, a
                                             ' net that already has 10 pins gets its 11th node
                                             ' logged as not created and not counted.
-                                            If asNetData(asNetData.Length - 1).iNumberOfPins < mvarNetNodeLimit Then
-                                                If CreateNetPin(sComponentID, asNetData(asNetData.Length - 1).iNumberOfPins + 1, CommonNet, TopLogFile, BottomLogFile, "TOP", sTopCommonNetCompID, CommonNetTop) = True Then
+                                            If iNetData >= asNetData.Length Then
+                                                ' The net has no component, so no pin is created for this node.
+                                            ElseIf asNetData(iNetData).iNumberOfPins < mvarNetNodeLimit Then
+                                                If CreateNetPin(sComponentID, asNetData(iNetData).iNumberOfPins + 1, CommonNet, TopLogFile, BottomLogFile, "TOP", sTopCommonNetCompID, CommonNetTop) = True Then
                                                     OutputStatus("Created B" & X & CommonNet.NetName & " Net Pin at node " & CommonNet.PinName, ResultsObject, TopLogFile, Nothing)
-                                                    asNetData(asNetData.Length - 1).iNumberOfPins = asNetData(asNetData.Length - 1).iNumberOfPins + 1
+                                                    asNetData(iNetData).iNumberOfPins = asNetData(iNetData).iNumberOfPins + 1
                                                 Else
                                                     OutputStatus("ERROR Creating " & CommonNet.NetName & " Net at " & CommonNet.PinName, ResultsObject, TopLogFile, Nothing)
                                                     bReturnValue = False
@@ -741,19 +743,25 @@ CreatedTopNet:
                                                     End If
                                                 Next iNetData
                                                 If sComponentID = "" Then
-                                                    ReDim Preserve asNetData(asNetData.Length)
-                                                    CreateNetComponent(X, CommonNetBottom, TopLogFile, BottomLogFile, sTopSequenceID, sBottomSequenceID, "BOTTOM", sComponentID, True)
-                                                    OutputStatus("Created " & Boards.Item(X).RefDes & " B" & X & CommonNetBottom.NetName & " Net in BOTTOM Sequence", ResultsObject, Nothing, BottomLogFile)
-                                                    asNetData(asNetData.Length - 1).sId = sComponentID
-                                                    asNetData(asNetData.Length - 1).sNetName = CommonNetBottom.NetName
-                                                    asNetData(asNetData.Length - 1).iNumberOfPins = 0
+                                                    If CreateNetComponent(X, CommonNetBottom, TopLogFile, BottomLogFile, sTopSequenceID, sBottomSequenceID, "BOTTOM", sComponentID, True) = True Then
+                                                        ReDim Preserve asNetData(asNetData.Length)
+                                                        OutputStatus("Created " & Boards.Item(X).RefDes & " B" & X & CommonNetBottom.NetName & " Net in BOTTOM Sequence", ResultsObject, Nothing, BottomLogFile)
+                                                        asNetData(asNetData.Length - 1).sId = sComponentID
+                                                        asNetData(asNetData.Length - 1).sNetName = CommonNetBottom.NetName
+                                                        asNetData(asNetData.Length - 1).iNumberOfPins = 0
+                                                    Else
+                                                        OutputStatus("ERROR Creating " & CommonNetBottom.NetName, ResultsObject, Nothing, BottomLogFile)
+                                                        bReturnValue = False
+                                                    End If
                                                 End If
                                                 ' Bottom pins are capped per net by the same
                                                 ' mvarNetNodeLimit as top pins.
-                                                If asNetData(asNetData.Length - 1).iNumberOfPins < mvarNetNodeLimit Then
-                                                    If CreateNetPin(sComponentID, asNetData(asNetData.Length - 1).iNumberOfPins + 1, CommonNetBottom, TopLogFile, BottomLogFile, "BOTTOM", sTopCommonNetCompID, CommonNetTop) = True Then
+                                                If iNetData >= asNetData.Length Then
+                                                    ' The net has no component, so no pin is created for this node.
+                                                ElseIf asNetData(iNetData).iNumberOfPins < mvarNetNodeLimit Then
+                                                    If CreateNetPin(sComponentID, asNetData(iNetData).iNumberOfPins + 1, CommonNetBottom, TopLogFile, BottomLogFile, "BOTTOM", sTopCommonNetCompID, CommonNetTop) = True Then
                                                         OutputStatus("Created B" & X & CommonNetBottom.NetName & " Net Pin at node " & CommonNetBottom.PinName, ResultsObject, Nothing, BottomLogFile)
-                                                        asNetData(asNetData.Length - 1).iNumberOfPins = asNetData(asNetData.Length - 1).iNumberOfPins + 1
+                                                        asNetData(iNetData).iNumberOfPins = asNetData(iNetData).iNumberOfPins + 1
                                                     Else
                                                         OutputStatus("ERROR Creating " & CommonNetBottom.NetName & " Net at " & CommonNetBottom.PinName, ResultsObject, Nothing, BottomLogFile)
                                                         bReturnValue = False
@@ -870,8 +878,8 @@ CreatedBottomNet:
                                                     End If
                                                 Next iNetData
                                                 If sComponentID = "" Then
-                                                    ReDim Preserve asNetData(asNetData.Length)
                                                     If CreateNetComponent(-1, CommonNet, TopLogFile, BottomLogFile, sTopSequenceID, sBottomSequenceID, "TOP", sComponentID, False) = True Then
+                                                        ReDim Preserve asNetData(asNetData.Length)
                                                         OutputStatus("Created " & CommonNet.NetName & " Net in TOP Sequence", ResultsObject, TopLogFile, Nothing)
                                                         i = asNetData.Length - 1
                                                         asNetData(i).sId = sComponentID
@@ -882,7 +890,9 @@ CreatedBottomNet:
                                                         bReturnValue = False
                                                     End If
                                                 End If
-                                                If asNetData(i).iNumberOfPins < mvarNetNodeLimit Then
+                                                If iNetData >= asNetData.Length Then
+                                                    ' The net has no component, so no pin is created for this node.
+                                                ElseIf asNetData(i).iNumberOfPins < mvarNetNodeLimit Then
                                                     If CreateNetPin(sComponentID, asNetData(i).iNumberOfPins + 1, CommonNet, TopLogFile, BottomLogFile, "TOP", sTopCommonNetCompID, CommonNetTop) = True Then
                                                         OutputStatus("Created Top " & CommonNet.NetName & " Net Pin at node " & CommonNet.PinName, ResultsObject, TopLogFile, Nothing)
                                                         asNetData(i).iNumberOfPins = asNetData(i).iNumberOfPins + 1
@@ -955,15 +965,21 @@ CreatedBoardTopNet:
                                                     End If
                                                 Next iNetData
                                                 If sComponentID = "" Then
-                                                    ReDim Preserve asNetData(asNetData.Length)
-                                                    CreateNetComponent(-1, CommonNetBottom, TopLogFile, BottomLogFile, sTopSequenceID, sBottomSequenceID, "BOTTOM", sComponentID, False)
-                                                    OutputStatus("Created " & CommonNetBottom.NetName & " Net in BOTTOM Sequence", ResultsObject, Nothing, BottomLogFile)
-                                                    iNetData = asNetData.Length - 1
-                                                    asNetData(iNetData).sId = sComponentID
-                                                    asNetData(iNetData).sNetName = CommonNetBottom.NetName
-                                                    asNetData(iNetData).iNumberOfPins = 0
+                                                    If CreateNetComponent(-1, CommonNetBottom, TopLogFile, BottomLogFile, sTopSequenceID, sBottomSequenceID, "BOTTOM", sComponentID, False) = True Then
+                                                        ReDim Preserve asNetData(asNetData.Length)
+                                                        OutputStatus("Created " & CommonNetBottom.NetName & " Net in BOTTOM Sequence", ResultsObject, Nothing, BottomLogFile)
+                                                        iNetData = asNetData.Length - 1
+                                                        asNetData(iNetData).sId = sComponentID
+                                                        asNetData(iNetData).sNetName = CommonNetBottom.NetName
+                                                        asNetData(iNetData).iNumberOfPins = 0
+                                                    Else
+                                                        OutputStatus("ERROR Creating " & CommonNetBottom.NetName, ResultsObject, Nothing, BottomLogFile)
+                                                        bReturnValue = False
+                                                    End If
                                                 End If
-                                                If asNetData(iNetData).iNumberOfPins < mvarNetNodeLimit Then
+                                                If iNetData >= asNetData.Length Then
+                                                    ' The net has no component, so no pin is created for this node.
+                                                ElseIf asNetData(iNetData).iNumberOfPins < mvarNetNodeLimit Then
                                                     If CreateNetPin(sComponentID, asNetData(iNetData).iNumberOfPins + 1, CommonNetBottom, TopLogFile, BottomLogFile, "BOTTOM", sTopCommonNetCompID, CommonNetTop) = True Then
                                                         OutputStatus("Created Bottom " & CommonNetBottom.NetName & " Net Pin at node " & CommonNetBottom.PinName, ResultsObject, Nothing, BottomLogFile)
                                                         asNetData(iNetData).iNumberOfPins = asNetData(iNetData).iNumberOfPins + 1
