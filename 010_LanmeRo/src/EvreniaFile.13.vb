@@ -218,9 +218,9 @@ Partial Friend Class EvreniaFile
                     If Not TopNets Is Nothing Then
                         If Not saRefDesPrefixOrder Is Nothing Then
                             ' Prefixes are tried in array order as a priority list. The test
-                            ' compares the prefix with the start of the current pin name, not the
-                            ' candidate's, so a prefix that does not match finds nothing. Example:
-                            ' {"U","R"} with pin "R12" skips "U" and searches under "R".
+                            ' compares the prefix with the start of each candidate's pin name.
+                            ' Example: {"U","R"} tries candidates on "U" parts first, then on
+                            ' "R" parts.
                             For iCount = 0 To saRefDesPrefixOrder.Length - 1
                                 For Each nTemp In TopNets
                                     ' Lets the form repaint and handle input while long net lists
@@ -230,7 +230,7 @@ Partial Friend Class EvreniaFile
                                     ' without a match leaves Nothing for the check below.
                                     nCommonNet = Nothing
                                     If nTemp.NetName = mvarCommonNet Then
-                                        If saRefDesPrefixOrder(iCount) = Left(nCurrentNet.PinName, Len(saRefDesPrefixOrder(iCount))) Then
+                                        If saRefDesPrefixOrder(iCount) = Left(nTemp.PinName, Len(saRefDesPrefixOrder(iCount))) Then
                                             ' A candidate is rejected as too close only when it is
                                             ' under gMinimumSpacing on both axes. Being near on
                                             ' one axis alone still passes.
@@ -315,7 +315,7 @@ Partial Friend Class EvreniaFile
                                 For Each nTemp In BottomNets
                                     System.Windows.Forms.Application.DoEvents()
                                     If nTemp.NetName = mvarCommonNet Then
-                                        If saRefDesPrefixOrder(iCount) = Left(nCurrentNet.PinName, Len(saRefDesPrefixOrder(iCount))) Then
+                                        If saRefDesPrefixOrder(iCount) = Left(nTemp.PinName, Len(saRefDesPrefixOrder(iCount))) Then
                                             ' Combines both distance tests on one line: not closer
                                             ' than gMinimumSpacing on both axes, and within
                                             ' gMaximumSpacing on each axis, inclusive.

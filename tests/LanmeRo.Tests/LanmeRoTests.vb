@@ -195,6 +195,30 @@ Public Class LanmeRoTests
     End Sub
 
     <Fact>
+    Public Sub Process_Nets_TwoHeaded_TakesTheCommonNodeOnTheChosenRefDesPrefix()
+        ' A two-headed prober pairs each bottom node with a GND node; the ref des order names C,
+        ' so the U1 pins are paired with C1's GND pin.
+        PreProcess()
+        Ctl("chkTwoHeadedProber").Checked = True
+        Ctl("cbCommonNet").SelectedItem = "GND"
+        m_Evrenia.RefDesPrefixOrder = New String() {"C"}
+        Ctl("chkNetBottomSequence").Checked = True
+        Handler("btnProcess_Click")
+        Dim nC1Gnd As Object = Nothing
+        For Each n As Object In m_Evrenia.BottomNets
+            If n.PinName = "C1-2" Then nC1Gnd = n
+        Next
+        Assert.NotNull(nC1Gnd)
+        Dim dtPins As DataTable = Rows("SELECT Name, Z1X, Z1Y, Z2X, Z2Y FROM Pins WHERE Name LIKE 'U1-%'")
+        Assert.Equal(4, dtPins.Rows.Count)
+        For Each r As DataRow In dtPins.Rows
+            Dim bTest As Boolean = CDbl(r("Z1X")) = nC1Gnd.XLocation AndAlso CDbl(r("Z1Y")) = nC1Gnd.YLocation
+            Dim bCommon As Boolean = CDbl(r("Z2X")) = nC1Gnd.XLocation AndAlso CDbl(r("Z2Y")) = nC1Gnd.YLocation
+            Assert.True(bTest Or bCommon, r("Name").ToString())
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SelectList_ExcludesTheChosenComponentsFromTheProcess()
         PreProcess()
         ' frmSelect as btnSelectExcludeComponents fills it: pick R1 and C1, then take C1 off again.
