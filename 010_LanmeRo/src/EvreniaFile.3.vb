@@ -31,6 +31,8 @@ Partial Friend Class EvreniaFile
         Dim CurrentYPos As Double
         Dim nextXPos As Double
         Dim nextYPos As Double
+        Dim LastXPos As Double
+        Dim LastYPos As Double
         Dim i As Integer
         Dim k As Integer
         Dim j As Integer
@@ -58,6 +60,8 @@ Partial Friend Class EvreniaFile
                 Next
 
                 If j <= BoardTypes.Count Then
+                    Components = 0
+                    BotComponents = 0
                     For k = 1 To BoardTypes.Item(j).Components.Count
                         ' The first pass only counts components per side. These counts set how
                         ' many selection rounds the top and bottom loops run.
@@ -83,18 +87,20 @@ Partial Friend Class EvreniaFile
                         ' so the first eligible component always becomes the first candidate.
                         BestDistanceFromStart = 9999999
                         BestDistanceToTravel = 9999999
+                        LastXPos = CurrentXPos
+                        LastYPos = CurrentYPos
 
                         For k = 1 To BoardTypes.Item(j).Components.Count
 
                             If BoardTypes.Item(j).Components.Item(k).OptomizeSequence = 0 Then
 
-                                ' sSide is only overwritten for top or bottom components. For a
-                                ' component probed from both sides, it keeps the value set by an
-                                ' earlier component.
+                                ' sSide is set for top or bottom components. For a component
+                                ' probed from both sides or from neither, it is cleared so that
+                                ' component joins neither selection.
                                 Select Case SideToProbe(BoardTypes.Item(j).Components.Item(k).Side, BoardTypes.Item(j).Components.Item(k).DeviceClass)
 
-                                    Case BoardSides.EvreniaBoth
-                                        'Do Nothing
+                                    Case BoardSides.EvreniaBoth, BoardSides.EvreniaNone
+                                        sSide = ""
                                     Case BoardSides.EvreniaTop
                                         sSide = "TOP"
                                     Case BoardSides.EvreniaBottom
@@ -108,7 +114,7 @@ Partial Friend Class EvreniaFile
                                     ' negated before the spacers are added.
                                     nextXPos = ConvertXPosition(GetStringValue(BoardTypes.Item(j).Components.Item(k).Pins.Item(1).XLoc), UnitOfMeasure, False, PanelSizeX)
                                     nextYPos = ConvertYPosition(GetStringValue(BoardTypes.Item(j).Components.Item(k).Pins.Item(1).YLoc), UnitOfMeasure, PanelSizeY)
-                                    DistanceToTravel = DistancePointToPoint(CurrentXPos, CurrentYPos, nextXPos, nextYPos)
+                                    DistanceToTravel = DistancePointToPoint(LastXPos, LastYPos, nextXPos, nextYPos)
 
                                     DistanceFromStart = DistancePointToPoint(0, 0, nextXPos, nextYPos)
 
@@ -156,14 +162,16 @@ Partial Friend Class EvreniaFile
                     For i = 1 To BotComponents
                         BestDistanceFromStart = 9999999
                         BestDistanceToTravel = 9999999
+                        LastXPos = CurrentXPos
+                        LastYPos = CurrentYPos
                         For k = 1 To BoardTypes.Item(j).Components.Count
 
                             If BoardTypes.Item(j).Components.Item(k).OptomizeSequence = 0 Then
 
                                 Select Case SideToProbe(BoardTypes.Item(j).Components.Item(k).Side, BoardTypes.Item(j).Components.Item(k).DeviceClass)
 
-                                    Case BoardSides.EvreniaBoth
-                                        'Do Nothing
+                                    Case BoardSides.EvreniaBoth, BoardSides.EvreniaNone
+                                        sSide = ""
                                     Case BoardSides.EvreniaTop
                                         sSide = "TOP"
                                     Case BoardSides.EvreniaBottom
@@ -177,7 +185,7 @@ Partial Friend Class EvreniaFile
                                     ' X.
                                     nextXPos = ConvertXPosition(GetStringValue(BoardTypes.Item(j).Components.Item(k).Pins.Item(1).XLoc), UnitOfMeasure, True, PanelSizeX)
                                     nextYPos = ConvertYPosition(GetStringValue(BoardTypes.Item(j).Components.Item(k).Pins.Item(1).YLoc), UnitOfMeasure, PanelSizeY)
-                                    DistanceToTravel = DistancePointToPoint(CurrentXPos, CurrentYPos, nextXPos, nextYPos)
+                                    DistanceToTravel = DistancePointToPoint(LastXPos, LastYPos, nextXPos, nextYPos)
 
                                     DistanceFromStart = DistancePointToPoint(0, 0, nextXPos, nextYPos)
 
@@ -238,6 +246,8 @@ Partial Friend Class EvreniaFile
                 For i = 1 To Components
                     BestDistanceFromStart = 9999999
                     BestDistanceToTravel = 9999999
+                    LastXPos = CurrentXPos
+                    LastYPos = CurrentYPos
 
                     For k = 1 To BoardTypes.Item(j).Components.Count
 
@@ -245,8 +255,8 @@ Partial Friend Class EvreniaFile
 
                             Select Case SideToProbe(BoardTypes.Item(j).Components.Item(k).Side, BoardTypes.Item(j).Components.Item(k).DeviceClass)
 
-                                Case BoardSides.EvreniaBoth
-                                    'Do Nothing
+                                Case BoardSides.EvreniaBoth, BoardSides.EvreniaNone
+                                    sSide = ""
                                 Case BoardSides.EvreniaTop
                                     sSide = "TOP"
                                 Case BoardSides.EvreniaBottom
@@ -257,7 +267,7 @@ Partial Friend Class EvreniaFile
 
                                 nextXPos = ConvertXPosition(GetStringValue(BoardTypes.Item(j).Components.Item(k).Pins.Item(1).XLoc), UnitOfMeasure, False, PanelSizeX)
                                 nextYPos = ConvertYPosition(GetStringValue(BoardTypes.Item(j).Components.Item(k).Pins.Item(1).YLoc), UnitOfMeasure, PanelSizeY)
-                                DistanceToTravel = DistancePointToPoint(CurrentXPos, CurrentYPos, nextXPos, nextYPos)
+                                DistanceToTravel = DistancePointToPoint(LastXPos, LastYPos, nextXPos, nextYPos)
 
                                 DistanceFromStart = DistancePointToPoint(0, 0, nextXPos, nextYPos)
 
@@ -295,14 +305,16 @@ Partial Friend Class EvreniaFile
                 For i = 1 To BotComponents
                     BestDistanceFromStart = 9999999
                     BestDistanceToTravel = 9999999
+                    LastXPos = CurrentXPos
+                    LastYPos = CurrentYPos
                     For k = 1 To BoardTypes.Item(j).Components.Count
 
                         If BoardTypes.Item(j).Components.Item(k).OptomizeSequence = 0 Then
 
                             Select Case SideToProbe(BoardTypes.Item(j).Components.Item(k).Side, BoardTypes.Item(j).Components.Item(k).DeviceClass)
 
-                                Case BoardSides.EvreniaBoth
-                                    'Do Nothing
+                                Case BoardSides.EvreniaBoth, BoardSides.EvreniaNone
+                                    sSide = ""
                                 Case BoardSides.EvreniaTop
                                     sSide = "TOP"
                                 Case BoardSides.EvreniaBottom
@@ -313,7 +325,7 @@ Partial Friend Class EvreniaFile
 
                                 nextXPos = ConvertXPosition(GetStringValue(BoardTypes.Item(j).Components.Item(k).Pins.Item(1).XLoc), UnitOfMeasure, True, PanelSizeX)
                                 nextYPos = ConvertYPosition(GetStringValue(BoardTypes.Item(j).Components.Item(k).Pins.Item(1).YLoc), UnitOfMeasure, PanelSizeY)
-                                DistanceToTravel = DistancePointToPoint(CurrentXPos, CurrentYPos, nextXPos, nextYPos)
+                                DistanceToTravel = DistancePointToPoint(LastXPos, LastYPos, nextXPos, nextYPos)
 
                                 DistanceFromStart = DistancePointToPoint(0, 0, nextXPos, nextYPos)
 
@@ -455,6 +467,7 @@ PROC_ERR:
             lbResults.SelectedIndex = ResultsObject.Items.Count - 1
             lbResults.Refresh()
 
+            NextNet = Nothing
             For Each iNet In BottomNets
                 If iNet.OptomizeSequence = 0 Then
 
@@ -484,10 +497,11 @@ PROC_ERR:
                 End If
             Next iNet
 
-            ' Here the number goes to the outer loop's net, not to NextNet. Each bottom net ends
-            ' up numbered by its place in BottomNets.
-            curNet = i1Net
-            curNet.OptomizeSequence = index
+            ' The number goes to the unsequenced net the inner loop chose.
+            curNet = NextNet
+            If curNet IsNot Nothing Then
+                curNet.OptomizeSequence = index
+            End If
 
         Next i1Net
 
@@ -569,6 +583,9 @@ PROC_ERR:
         Dim dReturn As Double
         Dim dSpacer As Double
         Dim dHSpacer As Double
+
+        ' The board's Y position on the panel is added before the conversion.
+        dValue = dValue + dPanelPositionY
 
         ' Both the panel height and the value are converted before the subtraction. For example, a
         ' height of 10 and a Y of 3 give 7 in board units.
