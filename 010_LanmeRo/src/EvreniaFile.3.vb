@@ -744,14 +744,14 @@ PROC_ERR:
                 ' gives 3. Text with no number gives 0.
                 o(19) = CInt(Val(sOption(10)))
                 o(20) = CInt(Val(sOption(9)))
-                ' Both branches convert X without mirroring and pass this board's panel position
-                ' and rotation.
+                ' Bottom-side X is mirrored, as for the pins; both branches pass this board's
+                ' panel position and rotation.
                 If sSide = "TOP" Then
                     o(21) = ConvertXPosition(GetStringValue(cComponent.XLoc), UnitOfMeasure, False, PanelSizeX, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
                     o(NumberOfColumnInBoard) = ConvertYPosition(GetStringValue(cComponent.YLoc), UnitOfMeasure, PanelSizeY, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
                     o(23) = 0
                 Else
-                    o(21) = ConvertXPosition(GetStringValue(cComponent.XLoc), UnitOfMeasure, False, PanelSizeX, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
+                    o(21) = ConvertXPosition(GetStringValue(cComponent.XLoc), UnitOfMeasure, True, PanelSizeX, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
                     o(NumberOfColumnInBoard) = ConvertYPosition(GetStringValue(cComponent.YLoc), UnitOfMeasure, PanelSizeY, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
                     o(23) = 0
                 End If

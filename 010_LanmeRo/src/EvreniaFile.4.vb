@@ -118,7 +118,7 @@ Partial Friend Class EvreniaFile
                 varValues(NumberOfColumnInBoard) = ConvertYPosition(GetStringValue(pTestpointPin.YLoc), UnitOfMeasure, PanelSizeY, Boards(iBoardNumber).XLocation, Boards(iBoardNumber).YLocation, Boards(iBoardNumber).Rotation)
                 varValues(23) = 0
             Else
-                varValues(21) = ConvertXPosition(GetStringValue(pTestpointPin.XLoc), UnitOfMeasure, False, PanelSizeX, Boards(iBoardNumber).XLocation, Boards(iBoardNumber).YLocation, Boards(iBoardNumber).Rotation)
+                varValues(21) = ConvertXPosition(GetStringValue(pTestpointPin.XLoc), UnitOfMeasure, True, PanelSizeX, Boards(iBoardNumber).XLocation, Boards(iBoardNumber).YLocation, Boards(iBoardNumber).Rotation)
                 varValues(NumberOfColumnInBoard) = ConvertYPosition(GetStringValue(pTestpointPin.YLoc), UnitOfMeasure, PanelSizeY, Boards(iBoardNumber).XLocation, Boards(iBoardNumber).YLocation, Boards(iBoardNumber).Rotation)
                 varValues(23) = 0
             End If
@@ -286,7 +286,7 @@ Partial Friend Class EvreniaFile
                 varValues(NumberOfColumnInBoard) = ConvertYPosition(GetStringValue(pViaPin.YLoc), UnitOfMeasure, PanelSizeY, Boards(iBoardNumber).XLocation, Boards(iBoardNumber).YLocation, Boards(iBoardNumber).Rotation)
                 varValues(23) = 0
             Else
-                varValues(21) = ConvertXPosition(GetStringValue(pViaPin.XLoc), UnitOfMeasure, False, PanelSizeX, Boards(iBoardNumber).XLocation, Boards(iBoardNumber).YLocation, Boards(iBoardNumber).Rotation)
+                varValues(21) = ConvertXPosition(GetStringValue(pViaPin.XLoc), UnitOfMeasure, True, PanelSizeX, Boards(iBoardNumber).XLocation, Boards(iBoardNumber).YLocation, Boards(iBoardNumber).Rotation)
                 varValues(NumberOfColumnInBoard) = ConvertYPosition(GetStringValue(pViaPin.YLoc), UnitOfMeasure, PanelSizeY, Boards(iBoardNumber).XLocation, Boards(iBoardNumber).YLocation, Boards(iBoardNumber).Rotation)
                 varValues(23) = 0
             End If
