@@ -522,7 +522,11 @@ Partial Class EvreniaFile
 
                 tsTopLog.WriteLine("  Instructions: " & sDataBaseRtf)
 
-                m_WorkstationDB.AddSequenceInstructions(oSequenceData, lSequenceID)
+                iErrorNumber = m_WorkstationDB.AddSequenceInstructions(oSequenceData, lSequenceID)
+                If iErrorNumber <> 0 Then
+                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 For iCount = 0 To UBound(oSequenceData)
                     oSequenceData(iCount) = Nothing
@@ -548,7 +552,11 @@ Partial Class EvreniaFile
                     iBoardNumber).XLocation, Me.Boards.Item(iBoardNumber).YLocation, _
                     Me.Boards.Item(iBoardNumber).Rotation)
 
-                m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
+                iErrorNumber = m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
+                If iErrorNumber <> 0 Then
+                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 oSequenceData(1) = CInt(sTopSequenceID)
                 oSequenceData(2) = "Top2"
@@ -561,7 +569,11 @@ Partial Class EvreniaFile
                     iBoardNumber).XLocation, Me.Boards.Item(iBoardNumber).YLocation, _
                     Me.Boards.Item(iBoardNumber).Rotation)
 
-                m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
+                iErrorNumber = m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
+                If iErrorNumber <> 0 Then
+                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 oSequenceData(1) = CInt(sTopSequenceID)
                 ' TopZ1 and TopZ2 both use the Z alignment coordinates, so the two rows get
@@ -576,7 +588,11 @@ Partial Class EvreniaFile
                     iBoardNumber).XLocation, Me.Boards.Item(iBoardNumber).YLocation, _
                     Me.Boards.Item(iBoardNumber).Rotation)
 
-                m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
+                iErrorNumber = m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
+                If iErrorNumber <> 0 Then
+                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 oSequenceData(1) = CInt(sTopSequenceID)
                 oSequenceData(2) = "TopZ2"
@@ -589,7 +605,11 @@ Partial Class EvreniaFile
                     iBoardNumber).XLocation, Me.Boards.Item(iBoardNumber).YLocation, _
                     Me.Boards.Item(iBoardNumber).Rotation)
 
-                m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
+                iErrorNumber = m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
+                If iErrorNumber <> 0 Then
+                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 ' For the whole panel the log line lists each board as B, its index, = and its
                 ' RefDes, followed by a colon; two boards J1 and J2 give Boards Imported:

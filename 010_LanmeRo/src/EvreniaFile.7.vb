@@ -264,9 +264,12 @@ Partial Friend Class EvreniaFile
 
                 tsBottomLog.WriteLine("  Instructions: " & sTargetType)
 
-                ' The return value of this add is not examined. The method moves on to the
-                ' alignments whatever it returns.
-                m_WorkstationDB.AddSequenceInstructions(values, dSequenceId)
+                ' A nonzero code from this add is logged and the method returns False.
+                iResult = m_WorkstationDB.AddSequenceInstructions(values, dSequenceId)
+                If iResult <> 0 Then
+                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 For iField = 0 To values.Length - 1
                     values(iField) = Nothing
@@ -283,14 +286,22 @@ Partial Friend Class EvreniaFile
                 ' Every point uses the selected board's location and rotation.
                 values(3) = ConvertXPosition(ExportBottomAlign1X, UnitOfMeasure, True, PanelSizeX, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
                 values(4) = ConvertYPosition(ExportBottomAlign1Y, UnitOfMeasure, PanelSizeY, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
-                m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
+                iResult = m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
+                If iResult <> 0 Then
+                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 values(1) = CInt(sBottomSequenceId)
                 values(2) = "Bottom2"
                 values(3) = ConvertXPosition(ExportBottomAlign2X, UnitOfMeasure, True, PanelSizeX, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
                 values(4) = ConvertYPosition(ExportBottomAlign2Y, UnitOfMeasure, PanelSizeY, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
 
-                m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
+                iResult = m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
+                If iResult <> 0 Then
+                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 ' BottomZ1 and BottomZ2 are both built from the Z alignment coordinates, so the
                 ' two rows hold the same position.
@@ -299,14 +310,22 @@ Partial Friend Class EvreniaFile
                 values(3) = ConvertXPosition(ExportBottomAlignZX, UnitOfMeasure, True, PanelSizeX, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
                 values(4) = ConvertYPosition(ExportBottomAlignZY, UnitOfMeasure, PanelSizeY, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
 
-                m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
+                iResult = m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
+                If iResult <> 0 Then
+                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 values(1) = CInt(sBottomSequenceId)
                 values(2) = "BottomZ2"
                 values(3) = ConvertXPosition(ExportBottomAlignZX, UnitOfMeasure, True, PanelSizeX, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
                 values(4) = ConvertYPosition(ExportBottomAlignZY, UnitOfMeasure, PanelSizeY, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
 
-                m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
+                iResult = m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
+                If iResult <> 0 Then
+                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    Return False
+                End If
 
                 ' The board list is built only for whole-panel exports, as "B<n>=<RefDes>:" per
                 ' board. For example, boards R1 and R2 give "  Boards Imported: B1=R1:B2=R2:". For
