@@ -41,9 +41,9 @@ Partial Friend Class EvreniaFile
             CreateComponentPins = True
 
             iComponentPinCount = BoardTypes.Item(iBoardType).Components.Item(iComponentNumber).Pins.Count
-            ' Runs one pass per 2048-pin chunk. For example, 5000 pins gives Truncate(5000/2048) =
+            ' Runs one pass per 2048-pin chunk. For example, 5000 pins gives (5000 - 1) \ 2048 =
             ' 2, so i runs 0, 1, 2 and the chunks hold 2048, 2048 and 5000 Mod 2048 = 904 pins.
-            For i = 0 To CInt(Math.Truncate(iComponentPinCount / 2048))
+            For i = 0 To (iComponentPinCount - 1) \ 2048
                 ' Counts the pins created in this chunk only. The pin-count update at the end of
                 ' the pass and the numbering offset of the per-pin pass both use it.
                 iCommonLeadPinCount = 0
@@ -94,12 +94,12 @@ Partial Friend Class EvreniaFile
 
                         Else
                             ' Otherwise the index itself is kept as the default. The chunk is then
-                            ' searched for a pin whose number equals the chunk-local iPinLoop, and
+                            ' searched for a pin whose number equals iPinLoop + i * 2048, and
                             ' the default stays if none matches.
                             iCurrentPin = iPinLoop + (i * 2048)
                             'Find currentpin
                             For iPinCrossIndex = 1 To iTotalPins
-                                If CInt(Val(BoardTypes.Item(iBoardType).Components.Item(iComponentNumber).Pins.Item(iPinCrossIndex + (i * 2048)).PinNumber)) = iPinLoop Then 'test to make them into multiple components when the count > 2048
+                                If CInt(Val(BoardTypes.Item(iBoardType).Components.Item(iComponentNumber).Pins.Item(iPinCrossIndex + (i * 2048)).PinNumber)) = iPinLoop + (i * 2048) Then 'test to make them into multiple components when the count > 2048
                                     iCurrentPin = iPinCrossIndex + (i * 2048) 'test to make them into multiple components when the count > 2048
                                     Exit For
                                 End If
@@ -267,18 +267,18 @@ Partial Friend Class EvreniaFile
                             System.Windows.Forms.Application.DoEvents()
                             ' Uses the same lookup as the normal-component loop: the in-order fast
                             ' path first, then a search whose failure leaves the plain index.
-                            If CInt(Val(BoardTypes.Item(iBoardType).Components.Item(iComponentNumber).Pins.Item(iPinLoop).PinNumber)) = iPinLoop Then
-                                iCurrentPin = iPinLoop
+                            If CInt(Val(BoardTypes.Item(iBoardType).Components.Item(iComponentNumber).Pins.Item(iPinLoop + (i * 2048)).PinNumber)) = iPinLoop + (i * 2048) Then
+                                iCurrentPin = iPinLoop + (i * 2048)
 
                             Else
                                 'Find currentpin
                                 For iPinCrossIndex = 1 To iTotalPins
-                                    If CInt(Val(BoardTypes.Item(iBoardType).Components.Item(iComponentNumber).Pins.Item(iPinCrossIndex).PinNumber)) = iPinLoop Then
-                                        iCurrentPin = iPinCrossIndex
+                                    If CInt(Val(BoardTypes.Item(iBoardType).Components.Item(iComponentNumber).Pins.Item(iPinCrossIndex + (i * 2048)).PinNumber)) = iPinLoop + (i * 2048) Then
+                                        iCurrentPin = iPinCrossIndex + (i * 2048)
 
                                         Exit For
                                     End If
-                                    iCurrentPin = iPinLoop
+                                    iCurrentPin = iPinLoop + (i * 2048)
                                 Next iPinCrossIndex
                             End If
                             pFullPin = BoardTypes.Item(iBoardType).Components.Item(iComponentNumber).Pins.Item(iCurrentPin)
@@ -288,7 +288,7 @@ Partial Friend Class EvreniaFile
                             If Not EvreniaFileClass.CommonLead Then
                                 ' iBoardType is passed as FindCommonNetPin's iBoardNumber
                                 ' parameter, which that method uses to index BoardTypes.
-                                If Not FindCommonNetPin(iBoardType, iComponentNumber, EvreniaFileClass.CommonNet, pFullPin, pCommonLeadPin, sComponentSide, sGroundTypeComp) Then
+                                If Not FindCommonNetPin(iBoardType, iComponentNumber, EvreniaFileClass.CommonNet, pFullPin, pCommonLeadPin, sComponentSide, sGroundTypeComp) OrElse pCommonLeadPin Is Nothing Then
                                     'Error no common net
                                     If sComponentSide = "TOP" Then
                                         ' After a failed lookup, the pin is still created below
