@@ -463,7 +463,7 @@ DataError:
                     sResistance = "DS High"
                 End If
             Case Is = "54" ' .054 or 54
-                lResistance = 10
+                lResistance = 54
                 If sMachineMode = "M" Then
                     sResistance = ".054"
                 Else
