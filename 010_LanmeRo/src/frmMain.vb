@@ -58,6 +58,7 @@ Public Class frmMain
 
             sFile = GetFileName(EvreniaFileClass.ExportBoardPath)
             sFile = sFile.Substring(0, sFile.Length - 5) + ".F2B"
+            OpenFileDialog1.FileName = sFile
             OpenFileDialog1.AutoUpgradeEnabled = True
             OpenFileDialog1.CheckFileExists = True
             OpenFileDialog1.CheckPathExists = True
@@ -150,8 +151,9 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Mirrors the top-side handler, but when the top net sequence is checked it sets Preferred
-    ''' Side to index 1 ("Bottom"). With only the bottom sequence checked, the side selection is
+    ''' Mirrors the top-side handler, but when both net sequences are checked it sets Preferred
+    ''' Side to index 1 ("Bottom"), and with only the top one checked it sets index 0 ("Top").
+    ''' With only the bottom sequence checked, the side selection is
     ''' left as it was.
     ''' </summary>
     Private Sub chkNetBottomSequence_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNetBottomSequence.CheckedChanged
@@ -165,10 +167,11 @@ Public Class frmMain
             If Me.chkNetTopSequence.CheckState = CheckState.Checked Then
                 If Me.chkNetBottomSequence.CheckState = CheckState.Checked Then
                     Me.cbPreferredSide.Enabled = True
+                    Me.cbPreferredSide.SelectedIndex = 1
                 Else
                     Me.cbPreferredSide.Enabled = False
+                    Me.cbPreferredSide.SelectedIndex = 0
                 End If
-                Me.cbPreferredSide.SelectedIndex = 1
             End If
 
 

@@ -219,6 +219,20 @@ Public Class LanmeRoTests
     End Sub
 
     <Fact>
+    Public Sub Process_Nets_TopOnlyAfterBottomUnchecked_ProbesTheTopNets()
+        ' Both net sequences checked, then bottom taken off again: the top-only export keeps Top
+        ' as the preferred side, so top nets that also reach the bottom are still probed.
+        PreProcess()
+        Ctl("chkNetTopSequence").Checked = True
+        Ctl("chkNetBottomSequence").Checked = True
+        Ctl("chkNetBottomSequence").Checked = False
+        Handler("btnProcess_Click")
+        Dim dtNets As DataTable = Rows("SELECT Name, TopPin FROM Components ORDER BY Name")
+        Assert.Equal({"N1", "VCC"}, dtNets.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString().Trim()).ToArray())
+        Assert.All(dtNets.Rows.Cast(Of DataRow), Sub(r) Assert.Equal("1", r("TopPin").ToString()))
+    End Sub
+
+    <Fact>
     Public Sub SelectList_ExcludesTheChosenComponentsFromTheProcess()
         PreProcess()
         ' frmSelect as btnSelectExcludeComponents fills it: pick R1 and C1, then take C1 off again.
