@@ -775,14 +775,14 @@ ErrHandler:
                 giScreenNumber = SCREEN_TESTTYPE
                 SetupScreen()
 
-            ' Net tests return to priority. Component tests return to pin-to-pin when two-headed,
-            ' otherwise to the test type.
+            ' Net tests return to priority. Component tests return to pin-to-pin when two-headed
+            ' without a common lead, otherwise to the test type.
             Case SCREEN_SIDE
                 If opt1.Checked = True Then EvreniaFileClass.ExportSide = 0 Else EvreniaFileClass.ExportSide = 1
                 If EvreniaFileClass.FileOutputType = EvreniaFile.OutputTypes.EvreniaNet Then
                     giScreenNumber = SCREEN_PRIORITY
                 Else
-                    If EvreniaFileClass.TwoHeadedProber = True Then
+                    If EvreniaFileClass.TwoHeadedProber = True And EvreniaFileClass.CommonLead = False Then
                         giScreenNumber = SCREEN_PINTOPIN
                     Else
                         giScreenNumber = SCREEN_TESTTYPE
@@ -790,7 +790,7 @@ ErrHandler:
                 End If
                 SetupScreen()
 
-            ' Net tests return to the side step. Component tests return to pin-to-pin when
+            ' Net tests return to the side step, as do component tests when
             ' two-headed, otherwise to the test type.
             Case SCREEN_SLOT
                 If opt1.Checked = True Then EvreniaFileClass.ExportSlotTop = 0
@@ -805,7 +805,7 @@ ErrHandler:
                     giScreenNumber = SCREEN_SIDE
                 Else
                     If EvreniaFileClass.TwoHeadedProber = True Then
-                        giScreenNumber = SCREEN_PINTOPIN
+                        giScreenNumber = SCREEN_SIDE
                     Else
                         giScreenNumber = SCREEN_TESTTYPE
                     End If
@@ -827,8 +827,8 @@ ErrHandler:
                 giScreenNumber = SCREEN_SLOT
                 SetupScreen()
 
-            ' Processed is left as it is, so after a completed run, reaching the process step
-            ' again offers Next rather than Process.
+            ' Processed is left as it is here; Next on the slot step clears it, so reaching the
+            ' process step again offers Process.
             Case SCREEN_PROCESS
                 giScreenNumber = SCREEN_SLOT
                 SetupScreen()
@@ -972,6 +972,7 @@ ErrHandler:
                 If opt6.Checked = True Then EvreniaFileClass.ExportSlotBottom = 1
                 If opt7.Checked = True Then EvreniaFileClass.ExportSlotBottom = 2
                 If opt8.Checked = True Then EvreniaFileClass.ExportSlotBottom = 3
+                EvreniaFileClass.Processed = False
                 giScreenNumber = SCREEN_PROCESS
                 SetupScreen()
 

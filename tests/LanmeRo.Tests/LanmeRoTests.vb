@@ -136,6 +136,31 @@ Public Class LanmeRoTests
     End Sub
 
     <Fact>
+    Public Sub Wizard_BackAfterProcess_OffersProcessAgain()
+        ' After a run, Back to the slot step and Next again: the changed options need a new run.
+        m_tModule.GetField("sCADReaderCodes").SetValue(Nothing, "[XML]")
+        m_Evrenia.ExportBottomSide = True
+        m_Evrenia.ExportTopSide = True
+        Dim wiz As Object = Activator.CreateInstance(m_Assembly.GetType("LanmeRo.frmWizard"), True)
+        Click(wiz, "frmWizard_Load")
+        wiz.txt1.Text = Path.Combine(AppContext.BaseDirectory, "board.xml")
+        Click(wiz, "cmdLeftMiddle_Click")
+        wiz.txt1.Text = Path.Combine(AppContext.BaseDirectory, "board.f2b")
+        Dim iSteps As Integer = 0
+        Do While wiz.cmdMiddle.Text <> "&Process" And iSteps < 20
+            Click(wiz, "cmdLeftMiddle_Click")
+            iSteps += 1
+        Loop
+        Click(wiz, "cmdMiddle_Click")
+        Assert.Equal("&Next >", wiz.cmdLeftMiddle.Text)
+        Click(wiz, "cmdLeft_Click")
+        Click(wiz, "cmdLeftMiddle_Click")
+        Dim sMiddle As String = wiz.cmdMiddle.Text
+        DirectCast(wiz, Form).Dispose()
+        Assert.Equal("&Process", sMiddle)
+    End Sub
+
+    <Fact>
     Public Sub Wizard_ViewEditAndHelp_ShowTheFilesAndKeepTheXml()
         ' The wizard's own View/Edit and Help buttons; a timer reads each window as it is shown,
         ' closes it, and answers View/Edit's save question with Yes.
