@@ -717,8 +717,9 @@ Module Tracker
 
         FormPrompt.txtPrompt.Text = ""
         FormPrompt.AcceptButton = FormPrompt.cmdOk
-        ' A cancel here returns before the sine meter is disabled.
+        ' A cancel here disables the sine meter and returns.
         If (FormPrompt.ShowDialog() = System.Windows.Forms.DialogResult.Cancel) Then
+             oError = oTracker.SinewaveEnable(False)
              sResults = sResults & "Sine Meter Canceled - FAILED" & vbNewLine
              Return (False)
         End If
@@ -814,7 +815,7 @@ Module Tracker
     ''' Asks the operator to read a duty cycle on the external meter while the sine meter is on, and
     ''' passes when the reading is within 0.5 of 50. Unlike SineMeterTest it sets only the
     ''' frequency, so the voltage and resistance setting is whatever an earlier call left. A cancel
-    ''' returns before the sine meter is disabled.
+    ''' disables the sine meter and returns.
     ''' </summary>
     Public Function SineZeroCrossingTest(ByRef sResults As String) As Boolean
     Dim iSineData(2000) As Integer
@@ -843,6 +844,7 @@ Module Tracker
         FormPrompt.txtPrompt.Text = ""
         FormPrompt.AcceptButton = FormPrompt.cmdOk
         If (FormPrompt.ShowDialog() = System.Windows.Forms.DialogResult.Cancel) Then
+            oError = oTracker.SinewaveEnable(False)
             sResults = sResults & "Sine Zero Crossing Canceled - FAILED" & vbNewLine
              Return (False)
         End If
@@ -908,6 +910,7 @@ Module Tracker
         FormPrompt.txtPrompt.Text = ""
         FormPrompt.AcceptButton = FormPrompt.cmdOk
         If (FormPrompt.ShowDialog() = System.Windows.Forms.DialogResult.Cancel) Then
+            oError = oTracker.SinewaveEnable(False)
             sResults = sResults & "Sine Frequency Canceled - FAILED" & vbNewLine
              Return (False)
         End If
