@@ -343,7 +343,7 @@ Public Class ClsBase
                 DisplayMessage("Database Error:" + ControlChars.NewLine + m_Database.ErrorMessage(eResult), , "Get Data Set")
                 Return (False)
             End If
-        Catch ex As OleDb.OleDbException
+        Catch ex As Exception
             DisplayException(ex)
         End Try
         Return (False)
@@ -381,17 +381,21 @@ Public Class ClsBase
     ''' </summary>
     Public Function DeleteDataRow(ByVal sId As String) As Boolean
         Dim iRecordsDeleted As Integer
+        Dim drRow As DataRow
         Dim bError As Boolean = False
         Dim eResult As HWDatabase.enumErrorCode
         Try
             eResult = m_Database.DeleteRecord(m_TableName, sId, m_IdColumnName, iRecordsDeleted)
             If eResult = HWDatabase.enumErrorCode.ERROR_NONE Then
                 If iRecordsDeleted = 1 Then
-                    ' AcceptChanges marks every pending change in the in-memory table as accepted,
-                    ' so rows edited through the view before this call are no longer Modified and
-                    ' UpdateDataSet skips them. The deleted row itself stays in the in-memory
-                    ' table.
-                    m_DataTable.AcceptChanges()
+                    ' AcceptChanges is applied only to in-memory rows with the deleted id, so edits
+                    ' pending on other rows are still written by UpdateDataSet. The deleted row
+                    ' itself stays in the in-memory table.
+                    For Each drRow In m_DataTable.Rows
+                        If ConvertToString(drRow.Item(m_IdColumnName)) = sId Then
+                            drRow.AcceptChanges()
+                        End If
+                    Next
                     Return (True)
                 Else
                     DisplayMessage("Database Error:" + ControlChars.NewLine + m_Database.ErrorMessage(eResult), , "Delete Data Row")
@@ -702,13 +706,18 @@ Public Class ClsBase
     Public Function UpdateDataSet() As Boolean
         Dim drRow As DataRow
         Dim iRowsAffected As Integer
+        Dim eResult As HWDatabase.enumErrorCode
         Try
             For Each drRow In m_DataTable.Rows
                 If drRow.RowState = DataRowState.Modified Then
                     ' The id is read from the row's current value, so if a grid edit changes the
                     ' id cell, the update is aimed at the row with the new id rather than the one
                     ' that was loaded.
-                    m_Database.UpdateRecord(m_DataTable.TableName, drRow.ItemArray, ConvertToString(drRow.Item(m_IdColumnName)), m_IdColumnName, iRowsAffected)
+                    eResult = m_Database.UpdateRecord(m_DataTable.TableName, drRow.ItemArray, ConvertToString(drRow.Item(m_IdColumnName)), m_IdColumnName, iRowsAffected)
+                    If eResult <> HWDatabase.enumErrorCode.ERROR_NONE Or iRowsAffected <> 1 Then
+                        DisplayMessage("Database Error:" + ControlChars.NewLine + m_Database.ErrorMessage(eResult), , "Update Data Set")
+                        Return (False)
+                    End If
                 End If
             Next
             m_DataTable.AcceptChanges()
