@@ -130,7 +130,7 @@ Public Class ClsDefaults
     Public Const SwitchCardCount As Integer = 32
     Public Const ColorCount As Integer = 5
     Public Const TreeCount As Integer = 3
-    Public Const SignatureCount As Integer = 10
+    Public Const SignatureCount As Integer = 11
     Public Const ProberCount As Integer = 12
     Public Const ImageCount As Integer = 4
     ''' <summary>
@@ -151,7 +151,7 @@ Public Class ClsDefaults
     ''' </summary>
     Public Const RangeCount As Integer = 40
     Public Const RangeCountImage As Integer = 28
-    Public Const RangeCountTHP As Integer = 32
+    Public Const RangeCountTHP As Integer = 24
     Public Const RangeCountExternal1 As Integer = 32
     Public Const RangeCountExternal2 As Integer = 32
     Public Const RangeCountExternal3 As Integer = 32
@@ -271,15 +271,15 @@ Public Class ClsDefaults
         End Select
     End Function
     ''' <summary>
-    ''' Builds ten fields: signature type Signatures, on-top Current, style Line, then seven flags.
+    ''' Builds eleven fields: signature type Signatures, on-top Current, style Line, then eight flags.
     ''' The result matches SignatureCount, and both editions agree.
     ''' </summary>
     Public Function DefSignature() As String
         Select Case g_SoftwareType
             Case SoftwareType.GoldDisk, SoftwareType.GoldDiskUser
-                DefSignature = "Signatures" & vbTab & "Current" & vbTab & "Line" & vbTab & "True" & vbTab & "True" & vbTab & "True" & vbTab & "False" & vbTab & "True" & vbTab & "True" & vbTab & "False"
+                DefSignature = "Signatures" & vbTab & "Current" & vbTab & "Line" & vbTab & "True" & vbTab & "True" & vbTab & "True" & vbTab & "False" & vbTab & "True" & vbTab & "True" & vbTab & "False" & vbTab & "False"
             Case Else
-                DefSignature = "Signatures" & vbTab & "Current" & vbTab & "Line" & vbTab & "True" & vbTab & "True" & vbTab & "True" & vbTab & "False" & vbTab & "True" & vbTab & "True" & vbTab & "False"
+                DefSignature = "Signatures" & vbTab & "Current" & vbTab & "Line" & vbTab & "True" & vbTab & "True" & vbTab & "True" & vbTab & "False" & vbTab & "True" & vbTab & "True" & vbTab & "False" & vbTab & "False"
         End Select
     End Function
     ''' <summary>
@@ -668,7 +668,7 @@ Public Class ClsDefaults
                 ' OptGeneral at this moment, not when the key was written.
                 OptHardware = DefHardware()
                 OptDefault = Split(DefHardware, vbTab)
-                For count = OptLoaded.Length To HardwareCount - 1
+                For count = Split(OptHardware, vbTab).Length To HardwareCount - 1
                     OptHardware = OptHardware & vbTab & OptDefault(count)
                 Next
             End If
@@ -806,7 +806,7 @@ Public Class ClsDefaults
         End Try
     End Sub
     ''' <summary>
-    ''' Replaces rather than pads: any count other than SignatureCount brings back the ten-field
+    ''' Replaces rather than pads: any count other than SignatureCount brings back the eleven-field
     ''' default.
     ''' </summary>
     Private Sub LoadOptSignature()
@@ -1017,6 +1017,7 @@ Public Class ClsDefaults
                 If OptLoaded(15) = "" Then OptLoaded(15) = "0"
                 If OptLoaded(23) = "" Then OptLoaded(23) = "0"
                 If OptLoaded(31) = "" Then OptLoaded(31) = "0"
+                OptRange = Join(OptLoaded, vbTab)
             End If
 
 

@@ -36,4 +36,29 @@ Public Class OptionTests
         Assert.Equal(defaults.DefGeneral(), ModRegistry.GetRegKey("General", "", "Options"))
     End Sub
 
+    ''' <summary>
+    ''' Signature and THP range options set as the Options dialog sets them and saved come back
+    ''' unchanged at the next start.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedSignatureAndTHPOptionsComeBackAtTheNextStart()
+        ControlMode()
+        Dim defaults As New ClsDefaults
+        defaults.VerifyFixOptions()
+        Dim thp() As String = Split(defaults.DefRangeTHP(), vbTab)
+        Try
+            defaults.SetSignatureDefaults("Signatures", "Current", "Line", False, True, True, False, True, True, True, True)
+            defaults.SetRangeTHPDefaults(True, False, False, True, False, False, False, False, False, False, False, False, False, False, False, False, thp(16), thp(17), thp(18), thp(19), thp(20), thp(21), thp(22), thp(23))
+            defaults.SaveOptions()
+
+            Dim restarted As New ClsDefaults
+            restarted.VerifyFixOptions()
+            Assert.Equal(defaults.GetSignatureDefaults(), restarted.GetSignatureDefaults())
+            Assert.Equal(defaults.GetRangeTHPDefaults(), restarted.GetRangeTHPDefaults())
+        Finally
+            ModRegistry.SetRegKey("Signature", defaults.DefSignature(), "Options")
+            ModRegistry.SetRegKey("RangeTHP", defaults.DefRangeTHP(), "Options")
+        End Try
+    End Sub
+
 End Class
