@@ -352,6 +352,8 @@ Public Class ClsTempDB
                         dt = Nothing
 
                     End If
+                    TempData2.Dispose(True, False)
+                    TempData.Dispose(True, False)
                 End If
             End If
 
@@ -1022,6 +1024,7 @@ Public Class ClsTempDB
                     If dtTempData IsNot Nothing Then
 
                         Counter = 0
+                        ReDim CompScans(1, dtTempData.Rows.Count - 1)
 
                         For Each row In dtTempData.Rows
                             CompScans(0, Counter) = CInt(row(0))
@@ -1040,6 +1043,7 @@ Public Class ClsTempDB
 
                         Next
 
+                        clsCompScanArchives.SetDataTable("SELECT * FROM ComponentScanArchives")
                         dtTempData.Clear()
                         dtTempData.Dispose()
                         dtTempData = Nothing
@@ -1050,9 +1054,7 @@ Public Class ClsTempDB
                 End If
             End If
 
-            CompScans = Nothing
-            clsCompScanArchives = New ClsBase(obj, "ComponentScanArchives", "CompScanId")
-            If sqlCompScanArchives <> "" Then
+            If sqlCompScanArchives <> "" AndAlso CompScans Is Nothing Then
                 ModGlobal.g_Dorrovel.SetStatusMessage("Copying Component Scan Archives...", False)
                 TempData = New ClsBase(ModGlobal.gDatabaseObject, "ComponentScanArchives", "CompScanId")
                 If TempData IsNot Nothing Then
@@ -1240,6 +1242,7 @@ Public Class ClsTempDB
                         dt = Nothing
 
                     End If
+                    TempData2.Dispose(True, False)
                     TempData.Dispose(True, False)
                 End If
             End If
