@@ -67,14 +67,17 @@ Partial Public Class FormBoard
             ' Each rejected character stops the handler before any database or file is touched.
             If txtName.Text.Contains("'") Then
                 DisplayMessage("Invalid Board Name, Do not use '", MsgBoxStyle.OkOnly, "Component", True)
+                DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
             If txtName.Text.Contains("`") Then
                 DisplayMessage("Invalid Board Name, Do not use `", MsgBoxStyle.OkOnly, "Component", True)
+                DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
             If txtName.Text.Contains(ControlChars.Quote) Then
                 DisplayMessage("Invalid Board Name, Do not use " & ControlChars.Quote, MsgBoxStyle.OkOnly, "Component", True)
+                DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
 
@@ -228,6 +231,7 @@ Partial Public Class FormBoard
                         ' A failed board update leaves before the instructions and files are
                         ' touched.
                         DisplayMessage("Error Updating Board", MsgBoxStyle.OkOnly, "Edit Board", True)
+                        DialogResult = Windows.Forms.DialogResult.None
                         Exit Sub
                     End If
                 Else
@@ -289,7 +293,7 @@ Partial Public Class FormBoard
                                 baRecord(2) = m_FileBytes
                                 baRecord(3) = False
                                 ' A failed insert shows the error and leaves before the XML stage.
-                                If Not db.AddDataRow(baRecord, iInstId) Then DisplayMessage("Error Adding F2B file to database", MsgBoxStyle.OkOnly, "Edit Board", True) : Exit Sub
+                                If Not db.AddDataRow(baRecord, iInstId) Then DisplayMessage("Error Adding F2B file to database", MsgBoxStyle.OkOnly, "Edit Board", True) : DialogResult = Windows.Forms.DialogResult.None : Exit Sub
                                 bFileFound = True
                             End If
                         Else 'We have a File for the board in the database
@@ -298,20 +302,22 @@ Partial Public Class FormBoard
                             db.SetId(ConvertToString(dr("FileId")))
                             If dr IsNot Nothing Then
                                 ' With a stored row, loaded bytes overwrite its FileData. An empty
-                                ' buffer deletes the row instead.
+                                ' buffer deletes the row instead once the F2B box is cleared.
                                 If m_FileBytes IsNot Nothing Then
                                     dr("FileData") = m_FileBytes
                                     ' The whole row is written back through ItemArray, so every
                                     ' other column keeps its stored value.
                                     If Not db.UpdateDataRow(ConvertToString(dr("FileId")), dr.ItemArray) Then
                                         DisplayMessage("Error Updating F2B file in database", MsgBoxStyle.OkOnly, "Edit Board", True)
+                                        DialogResult = Windows.Forms.DialogResult.None
                                         Exit Sub
                                     End If
-                                Else
+                                ElseIf chkF2BCC.CheckState = CheckState.Unchecked Then
                                     ' After deleting the row, the WorkstationTemp F2B file is also
                                     ' removed if it exists.
                                     If Not db.DeleteDataRow(ConvertToString(dr("FileId"))) Then
                                         DisplayMessage("Error deleting F2B file from database", MsgBoxStyle.OkOnly, "Edit Board", True)
+                                        DialogResult = Windows.Forms.DialogResult.None
                                         Exit Sub
                                     End If
                                     ' Exists and Delete each rebuild the same path, so any change
@@ -347,7 +353,7 @@ Partial Public Class FormBoard
                                 ' ExtraBit True is what marks this row as the XML file, both for
                                 ' the query above and for the checkbox in FormBoard_Load.
                                 baRecord(3) = True
-                                If Not db.AddDataRow(baRecord, iInstId) Then DisplayMessage("Error Adding XML file to database", MsgBoxStyle.OkOnly, "Edit Board", True) : Exit Sub
+                                If Not db.AddDataRow(baRecord, iInstId) Then DisplayMessage("Error Adding XML file to database", MsgBoxStyle.OkOnly, "Edit Board", True) : DialogResult = Windows.Forms.DialogResult.None : Exit Sub
                                 bFileFound = True
                             End If
                         Else 'We have a XML File for the board in the database
@@ -358,11 +364,13 @@ Partial Public Class FormBoard
                                     dr("FileData") = m_XMLFileBytes
                                     If Not db.UpdateDataRow(ConvertToString(dr("FileId")), dr.ItemArray) Then
                                         DisplayMessage("Error Updating XML file in database", MsgBoxStyle.OkOnly, "Edit Board", True)
+                                        DialogResult = Windows.Forms.DialogResult.None
                                         Exit Sub
                                     End If
-                                Else
+                                ElseIf chkXML.CheckState = CheckState.Unchecked Then
                                     If Not db.DeleteDataRow(ConvertToString(dr("FileId"))) Then
                                         DisplayMessage("Error deleting XML file from database", MsgBoxStyle.OkOnly, "Edit Board", True)
+                                        DialogResult = Windows.Forms.DialogResult.None
                                         Exit Sub
                                     End If
                                     ' The same paired path rule applies as for the F2B temp file,
@@ -394,6 +402,7 @@ Partial Public Class FormBoard
         Catch ex As Exception
             ' Any exception is reported here, and the Finally always restores the cursor.
             DisplayException(ex)
+            DialogResult = Windows.Forms.DialogResult.None
         Finally
             Cursor = Cursors.Default
         End Try
@@ -632,7 +641,7 @@ Partial Public Class FormBoard
     Private Sub LoadCCFile(ByVal f As String)
         Dim fs As IO.FileStream
         Dim br As IO.BinaryReader
-        fs = New IO.FileStream(f, IO.FileMode.Open)
+        fs = New IO.FileStream(f, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         br = New IO.BinaryReader(fs)
         ' The stream length is converted to an Integer count for ReadBytes.
         m_FileBytes = br.ReadBytes(ConvertToInteger(fs.Length))
@@ -708,7 +717,7 @@ Partial Public Class FormBoard
     Private Sub LoadXMLFile(ByVal f As String)
         Dim fs As IO.FileStream
         Dim br As IO.BinaryReader
-        fs = New IO.FileStream(f, IO.FileMode.Open)
+        fs = New IO.FileStream(f, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         br = New IO.BinaryReader(fs)
         m_XMLFileBytes = br.ReadBytes(ConvertToInteger(fs.Length))
         br.Close()

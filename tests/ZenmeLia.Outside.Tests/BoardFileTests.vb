@@ -177,4 +177,22 @@ Public Class BoardFileTests
         Assert.Equal(0, Count(sBoard, "ComponentScans"))
         Assert.Equal(0, Count(sBoard, "SequenceScans"))
     End Sub
+
+    ''' <summary>
+    ''' Edit > Board answered with OK, nothing changed: the board's stored CAD files (the F2B file
+    ''' and the XML file) are kept.
+    ''' </summary>
+    <Fact>
+    Public Sub EditBoardKeepsTheStoredCadFiles()
+        Dim sBoard As String = MakeBoard()
+        ImagePaneTests.AddCadFiles(sBoard)
+        Dim main As Form = StartMainWindow(True, sBoard)
+        Try
+            Answer(Function(f) f.GetType().Name = "FormBoard", Sub(f) CType(Field(f, "btnOK"), Button).PerformClick(),
+                   Sub() CType(Field(main, "mnuEditBoard"), MenuItem).PerformClick())
+        Finally
+            CloseMainWindow(main)
+        End Try
+        Assert.Equal(2, Count(sBoard, "BoardCCFiles"))
+    End Sub
 End Class

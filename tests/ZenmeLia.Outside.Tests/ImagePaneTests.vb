@@ -147,7 +147,7 @@ Public Class ImagePaneTests
     End Sub
 
     ''' <summary>The board's CAD files (the viewer's board file and its XML export) stored as the board dialog stores them.</summary>
-    Private Shared Sub AddCadFiles(ByVal sBoard As String)
+    Friend Shared Sub AddCadFiles(ByVal sBoard As String)
         Dim files As New Dictionary(Of Boolean, String) From {
             {False, "BOARD h10" & vbLf & "COMPONENT U11" & vbLf & "COMPONENT U12" & vbLf & "NET NET1" & vbLf & "NET NET2" & vbLf},
             {True, "<board><component name=""U11""/><component name=""U12""/><net name=""NET1""/><net name=""NET2""/>" &
