@@ -339,9 +339,9 @@ Public Class FormButtons
             dr = Nothing
             dt = Nothing
 
-            ' Add New is turned off on any save once four or more rows exist, before this save
+            ' Add New is turned off on any save once six or more rows exist, before this save
             ' adds another.
-            If m_drButtons.Length >= 4 Then
+            If m_drButtons.Length >= 6 Then
                 btnAddNew.Enabled = False
             End If
 
@@ -459,9 +459,9 @@ Public Class FormButtons
 
         Try
             AddButton()
-            ' The position moves past the row just saved, then the navigation buttons are updated
+            ' The position moves past the last saved row, then the navigation buttons are updated
             ' for it.
-            m_Position = m_Position + 1
+            m_Position = m_drButtons.Length
             EnableBrowseButtons()
             txtButtonLevel.Text = m_ButtonLevel
             txtParentId.Text = ConvertToString(m_ParentId)
