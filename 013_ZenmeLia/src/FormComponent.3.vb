@@ -137,7 +137,7 @@ Partial Public Class FormComponent
                                         ' RichTextBox does. This is the same test
                                         ' FormComponent_Load uses to decide which control is
                                         ' visible.
-                                        If Not ((arrGeneralDefaults.Length >= 24) And (arrGeneralDefaults(23) = "True")) Then
+                                        If Not ((arrGeneralDefaults.Length >= 24) AndAlso (arrGeneralDefaults(23) = "True")) Then
                                             ' Encoding.Unicode decodes the bytes as little-endian
                                             ' UTF-16 into the RTF markup string.
                                             rtbInstructions.Rtf = System.Text.Encoding.Unicode.GetString(InstBlob)
@@ -293,7 +293,7 @@ Partial Public Class FormComponent
 
             ' If recInstructions is not visible then rich-text control is used
 
-            If Not ((arrDefaults.Length >= 24) And (arrDefaults(23) = "True")) Then
+            If Not ((arrDefaults.Length >= 24) AndAlso (arrDefaults(23) = "True")) Then
                 ' Only one editor is ever visible. GetComponentData writes to the same control,
                 ' chosen by the same field-24 test.
                 recInstructions.Visible = False
@@ -443,8 +443,8 @@ Partial Public Class FormComponent
                         Else
                             lCmpCount = 1
                         End If
+                        txtOrderNumber.Text = ConvertToString(lCmpCount)
                     End If
-                    txtOrderNumber.Text = ConvertToString(lCmpCount)
                     ' Default field values are applied only when no stored component is loaded,
                     ' that is, on the insert and add paths.
                     SetComponentDefaults()
