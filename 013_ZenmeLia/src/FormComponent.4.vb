@@ -143,7 +143,11 @@ Partial Class FormComponent
         Dim bits As Byte() = ConvertToByteArray(e.Value)
         Dim ms As New IO.MemoryStream
         ms.Write(bits, 0, bits.Length)
-        Dim returnBitmap As New Bitmap(ms)
+        ms.Position = 0
+        Dim returnBitmap As Bitmap
+        Using streamBitmap As New Bitmap(ms)
+            returnBitmap = New Bitmap(streamBitmap)
+        End Using
         ms.Close()
         ms.Dispose()
         e.Value = returnBitmap
