@@ -263,10 +263,10 @@ Partial Public Class FormComponent
 					DisplayMessage("Error Adding Component", MsgBoxStyle.OkOnly, "Add Component", True)
 				End If
 			End If
-			' The externals step runs on both paths with whatever CompNetId ended up holding, and
+			' The externals step runs on both paths once CompNetId holds a saved id, and
 			' it loads the existing external rows of that component.
 			I1Param = New ClsBase(gDatabaseObject, "ComponentExternals", "ExtId")
-			If I1Param IsNot Nothing Then
+			If I1Param IsNot Nothing AndAlso CompNetId > 0 Then
 				If I1Param.SetDataTable("SELECT * FROM ComponentExternals WHERE CompNetId = " & CompNetId.ToString) Then
 					If I1Param.GetDataTable(rwpE) AndAlso rwpE IsNot Nothing Then
 						If I1Param.GetColumnCount(n) = False Then
@@ -563,6 +563,10 @@ Partial Public Class FormComponent
 			Me.Cursor = Cursors.WaitCursor
 			Dim Result As Long
 			Result = AddComponent()
+			If Result <= 0 Then
+				Me.Cursor = Cursors.Default
+				Exit Sub
+			End If
 			' The list is told to refresh fully only when a record was inserted or its
 			' package/pins were replaced. A plain edit raises nothing here.
 			If m_forEdit = False Or m_UpdatePkgNumPins = True Then
@@ -576,11 +580,12 @@ Partial Public Class FormComponent
 			Dim RecordCount As Long
 			g_Component.GetRowCount(RecordCount)
 			' Positions run from 0 to RecordCount - 1. With 5 rows and m_Position 4, the form
-			' reloads the same record instead of moving, and returns before the flag reset and the
-			' selection event further down.
+			' reloads the same record instead of moving, and returns before the selection event
+			' further down.
 			If m_Position >= RecordCount - 1 Then
 				AllowBrowse(m_Position)
 				GetComponentData()
+				m_UpdatePkgNumPins = False
 				Me.Cursor = Cursors.Default
 				Exit Sub
 			End If
@@ -607,6 +612,10 @@ Partial Public Class FormComponent
 			Me.Cursor = Cursors.WaitCursor
 			Dim Result As Long
 			Result = AddComponent()
+			If Result <= 0 Then
+				Me.Cursor = Cursors.Default
+				Exit Sub
+			End If
 			If m_forEdit = False Or m_UpdatePkgNumPins = True Then
 				RaiseEvent ComponentDataChanged(Result, True)
 			End If
@@ -615,6 +624,7 @@ Partial Public Class FormComponent
 			If m_Position <= 0 Then
 				AllowBrowse(m_Position)
 				GetComponentData()
+				m_UpdatePkgNumPins = False
 				Me.Cursor = Cursors.Default
 				Exit Sub
 			End If
@@ -642,6 +652,7 @@ Partial Public Class FormComponent
 			Dim RecordCount As Long
 			Dim ItemSelected As Integer
 			Result = AddComponent()
+			If Result <= 0 Then Exit Sub
 			If m_forEdit = False Or m_UpdatePkgNumPins = True Then
 				RaiseEvent ComponentDataChanged(Result, True)
 				' The flag is cleared here because the form leaves edit mode, and a later save of
@@ -657,12 +668,12 @@ Partial Public Class FormComponent
 			' The id is cleared because the form now shows an unsaved record.
 			txtCompNetId.Text = ""
 			ItemSelected = cboPackage.SelectedIndex
-			' Moves the package selection to the next item unless that item would be the last one,
-			' in which case it moves back one. With 5 items, index 2 becomes 3 and index 3 becomes
-			' 2. With a single item at index 0 the selection becomes -1.
-			If cboPackage.SelectedIndex + 1 < cboPackage.Items.Count - 1 Then
+			' Moves the package selection to the next item unless the last one is selected,
+			' in which case it moves back one. With 5 items, index 3 becomes 4 and index 4 becomes
+			' 3. With a single item at index 0 the selection stays at 0.
+			If cboPackage.SelectedIndex + 1 < cboPackage.Items.Count Then
 				cboPackage.SelectedIndex += 1
-			Else
+			ElseIf cboPackage.SelectedIndex > 0 Then
 				cboPackage.SelectedIndex -= 1
 			End If
 			' Defaults are applied after the package change so that they are set on top of what
