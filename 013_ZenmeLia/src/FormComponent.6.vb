@@ -65,6 +65,7 @@ Partial Public Class FormComponent
             ' Stops before anything is saved when the order-number check fails.
             If Not IsOrderNumber() Then Exit Sub
             nId = AddComponent()
+            If nId <= 0 Then Exit Sub
             ' Not binds tighter than Or, so the event is raised for a newly added component or
             ' when a pin-count update is pending.
             If Not m_forEdit Or m_UpdatePkgNumPins Then
@@ -83,9 +84,10 @@ Partial Public Class FormComponent
             Text = "Edit Component"
             AllowBrowse(m_Position)
             Call GetComponentData()
-            Cursor = Cursors.Default
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            Cursor = Cursors.Default
         End Try
     End Sub
 
@@ -101,6 +103,7 @@ Partial Public Class FormComponent
 
             If Not IsOrderNumber() Then Exit Sub
             nId = AddComponent()
+            If nId <= 0 Then Exit Sub
             If Not m_forEdit Or m_UpdatePkgNumPins Then
                 RaiseEvent ComponentDataChanged(nId, True)
                 m_UpdatePkgNumPins = False
@@ -113,9 +116,10 @@ Partial Public Class FormComponent
             Text = "Edit Component"
             AllowBrowse(m_Position)
             Call GetComponentData()
-            Cursor = Cursors.Default
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            Cursor = Cursors.Default
         End Try
     End Sub
 
