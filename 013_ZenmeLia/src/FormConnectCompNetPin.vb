@@ -99,6 +99,7 @@ Public Class FormConnectCompNetPin
                 If rtb.Text.Length <= 2 Then
                     insPin = ""
                 End If
+                rtb.Dispose()
                 ' The DevExpress boxes overlap these ones, so they must be hidden or they would
                 ' cover them.
                 recInstructionsSeq.Visible = False
