@@ -171,6 +171,9 @@ Public Class FormConvertMDB
             vdbHWVDBConvert.CloseDatabase()
 
         Catch ex As Exception
+            If fsLogFile IsNot Nothing Then
+                fsLogFile.Close()
+            End If
             MsgBox("Exception: " & ex.Message.ToString)
         End Try
 
@@ -198,7 +201,7 @@ Public Class FormConvertMDB
         txtvdb4Path.Text = sFilename
     End Sub
 
-    Public Sub GetVDB5Name(ByVal sFilename As String)
+    Public Sub GetVDB5Name(ByRef sFilename As String)
         sFilename = sVDB5FileName
     End Sub
     ''' <summary>
