@@ -291,7 +291,7 @@ Partial Public Class FormGroupNew
               End If
 
               ' Each boolean box takes the tooltip at its own index, 0 to 5.
-              tempValues = g_External.GetSelectionTooltips(lastActiveExternalNum)
+              tempValues = g_External.GetBooleanTooltips(lastActiveExternalNum)
               Me.ToolTip1.SetToolTip(chkBoolean0, tempValues(0))
               Me.ToolTip1.SetToolTip(chkBoolean1, tempValues(1))
               Me.ToolTip1.SetToolTip(chkBoolean2, tempValues(2))
