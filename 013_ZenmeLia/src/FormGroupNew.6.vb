@@ -38,9 +38,11 @@ Partial Public Class FormGroupNew
                             Exit Sub
                         End If
                         ' A row is taken only when exactly one comes back; zero or several rows
-                        ' leave rowComponent unchanged.
+                        ' clear rowComponent.
                         If dtComponent.Rows.Count = 1 Then
                             rowComponent = dtComponent.Rows(0)                                      'Fill the comp record
+                        Else
+                            rowComponent = Nothing
                         End If
                         If rowComponent Is Nothing Then
                             Exit Sub
@@ -92,6 +94,8 @@ Partial Public Class FormGroupNew
                         End If
                         If dtComponent.Rows.Count = 1 Then
                             rowComponent = dtComponent.Rows(0)                          'Fill the comp record
+                        Else
+                            rowComponent = Nothing
                         End If
                         If rowComponent Is Nothing Then
                             Exit Sub
@@ -175,7 +179,7 @@ Partial Public Class FormGroupNew
                         ' Here the deletion runs per pin row, so a component with several pins on
                         ' the net gets DeleteScans once for each of them.
                         If chkRanges.Checked Then
-                            Call DeleteScans(ConvertToString(ConvertToLong(rowPin("Pin.CompNetId"))))                           'Delete all scans for the sequence
+                            Call DeleteScans(ConvertToString(ConvertToLong(rowPin("CompNetId"))))                           'Delete all scans for the sequence
                         End If
                         ' Uses the same package rule as the component path: "DIP 2X" and "SIP 2X"
                         ' pass False, everything else True.
