@@ -709,6 +709,7 @@ Module Tracker
         ' Cancel ends the test with a failure line, and any other dialog result continues. The
         ' typed text stays in txtPrompt and is read further down.
         If FormPrompt.ShowDialog() = DialogResult.Cancel Then
+            iReturn = oTracker.SinewaveEnable(False)
             sResults = sResults & "Sine Meter Canceled - " & "FAILED" & vbCrLf
             Exit Function
         End If
@@ -826,6 +827,7 @@ Module Tracker
         FormPrompt.txtPrompt.Text = ""
         FormPrompt.AcceptButton = FormPrompt.cmdOk
         If FormPrompt.ShowDialog() = DialogResult.Cancel Then
+            iReturn = oTracker.SinewaveEnable(False)
             sResults = sResults & "Sine Zero Crossing Canceled - " & "FAILED" & vbCrLf
             Exit Function
         End If
@@ -884,6 +886,7 @@ Module Tracker
         FormPrompt.txtPrompt.Text = ""
         FormPrompt.AcceptButton = FormPrompt.cmdOk
         If FormPrompt.ShowDialog() = DialogResult.Cancel Then
+            iReturn = oTracker.SinewaveEnable(False)
             sResults = sResults & "Sine Frequency Canceled - " & "FAILED" & vbCrLf
             Exit Function
         End If
