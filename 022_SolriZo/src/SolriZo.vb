@@ -586,7 +586,7 @@ Public Class SolriZo
                         ' Without merging, the lower limit is still the minimum reference less the
                         ' negative tolerance.
                         If (dTestReading < (dRefMinReading - dNegativeTolerance)) Then dDeviation = Math.Abs((dRefMinReading - dNegativeTolerance) - dTestReading)
-                        If (dTestReading > (dRefMinReading + dPositiveTolerance)) Then dDeviation = Math.Abs(dTestReading - (dRefMaxReading + dPositiveTolerance))
+                        If (dTestReading > (dRefMinReading + dPositiveTolerance)) Then dDeviation = Math.Abs(dTestReading - (dRefMinReading + dPositiveTolerance))
                     End If
                 Case "Nominal %"
                     dDeviation = 0
@@ -609,7 +609,7 @@ Public Class SolriZo
                         If (dTestReading > (dRefMaxReading + (dRefMaxReading * (dPositiveTolerance / 100)))) Then dDeviation = Math.Abs(dTestReading - (dRefMaxReading + (dRefMaxReading * (dPositiveTolerance / 100))))
                     Else
                         If (dTestReading < (dRefMinReading - (dRefMinReading * (dNegativeTolerance / 100)))) Then dDeviation = Math.Abs((dRefMinReading - (dRefMinReading * (dNegativeTolerance / 100))) - dTestReading)
-                        If (dTestReading > (dRefMinReading + (dRefMinReading * (dPositiveTolerance / 100)))) Then dDeviation = Math.Abs(dTestReading - (dRefMaxReading + (dRefMinReading * (dPositiveTolerance / 100))))
+                        If (dTestReading > (dRefMinReading + (dRefMinReading * (dPositiveTolerance / 100)))) Then dDeviation = Math.Abs(dTestReading - (dRefMinReading + (dRefMinReading * (dPositiveTolerance / 100))))
                     End If
             End Select
             ' Also reached when SelectionSettings(5) matches no case, leaving dDeviation as
