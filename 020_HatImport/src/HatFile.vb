@@ -1851,7 +1851,7 @@ Friend Class HatFile
                 Case "DS Med1" : lResistance = 1200 : If sBuffer = "M" Then sResistance = "DS Med1" Else sResistance = "DS Med1"
                 Case "DS Med2" : lResistance = 27000 : If sBuffer = "M" Then sResistance = "DS Med2" Else sResistance = "DS Med2"
                 Case "DS High" : lResistance = 74000 : If sBuffer = "M" Then sResistance = "DS High" Else sResistance = "DS High"
-                Case "54" : lResistance = 10 : If sBuffer = "M" Then sResistance = ".054" Else sResistance = "54"
+                Case "54" : lResistance = 54 : If sBuffer = "M" Then sResistance = ".054" Else sResistance = "54"
                 Case "1.2K" : lResistance = 1200 : If sBuffer = "M" Then sResistance = "1.2" Else sResistance = "1200"
                 Case "27K" : lResistance = 27000 : If sBuffer = "M" Then sResistance = "27" Else sResistance = "27K"
                 Case "74K" : lResistance = 74000 : If sBuffer = "M" Then sResistance = "74" Else sResistance = "74K"
