@@ -37,7 +37,7 @@ Partial Public Class FormImage
             strTempName = strTempName + "WorkstationTemp.xml"
             ' The file is reread from disk on each selection rather than cached, so a missing or
             ' unreadable file makes reading throw, and the exception ends in DisplayException.
-            Dim xr As New XmlTextReader(strTempName)
+            Using xr As New XmlTextReader(strTempName)
             ' With no resolver, the reader does not fetch any external DTD or entity the file may
             ' reference.
             xr.XmlResolver = Nothing
@@ -94,6 +94,7 @@ Partial Public Class FormImage
                 End Select
             Loop
             xr.Close()
+            End Using
 
 
             ' The viewer is asked to find and zoom only for a real selection. An index of -1, as
@@ -164,7 +165,7 @@ Partial Public Class FormImage
             lbEvreniaNodes.Items.Clear()
             strTempName = Application.CommonAppDataPath.Substring(0, Application.CommonAppDataPath.Length - 14) 'When put in program files, common app data, D:\ProgramData\Dorrovel\Workstation; make sure stays same in database
             strTempName = strTempName + "WorkstationTemp.xml"
-            Dim xr As New XmlTextReader(strTempName)
+            Using xr As New XmlTextReader(strTempName)
             xr.XmlResolver = Nothing
             iLineCount = 0
             bVia = False
@@ -177,12 +178,12 @@ Partial Public Class FormImage
                                 strPin = ""
                                 strNet = ""
                                 strComp = ""
+                                bVia = False
                                 If xr.HasAttributes Then
                                     While xr.MoveToNextAttribute
                                         Select Case xr.Name
                                             Case "name"
                                                 strPin = xr.Value
-                                                bVia = False
                                             Case "component"
                                                 strComp = xr.Value
                                             Case "net"
@@ -243,6 +244,7 @@ Partial Public Class FormImage
                 End Select
             Loop
             xr.Close()
+            End Using
 
 
             ' The net highlight runs after the node list is filled, and only when a net is really
@@ -378,7 +380,7 @@ Partial Public Class FormImage
                         Dim strNet As String
                         strTempName = Application.CommonAppDataPath.Substring(0, Application.CommonAppDataPath.Length - 14) 'When put in program files, common app data, D:\ProgramData\Dorrovel\Workstation; make sure stays same in database
                         strTempName = strTempName + "WorkstationTemp.xml"
-                        Dim xr As New XmlTextReader(strTempName)
+                        Using xr As New XmlTextReader(strTempName)
                         xr.XmlResolver = Nothing
                         Dim iLineCount As Integer
                         iLineCount = 0
@@ -478,6 +480,7 @@ Partial Public Class FormImage
                             End Select
                         Loop
                         xr.Close()
+                        End Using
                     Else
                         DisplayMessage("Evrenia unable to open F2B file. Make sure the to check the Do Not Show check box on the message boxes in Evrenia, Then try again.", MsgBoxStyle.OkOnly, "Load CAD FIle", False)
                     End If
@@ -666,11 +669,11 @@ Partial Public Class FormImage
                         ' A negative delta lowers the scroll value and a positive one raises it,
                         ' each only while the value is not already at the matching limit.
                         If panelImage.VerticalScroll.Value > panelImage.VerticalScroll.Minimum Then
-                            panelImage.VerticalScroll.Value -= panelImage.VerticalScroll.SmallChange
+                            panelImage.VerticalScroll.Value = Math.Max(panelImage.VerticalScroll.Minimum, panelImage.VerticalScroll.Value - panelImage.VerticalScroll.SmallChange)
                         End If
                     Case 1
                         If panelImage.VerticalScroll.Value < panelImage.VerticalScroll.Maximum Then
-                            panelImage.VerticalScroll.Value += panelImage.VerticalScroll.SmallChange
+                            panelImage.VerticalScroll.Value = Math.Min(panelImage.VerticalScroll.Maximum, panelImage.VerticalScroll.Value + panelImage.VerticalScroll.SmallChange)
                         End If
                     Case Else
                         m_ZoomLevel = 0

@@ -125,6 +125,49 @@ Public Class ImagePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The mouse wheel scrolls the board picture up to the top of its panel when the picture stands
+    ''' less than one small step below it.
+    ''' </summary>
+    <Fact>
+    Public Sub WheelScrollsThePictureUpToTheTop()
+        Dim main As Form = StartWithOptions(MakeBoard())
+        Try
+            Dim image As Form = CType(Field(main, "m_ImageForm"), Form)
+            CType(Field(image, "TabControl"), TabControl).SelectedTab = CType(Field(image, "tabImage"), TabPage)
+            Dim picture As PictureBox = CType(Field(image, "picImage"), PictureBox)
+            picture.Height = 2000
+            Pump(300)
+            Dim scroll As VScrollProperties = CType(Field(image, "panelImage"), Panel).VerticalScroll
+            scroll.Value = scroll.Minimum + 1
+            image.GetType().GetMethod("picImage_MouseWheel", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(image, New Object() {picture, New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)})
+            Assert.Equal(scroll.Minimum, scroll.Value)
+        Finally
+            CloseWithOptions(main)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A via whose via attribute comes before its name in the XML export is listed among its net's
+    ''' nodes by its padded via text, the text the via list shows.
+    ''' </summary>
+    <Fact>
+    Public Sub CadViewListsAViaByItsViaTextWhateverTheAttributeOrder()
+        Dim sBoard As String = MakeBoard()
+        AddCadFiles(sBoard, "<pin via=""true"" name=""12"" net=""NET1""/>")
+        Dim main As Form = StartWithOptions(sBoard, 21, "True")
+        Try
+            Dim image As Form = CType(Field(main, "m_ImageForm"), Form)
+            CType(Field(image, "TabControl"), TabControl).SelectedTab = CType(Field(image, "tabCAD"), TabPage)
+            CType(Field(image, "btnEvrenia"), Button).PerformClick()
+            Pump(300)
+            CType(Field(image, "cbEvreniaVias"), ComboBox).SelectedItem = "VIA00012"
+            Assert.Equal({"U11.1", "U12.1", "VIA00012"}, CType(Field(image, "lbEvreniaNodes"), ListBox).Items.Cast(Of String)().ToArray())
+        Finally
+            CloseWithOptions(main)
+        End Try
+    End Sub
+
     Private m_SavedGeneral As String
 
     ''' <summary>Stores the general options with the given fields changed, then starts the main window on the board.</summary>
@@ -147,12 +190,12 @@ Public Class ImagePaneTests
     End Sub
 
     ''' <summary>The board's CAD files (the viewer's board file and its XML export) stored as the board dialog stores them.</summary>
-    Friend Shared Sub AddCadFiles(ByVal sBoard As String)
+    Friend Shared Sub AddCadFiles(ByVal sBoard As String, Optional ByVal sMorePins As String = "")
         Dim files As New Dictionary(Of Boolean, String) From {
             {False, "BOARD h10" & vbLf & "COMPONENT U11" & vbLf & "COMPONENT U12" & vbLf & "NET NET1" & vbLf & "NET NET2" & vbLf},
             {True, "<board><component name=""U11""/><component name=""U12""/><net name=""NET1""/><net name=""NET2""/>" &
                    "<pin name=""1"" component=""U11"" net=""NET1""/><pin name=""2"" component=""U11"" net=""NET2""/>" &
-                   "<pin name=""1"" component=""U12"" net=""NET1""/><pin name=""2"" component=""U12"" net=""NET2""/></board>"}}
+                   "<pin name=""1"" component=""U12"" net=""NET1""/><pin name=""2"" component=""U12"" net=""NET2""/>" & sMorePins & "</board>"}}
         Dim db As New HWVDBDatabase.HWDatabase
         db.Open(sBoard)
         For Each file As KeyValuePair(Of Boolean, String) In files
