@@ -604,6 +604,7 @@ Partial Public Class FormImage
     Private Sub btnOpenImgFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpenImgFile.Click
         Dim sStrings() As String
         Dim stream As FileStream
+        Dim bDocked As Boolean = False
         Try
             ' Image-defaults field 3 holds the last opened file and is offered again in the
             ' dialog. Fields 0 to 2 are written back unchanged when a new file name is saved.
@@ -613,23 +614,30 @@ Partial Public Class FormImage
             ' The docked windows are changed around the modal dialog (DockWindows True) and
             ' restored after it closes (DockWindows False).
             g_Dorrovel.DockWindows(True)
+            bDocked = True
             If OpenFileDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 ' The old picture is cleared before the new file is read.
                 If Not picFile.Image Is Nothing Then
                     picFile.Image = Nothing
                 End If
                 stream = New FileStream(OpenFileDialog.FileName, FileMode.Open)
-                picFile.Image = New Bitmap(stream)
-                stream.Close()
-                stream.Dispose()
+                Try
+                    Using bmp As New Bitmap(stream)
+                        picFile.Image = New Bitmap(bmp)
+                    End Using
+                Finally
+                    stream.Close()
+                    stream.Dispose()
+                End Try
                 ' The chosen path is saved to the image defaults only after the bitmap was
                 ' created, so a file that cannot be read leaves the saved path unchanged.
                 g_Defaults.SetImageDefaults(ConvertToBoolean(sStrings(0)), ConvertToBoolean(sStrings(1)), ConvertToBoolean(sStrings(2)), OpenFileDialog.FileName)
                 g_Defaults.SaveImageOptions()
             End If
-            g_Dorrovel.DockWindows(False)
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            If bDocked Then g_Dorrovel.DockWindows(False)
         End Try
     End Sub
 
