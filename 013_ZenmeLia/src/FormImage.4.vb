@@ -37,9 +37,14 @@ Partial Public Class FormImage
             If dtComponentPicture Is Nothing Then
                Exit Sub
             End If
-            ' With no matching row the method returns here. The enable step below is skipped, so
-            ' the grid radio buttons keep the state from the previous load.
+            ' With no matching row the grid radio buttons are disabled and the method returns here.
             If dtComponentPicture.Rows.Count < 1 Then
+               rbGridCurrent.Enabled = False
+               rbGridDifference.Enabled = False
+               rbGridMerge.Enabled = False
+               rbGridNone.Enabled = False
+               rbPinGrid.Enabled = False
+               rbGridSideBySide.Enabled = False
                Exit Sub
             End If
 
@@ -54,9 +59,11 @@ Partial Public Class FormImage
                If bytePicture IsNot Nothing Then
                   Dim oMemStream As MemoryStream = New MemoryStream(bytePicture)
                   ' Image.FromStream needs its stream for the life of the image. The picture is
-                  ' therefore copied into a new Bitmap before the stream is disposed on the next
-                  ' line.
-                  Dim bmpOriginalImage As Bitmap = New Bitmap(Image.FromStream(oMemStream))
+                  ' therefore copied into a new Bitmap, and the decoded image and the stream are
+                  ' disposed after the copy.
+                  Dim imgDecoded As Image = Image.FromStream(oMemStream)
+                  Dim bmpOriginalImage As Bitmap = New Bitmap(imgDecoded)
+                  imgDecoded.Dispose()
                   oMemStream.Dispose()
                   If bTwoCopies Then
                      ' Canvas for two copies with a 50-pixel gap. For example, a 400 x 300 picture
@@ -67,6 +74,8 @@ Partial Public Class FormImage
                      Dim imageGraphics As Graphics = Graphics.FromImage(bmpDoubleImage)
                      imageGraphics.DrawImage(bmpOriginalImage, 0, 0)
                      imageGraphics.DrawImage(bmpOriginalImage, bmpOriginalImage.Width + 50, 0)
+                     imageGraphics.Dispose()
+                     bmpOriginalImage.Dispose()
 
                      If (bmpDoubleImage.Width > 0) And (bmpDoubleImage.Height > 0) Then
                         m_GridImageRatio = bmpDoubleImage.Width / bmpDoubleImage.Height
@@ -266,9 +275,11 @@ Partial Public Class FormImage
 
          ' Load from byte array to bitmap.
          oMemStream = New MemoryStream(bytePicture)
-         ' Decoded straight into the field that the box shows directly, or that the doubled bitmap
-         ' copies from.
-         m_SequenceImage = New Bitmap(oMemStream)
+         ' Decoded, then copied into the field that the box shows directly, or that the doubled
+         ' bitmap copies from, so the field does not need the stream after it is disposed.
+         Dim bmpDecoded As Bitmap = New Bitmap(oMemStream)
+         m_SequenceImage = New Bitmap(bmpDecoded)
+         bmpDecoded.Dispose()
          ' Clean up image data.
          oMemStream.Dispose()
          oMemStream = Nothing
@@ -278,11 +289,12 @@ Partial Public Class FormImage
             ' Same layout as the component picture: two copies with a 50-pixel gap. The width is
             ' twice the original plus 50 and the height is unchanged; a 1000 x 800 picture becomes
             ' 2050 x 800.
-            m_SequenceDoubleImage = New Bitmap(m_SequenceImage.Width * 2 + 50, m_SequenceImage.Height, m_SequenceImage.PixelFormat)
+            m_SequenceDoubleImage = New Bitmap(m_SequenceImage.Width * 2 + 50, m_SequenceImage.Height)
             Dim iImageGraphics As Graphics = Graphics.FromImage(m_SequenceDoubleImage)
 
             iImageGraphics.DrawImage(m_SequenceImage, 0, 0)
             iImageGraphics.DrawImage(m_SequenceImage, m_SequenceImage.Width + 50, 0)
+            iImageGraphics.Dispose()
 
             If (m_SequenceDoubleImage.Width > 0) And (m_SequenceDoubleImage.Height > 0) Then
                m_CurrentImageRatio = m_SequenceDoubleImage.Width / m_SequenceDoubleImage.Height
@@ -591,11 +603,11 @@ Partial Public Class FormImage
          ' caught by the outer handler.
          Dim iPage As TabPage = TabControl.TabPages(e.Index)
          Dim oFont As Font
-         Dim oBrush As SolidBrush = New SolidBrush(Color.Red)
+         Dim oBrush As SolidBrush = Nothing
          ' The header rectangle comes from GetTabRect rather than from e.Bounds.
          Dim oBounds As Rectangle = TabControl.GetTabRect(e.Index)
-         Dim sBrush As SolidBrush = New SolidBrush(Color.Black)
-         Dim iFormat As StringFormat = New StringFormat
+         Dim sBrush As SolidBrush = Nothing
+         Dim iFormat As StringFormat = Nothing
 
          Try
             If sender Is Nothing Then Exit Sub
@@ -665,7 +677,7 @@ Partial Public Class FormImage
       Dim oBrush As SolidBrush
       Dim iPage As TabPage
       Dim g As System.Drawing.Graphics
-      Dim iFormat As StringFormat = New StringFormat
+      Dim iFormat As StringFormat = Nothing
 
       Try
          ' An invalid tab index throws here and is reported by DisplayException.
@@ -709,6 +721,7 @@ Partial Public Class FormImage
          oBrush.Dispose()
          oBrush2.Dispose()
          iFormat.Dispose()
+         g.Dispose()
 
       Catch ex As Exception
          DisplayException(ex)

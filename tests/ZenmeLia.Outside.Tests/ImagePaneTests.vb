@@ -168,6 +168,37 @@ Public Class ImagePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The side-by-side image view shows the sequence's stored picture as two copies with a 50-pixel
+    ''' gap, also when the picture was stored with 8-bit indexed colours.
+    ''' </summary>
+    <Fact>
+    Public Sub SideBySideShowsAnIndexedSequencePictureTwice()
+        Dim sBoard As String = MakeBoard()
+        Dim bytes() As Byte
+        Using bmp As New Drawing.Bitmap(40, 30, Drawing.Imaging.PixelFormat.Format8bppIndexed), stream As New IO.MemoryStream
+            bmp.Save(stream, Drawing.Imaging.ImageFormat.Png)
+            bytes = stream.ToArray()
+        End Using
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim sequences As New DataTable
+        db.ExecuteQuery("SELECT SeqId FROM Sequences", sequences)
+        For Each row As DataRow In sequences.Rows
+            AddRow(db, "SequencePictures", "PictureId", {"SeqId", row("SeqId"), "PictureSide", "Top", "Picture", bytes, "PixelSizeX", 10.0, "PixelSizeY", 10.0})
+        Next
+        db.Dispose()
+        Dim main As Form = StartWithOptions(sBoard)
+        Try
+            Dim image As Form = CType(Field(main, "m_ImageForm"), Form)
+            CType(Field(image, "rbImageSideBySide"), RadioButton).PerformClick()
+            Pump(300)
+            Assert.Equal(130, CType(Field(image, "picImage"), PictureBox).Image.Width)
+        Finally
+            CloseWithOptions(main)
+        End Try
+    End Sub
+
     Private m_SavedGeneral As String
 
     ''' <summary>Stores the general options with the given fields changed, then starts the main window on the board.</summary>
