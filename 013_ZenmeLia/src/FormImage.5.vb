@@ -27,7 +27,9 @@ Partial Public Class FormImage
 
                 ' Cleared before the guards, so every early return below leaves an empty view
                 ' rather than a picture of an earlier sequence.
+                Dim oldImage As Image = picPCB.Image
                 picPCB.Image = Nothing
+                If oldImage IsNot Nothing Then oldImage.Dispose()
 
                 ' A missing sequence, a missing id or the id "0" all mean there is nothing to
                 ' draw.
@@ -61,9 +63,9 @@ Partial Public Class FormImage
                 ' With no current pin, the query returns literal zeros, so the origin takes part
                 ' in the bounds. For example, a TopLeftX of 500 gives a minimum X of 0. If Pins
                 ' has no rows, no row comes back and nothing is drawn. The two-head form also
-                ' returns the C columns that are read further down.
+                ' returns the C columns that are read further down, as does the two-pin form.
                 If g_Pin.GetId Is Nothing Or g_Pin.GetId = "0" Then
-                    If g_Dorrovel.IsTwoHeadProber Then
+                    If g_Dorrovel.IsTwoHeadProber Or g_Dorrovel.IsTwoPin Then
                         strSQL = "SELECT 0 AS MaxX, 0 AS MaxY, 0 AS MinX, 0 AS MinY, " &
                         "0 AS CMaxX, 0 AS CMaxY, 0 AS CMinX, 0 AS CMinY " &
                         "FROM Pins"
@@ -152,7 +154,7 @@ Partial Public Class FormImage
                     ' Spans under 100 units or a panel under 20 pixels in either direction leave
                     ' the view empty.
                     If dbMaxY < 100 Or dbMaxX < 100 Or panelPCB.Height < 20 Or panelPCB.Width < 20 Then
-                        Return
+                        Exit Try
                     End If
 
                     'Find out the greater ratio
@@ -586,8 +588,9 @@ Partial Public Class FormImage
 
             ' Saves a new Bitmap made from the picture's image, not the displayed image object
             ' itself.
-            Dim bmp As New Bitmap(pic.Image)
-            bmp.Save(strFilename, System.Drawing.Imaging.ImageFormat.Bmp)
+            Using bmp As New Bitmap(pic.Image)
+                bmp.Save(strFilename, System.Drawing.Imaging.ImageFormat.Bmp)
+            End Using
         Catch ex As Exception
             DisplayException(ex)
         End Try
