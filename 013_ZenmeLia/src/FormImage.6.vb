@@ -100,10 +100,11 @@ Partial Public Class FormImage
 
             ' The sequence row's Side decides m_ImageTop. That value goes to the scan and is
             ' reused later by picImage_MouseUp when it turns clicks into prober moves.
+            Dim bImageTop As Boolean
             If ConvertToString(CurrentRow("Side")) = "Top" Then
-                m_ImageTop = True
+                bImageTop = True
             Else
-                m_ImageTop = False
+                bImageTop = False
             End If
 
             If g_Prober Is Nothing Then
@@ -141,6 +142,7 @@ Partial Public Class FormImage
             ' CreateImage clears it again in its Finally block.
             btnCancel.Enabled = True
 
+            m_ImageTop = bImageTop
             Call CreateImage(m_BaseSize.FrontLeftX, m_BaseSize.FrontLeftY, m_BaseSize.BackRightX, m_BaseSize.BackRightY, m_ImageTop, picImage)
 
         Catch ex As Exception
@@ -745,7 +747,9 @@ Partial Public Class FormImage
             ' Overwriting an existing file needs the user's confirmation in the dialog.
             SaveFileDialog1.OverwritePrompt = True
             SaveFileDialog1.Title = "Save Snapshot to BMP File"
-            SaveFileDialog1.ShowDialog()
+            If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+                Exit Sub
+            End If
 
             If Not (SaveFileDialog1.FileName = "") Then
                 VideoGrabber1.CaptureFrameTo(VidGrab.TFrameCaptureDest.fc_BmpFile, SaveFileDialog1.FileName)

@@ -199,6 +199,36 @@ Public Class ImagePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Save BMP cancelled in its dialog writes no file, not even to the name the dialog opened on.
+    ''' </summary>
+    <Fact>
+    Public Sub LiveCameraCancelledSaveWritesNoFile()
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "h1-outside-frame.bmp")
+        IO.File.Delete(sFile)
+        Dim sCamera As String = ModRegistry.GetRegKey("LiveCamera", "", "")
+        Dim main As Form = StartWithOptions(MakeBoard())
+        Try
+            Dim image As Form = CType(Field(main, "m_ImageForm"), Form)
+            CType(Field(image, "TabControl"), TabControl).SelectedTab = CType(Field(image, "tabLiveCamera"), TabPage)
+            Pump(300)
+            Answer(Function(f) f.GetType().Name = "FormSelectCamera", Sub(f) CType(Field(f, "btnOK"), Button).PerformClick(),
+                   Sub() CType(Field(image, "btnLiveSelect"), Button).PerformClick())
+            CType(Field(image, "btnLiveStart"), Button).PerformClick()
+            Pump(500)
+            CType(Field(image, "SaveFileDialog1"), SaveFileDialog).FileName = sFile
+            Answer(Function(f) f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm",
+                   Sub(f) AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Cancel").PerformClick(),
+                   Sub() CType(Field(image, "btnLiveSaveBMP"), Button).PerformClick())
+            CType(Field(image, "btnLiveStop"), Button).PerformClick()
+            Assert.False(IO.File.Exists(sFile))
+        Finally
+            CloseWithOptions(main)
+            IO.File.Delete(sFile)
+            If sCamera = "" Then ModRegistry.DelRegKey("LiveCamera", "LiveCamera") Else ModRegistry.SetRegKey("LiveCamera", sCamera, "")
+        End Try
+    End Sub
+
     Private m_SavedGeneral As String
 
     ''' <summary>Stores the general options with the given fields changed, then starts the main window on the board.</summary>
