@@ -129,13 +129,14 @@ Partial Public Class FormImage
             ' through faintly.
             Color = System.Drawing.Color.FromArgb(iAlpha, Color)
 
-            Dim g As Graphics
-            g = Graphics.FromImage(picImage.Image)
+            Using g As Graphics = Graphics.FromImage(picImage.Image)
             ' X is mirrored so that the cursor matches the squares, which are also placed as the
             ' image width minus an offset. For example, position 200 on a 1000-wide image is drawn
             ' at 800.
             dPositionX = picImage.Image.Width - dPositionX
-            g.FillRectangle(New SolidBrush(Color), CType(dPositionX - dMicronWidth / 2, Single), CType(dPositionY - dMicronHeight / 2, Single), dMicronWidth, dMicronHeight)
+            Using cursorBrush As New SolidBrush(Color)
+                g.FillRectangle(cursorBrush, CType(dPositionX - dMicronWidth / 2, Single), CType(dPositionY - dMicronHeight / 2, Single), dMicronWidth, dMicronHeight)
+            End Using
 
             Dim Point1 As Point
             Dim Point2 As Point
@@ -144,35 +145,37 @@ Partial Public Class FormImage
             ' to make it two pixels thick. The +1 on the start points keeps the arms inside the
             ' square's left and top edges.
             Color = System.Drawing.Color.Red
+            Using cursorPen As New Pen(Color)
             Point1.X = CType(dPositionX - dMicronWidth / 2, Integer) + 1
             Point1.Y = CType(dPositionY, Integer)
             Point2.X = CType(dPositionX + dMicronWidth / 2, Integer)
             Point2.Y = CType(dPositionY, Integer)
-            g.DrawLine(New Pen(Color), Point1, Point2)
+            g.DrawLine(cursorPen, Point1, Point2)
 
             Point1.X = CType(dPositionX, Integer)
             Point1.Y = CType(dPositionY - dMicronHeight / 2, Integer) + 1
             Point2.X = CType(dPositionX, Integer)
             Point2.Y = CType(dPositionY + dMicronHeight / 2, Integer)
-            g.DrawLine(New Pen(Color), Point1, Point2)
+            g.DrawLine(cursorPen, Point1, Point2)
 
             Point1.X = CType(dPositionX - dMicronWidth / 2, Integer) + 1
             Point1.Y = CType(dPositionY + 1, Integer)
             Point2.X = CType(dPositionX + dMicronWidth / 2, Integer)
             Point2.Y = CType(dPositionY + 1, Integer)
-            g.DrawLine(New Pen(Color), Point1, Point2)
+            g.DrawLine(cursorPen, Point1, Point2)
 
             Point1.X = CType(dPositionX + 1, Integer)
             Point1.Y = CType(dPositionY - dMicronHeight / 2, Integer) + 1
             Point2.X = CType(dPositionX + 1, Integer)
             Point2.Y = CType(dPositionY + dMicronHeight / 2, Integer)
-            g.DrawLine(New Pen(Color), Point1, Point2)
+            g.DrawLine(cursorPen, Point1, Point2)
 
             ' The outline is offset by one pixel to match the crosshair offsets. Refresh runs
             ' before Dispose, so the control repaints the modified bitmap.
-            g.DrawRectangle(New Pen(Color), CType(dPositionX - dMicronWidth / 2, Integer) + 1, CType(dPositionY - dMicronHeight / 2, Integer) + 1, dMicronWidth, dMicronHeight)
+            g.DrawRectangle(cursorPen, CType(dPositionX - dMicronWidth / 2, Integer) + 1, CType(dPositionY - dMicronHeight / 2, Integer) + 1, dMicronWidth, dMicronHeight)
+            End Using
             picImage.Refresh()
-            g.Dispose()
+            End Using
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -357,6 +360,11 @@ Partial Public Class FormImage
             btnGridZoomIn.Enabled = True
             btnGridZoomOut.Enabled = True
         Catch ex As Exception
+            g_ScanInProcess = False
+            btnGridSetBackRight.Enabled = True
+            btnGridSetFrontLeft.Enabled = True
+            btnGridZoomIn.Enabled = True
+            btnGridZoomOut.Enabled = True
             DisplayException(ex)
         End Try
         ' These lines follow the Try block, and the Catch does not rethrow, so the cursor and
@@ -493,13 +501,17 @@ Partial Public Class FormImage
 
                     ' An alpha of 150 out of 255 keeps the board visible under the square.
                     Color = System.Drawing.Color.FromArgb(iAlpha, Color)
-                    g.FillRectangle(New SolidBrush(Color), X, Y, dWidth, dHeight)
+                    Using squareBrush As New SolidBrush(Color)
+                        g.FillRectangle(squareBrush, X, Y, dWidth, dHeight)
+                    End Using
 
                     ' The value is centred in the square by subtracting the measured text size
                     ' from the square size and halving the difference.
                     Dim sizeF As System.Drawing.SizeF = g.MeasureString(dValue.ToString(), font)
                     g.DrawString(dValue.ToString(), font, Brushes.Black, X + (dWidth - sizeF.Width) / 2, Y + (dHeight - sizeF.Height) / 2)
                     picGrid.Refresh()
+                    font.Dispose()
+                    g.Dispose()
                 End If
                 ' The row data has already been copied into locals, so the table can be released
                 ' here.
