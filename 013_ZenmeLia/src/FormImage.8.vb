@@ -97,7 +97,7 @@ Partial Public Class FormImage
                          "FROM ComponentScans INNER JOIN Components ON Components.CompNetId = ComponentScans.CompNetId " &
                          "INNER JOIN Pins ON Pins.CompNetId = Components.CompNetId " &
                          "INNER JOIN Ranges ON Ranges.PinId = Pins.PinId " &
-                         "INNER JOIN Signatures ON Signatures.RangeId = Ranges.RangeId " &
+                         "INNER JOIN Signatures ON Signatures.RangeId = Ranges.RangeId AND Signatures.ScanId = ComponentScans.CompScanId " &
                          "WHERE Signatures.SigMax = False AND Signatures.ScanId = " & lScanId.ToString & " " &
                          "ORDER BY Pins.OrderNumber"
                 dTableGrid = New DataTable
@@ -137,7 +137,7 @@ Partial Public Class FormImage
                          "FROM ComponentScans INNER JOIN Components ON Components.CompNetId = ComponentScans.CompNetId " &
                          "INNER JOIN Pins ON Pins.CompNetId = Components.CompNetId " &
                          "INNER JOIN Ranges ON Ranges.PinId = Pins.PinId " &
-                         "INNER JOIN Signatures ON Signatures.RangeId = Ranges.RangeId " &
+                         "INNER JOIN Signatures ON Signatures.RangeId = Ranges.RangeId AND Signatures.ScanId = ComponentScans.CompScanId " &
                          "WHERE Signatures.SigMax = False AND ComponentScans.CompScanId = " & lRefId & " " &
                          "ORDER BY Pins.OrderNumber"
                 dTableGrid = New DataTable
@@ -150,6 +150,7 @@ Partial Public Class FormImage
                 If Not dTableGrid Is Nothing Then
                     For Each dRowPin In dTableGrid.Rows
                         iPin = iPin + 1
+                        If iPin > dReading.Length - 1 Then Exit For
                         dReading(iPin) = dReading(iPin) - ConvertToDouble(dRowPin("SR"))
                     Next dRowPin
                 End If
@@ -331,7 +332,7 @@ Partial Public Class FormImage
             If Convert.ToBoolean(dRowComp("Grid")) = False Then Exit Sub
 
             'Get the scan
-            sQuery = "SELECT ComponentScans.ScanId AS SID " &
+            sQuery = "SELECT ComponentScans.CompScanId AS SID " &
                      "FROM ComponentScans " &
                      "WHERE ComponentScans.MinMax = True AND ComponentScans.CompNetId = " & CLng(Val(g_Component.GetId)).ToString & " AND ComponentScans.StimulusId = " & CLng(Val(ConvertToString(dRowScan("StimulusId")))).ToString
             dTableScan = New DataTable
