@@ -38,7 +38,7 @@ Partial Public Class FormImage
                 ' Rows come out in Pins.OrderNumber order. The reference pass subtracts by
                 ' position, so row k here pairs with row k of the reference result. Only
                 ' signatures with SigMax = False are read.
-                sSql = "SELECT Pins.Z1X AS TPX, Pins.Z1Y AS TPY, Signatures.Reading AS SR, Components.PinSpacing AS CPS, Ranges.Tester AS RT" & " FROM ComponentScans INNER JOIN Components ON Components.CompNetId And ComponentScans.CompNetId" & " INNER JOIN Pins ON Pins.CompNetId = Components.CompNetId" & " INNER JOIN Ranges ON Ranges.PinId = Pins.PinId" & " INNER JOIN Signatures ON Signatures.RangeId = Ranges.RangeId" & " WHERE Signatures.SigMax = False AND ComponentScans.CompScanId = " & lScanId & " ORDER BY Pins.OrderNumber"
+                sSql = "SELECT Pins.Z1X AS TPX, Pins.Z1Y AS TPY, Signatures.Reading AS SR, Components.PinSpacing AS CPS, Ranges.Tester AS RT" & " FROM ComponentScans INNER JOIN Components ON Components.CompNetId = ComponentScans.CompNetId" & " INNER JOIN Pins ON Pins.CompNetId = Components.CompNetId" & " INNER JOIN Ranges ON Ranges.PinId = Pins.PinId" & " INNER JOIN Signatures ON Signatures.RangeId = Ranges.RangeId AND Signatures.ScanId = ComponentScans.CompScanId" & " WHERE Signatures.SigMax = False AND ComponentScans.CompScanId = " & lScanId & " ORDER BY Pins.OrderNumber"
                 rsPins = New DataTable
                 g_Signature.ExecuteQuery(sSql, rsPins)
                 If rsPins Is Nothing Then
@@ -73,7 +73,7 @@ Partial Public Class FormImage
             ' bGridOnly False.
             If lRefId <= 0 Then
             Else
-                sSql = "SELECT Pins.Z1X AS TPX, Pins.Z1Y AS TPY, Signatures.Reading AS SR, Components.PinSpacing AS CPS, Ranges.Tester AS RT" & " FROM ComponentScans INNER JOIN Components ON Components.CompScanId And ComponentScans.CompScanId" & " INNER JOIN Pins ON Pins.CompNetId = Components.CompNetId" & " INNER JOIN Ranges ON Ranges.PinId = Pins.PinId" & " INNER JOIN Signatures ON Signatures.RangeId = Ranges.RangeId" & " WHERE Signatures.SigMax = False AND ComponentScans.CompScanId = " & lRefId & " ORDER BY Pins.OrderNumber"
+                sSql = "SELECT Pins.Z1X AS TPX, Pins.Z1Y AS TPY, Signatures.Reading AS SR, Components.PinSpacing AS CPS, Ranges.Tester AS RT" & " FROM ComponentScans INNER JOIN Components ON Components.CompNetId = ComponentScans.CompNetId" & " INNER JOIN Pins ON Pins.CompNetId = Components.CompNetId" & " INNER JOIN Ranges ON Ranges.PinId = Pins.PinId" & " INNER JOIN Signatures ON Signatures.RangeId = Ranges.RangeId AND Signatures.ScanId = ComponentScans.CompScanId" & " WHERE Signatures.SigMax = False AND ComponentScans.CompScanId = " & lRefId & " ORDER BY Pins.OrderNumber"
                 rsPins = New DataTable
                 g_Signature.ExecuteQuery(sSql, rsPins)
                 If rsPins Is Nothing Then
@@ -85,6 +85,7 @@ Partial Public Class FormImage
                     Else
                         For Each Rs In rsPins.Rows
                             i += 1
+                            If i >= dReading.Length Then Exit For
                             dReading(i) -= ConvertToDouble(Rs.Item("SR"))
                         Next
                     End If
@@ -449,9 +450,9 @@ Partial Public Class FormImage
                 End If
             End If
             If Val(sSeqScanId) > 0 Then
-                sSql = "SELECT * FROM Components INNER JOIN ComponentScans ON ComponentScans.CompNetId = Components.CompNetId" & " INNER JOIN Signatures ON ComponentScans.CompScanId = Signatures.ScanId" & " INNER JOIN Ranges ON Ranges.RangeId = Signatures.RangeId" & " WHERE ComponentScans.SequenceScanId = " & CLng(Val(sSeqScanId)) & " AND ComponentScans.StimulusId = " & CLng(Val(sStimulusId))
+                sSql = "SELECT * FROM Components INNER JOIN ComponentScans ON ComponentScans.CompNetId = Components.CompNetId" & " INNER JOIN Signatures ON ComponentScans.CompScanId = Signatures.ScanId" & " INNER JOIN Ranges ON Ranges.RangeId = Signatures.RangeId" & " WHERE ComponentScans.SequenceScanId = " & CLng(Val(sSeqScanId)) & " AND ComponentScans.StimulusId = " & CLng(Val(sStimulusId)) & " ORDER BY Ranges.RangeId"
             Else
-                sSql = "SELECT * FROM Components INNER JOIN ComponentScans ON ComponentScans.CompNetId = Components.CompNetId" & " INNER JOIN Signatures ON ComponentScans.CompScanId = Signatures.ScanId" & " INNER JOIN Ranges ON Ranges.RangeId = Signatures.RangeId" & " WHERE ComponentScans.CompScanId = " & CLng(Val(sCompScanId)) & " AND ComponentScans.StimulusId = " & CLng(Val(sStimulusId))
+                sSql = "SELECT * FROM Components INNER JOIN ComponentScans ON ComponentScans.CompNetId = Components.CompNetId" & " INNER JOIN Signatures ON ComponentScans.CompScanId = Signatures.ScanId" & " INNER JOIN Ranges ON Ranges.RangeId = Signatures.RangeId" & " WHERE ComponentScans.CompScanId = " & CLng(Val(sCompScanId)) & " AND ComponentScans.StimulusId = " & CLng(Val(sStimulusId)) & " ORDER BY Ranges.RangeId"
             End If
             rsSignatures = New DataTable
             g_Signature.ExecuteQuery(sSql, rsSignatures)
