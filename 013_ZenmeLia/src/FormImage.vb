@@ -13,7 +13,7 @@ Partial Public Class FormImage
     ''' Binds to the user32 BringWindowToTop export, which raises the given window to the top of the
     ''' Z order.
     ''' </summary>
-    Private Declare Function BringWindowToTop Lib "user32" (ByVal hwnd As Long) As Long
+    Private Declare Function BringWindowToTop Lib "user32" (ByVal hwnd As IntPtr) As Integer
 
     ''' <summary>
     ''' Binds to the user32 SetWindowPos export, which can move, resize and restack a window in one
