@@ -412,9 +412,10 @@ Partial Public Class FormNet
 
             If Not IsOrderNumber() Then Exit Sub
             CompNetId = AddNet()
-            ' The event fires only when the dialog was in add or insert mode, with True as its
-            ' second argument. Edits saved here raise nothing.
-            If Not m_forEdit Then RaiseEvent NetDataChanged(CompNetId, True)
+            If CompNetId <= 0 Then Exit Sub
+            ' The event fires after every successful save, with True as its second argument for a
+            ' new net and False for an edit.
+            RaiseEvent NetDataChanged(CompNetId, Not m_forEdit)
             ' From here on the dialog stays in add mode, and the order number becomes the new row
             ' count plus one.
             m_forEdit = False
