@@ -188,7 +188,7 @@ Partial Public Class FormNet
                     End If
                 Else
                     ' Reached when the component row itself could not be updated. Instructions are
-                    ' not touched, and lNetId stays 0 for the externals step below.
+                    ' not touched, and lNetId stays 0, so the externals step below is skipped.
                     Call DisplayMessage("Error Updating Net", MsgBoxStyle.OkOnly, "Add Net", True)
                 End If
             Else
@@ -257,15 +257,19 @@ Partial Public Class FormNet
                             theComponentInstructions.Dispose(True, False)
                         End If
                     Else
+                        If Not theComponentInstructions Is Nothing Then theComponentInstructions.Dispose(True, False)
                         Call DisplayMessage("Error Adding Net", MsgBoxStyle.OkOnly, "Add Net", True)
                     End If
+                Else
+                    Call DisplayMessage("Error Adding Net", MsgBoxStyle.OkOnly, "Add Net", True)
                 End If
             End If
 
             ' Update previous externals and add the missing ones
             previousExternals = New ClsBase(gDatabaseObject, "ComponentExternals", "ExtId")
-            ' The externals step runs on both the add and the edit path, always keyed by lNetId.
-            If Not previousExternals Is Nothing Then
+            ' The externals step runs on both the add and the edit path, keyed by lNetId, and only
+            ' once a net row was stored (lNetId above 0).
+            If Not previousExternals Is Nothing AndAlso lNetId > 0 Then
                 ' Fetches the existing external rows for this net. For a newly added net the set
                 ' is empty, so the loop further down adds all four externals.
                 If previousExternals.SetDataTable("SELECT * FROM ComponentExternals WHERE CompNetId = " & lNetId.ToString) Then
@@ -580,6 +584,8 @@ Partial Public Class FormNet
                     End If
                 End If
             End If
+            ' Close the externals table.
+            If Not previousExternals Is Nothing Then previousExternals.Dispose(True, False)
 
             ' Returns the component id. The browse handlers raise NetDataChanged with it when the
             ' net was just created.
