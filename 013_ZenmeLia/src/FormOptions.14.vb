@@ -42,9 +42,9 @@ Partial Public Class FormOptions
 	End Sub
 	
 	Private Sub btnFindProber_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles btnFindProber.Click
+		Dim MyObj As Boolean
 		Try
 			Dim Port As Integer
-            Dim MyObj As Boolean
             Dim MyBaud As Integer
 			
 			
@@ -84,6 +84,9 @@ Partial Public Class FormOptions
 		Catch excep As System.Exception
             ' Exceptions from the search are passed to DisplayException instead of leaving the
             ' click handler.
+            If MyObj Then
+                g_Prober = Nothing
+            End If
             DisplayException(excep)
         End Try
 	End Sub
