@@ -343,7 +343,7 @@ Partial Public Class FormOptions
                         ' Component slot 0 follows the same value-list rule, tested on the
                         ' component call's list rather than the sequence one.
                         If g_External.GetComponentSelection0Values(2)(0) <> "" Then
-                            cboE2CompSetting0.Text = sComponentSelectionText(0)
+                            lblE2CompSetting0.Text = sComponentSelectionText(0)
                             cboE2CompSetting0.Visible = True
                             lblE2CompSetting0.Visible = True
                         Else
@@ -354,7 +354,7 @@ Partial Public Class FormOptions
                         ' Pin slot 0 is tested on the pin call's own value list, independently of
                         ' the sequence and component slots.
                         If g_External.GetPinSelection0Values(2)(0) <> "" Then
-                            cboE2PinSetting0.Text = sPinSelectionText(0)
+                            lblE2PinSetting0.Text = sPinSelectionText(0)
                             cboE2PinSetting0.Visible = True
                             lblE2PinSetting0.Visible = True
                         Else
@@ -401,7 +401,7 @@ Partial Public Class FormOptions
 
                         ' Component slot 1 follows the component value-list rule.
                         If g_External.GetComponentSelection1Values(2)(0) <> "" Then
-                            cboE2CompSetting1.Text = sComponentSelectionText(1)
+                            lblE2CompSetting1.Text = sComponentSelectionText(1)
                             cboE2CompSetting1.Visible = True
                             lblE2CompSetting1.Visible = True
                         Else
@@ -411,7 +411,7 @@ Partial Public Class FormOptions
 
                         ' Pin slot 1 follows the pin value-list rule.
                         If g_External.GetPinSelection1Values(2)(0) <> "" Then
-                            cboE2PinSetting1.Text = sPinSelectionText(1)
+                            lblE2PinSetting1.Text = sPinSelectionText(1)
                             cboE2PinSetting1.Visible = True
                             lblE2PinSetting1.Visible = True
                         Else
@@ -432,7 +432,7 @@ Partial Public Class FormOptions
 
                         ' Component slot 2 is decided by the component call's third value list.
                         If g_External.GetComponentSelection2Values(2)(0) <> "" Then
-                            cboE2CompSetting2.Text = sComponentSelectionText(2)
+                            lblE2CompSetting2.Text = sComponentSelectionText(2)
                             cboE2CompSetting2.Visible = True
                             lblE2CompSetting2.Visible = True
                         Else
@@ -442,7 +442,7 @@ Partial Public Class FormOptions
 
                         ' Pin slot 2 is decided by the pin call's third value list.
                         If g_External.GetPinSelection2Values(2)(0) <> "" Then
-                            cboE2PinSetting2.Text = sPinSelectionText(2)
+                            lblE2PinSetting2.Text = sPinSelectionText(2)
                             cboE2PinSetting2.Visible = True
                             lblE2PinSetting2.Visible = True
                         Else
@@ -463,7 +463,7 @@ Partial Public Class FormOptions
 
                         ' Component slot 3 is tested on its own list.
                         If g_External.GetComponentSelection3Values(2)(0) <> "" Then
-                            cboE2CompSetting3.Text = sComponentSelectionText(3)
+                            lblE2CompSetting3.Text = sComponentSelectionText(3)
                             cboE2CompSetting3.Visible = True
                             lblE2CompSetting3.Visible = True
                         Else
@@ -473,7 +473,7 @@ Partial Public Class FormOptions
 
                         ' Pin slot 3 is tested on its own list.
                         If g_External.GetPinSelection3Values(2)(0) <> "" Then
-                            cboE2PinSetting3.Text = sPinSelectionText(3)
+                            lblE2PinSetting3.Text = sPinSelectionText(3)
                             cboE2PinSetting3.Visible = True
                             lblE2PinSetting3.Visible = True
                         Else
@@ -493,7 +493,7 @@ Partial Public Class FormOptions
 
                         ' Component slot 4 is tested on its own list.
                         If g_External.GetComponentSelection4Values(2)(0) <> "" Then
-                            cboE2CompSetting4.Text = sComponentSelectionText(4)
+                            lblE2CompSetting4.Text = sComponentSelectionText(4)
                             cboE2CompSetting4.Visible = True
                             lblE2CompSetting4.Visible = True
                         Else
@@ -503,7 +503,7 @@ Partial Public Class FormOptions
 
                         ' Pin slot 4 is tested on its own list.
                         If g_External.GetPinSelection4Values(2)(0) <> "" Then
-                            cboE2PinSetting4.Text = sPinSelectionText(4)
+                            lblE2PinSetting4.Text = sPinSelectionText(4)
                             cboE2PinSetting4.Visible = True
                             lblE2PinSetting4.Visible = True
                         Else
@@ -524,7 +524,7 @@ Partial Public Class FormOptions
 
                         ' Component slot 5 is the last component selection.
                         If g_External.GetComponentSelection5Values(2)(0) <> "" Then
-                            cboE2CompSetting5.Text = sComponentSelectionText(5)
+                            lblE2CompSetting5.Text = sComponentSelectionText(5)
                             cboE2CompSetting5.Visible = True
                             lblE2CompSetting5.Visible = True
                         Else
@@ -535,7 +535,7 @@ Partial Public Class FormOptions
                         ' Pin slot 5 is the last pin selection. After this, only text and checkbox
                         ' rows remain.
                         If g_External.GetPinSelection5Values(2)(0) <> "" Then
-                            cboE2PinSetting5.Text = sPinSelectionText(5)
+                            lblE2PinSetting5.Text = sPinSelectionText(5)
                             cboE2PinSetting5.Visible = True
                             lblE2PinSetting5.Visible = True
                         Else
