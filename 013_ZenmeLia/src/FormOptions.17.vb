@@ -320,7 +320,7 @@ Partial Public Class FormOptions
                     ' For component slot 0 the combo and its label are shown or hidden as a pair,
                     ' based on the first component selection value.
                     If g_External.GetComponentSelection0Values(3)(0) <> "" Then
-                        cboE3CompSetting0.Text = componentexpressions(0)
+                        lblE3CompSetting0.Text = componentexpressions(0)
                         cboE3CompSetting0.Visible = True
                         lblE3CompSetting0.Visible = True
                     Else
@@ -331,7 +331,7 @@ Partial Public Class FormOptions
                     ' Pin slot 0 is shown or hidden as a pair in the same way, based on the first
                     ' pin selection value.
                     If g_External.GetPinSelection0Values(3)(0) <> "" Then
-                        cboE3PinSetting0.Text = pinexpressions(0)
+                        lblE3PinSetting0.Text = pinexpressions(0)
                         cboE3PinSetting0.Visible = True
                         lblE3PinSetting0.Visible = True
                     Else
@@ -380,7 +380,7 @@ Partial Public Class FormOptions
                     ' Component slot 1 uses its own value list, independent of the sequence and
                     ' pin panels.
                     If g_External.GetComponentSelection1Values(3)(0) <> "" Then
-                        cboE3CompSetting1.Text = componentexpressions(1)
+                        lblE3CompSetting1.Text = componentexpressions(1)
                         cboE3CompSetting1.Visible = True
                         lblE3CompSetting1.Visible = True
                     Else
@@ -390,7 +390,7 @@ Partial Public Class FormOptions
 
                     ' Pin slot 1 is based on the first entry of the pin selection 1 value list.
                     If g_External.GetPinSelection1Values(3)(0) <> "" Then
-                        cboE3PinSetting1.Text = pinexpressions(1)
+                        lblE3PinSetting1.Text = pinexpressions(1)
                         cboE3PinSetting1.Visible = True
                         lblE3PinSetting1.Visible = True
                     Else
@@ -410,7 +410,7 @@ Partial Public Class FormOptions
                     End If
 
                     If g_External.GetComponentSelection2Values(3)(0) <> "" Then
-                        cboE3CompSetting2.Text = componentexpressions(2)
+                        lblE3CompSetting2.Text = componentexpressions(2)
                         cboE3CompSetting2.Visible = True
                         lblE3CompSetting2.Visible = True
                     Else
@@ -419,7 +419,7 @@ Partial Public Class FormOptions
                     End If
 
                     If g_External.GetPinSelection2Values(3)(0) <> "" Then
-                        cboE3PinSetting2.Text = pinexpressions(2)
+                        lblE3PinSetting2.Text = pinexpressions(2)
                         cboE3PinSetting2.Visible = True
                         lblE3PinSetting2.Visible = True
                     Else
@@ -439,7 +439,7 @@ Partial Public Class FormOptions
                     End If
 
                     If g_External.GetComponentSelection3Values(3)(0) <> "" Then
-                        cboE3CompSetting3.Text = componentexpressions(3)
+                        lblE3CompSetting3.Text = componentexpressions(3)
                         cboE3CompSetting3.Visible = True
                         lblE3CompSetting3.Visible = True
                     Else
@@ -448,7 +448,7 @@ Partial Public Class FormOptions
                     End If
 
                     If g_External.GetPinSelection3Values(3)(0) <> "" Then
-                        cboE3PinSetting3.Text = pinexpressions(3)
+                        lblE3PinSetting3.Text = pinexpressions(3)
                         cboE3PinSetting3.Visible = True
                         lblE3PinSetting3.Visible = True
                     Else
@@ -467,7 +467,7 @@ Partial Public Class FormOptions
                     End If
 
                     If g_External.GetComponentSelection4Values(3)(0) <> "" Then
-                        cboE3CompSetting4.Text = componentexpressions(4)
+                        lblE3CompSetting4.Text = componentexpressions(4)
                         cboE3CompSetting4.Visible = True
                         lblE3CompSetting4.Visible = True
                     Else
@@ -476,7 +476,7 @@ Partial Public Class FormOptions
                     End If
 
                     If g_External.GetPinSelection4Values(3)(0) <> "" Then
-                        cboE3PinSetting4.Text = pinexpressions(4)
+                        lblE3PinSetting4.Text = pinexpressions(4)
                         cboE3PinSetting4.Visible = True
                         lblE3PinSetting4.Visible = True
                     Else
@@ -496,7 +496,7 @@ Partial Public Class FormOptions
                     End If
 
                     If g_External.GetComponentSelection5Values(3)(0) <> "" Then
-                        cboE3CompSetting5.Text = componentexpressions(5)
+                        lblE3CompSetting5.Text = componentexpressions(5)
                         cboE3CompSetting5.Visible = True
                         lblE3CompSetting5.Visible = True
                     Else
@@ -507,7 +507,7 @@ Partial Public Class FormOptions
                     ' The final pin selection slot. After this, every selection control on the
                     ' four tabs has been shown or hidden.
                     If g_External.GetPinSelection5Values(3)(0) <> "" Then
-                        cboE3PinSetting5.Text = pinexpressions(5)
+                        lblE3PinSetting5.Text = pinexpressions(5)
                         cboE3PinSetting5.Visible = True
                         lblE3PinSetting5.Visible = True
                     Else
