@@ -301,30 +301,30 @@ Partial Public Class FormOptions
                         End If
 
                         If g_External.GetSequenceSelection0Values(4)(0) <> "" Then
-                            lblE2Setting0.Text = seq_selections(0)
-                            cboE2Setting0.Visible = True
-                            lblE2Setting0.Visible = True
+                            lblE4Setting0.Text = seq_selections(0)
+                            cboE4Setting0.Visible = True
+                            lblE4Setting0.Visible = True
                         Else
-                            cboE2Setting0.Visible = False
-                            lblE2Setting0.Visible = False
+                            cboE4Setting0.Visible = False
+                            lblE4Setting0.Visible = False
                         End If
 
                         If g_External.GetComponentSelection0Values(4)(0) <> "" Then
-                            cboE2CompSetting0.Text = comp_selections(0)
-                            cboE2CompSetting0.Visible = True
-                            lblE2CompSetting0.Visible = True
+                            lblE4CompSetting0.Text = comp_selections(0)
+                            cboE4CompSetting0.Visible = True
+                            lblE4CompSetting0.Visible = True
                         Else
-                            cboE2CompSetting0.Visible = False
-                            lblE2CompSetting0.Visible = False
+                            cboE4CompSetting0.Visible = False
+                            lblE4CompSetting0.Visible = False
                         End If
 
                         If g_External.GetPinSelection0Values(4)(0) <> "" Then
-                            cboE2PinSetting0.Text = pin_selections(0)
-                            cboE2PinSetting0.Visible = True
-                            lblE2PinSetting0.Visible = True
+                            lblE4PinSetting0.Text = pin_selections(0)
+                            cboE4PinSetting0.Visible = True
+                            lblE4PinSetting0.Visible = True
                         Else
-                            cboE2PinSetting0.Visible = False
-                            lblE2PinSetting0.Visible = False
+                            cboE4PinSetting0.Visible = False
+                            lblE4PinSetting0.Visible = False
                         End If
 
                         ' The Setting1 rows follow the same rule: the first entry of
@@ -355,138 +355,138 @@ Partial Public Class FormOptions
                         End If
 
                         If g_External.GetSequenceSelection1Values(4)(0) <> "" Then
-                            lblE2Setting1.Text = seq_selections(1)
-                            cboE2Setting1.Visible = True
-                            lblE2Setting1.Visible = True
+                            lblE4Setting1.Text = seq_selections(1)
+                            cboE4Setting1.Visible = True
+                            lblE4Setting1.Visible = True
                         Else
-                            cboE2Setting1.Visible = False
-                            lblE2Setting1.Visible = False
+                            cboE4Setting1.Visible = False
+                            lblE4Setting1.Visible = False
                         End If
 
                         If g_External.GetComponentSelection1Values(4)(0) <> "" Then
-                            cboE2CompSetting1.Text = comp_selections(1)
-                            cboE2CompSetting1.Visible = True
-                            lblE2CompSetting1.Visible = True
+                            lblE4CompSetting1.Text = comp_selections(1)
+                            cboE4CompSetting1.Visible = True
+                            lblE4CompSetting1.Visible = True
                         Else
-                            cboE2CompSetting1.Visible = False
-                            lblE2CompSetting1.Visible = False
+                            cboE4CompSetting1.Visible = False
+                            lblE4CompSetting1.Visible = False
                         End If
 
                         If g_External.GetPinSelection1Values(4)(0) <> "" Then
-                            cboE2PinSetting1.Text = pin_selections(1)
-                            cboE2PinSetting1.Visible = True
-                            lblE2PinSetting1.Visible = True
+                            lblE4PinSetting1.Text = pin_selections(1)
+                            cboE4PinSetting1.Visible = True
+                            lblE4PinSetting1.Visible = True
                         Else
-                            cboE2PinSetting1.Visible = False
-                            lblE2PinSetting1.Visible = False
+                            cboE4PinSetting1.Visible = False
+                            lblE4PinSetting1.Visible = False
                         End If
 
                         If g_External.GetSequenceSelection2Values(4)(0) <> "" Then
-                            lblE2Setting2.Text = seq_selections(2)
-                            cboE2Setting2.Visible = True
-                            lblE2Setting2.Visible = True
+                            lblE4Setting2.Text = seq_selections(2)
+                            cboE4Setting2.Visible = True
+                            lblE4Setting2.Visible = True
                         Else
-                            cboE2Setting2.Visible = False
-                            lblE2Setting2.Visible = False
+                            cboE4Setting2.Visible = False
+                            lblE4Setting2.Visible = False
                         End If
 
                         If g_External.GetComponentSelection2Values(4)(0) <> "" Then
-                            cboE2CompSetting2.Text = comp_selections(2)
-                            cboE2CompSetting2.Visible = True
-                            lblE2CompSetting2.Visible = True
+                            lblE4CompSetting2.Text = comp_selections(2)
+                            cboE4CompSetting2.Visible = True
+                            lblE4CompSetting2.Visible = True
                         Else
-                            cboE2CompSetting2.Visible = False
-                            lblE2CompSetting2.Visible = False
+                            cboE4CompSetting2.Visible = False
+                            lblE4CompSetting2.Visible = False
                         End If
 
                         If g_External.GetPinSelection2Values(4)(0) <> "" Then
-                            cboE2PinSetting2.Text = pin_selections(2)
-                            cboE2PinSetting2.Visible = True
-                            lblE2PinSetting2.Visible = True
+                            lblE4PinSetting2.Text = pin_selections(2)
+                            cboE4PinSetting2.Visible = True
+                            lblE4PinSetting2.Visible = True
                         Else
-                            cboE2PinSetting2.Visible = False
-                            lblE2PinSetting2.Visible = False
+                            cboE4PinSetting2.Visible = False
+                            lblE4PinSetting2.Visible = False
                         End If
 
                         If g_External.GetSequenceSelection3Values(4)(0) <> "" Then
-                            lblE2Setting3.Text = seq_selections(3)
-                            cboE2Setting3.Visible = True
-                            lblE2Setting3.Visible = True
+                            lblE4Setting3.Text = seq_selections(3)
+                            cboE4Setting3.Visible = True
+                            lblE4Setting3.Visible = True
                         Else
-                            cboE2Setting3.Visible = False
-                            lblE2Setting3.Visible = False
+                            cboE4Setting3.Visible = False
+                            lblE4Setting3.Visible = False
                         End If
 
                         If g_External.GetComponentSelection3Values(4)(0) <> "" Then
-                            cboE2CompSetting3.Text = comp_selections(3)
-                            cboE2CompSetting3.Visible = True
-                            lblE2CompSetting3.Visible = True
+                            lblE4CompSetting3.Text = comp_selections(3)
+                            cboE4CompSetting3.Visible = True
+                            lblE4CompSetting3.Visible = True
                         Else
-                            cboE2CompSetting3.Visible = False
-                            lblE2CompSetting3.Visible = False
+                            cboE4CompSetting3.Visible = False
+                            lblE4CompSetting3.Visible = False
                         End If
 
                         If g_External.GetPinSelection3Values(4)(0) <> "" Then
-                            cboE2PinSetting3.Text = pin_selections(3)
-                            cboE2PinSetting3.Visible = True
-                            lblE2PinSetting3.Visible = True
+                            lblE4PinSetting3.Text = pin_selections(3)
+                            cboE4PinSetting3.Visible = True
+                            lblE4PinSetting3.Visible = True
                         Else
-                            cboE2PinSetting3.Visible = False
-                            lblE2PinSetting3.Visible = False
+                            cboE4PinSetting3.Visible = False
+                            lblE4PinSetting3.Visible = False
                         End If
 
                         If g_External.GetSequenceSelection4Values(4)(0) <> "" Then
-                            lblE2Setting4.Text = seq_selections(4)
-                            cboE2Setting4.Visible = True
-                            lblE2Setting4.Visible = True
+                            lblE4Setting4.Text = seq_selections(4)
+                            cboE4Setting4.Visible = True
+                            lblE4Setting4.Visible = True
                         Else
-                            cboE2Setting4.Visible = False
-                            lblE2Setting4.Visible = False
+                            cboE4Setting4.Visible = False
+                            lblE4Setting4.Visible = False
                         End If
 
                         If g_External.GetComponentSelection4Values(4)(0) <> "" Then
-                            cboE2CompSetting4.Text = comp_selections(4)
-                            cboE2CompSetting4.Visible = True
-                            lblE2CompSetting4.Visible = True
+                            lblE4CompSetting4.Text = comp_selections(4)
+                            cboE4CompSetting4.Visible = True
+                            lblE4CompSetting4.Visible = True
                         Else
-                            cboE2CompSetting4.Visible = False
-                            lblE2CompSetting4.Visible = False
+                            cboE4CompSetting4.Visible = False
+                            lblE4CompSetting4.Visible = False
                         End If
 
                         If g_External.GetPinSelection4Values(4)(0) <> "" Then
-                            cboE2PinSetting4.Text = pin_selections(4)
-                            cboE2PinSetting4.Visible = True
-                            lblE2PinSetting4.Visible = True
+                            lblE4PinSetting4.Text = pin_selections(4)
+                            cboE4PinSetting4.Visible = True
+                            lblE4PinSetting4.Visible = True
                         Else
-                            cboE2PinSetting4.Visible = False
-                            lblE2PinSetting4.Visible = False
+                            cboE4PinSetting4.Visible = False
+                            lblE4PinSetting4.Visible = False
                         End If
 
                         If g_External.GetSequenceSelection5Values(4)(0) <> "" Then
-                            lblE2Setting5.Text = seq_selections(5)
-                            cboE2Setting5.Visible = True
-                            lblE2Setting5.Visible = True
+                            lblE4Setting5.Text = seq_selections(5)
+                            cboE4Setting5.Visible = True
+                            lblE4Setting5.Visible = True
                         Else
-                            cboE2Setting5.Visible = False
-                            lblE2Setting5.Visible = False
+                            cboE4Setting5.Visible = False
+                            lblE4Setting5.Visible = False
                         End If
 
                         If g_External.GetComponentSelection5Values(4)(0) <> "" Then
-                            cboE2CompSetting5.Text = comp_selections(5)
-                            cboE2CompSetting5.Visible = True
-                            lblE2CompSetting5.Visible = True
+                            lblE4CompSetting5.Text = comp_selections(5)
+                            cboE4CompSetting5.Visible = True
+                            lblE4CompSetting5.Visible = True
                         Else
-                            cboE2CompSetting5.Visible = False
-                            lblE2CompSetting5.Visible = False
+                            cboE4CompSetting5.Visible = False
+                            lblE4CompSetting5.Visible = False
                         End If
 
                         If g_External.GetPinSelection5Values(4)(0) <> "" Then
-                            cboE2PinSetting5.Text = pin_selections(5)
-                            cboE2PinSetting5.Visible = True
-                            lblE2PinSetting5.Visible = True
+                            lblE4PinSetting5.Text = pin_selections(5)
+                            cboE4PinSetting5.Visible = True
+                            lblE4PinSetting5.Visible = True
                         Else
-                            cboE2PinSetting5.Visible = False
-                            lblE2PinSetting5.Visible = False
+                            cboE4PinSetting5.Visible = False
+                            lblE4PinSetting5.Visible = False
                         End If
 
                         ' Text fields use the caption itself as the switch. A non-blank t(0)
