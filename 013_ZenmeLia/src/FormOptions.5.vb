@@ -191,9 +191,11 @@ Partial Public Class FormOptions
             cboHardwareMinimumSpacing.DataSource = ProberMinimumSpacing
 
             ' The saved tracker is accepted only if it is in the list just built; otherwise the
-            ' text is set to Tracker(0).
+            ' first listed entry is selected, or the text is set to Tracker(0) when the list is empty.
             If cboTracker.Items.Contains(sTok(0)) Then
 				cboTracker.Text = sTok(0)
+			ElseIf cboTracker.Items.Count > 0 Then
+				cboTracker.SelectedIndex = 0
 			Else
 				cboTracker.Text = Tracker(0)
 			End If
