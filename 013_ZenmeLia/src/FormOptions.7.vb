@@ -626,7 +626,7 @@ Partial Public Class FormOptions
             cboToleranceR4.Text = s(30)
             cboDelayR4.Text = s(31)
             cboTesterR4.Text = s(35)
-            chkR4Drain.Checked = ConvertToBoolean(s(37))
+            chkR4Drain.Checked = ConvertToBoolean(s(39))
 
             ' These calls run only after every range value is assigned, so whatever they read from
             ' the check boxes and combos reflects the loaded settings rather than the previous

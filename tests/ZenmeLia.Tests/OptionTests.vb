@@ -61,4 +61,28 @@ Public Class OptionTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The Options dialog shows range 4's drain setting as saved, also when range 2's differs.
+    ''' </summary>
+    <Fact>
+    Public Sub OptionsShowRange4DrainAsSaved()
+        ControlMode()
+        Dim range() As String = Split(New ClsDefaults().DefRange(), vbTab)
+        range(37) = "False"
+        range(39) = "True"
+        ModRegistry.SetRegKey("Range", Join(range, vbTab), "Options")
+        Dim defaults As New ClsDefaults
+        defaults.VerifyFixOptions()
+        SetGlobal("g_Defaults", defaults)
+        Dim options As New FormOptions
+        Try
+            options.Show()
+            Dim drain As CheckBox = CType(GetType(FormOptions).GetField("_chkR4Drain", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(options), CheckBox)
+            Assert.True(drain.Checked)
+        Finally
+            options.Close()
+            ModRegistry.SetRegKey("Range", defaults.DefRange(), "Options")
+        End Try
+    End Sub
+
 End Class
