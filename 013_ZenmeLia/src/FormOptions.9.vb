@@ -256,8 +256,8 @@ Partial Public Class FormOptions
             chkTHPRange2Z25VDrive.Enabled = chkR2.Checked
             chkTHPRange2Z124VDrive.Enabled = chkR2.Checked
             chkTHPRange2Z224VDrive.Enabled = chkR2.Checked
-            cboTHPRange2Z1Tracker.Enabled = chkR1.Checked
-            cboTHPRange2Z2Tracker.Enabled = chkR1.Checked
+            cboTHPRange2Z1Tracker.Enabled = chkR2.Checked
+            cboTHPRange2Z2Tracker.Enabled = chkR2.Checked
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -399,8 +399,8 @@ Partial Public Class FormOptions
             chkTHPRange3Z25VDrive.Enabled = chkR3.Checked
             chkTHPRange3Z124VDrive.Enabled = chkR3.Checked
             chkTHPRange3Z224VDrive.Enabled = chkR3.Checked
-            cboTHPRange3Z1Tracker.Enabled = chkR1.Checked
-            cboTHPRange3Z2Tracker.Enabled = chkR1.Checked
+            cboTHPRange3Z1Tracker.Enabled = chkR3.Checked
+            cboTHPRange3Z2Tracker.Enabled = chkR3.Checked
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -539,8 +539,8 @@ Partial Public Class FormOptions
             chkTHPRange4Z25VDrive.Enabled = chkR4.Checked
             chkTHPRange4Z124VDrive.Enabled = chkR4.Checked
             chkTHPRange4Z224VDrive.Enabled = chkR4.Checked
-            cboTHPRange4Z1Tracker.Enabled = chkR1.Checked
-            cboTHPRange4Z2Tracker.Enabled = chkR1.Checked
+            cboTHPRange4Z1Tracker.Enabled = chkR4.Checked
+            cboTHPRange4Z2Tracker.Enabled = chkR4.Checked
         Catch ex As Exception
             DisplayException(ex)
         End Try
