@@ -114,6 +114,7 @@ Partial Public Class FormPin
             ' like "12abc" gives 12. The query therefore runs against whatever number Val
             ' extracts.
             If Not PinInstruction Is Nothing Then
+                Try
                 If PinInstruction.SetDataTable("SELECT * FROM PinInstructions WHERE PinId = " & CLng(Val(txtPinId.Text))) Then
                     If PinInstruction.GetDataTable(dt) Then
                         If Not dt Is Nothing Then
@@ -139,7 +140,9 @@ Partial Public Class FormPin
                         End If
                     End If
                 End If
-                PinInstruction.Dispose(True, False)
+                Finally
+                    PinInstruction.Dispose(True, False)
+                End Try
             End If
 
             'fields from the PinExternals table
