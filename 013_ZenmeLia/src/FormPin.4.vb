@@ -236,7 +236,6 @@ Partial Public Class FormPin
                             If Not objInstructions.GetColumnCount(lngColumnCount) Then DisplayMessage("Error Adding Instructions",, "Update Pin", True)
                             ReDim arrAssignments(lngColumnCount - 1)
                             arrAssignments(1) = lngPinId
-                            MsgBox("Add [" & Me.rtbInstructions.Rtf & "]")
                             ' Same editor choice, driven by the 24th default field, as in the edit
                             ' path.
                             If arrResult.Length >= 24 AndAlso arrResult(23) = Boolean.TrueString Then
@@ -260,6 +259,7 @@ Partial Public Class FormPin
                     End If
                 Else
                     DisplayMessage("Error Adding Pin",, "Update Pin", True)
+                    Exit Sub
                 End If
             End If
 
@@ -541,6 +541,7 @@ Partial Public Class FormPin
                         End If
                     Next intExternalType
                 End If
+                objPinExternals.Dispose(True)
             End If
         Catch objException As Exception
             ' Any exception, including an index error from an unexpected column count, ends the
