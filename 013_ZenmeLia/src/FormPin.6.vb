@@ -53,16 +53,14 @@ Partial Public Class FormPin
                                 If txtE1Text4.Text <> ConvertToString(Row.Item("Text4")) Then Change = True
                                 If txtE1Text5.Text <> ConvertToString(Row.Item("Text5")) Then Change = True
 
-                                ' CType to Boolean throws InvalidCastException if a saved BooleanN
-                                ' value is DBNull. The exception jumps to the Catch, and the
-                                ' function then returns False even if earlier fields had already
-                                ' set Change.
-                                If chkE1Boolean0.Checked <> CType(Row.Item("Boolean0"), Boolean) Then Change = True
-                                If chkE1Boolean1.Checked <> CType(Row.Item("Boolean1"), Boolean) Then Change = True
-                                If chkE1Boolean2.Checked <> CType(Row.Item("Boolean2"), Boolean) Then Change = True
-                                If chkE1Boolean3.Checked <> CType(Row.Item("Boolean3"), Boolean) Then Change = True
-                                If chkE1Boolean4.Checked <> CType(Row.Item("Boolean4"), Boolean) Then Change = True
-                                If chkE1Boolean5.Checked <> CType(Row.Item("Boolean5"), Boolean) Then Change = True
+                                ' ConvertToBoolean reads a saved BooleanN that is DBNull (as a
+                                ' converted board's rows hold) as False, the way the form loads it.
+                                If chkE1Boolean0.Checked <> ConvertToBoolean(Row.Item("Boolean0")) Then Change = True
+                                If chkE1Boolean1.Checked <> ConvertToBoolean(Row.Item("Boolean1")) Then Change = True
+                                If chkE1Boolean2.Checked <> ConvertToBoolean(Row.Item("Boolean2")) Then Change = True
+                                If chkE1Boolean3.Checked <> ConvertToBoolean(Row.Item("Boolean3")) Then Change = True
+                                If chkE1Boolean4.Checked <> ConvertToBoolean(Row.Item("Boolean4")) Then Change = True
+                                If chkE1Boolean5.Checked <> ConvertToBoolean(Row.Item("Boolean5")) Then Change = True
                             End If
                         End If
                     End If
@@ -96,14 +94,13 @@ Partial Public Class FormPin
                                 If txtE2Text4.Text <> ConvertToString(Row.Item("Text4")) Then Change = True
                                 If txtE2Text5.Text <> ConvertToString(Row.Item("Text5")) Then Change = True
 
-                                ' As with Tab1, a DBNull in any Boolean column ends the whole
-                                ' check through the Catch, and the function returns False.
-                                If chkE2Boolean0.Checked <> CType(Row.Item("Boolean0"), Boolean) Then Change = True
-                                If chkE2Boolean1.Checked <> CType(Row.Item("Boolean1"), Boolean) Then Change = True
-                                If chkE2Boolean2.Checked <> CType(Row.Item("Boolean2"), Boolean) Then Change = True
-                                If chkE2Boolean3.Checked <> CType(Row.Item("Boolean3"), Boolean) Then Change = True
-                                If chkE2Boolean4.Checked <> CType(Row.Item("Boolean4"), Boolean) Then Change = True
-                                If chkE2Boolean5.Checked <> CType(Row.Item("Boolean5"), Boolean) Then Change = True
+                                ' As with Tab1, a DBNull in any Boolean column reads as False.
+                                If chkE2Boolean0.Checked <> ConvertToBoolean(Row.Item("Boolean0")) Then Change = True
+                                If chkE2Boolean1.Checked <> ConvertToBoolean(Row.Item("Boolean1")) Then Change = True
+                                If chkE2Boolean2.Checked <> ConvertToBoolean(Row.Item("Boolean2")) Then Change = True
+                                If chkE2Boolean3.Checked <> ConvertToBoolean(Row.Item("Boolean3")) Then Change = True
+                                If chkE2Boolean4.Checked <> ConvertToBoolean(Row.Item("Boolean4")) Then Change = True
+                                If chkE2Boolean5.Checked <> ConvertToBoolean(Row.Item("Boolean5")) Then Change = True
                             End If
                         End If
                     End If
@@ -136,13 +133,13 @@ Partial Public Class FormPin
                                 If txtE3Text5.Text <> ConvertToString(Row.Item("Text5")) Then Change = True
 
                                 ' The External 3 check boxes are compared with Boolean0 to
-                                ' Boolean5, each cast directly to Boolean.
-                                If chkE3Boolean0.Checked <> CType(Row.Item("Boolean0"), Boolean) Then Change = True
-                                If chkE3Boolean1.Checked <> CType(Row.Item("Boolean1"), Boolean) Then Change = True
-                                If chkE3Boolean2.Checked <> CType(Row.Item("Boolean2"), Boolean) Then Change = True
-                                If chkE3Boolean3.Checked <> CType(Row.Item("Boolean3"), Boolean) Then Change = True
-                                If chkE3Boolean4.Checked <> CType(Row.Item("Boolean4"), Boolean) Then Change = True
-                                If chkE3Boolean5.Checked <> CType(Row.Item("Boolean5"), Boolean) Then Change = True
+                                ' Boolean5, each read through ConvertToBoolean.
+                                If chkE3Boolean0.Checked <> ConvertToBoolean(Row.Item("Boolean0")) Then Change = True
+                                If chkE3Boolean1.Checked <> ConvertToBoolean(Row.Item("Boolean1")) Then Change = True
+                                If chkE3Boolean2.Checked <> ConvertToBoolean(Row.Item("Boolean2")) Then Change = True
+                                If chkE3Boolean3.Checked <> ConvertToBoolean(Row.Item("Boolean3")) Then Change = True
+                                If chkE3Boolean4.Checked <> ConvertToBoolean(Row.Item("Boolean4")) Then Change = True
+                                If chkE3Boolean5.Checked <> ConvertToBoolean(Row.Item("Boolean5")) Then Change = True
                             End If
                         End If
                     End If
@@ -176,13 +173,13 @@ Partial Public Class FormPin
                                 If txtE4Text5.Text <> ConvertToString(Row.Item("Text5")) Then Change = True
 
                                 ' The External 4 check boxes are compared with Boolean0 to
-                                ' Boolean5, and a DBNull ends the check through the Catch.
-                                If chkE4Boolean0.Checked <> CType(Row.Item("Boolean0"), Boolean) Then Change = True
-                                If chkE4Boolean1.Checked <> CType(Row.Item("Boolean1"), Boolean) Then Change = True
-                                If chkE4Boolean2.Checked <> CType(Row.Item("Boolean2"), Boolean) Then Change = True
-                                If chkE4Boolean3.Checked <> CType(Row.Item("Boolean3"), Boolean) Then Change = True
-                                If chkE4Boolean4.Checked <> CType(Row.Item("Boolean4"), Boolean) Then Change = True
-                                If chkE4Boolean5.Checked <> CType(Row.Item("Boolean5"), Boolean) Then Change = True
+                                ' Boolean5, and a DBNull reads as False.
+                                If chkE4Boolean0.Checked <> ConvertToBoolean(Row.Item("Boolean0")) Then Change = True
+                                If chkE4Boolean1.Checked <> ConvertToBoolean(Row.Item("Boolean1")) Then Change = True
+                                If chkE4Boolean2.Checked <> ConvertToBoolean(Row.Item("Boolean2")) Then Change = True
+                                If chkE4Boolean3.Checked <> ConvertToBoolean(Row.Item("Boolean3")) Then Change = True
+                                If chkE4Boolean4.Checked <> ConvertToBoolean(Row.Item("Boolean4")) Then Change = True
+                                If chkE4Boolean5.Checked <> ConvertToBoolean(Row.Item("Boolean5")) Then Change = True
                             End If
                         End If
                     End If
@@ -201,9 +198,9 @@ Partial Public Class FormPin
             ' to the caller.
             DisplayException(ex)
         End Try
-        ' This is reached only after an exception, so to the caller an error looks the same as "no
-        ' change".
-        Return False
+        ' This is reached only after an exception, so to the caller an error looks the same as a
+        ' change.
+        Return True
     End Function
 #End Region
 
