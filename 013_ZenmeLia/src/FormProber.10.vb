@@ -23,8 +23,8 @@ Partial Public Class FormProber
 
     ''' <summary>
     ''' Returns dX and dY in microns, plus the raw step from the active travel box. If a hardware
-    ''' query fails, the method returns early and all three outputs keep the values the caller
-    ''' passed in; MoveXY passes zeros. Exceptions are displayed and leave the outputs partly
+    ''' query fails, the method returns early with dX set to NaN, and the other outputs keep the
+    ''' values the caller passed in. Exceptions are displayed and leave the outputs partly
     ''' filled.
     ''' </summary>
     Private Sub GetXYPosition(ByRef dX As Double, ByRef dY As Double, ByRef dTravel As Double, ByVal bZ1 As Boolean)
@@ -41,7 +41,7 @@ Partial Public Class FormProber
             If bZ1 = False Then
                 If g_Prober IsNot Nothing Then
                     ' A single query returns both heads' XY, so one call serves either head.
-                    If (g_Prober.QueryXYXY(X1, Y1, X2, Y2) <> TaltaRio.Prober.ProberError.perrSUCCESS) Then Return
+                    If (g_Prober.QueryXYXY(X1, Y1, X2, Y2) <> TaltaRio.Prober.ProberError.perrSUCCESS) Then dX = Double.NaN : Return
                     If IsTwoPin() Then
                         dX = X1
                         dY = Y1
@@ -59,7 +59,7 @@ Partial Public Class FormProber
                 dY = StringToDouble(g_Dorrovel.ConvertUOM(dY, g_Dorrovel.m_UnitOfMeasure, "Microns"))
             ElseIf m_TabSel = 0 Then
                 If g_Prober IsNot Nothing Then
-                    If (g_Prober.QueryXYXY(X1, Y1, X2, Y2) <> TaltaRio.Prober.ProberError.perrSUCCESS) Then Return
+                    If (g_Prober.QueryXYXY(X1, Y1, X2, Y2) <> TaltaRio.Prober.ProberError.perrSUCCESS) Then dX = Double.NaN : Return
                     If IsTwoHeadProber() Then
                         If bZ1 = True Then
                             If Not rbOffsetProbeLeft.Checked Then
@@ -512,6 +512,10 @@ Partial Public Class FormProber
                 Else
                     GetXYPosition(dXPos, dYPos, dTravel, True)
                 End If
+                If Double.IsNaN(dXPos) Then
+                    DisplayMessage("Unable to read the current XY position.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Move XY Position", False)
+                    Exit Sub
+                End If
                 Dim btn As System.Windows.Forms.Button = CType(sender, System.Windows.Forms.Button)
                 If btn Is Nothing Then Exit Sub
                 Dim Temp As String = ConvertToString(btn.Tag)
@@ -619,17 +623,17 @@ Partial Public Class FormProber
                             m_dAcquireZ2Y = StringToDouble(g_Dorrovel.ConvertUOM(dYPos, "Microns", g_Dorrovel.m_UnitOfMeasure))
                         End If
                     End If
-                End If
-                ' Teach-tab targets are stored for the checked probe. This sits outside the
-                ' MoveZ() gate, so it runs even when MoveZ() returns False.
-                If TabControl.SelectedIndex = 2 Then
-                    If rbTeachProbeRight.Checked = True Then
-                        m_dTeachZ1X = StringToDouble(g_Dorrovel.ConvertUOM(dXPos, "Microns", g_Dorrovel.m_UnitOfMeasure))
-                        m_dTeachZ1Y = StringToDouble(g_Dorrovel.ConvertUOM(dYPos, "Microns", g_Dorrovel.m_UnitOfMeasure))
-                    End If
-                    If rbTeachProbeLeft.Checked = True Then
-                        m_dTeachZ2X = StringToDouble(g_Dorrovel.ConvertUOM(dXPos, "Microns", g_Dorrovel.m_UnitOfMeasure))
-                        m_dTeachZ2Y = StringToDouble(g_Dorrovel.ConvertUOM(dYPos, "Microns", g_Dorrovel.m_UnitOfMeasure))
+                    ' Teach-tab targets are stored for the checked probe. This sits inside the
+                    ' MoveZ() gate, so it runs only when MoveZ() returns True.
+                    If TabControl.SelectedIndex = 2 Then
+                        If rbTeachProbeRight.Checked = True Then
+                            m_dTeachZ1X = StringToDouble(g_Dorrovel.ConvertUOM(dXPos, "Microns", g_Dorrovel.m_UnitOfMeasure))
+                            m_dTeachZ1Y = StringToDouble(g_Dorrovel.ConvertUOM(dYPos, "Microns", g_Dorrovel.m_UnitOfMeasure))
+                        End If
+                        If rbTeachProbeLeft.Checked = True Then
+                            m_dTeachZ2X = StringToDouble(g_Dorrovel.ConvertUOM(dXPos, "Microns", g_Dorrovel.m_UnitOfMeasure))
+                            m_dTeachZ2Y = StringToDouble(g_Dorrovel.ConvertUOM(dYPos, "Microns", g_Dorrovel.m_UnitOfMeasure))
+                        End If
                     End If
                 End If
 
