@@ -161,6 +161,7 @@ Partial Public Class FormProber
                 nError = g_Prober.InitZHome()
                 If nError Then
                     Call ModGlobal.DisplayMessage(g_Prober.ErrorMessage(nError), MsgBoxStyle.Information, "Move Z Home", True)
+                    g_ScanInProcess = False
                     Exit Sub
                 End If
 
@@ -176,12 +177,14 @@ Partial Public Class FormProber
                         nError = g_Prober.MoveZZPosition(-ZPosition, 0, nProberSlot, False, False)
                         If nError Then
                             Call ModGlobal.DisplayMessage(g_Prober.ErrorMessage(nError), MsgBoxStyle.Information, "Move Z Home", True)
+                            g_ScanInProcess = False
                             Exit Sub
                         End If
                     ElseIf ZPosition < 0 Then
                         nError = g_Prober.MoveZZPosition(0, ZPosition, nProberSlot, False, False)
                         If nError Then
                             Call ModGlobal.DisplayMessage(g_Prober.ErrorMessage(nError), MsgBoxStyle.Information, "Move Z Home", True)
+                            g_ScanInProcess = False
                             Exit Sub
                         End If
                     End If
@@ -239,6 +242,7 @@ Partial Public Class FormProber
                 nError = g_Prober.QueryZZ(ZPosition, zposition2, -1)
                 If nError Then
                     Call ModGlobal.DisplayMessage(g_Prober.ErrorMessage(nError), MsgBoxStyle.Information, "Move Z Position", True)
+                    g_ScanInProcess = False
                     Exit Sub
                 End If
                 ZPosition = ModGlobal.StringToDouble(g_Dorrovel.ConvertUOM(ZPosition, g_Dorrovel.m_UnitOfMeasure, "Microns"))
@@ -267,6 +271,7 @@ Partial Public Class FormProber
                 If m_TabSel = 0 Then 'offset
                     If Me.cboMode.Text <> "Camera" Then
                         If MoveZ(StringToDouble(g_Dorrovel.ConvertUOM(ZPosition, "Microns", g_Dorrovel.m_UnitOfMeasure)), True, False) = False Then
+                            g_ScanInProcess = False
                             Exit Sub
                         End If
                         Call GetXYZPosition()
@@ -288,18 +293,21 @@ Partial Public Class FormProber
                             nError = g_Prober.MoveZZPosition(StringToDouble(g_Dorrovel.ConvertUOM(ZPosition, "Microns", g_Dorrovel.m_UnitOfMeasure)), StringToDouble(g_Dorrovel.ConvertUOM(ZPosition2, "Microns", g_Dorrovel.m_UnitOfMeasure)), nProberSlot, False, False)
                             If nError Then
                                 Call ModGlobal.DisplayMessage(g_Prober.ErrorMessage(nError), MsgBoxStyle.Information, "Move Z Position", True)
+                                g_ScanInProcess = False
                                 Exit Sub
                             End If
                         ElseIf Me.rbTeachHeightRight.Checked Then
                             nError = g_Prober.MoveZZPosition(StringToDouble(g_Dorrovel.ConvertUOM(ZPosition, "Microns", g_Dorrovel.m_UnitOfMeasure)), 0, nProberSlot, False, False)
                             If nError Then
                                 Call ModGlobal.DisplayMessage(g_Prober.ErrorMessage(nError), MsgBoxStyle.Information, "Move Z Position", True)
+                                g_ScanInProcess = False
                                 Exit Sub
                             End If
                         Else
                             nError = g_Prober.MoveZZPosition(0, StringToDouble(g_Dorrovel.ConvertUOM(ZPosition2, "Microns", g_Dorrovel.m_UnitOfMeasure)), nProberSlot, False, False)
                             If nError Then
                                 Call ModGlobal.DisplayMessage(g_Prober.ErrorMessage(nError), MsgBoxStyle.Information, "Move Z Position", True)
+                                g_ScanInProcess = False
                                 Exit Sub
                             End If
                         End If
@@ -344,15 +352,18 @@ Partial Public Class FormProber
                             If IsTwoHeadProber Then
                                 If rbProbeProbeRight.Checked Then
                                     If MoveZ(StringToDouble(g_Dorrovel.ConvertUOM(ZPosition, "Microns", g_Dorrovel.m_UnitOfMeasure)), True, False) = False Then
+                                        g_ScanInProcess = False
                                         Exit Sub
                                     End If
                                 Else
                                     If MoveZ(StringToDouble(g_Dorrovel.ConvertUOM(ZPosition2, "Microns", g_Dorrovel.m_UnitOfMeasure)), True, False) = False Then
+                                        g_ScanInProcess = False
                                         Exit Sub
                                     End If
                                 End If
                             Else
                                 If MoveZ(StringToDouble(g_Dorrovel.ConvertUOM(ZPosition, "Microns", g_Dorrovel.m_UnitOfMeasure)), True, False) = False Then
+                                    g_ScanInProcess = False
                                     Exit Sub
                                 End If
                             End If
