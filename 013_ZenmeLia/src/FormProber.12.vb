@@ -216,6 +216,7 @@ Partial Public Class FormProber
                     'MemoryStream can not be dynamically resized. 
                     'So we have to create a temporary bitmap with enough space assigned, 
                     'copy the image then put on screen.
+                    If bmpImage IsNot Nothing Then bmpImage.Dispose()
                     bmpImage = m_bmpCameraImage.Clone(rectCropArea, Imaging.PixelFormat.Format24bppRgb)
 
                     'Done With Zoom Rectangle
@@ -255,19 +256,15 @@ Partial Public Class FormProber
             If iCamera = -1 Then iCamera = GetCamera()
 
             'Get the Camera Image
-            GetCameraImage(bmpImage, CameraStatus, iCamera, False)
-
             'Copy the BitMap to the MemoryStream
-            If bmpImage IsNot Nothing Then
-                ' GetCameraImage's result is not checked, and bytes are produced whenever bmpImage
-                ' is non-null, including the blank frame left by a failed step. A filled array
-                ' therefore does not by itself mean a capture worked. If GetCameraImage returned
-                ' before allocating, baImageBytes keeps whatever the caller passed in.
+            If GetCameraImage(bmpImage, CameraStatus, iCamera, False) AndAlso bmpImage IsNot Nothing Then
+                ' Bytes are produced only when GetCameraImage reports a capture, so the blank
+                ' frame left by a failed step is not encoded. If the capture fails,
+                ' baImageBytes keeps whatever the caller passed in.
                 sImage = New MemoryStream
                 bmpImage.Save(sImage, Imaging.ImageFormat.Bmp)
-                ' GetBuffer returns the stream's whole internal array, which can be longer than
-                ' the BMP data written; bytes past the stream's Length are unused.
-                baImageBytes = sImage.GetBuffer()
+                ' ToArray returns only the BMP data written, up to the stream's Length.
+                baImageBytes = sImage.ToArray()
             End If
 
         Catch ex As Exception
@@ -677,6 +674,7 @@ Partial Public Class FormProber
             Else
                 grfx.DrawString("Spacing: " + CInt(dSpacing).ToString.PadRight(8), SystemFonts.DefaultFont, Brushes.Red, 10, 10)
             End If
+            grfx.Dispose()
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -716,6 +714,7 @@ Partial Public Class FormProber
                 Else
                     grfx.DrawString("Spacing: " + CInt(dSpacing).ToString.PadRight(8), SystemFonts.DefaultFont, Brushes.Red, 10, 30)
                 End If
+                grfx.Dispose()
             End If
 
         Catch ex As Exception
