@@ -128,6 +128,7 @@ Partial Public Class FormProber
                         Else
                             objGraphics.DrawString("Spacing: " & CInt(sngpacing).ToString.PadRight(8), SystemFonts.DefaultFont, Brushes.Red, 10, 10)
                         End If
+                        objGraphics.Dispose()
 
                     End If
                 Case 2
@@ -167,6 +168,7 @@ Partial Public Class FormProber
                         Else
                             objGraphics.DrawString("Spacing: " & CInt(sngpacing).ToString.PadRight(6), SystemFonts.DefaultFont, Brushes.Red, 10, 30)
                         End If
+                        objGraphics.Dispose()
 
                     End If
             End Select
@@ -225,10 +227,11 @@ Partial Public Class FormProber
             'Move the Z to height 0 and do not move the Theta. 
 
             'X Y moves must be based on Z0. Make performing an X Y move is done at X0 Y0 where all the alignment was done
-            MoveZ(0, True, True)
+            If MoveZ(0, True, True) = False Then Exit Sub
 
             'Get the current X position, Y position, and Theta position
             GetXYPosition(XPos, YPos, StageTheta, True)
+            If Double.IsNaN(XPos) Then DisplayMessage("Unable to read the current XY position.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Move XY Position", False) : Exit Sub
 
             'Calculate the current absolute position of the probe in microns for move
             Dim XCurrentPosition As Double
@@ -320,6 +323,7 @@ Partial Public Class FormProber
 
             'Get the current X position, Y position, and Theta position
             GetXYPosition(XPos, YPos, StageTheta, True)
+            If Double.IsNaN(XPos) Then DisplayMessage("Unable to read the current XY position.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Move XY Position", False) : Exit Sub
 
 
             'Calculate the current absolute position of the probe in microns for move
