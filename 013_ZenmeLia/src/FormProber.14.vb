@@ -174,7 +174,10 @@ Partial Public Class FormProber
 
             ' Cancel leaves every stored value untouched.
             If DisplayMessage(sMessage, MsgBoxStyle.OkCancel, "ZenmeLia", False) =
-                MsgBoxResult.Cancel Then Return
+                MsgBoxResult.Cancel Then
+                g_Dorrovel.TreeFormGridEnable(True, 0)
+                Return
+            End If
             g_Dorrovel.Cursor = Cursors.WaitCursor
             ' The Side column decides whether the new points are written as top or bottom sequence
             ' alignments.
@@ -301,16 +304,18 @@ Partial Public Class FormProber
                 bAdded = False
 
                 ' Row access to SequencePictures keyed on PictureId. Any failure to build or fetch
-                ' the table ends the save quietly.
+                ' the table ends the save with a message.
                 objClsBase = New ClsBase(gDatabaseObject, "SequencePictures", "PictureId")
-                If objClsBase Is Nothing Then Return
                 sQuery = "SELECT * FROM SequencePictures " &
                               "WHERE SeqId = " & g_Sequence.GetId()
                 ' SetDataTable must run before GetDataTable, which fills dtRows with the rows
                 ' selected here.
-                If Not objClsBase.SetDataTable(sQuery) Then Return
-                If Not objClsBase.GetDataTable(dtRows) Then Return
-                If dtRows Is Nothing Then
+                If objClsBase Is Nothing OrElse Not objClsBase.SetDataTable(sQuery) OrElse
+                    Not objClsBase.GetDataTable(dtRows) OrElse dtRows Is Nothing Then
+                    g_Dorrovel.TreeFormGridEnable(True, 0)
+                    DisplayMessage("The sequence pictures could not be read so the " &
+                        "realignment did not update any locations.",
+                               MsgBoxStyle.Information, "Realign Save", False)
                     Return
                 End If
 
@@ -324,8 +329,7 @@ Partial Public Class FormProber
 
                     If dblLFX <> 0.0 Or dblLFY <> 0.0 Then
                         ' The back-right corner maps from the old stored points onto
-                        ' m_AlignmentXY. The left-front corner below maps onto the newly set
-                        ' points in pAlignmentXY.
+                        ' m_AlignmentXY. The left-front corner below gets the same mapping.
                         AlignXY(dblLFX, dblLFY, dblAlignStoredXInmicrons, dblAlignStoredYInmicrons,
                                                         dblAlign2StoredXInmicrons, dblAlign2StoredYInmicrons,
                                                         m_AlignmentXY.Align1X, m_AlignmentXY.Align1Y, m_AlignmentXY.Align2X, m_AlignmentXY.Align2Y, False)
@@ -347,7 +351,7 @@ Partial Public Class FormProber
                     If dblLFX <> 0.0 Or dblLFY <> 0.0 Then
                         AlignXY(dblLFX, dblLFY, dblAlignStoredXInmicrons, dblAlignStoredYInmicrons,
                                                         dblAlign2StoredXInmicrons, dblAlign2StoredYInmicrons,
-                                                        pAlignmentXY.Align1X, pAlignmentXY.Align1Y, pAlignmentXY.Align2X, pAlignmentXY.Align2Y, False)
+                                                        m_AlignmentXY.Align1X, m_AlignmentXY.Align1Y, m_AlignmentXY.Align2X, m_AlignmentXY.Align2Y, False)
                         dblLFX = dblLFX + m_XYZOffset.XOffset
                         If IsTwoHeadProber() = False Then
                             dblLFY = dblLFY + m_XYZOffset.YOffset

@@ -437,4 +437,42 @@ Public Class ProberJobTests
         Assert.True(pins.Rows.Count > 1)
         Assert.Equal(CInt(dt.Rows(0)("NumberOfPins")), pins.Rows.Count)
     End Sub
+
+    ''' <summary>
+    ''' Realign > Save with Update Locations, the realignment points set away from the alignment: the left-front corner of
+    ''' the sequence's picture, where U22 sits, is moved as U22 is moved.
+    ''' </summary>
+    <Fact>
+    Public Sub RealignSave_UpdateLocations_MovesThePicturesCornerWithTheComponents()
+        Dim sBoard As String = MakeProberBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iRows As Integer
+        db.ExecuteNonQuery("UPDATE Components SET X = 2000, Y = 3000 WHERE Name = 'U22'", New Object() {Nothing}, iRows)
+        db.ExecuteNonQuery("INSERT INTO SequencePictures (SeqId, PictureSide, LeftFrontX, LeftFrontY, BackRightX, BackRightY) SELECT SeqId, 'Top', 2000, 3000, 4000, 5000 FROM Sequences WHERE Name = 'SEQ-2'", New Object() {Nothing}, iRows)
+        db.Dispose()
+        RunWithHardware(Sub(client)
+                            OpenAndAlign(client, sBoard)
+                            Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+                            Dim save As IAsyncResult = prober.BeginInvoke(
+                                Sub()
+                                    CType(Field(prober, "TabControl"), TabControl).SelectedIndex = 5
+                                    CallByName(prober, "SetAlignment", CallType.Method, "Alignment 1", False, 2000.0, 1000.0)
+                                    CallByName(prober, "SetAlignment", CallType.Method, "Alignment 2", False, 16000.0, 3000.0)
+                                    CType(Field(prober, "chkUpdateLocations"), CheckBox).Checked = True
+                                    prober.GetType().GetMethod("btnRealignSave_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(prober, New Object() {Nothing, EventArgs.Empty})
+                                End Sub)
+                            Assert.True(save.AsyncWaitHandle.WaitOne(30000))
+                            prober.EndInvoke(save)
+                        End Sub)
+        db = New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim dtComp As New DataTable, dtPicture As New DataTable
+        db.ExecuteQuery("SELECT X, Y FROM Components WHERE Name = 'U22'", dtComp)
+        db.ExecuteQuery("SELECT LeftFrontX, LeftFrontY FROM SequencePictures", dtPicture)
+        db.Dispose()
+        Assert.NotEqual(2000.0, CDbl(dtComp.Rows(0)("X")))
+        Assert.InRange(CDbl(dtPicture.Rows(0)("LeftFrontX")), CDbl(dtComp.Rows(0)("X")) - 1, CDbl(dtComp.Rows(0)("X")) + 1)
+        Assert.InRange(CDbl(dtPicture.Rows(0)("LeftFrontY")), CDbl(dtComp.Rows(0)("Y")) - 1, CDbl(dtComp.Rows(0)("Y")) + 1)
+    End Sub
 End Class
