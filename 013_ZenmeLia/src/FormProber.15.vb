@@ -129,6 +129,7 @@ Partial Public Class FormProber
         Finally
             ' Also runs on the early Return above, so the form cursor is always restored.
             Me.Cursor = Cursors.Default
+            g_Dorrovel.Cursor = Cursors.Default
         End Try
 
     End Sub
@@ -170,11 +171,11 @@ Partial Public Class FormProber
                     ' is set by each branch as written.
                     Case "Z2 Camera"
                         If m_AlignStoredZ.Align2Img IsNot Nothing Then
-                            bImage = m_AlignStoredZ.Align2Img
+                            bImage = ConvertToByteArray(m_AlignStoredZ.Align2Img)
                             lblRealignStored.Text = "Stored Z2"
                         ElseIf m_AlignHeadsXY.Align1Img IsNot Nothing Then
                             bImage = m_AlignHeadsXY.Align1Img
-                            lblRealignStored.Text = "Stored Z1"
+                            lblRealignStored.Text = "Current Z1"
                         ElseIf m_AlignStoredZ.Align2Img IsNot Nothing Then
                             bImage = ConvertToByteArray(m_AlignStoredZ.Align2Img)
                             lblRealignStored.Text = "Stored Z2"
@@ -245,6 +246,7 @@ Partial Public Class FormProber
             DisplayException(ex)
         Finally
             Me.Cursor = Cursors.Default
+            g_Dorrovel.Cursor = Cursors.Default
         End Try
     End Sub
 #End Region
@@ -282,9 +284,9 @@ Partial Public Class FormProber
 
             ProberSlot = GetProberSlot(True)
 
-            Dim MaxZ As Double = g_Prober.GetMaximumZTravelMicrons(ProberSlot)
-
             If g_Prober Is Nothing Then Return
+
+            Dim MaxZ As Double = g_Prober.GetMaximumZTravelMicrons(ProberSlot)
             ' The Z1 image is disabled on every change. It is re-enabled only on the left-probe
             ' Camera path, after its moves succeed.
             Z1ImageEnable(False)
@@ -364,7 +366,7 @@ Partial Public Class FormProber
                         CurrPosXOffset = x1
                         CurrPosYOffset = y1
                         If m_XYPosition.CameraX = 0 Or m_XYPosition.CameraY = 0 Then
-                            If m_XYZOffset.XOffset <> 0 And m_XYZOffset.XOffset <> 0 Then
+                            If m_XYZOffset.XOffset <> 0 And m_XYZOffset.YOffset <> 0 Then
                                 If MoveXY(CurrPosXOffset + m_XYZOffset.XOffset, CurrPosYOffset + m_XYZOffset.YOffset, True, True, False, True, False, False) = False Then Return
                             End If
                         Else
@@ -375,13 +377,13 @@ Partial Public Class FormProber
                         ' coordinates before the move. Without one, x2/y2 can be shifted by
                         ' m_XYZOffset2, with X subtracted and Y added.
                         If m_XYPosition2.CameraX = 0 Or m_XYPosition2.CameraY = 0 Then
-                            If m_XYPosition.CameraX = 0 Or m_XYPosition.CameraY = 0 Then
+                            If m_XYPosition.CameraX <> 0 And m_XYPosition.CameraY <> 0 Then
                                 CurrPosXOffset = m_XYPosition.CameraX
                                 CurrPosYOffset = m_XYPosition.CameraY
                                 g_Prober.ConvertXY2ToXY1(CurrPosXOffset, CurrPosYOffset, False)
                                 If MoveXY(CurrPosXOffset, CurrPosYOffset, True, True, False, True, False, False) = False Then Return
                             Else
-                                If m_XYZOffset2.XOffset <> 0 And m_XYZOffset2.XOffset <> 0 Then
+                                If m_XYZOffset2.XOffset <> 0 And m_XYZOffset2.YOffset <> 0 Then
                                     CurrPosXOffset = x2
                                     CurrPosYOffset = y2
                                     If MoveXY(CurrPosXOffset - m_XYZOffset2.XOffset, CurrPosYOffset + m_XYZOffset2.YOffset, True, True, False, True, False, False) = False Then Return
@@ -525,6 +527,7 @@ Partial Public Class FormProber
                     ' A single-head prober reads XY directly and converts it from microns to the
                     ' current unit of measure.
                     GetXYPosition(CurrPosX1, CurrPosY1, CurrPosYOffset, True)
+                    If Double.IsNaN(CurrPosX1) Then Return
                     CurrPosX1 = StringToDouble(g_Dorrovel.ConvertUOM(CurrPosX1, "Microns", g_Dorrovel.m_UnitOfMeasure))
                     CurrPosY1 = StringToDouble(g_Dorrovel.ConvertUOM(CurrPosY1, "Microns", g_Dorrovel.m_UnitOfMeasure))
                 End If
