@@ -282,6 +282,7 @@ Partial Public Class FormProber
         Catch ex As Exception
             ' Any failure in the calculation, the registry writes or homing ends up here. This can
             ' leave earlier registry writes in place.
+            g_Dorrovel.Cursor = Cursors.Default
             DisplayException(ex)
         End Try
     End Sub
@@ -406,13 +407,13 @@ Partial Public Class FormProber
         Dim args() As Object
 
         Try
-            ' The column count is read through g_Pin before the check that g_Pin is not Nothing.
-            g_Pin.GetColumnCount(columns)
-
-            ' This sizing is overwritten for each row by the row's own ItemArray.
-            ReDim args(0 To columns - 1)
-
             If Not g_Pin Is Nothing Then
+                ' The column count is read through g_Pin once g_Pin is known not to be Nothing.
+                g_Pin.GetColumnCount(columns)
+
+                ' This sizing is overwritten for each row by the row's own ItemArray.
+                ReDim args(0 To columns - 1)
+
                 ' Any pending tree changes are applied before the grid is disabled and the pin
                 ' table is read.
                 Call g_Dorrovel.TreeFormApplyChanges(-1, 0, True)
@@ -420,11 +421,11 @@ Partial Public Class FormProber
                 g_Dorrovel.TreeFormGridEnable(False, 2)
 
                 Call g_Pin.GetDataTable(dtTeach)
-                ' DataTable.Select returns an empty array, not Nothing, when no row matches. In
-                ' that case the user is still asked to confirm, and the loop then changes nothing.
+                ' DataTable.Select returns an empty array, not Nothing, when no row matches, so an
+                ' empty result is treated as pins not found.
                 drArray = dtTeach.Select("CompNetId = " & g_Component.GetId())
 
-                If drArray Is Nothing Then
+                If drArray Is Nothing OrElse drArray.Length = 0 Then
                     DisplayMessage("Pins not found so they were not reset.", MsgBoxStyle.OkOnly, "Teach Reset", False)
 
                     ' Let the user modify teach values again
