@@ -55,7 +55,8 @@ Partial Public Class FormProber
                 PinNumber = cboPin.SelectedIndex
                 ' Pending tree-form edits are applied and grid 2 is disabled before the pin table
                 ' is read, so the table matches the grid while the row is edited. The grid is
-                ' enabled and refreshed again once the row is updated or the pin is not found.
+                ' enabled and refreshed again once the row is updated, the pin is not found, or
+                ' the position is rejected.
                 g_Dorrovel.TreeFormApplyChanges(-1, 0, True)
                 g_Dorrovel.TreeFormGridEnable(False, 2)
                 g_Pin.GetDataTable(PinTable)
@@ -261,6 +262,8 @@ Partial Public Class FormProber
                 Else
                     'XYZ point is invalide do not test change the pin here or new Alighn points transfer.
                     DisplayMessage("Pin location is invalid with the other Probe Head position.", MsgBoxStyle.Information, "Set Pin", False)
+                    g_Dorrovel.TreeFormGridEnable(True, 2)
+                    g_Dorrovel.TreeFormGridUpdate(2, False)
                 End If
 
             End If
@@ -442,6 +445,8 @@ Partial Public Class FormProber
 
             Else
                 DisplayMessage("Some of the Pin locations in the group are invalid with the other Probe Head positions.", MsgBoxStyle.Information, "Set Group", False)
+                g_Dorrovel.TreeFormGridEnable(True, 2)
+                g_Dorrovel.TreeFormGridUpdate(2, False)
             End If
 
         Catch Ex As Exception
