@@ -244,7 +244,11 @@ Partial Public Class FormProber
             End If
             ' Now check the component.
             CurrZ = -999999
-            CompZ2 = StringToDouble(txtZPos.Text)
+            If rbTeachHeightLeft.Checked Then
+                CompZ2 = StringToDouble(txtZ2Pos.Text)
+            Else
+                CompZ2 = StringToDouble(txtZPos.Text)
+            End If
             CompZ2Up = StringToDouble(txtZ2Pos.Text)
             ' The component Up height joins the floor only when the component has pins.
             GetComponentZUP(CompZ, PinZUp, pinCountForZ)
@@ -433,7 +437,7 @@ Partial Public Class FormProber
             End If
             GetPinZDown(PinZ2Down, PinHeight, pinCount, False)
             ' The floor starts at the pin Down height, and the sequence Down height replaces it
-            ' only when that height is lower.
+            ' only when that height is higher.
             CurrZ = PinZ2Down
             If ConvertToString(Seq("Side")) = "Top" Then
                 Side = True
@@ -454,7 +458,7 @@ Partial Public Class FormProber
                              + StringToDouble(g_Dorrovel.ConvertUOM(ConvertToDouble(Seq(PinZDown)), "Microns", g_Dorrovel.m_UnitOfMeasure))
                 End If
                 CompIsTop = StringToDouble(g_Dorrovel.ConvertUOM(CompIsTop, g_Dorrovel.m_UnitOfMeasure, "Microns"))
-                If CompIsTop < CurrZ Then
+                If CompIsTop > CurrZ Then
                     CurrZ = CompIsTop
                 End If
             End If
@@ -469,9 +473,9 @@ Partial Public Class FormProber
             End If
             '   if top camera is active then
             If GetCamera() = Camera.UP Then
-                dataRow("Z") = StringToDouble(g_Dorrovel.ConvertUOM(m_XYZOffset.ZOffset, g_Dorrovel.m_UnitOfMeasure, "Microns")) - (StringToDouble(g_Dorrovel.ConvertUOM(g_Prober.GetMaximumZTravelMicrons(cSlot), g_Dorrovel.m_UnitOfMeasure, "Microns")) - StringToDouble(txtZPos.Text))
+                dataRow("Z") = StringToDouble(g_Dorrovel.ConvertUOM(m_XYZOffset.ZOffset, g_Dorrovel.m_UnitOfMeasure, "Microns")) - (StringToDouble(g_Dorrovel.ConvertUOM(g_Prober.GetMaximumZTravelMicrons(cSlot), g_Dorrovel.m_UnitOfMeasure, "Microns")) - CompZ2)
             Else
-                dataRow("Z") = StringToDouble(g_Dorrovel.ConvertUOM(m_XYZOffset2.ZOffset, g_Dorrovel.m_UnitOfMeasure, "Microns")) - (StringToDouble(g_Dorrovel.ConvertUOM(g_Prober.GetMaximumZTravelMicrons(cSlot), g_Dorrovel.m_UnitOfMeasure, "Microns")) - StringToDouble(txtZPos.Text))
+                dataRow("Z") = StringToDouble(g_Dorrovel.ConvertUOM(m_XYZOffset2.ZOffset, g_Dorrovel.m_UnitOfMeasure, "Microns")) - (StringToDouble(g_Dorrovel.ConvertUOM(g_Prober.GetMaximumZTravelMicrons(cSlot), g_Dorrovel.m_UnitOfMeasure, "Microns")) - CompZ2)
             End If
 
             ' A zero Z is moved one converted unit lower so it is not read as unset.

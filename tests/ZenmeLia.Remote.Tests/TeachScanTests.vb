@@ -62,4 +62,40 @@ Public Class TeachScanTests
             Assert.Equal(dZ, If(IsDBNull(dr("Z2Z")), 0, CDbl(dr("Z2Z"))))
         Next
     End Sub
+
+    ''' <summary>
+    ''' Teach Height > Save of the Component Z Up with the Z2 head (Left) chosen and the heads at different heights:
+    ''' the component's Up height is the Z2 head's, as the tab shows it again when it loads the component.
+    ''' </summary>
+    <Fact>
+    Public Sub SaveComponentZUp_WithTheZ2Head_StoresTheZ2HeadsHeight()
+        Dim sBoard As String = ProberJobTests.MakeProberBoard()
+        ' The heights are taught in a slot, as the tab asks for one.
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        db.ExecuteNonQuery("UPDATE Sequences SET Slot = 'Top' WHERE Name = 'SEQ-2'", New Object() {Nothing}, 0)
+        db.Dispose()
+        Dim sHeights() As String = Nothing
+        ProberJobTests.RunWithHardware(Sub(client)
+                                           ProberJobTests.OpenAndAlign(client, sBoard)
+                                           Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+                                           Dim f As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+                                           Dim save As IAsyncResult = prober.BeginInvoke(
+                                               Sub()
+                                                   CType(Field(prober, "TabControl"), TabControl).SelectedIndex = 3
+                                                   CType(Field(prober, "rbTeachHeightLeft"), RadioButton).Checked = True
+                                                   prober.GetType().GetMethod("rbTeachHeightLeft_Click", f).Invoke(prober, New Object() {Nothing, EventArgs.Empty})
+                                                   ' The heads are then lowered to different heights, as the tab's Down buttons leave them.
+                                                   CType(GetGlobal("g_Prober"), TaltaRio.Prober).MoveZZPosition(-1000.0, -2000.0, TaltaRio.Prober.ProberSlot.Top)
+                                                   CallByName(prober, "GetXYZPosition", CallType.Method)
+                                                   prober.GetType().GetMethod("btnSaveCompZUp_Click", f).Invoke(prober, New Object() {Nothing, EventArgs.Empty})
+                                                   prober.GetType().GetMethod("LoadComponentZUpAndPins", f).Invoke(prober, Nothing)
+                                                   sHeights = {"txtZPos", "txtZ2Pos", "txtStoredCompZUp"}.Select(Function(n) CType(Field(prober, n), TextBox).Text).ToArray()
+                                               End Sub)
+                                           Assert.True(save.AsyncWaitHandle.WaitOne(30000))
+                                           prober.EndInvoke(save)
+                                       End Sub)
+        Assert.NotEqual(sHeights(0), sHeights(1))
+        Assert.Equal(sHeights(1), sHeights(2))
+    End Sub
 End Class
