@@ -60,6 +60,7 @@ Partial Public Class FormProber
                     End If
                     Dim dt As New Data.DataTable()
                     g_SeqExternal.ExecuteQuery(sql, dt)
+                    If dt.Rows.Count = 0 Then Exit Sub
                     ' Only the first matching picture row is read. Its corner coordinates and
                     ' pixel size are stored in microns and converted to the current unit, so the
                     ' later division by pixel size cancels the unit.
@@ -263,7 +264,9 @@ Partial Public Class FormProber
     ''' replaced before use.
     ''' </summary>
     Private Sub TabControl_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles TabControl.DrawItem
-        Dim sf As New Drawing.StringFormat
+        Dim sf As Drawing.StringFormat = Nothing
+        Dim bkBrush As SolidBrush = Nothing
+        Dim txtBrush As SolidBrush = Nothing
         Try
             If sender Is Nothing Then Exit Sub
             If e Is Nothing Then Exit Sub
@@ -273,8 +276,8 @@ Partial Public Class FormProber
 
             Dim tp As TabPage = TabControl.TabPages(e.Index)
             Dim tr As Rectangle = TabControl.GetTabRect(e.Index)
-            Dim bkBrush As New SolidBrush(Color.Red)
-            Dim txtBrush As New SolidBrush(Color.Black)
+            bkBrush = New SolidBrush(Color.Red)
+            txtBrush = New SolidBrush(Color.Black)
 
             If bkBrush Is Nothing Then Exit Sub
             If txtBrush Is Nothing Then Exit Sub
@@ -312,6 +315,10 @@ Partial Public Class FormProber
 
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            If bkBrush IsNot Nothing Then bkBrush.Dispose()
+            If txtBrush IsNot Nothing Then txtBrush.Dispose()
+            If sf IsNot Nothing Then sf.Dispose()
         End Try
     End Sub
 
