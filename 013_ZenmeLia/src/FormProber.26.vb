@@ -300,7 +300,7 @@ Partial Public Class FormProber
     ''' </summary>
     Private Sub SaveImage(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim PictureBox As PictureBox = Nothing
-        Dim Bitmap As Bitmap
+        Dim Bitmap As Bitmap = Nothing
         Try
 
             Select Case (TabControl.SelectedIndex)
@@ -330,6 +330,7 @@ Partial Public Class FormProber
                 ' btnAlignSave is the dialog's owner window.
                 If (SaveFileDialog1.ShowDialog(btnAlignSave) <> System.Windows.Forms.DialogResult.OK) Then
                     g_Dorrovel.DockWindows(False)
+                    Bitmap.Dispose()
                     Exit Sub
                 End If
                 g_Dorrovel.DockWindows(False)
@@ -339,6 +340,7 @@ Partial Public Class FormProber
                 Bitmap.Dispose()
             End If
         Catch excpt As Exception
+            If (Bitmap IsNot Nothing) Then Bitmap.Dispose()
             DisplayException(excpt)
         End Try
     End Sub
