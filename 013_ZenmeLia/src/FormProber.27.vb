@@ -350,7 +350,7 @@ Partial Public Class FormProber
                     ' This path resets only the panes and the scan flag; the alignment was already
                     ' zeroed by ClearAlignment before any motion.
                     If bMessage = True Then
-                        DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkCancel, "Auto Align")
+                        DisplayMessage("Moving the camera home failed.", MsgBoxStyle.OkCancel, "Auto Align")
                     End If
 
                     g_Dorrovel.EnablePanes(True, True, True, True, True, True)
@@ -704,6 +704,8 @@ Partial Public Class FormProber
             DisplayException(ex)
             g_Dorrovel.SetStatusMessage("", False)
             AutoAlignPoint = False
+        Finally
+            g_Dorrovel.Cursor = Cursors.Default
         End Try
 
         ' Reached only after the exception handler.
@@ -862,10 +864,10 @@ Partial Public Class FormProber
     ''' missing piece shows a message and returns False.
     ''' </summary>
     Private Function GetTemplateImage(ByVal TemplatePath As String, ByVal ImgData() As Byte) As Boolean
-        Dim ImgAlign As Bitmap
-        Dim ImgAlignTemplate As Bitmap
+        Dim ImgAlign As Bitmap = Nothing
+        Dim ImgAlignTemplate As Bitmap = Nothing
         Dim Current As DataRow = Nothing
-        Dim g As Graphics   'The pointer to the bitmap thing.
+        Dim g As Graphics = Nothing   'The pointer to the bitmap thing.
         Dim TemplateSizeX As Integer
         Dim TemplateSizeY As Integer
 
@@ -917,6 +919,10 @@ Partial Public Class FormProber
         Catch ex As Exception
             DisplayException(ex)
 
+        Finally
+            If Not g Is Nothing Then g.Dispose()
+            If Not ImgAlignTemplate Is Nothing Then ImgAlignTemplate.Dispose()
+            If Not ImgAlign Is Nothing Then ImgAlign.Dispose()
         End Try
 
         GetTemplateImage = False
