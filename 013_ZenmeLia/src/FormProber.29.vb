@@ -310,13 +310,17 @@ Partial Public Class FormProber
                     er = g_Prober.MoveZZPosition(dCurrentData1, dCurrentData2, proberSlot, False, False)
                     If er <> TaltaRio.Prober.ProberError.None Then
                         DisplayMessage(g_Prober.ErrorMessage(er), MsgBoxStyle.Critical, "Move Camera Home (XY)", True)
+                        g_ScanInProcess = False
                         Exit Sub
                     End If
 
                     ' Set the ZZ text boxes
                     GetXYZPosition()
                 Else
-                    If MoveZ(dCurrentData1, True, False) = False Then Exit Sub
+                    If MoveZ(dCurrentData1, True, False) = False Then
+                        g_ScanInProcess = False
+                        Exit Sub
+                    End If
                 End If
 
                 ' The signature is refreshed only after a move has been made. The Not Set path
