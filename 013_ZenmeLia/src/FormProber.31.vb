@@ -158,7 +158,11 @@ Partial Public Class FormProber
             End If
 
             ' Only the down column chosen by Side is written. The up columns are only read.
-            dataRowCurrent(sDown) = fDownMicrons
+            If rbTeachHeightLeft.Checked Then
+                dataRowCurrent(sDown) = fSequenceDownCam2
+            Else
+                dataRowCurrent(sDown) = fDownMicrons
+            End If
 
             ' The row is written back by its SeqId. The grid is then refreshed in data-only mode,
             ' so the new value appears without a full reload.
@@ -201,7 +205,7 @@ Partial Public Class FormProber
                         If sSql <> "" Then g_Pin.ExecuteNonQuery(sSql, False)
                     End If
                     If rbTeachHeightLeft.Checked Then
-                        sSql = "UPDATE Pins SET Pins.Z2Z = " & DoubleToString(fDownMicrons) & _
+                        sSql = "UPDATE Pins SET Pins.Z2Z = " & DoubleToString(fSequenceDownCam2) & _
               " FROM Pins, Components, Sequences " & _
               "WHERE Pins.CompNetId = Components.CompNetId " & _
               "AND Components.SeqId = Sequences.SeqId " & _
@@ -302,13 +306,14 @@ Partial Public Class FormProber
                     iError = g_Prober.MoveZZPosition(fSequenceDown, fSequenceDownCam2, slot, False, False)
                     If iError <> ProberError.ERR_NO_ERROR Then
                         DisplayMessage(g_Prober.ErrorMessage(iError), MsgBoxStyle.OkOnly, "Move Sequence Down", True)
+                        g_ScanInProcess = False
                         Exit Sub
                     End If
                     ' Reads the position back after the two-axis move so the position display
                     ' matches the prober.
                     GetXYZPosition()
                 Else
-                    If MoveZ(fSequenceDown, True, False) = False Then Exit Sub
+                    If MoveZ(fSequenceDown, True, False) = False Then g_ScanInProcess = False : Exit Sub
                 End If
                 ' The signature is updated only after a successful move.
                 UpdateSignature(Nothing, False)

@@ -98,4 +98,40 @@ Public Class TeachScanTests
         Assert.NotEqual(sHeights(0), sHeights(1))
         Assert.Equal(sHeights(1), sHeights(2))
     End Sub
+
+    ''' <summary>
+    ''' Teach Height > Save of the Sequence Z Down with Right and then with Left checked, the left head 2000 lower than
+    ''' the right one: Left stores the left head's height, 2000 below what Right stores (it stored the right head's).
+    ''' </summary>
+    <Fact>
+    Public Sub SaveSequenceZDown_OfTheLeftHead_StoresTheLeftHeadsHeight()
+        Dim dDown(1) As Double
+        For i As Integer = 0 To 1
+            Dim sBoard As String = ProberJobTests.MakeProberBoard()
+            Dim sHead As String = If(i = 0, "rbTeachHeightRight", "rbTeachHeightLeft")
+            ProberJobTests.RunWithHardware(Sub(client)
+                                               ProberJobTests.OpenAndAlign(client, sBoard)
+                                               Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+                                               Dim save As IAsyncResult = prober.BeginInvoke(
+                                                   Sub()
+                                                       CType(Field(prober, "TabControl"), TabControl).SelectedIndex = 3
+                                                       CType(Field(prober, "cboPinHeight"), ComboBox).SelectedIndex = 1
+                                                       ' The heads' heights as the position boxes show them.
+                                                       CType(Field(prober, "txtZPos"), TextBox).Text = "-1000"
+                                                       CType(Field(prober, "txtZ2Pos"), TextBox).Text = "-3000"
+                                                       CType(Field(prober, sHead), RadioButton).Checked = True
+                                                       prober.GetType().GetMethod("btnSaveSeqZDown_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(prober, New Object() {Nothing, EventArgs.Empty})
+                                                   End Sub)
+                                               Assert.True(save.AsyncWaitHandle.WaitOne(30000))
+                                               prober.EndInvoke(save)
+                                           End Sub)
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim dt As New DataTable
+            db.ExecuteQuery("SELECT TopZDown FROM Sequences WHERE Name = 'SEQ-2'", dt)
+            db.Dispose()
+            dDown(i) = CDbl(dt.Rows(0)(0))
+        Next
+        Assert.Equal(dDown(0) - 2000, dDown(1))
+    End Sub
 End Class
