@@ -54,6 +54,7 @@ Partial Public Class FormProber
             Else
                 g.DrawString("Spacing: " & CInt(distance).ToString.PadRight(6), System.Drawing.SystemFonts.DefaultFont, System.Drawing.Brushes.Red, 10, 10)
             End If
+            g.Dispose()
 
 
         Catch ex As Exception
@@ -93,6 +94,7 @@ Partial Public Class FormProber
                 Else
                     g.DrawString("Spacing: " & CInt(distance).ToString.PadRight(6), System.Drawing.SystemFonts.DefaultFont, System.Drawing.Brushes.Red, 10, 30)
                 End If
+                g.Dispose()
             End If
 
 
@@ -232,6 +234,7 @@ Partial Public Class FormProber
                         Else
                             g.DrawString("Spacing: " & CInt(distance).ToString.PadRight(8), System.Drawing.SystemFonts.DefaultFont, System.Drawing.Brushes.Red, 10, 10)
                         End If
+                        g.Dispose()
 
                     End If
 
@@ -274,6 +277,7 @@ Partial Public Class FormProber
                         Else
                             g.DrawString("Spacing: " & CInt(distance).ToString.PadRight(8), System.Drawing.SystemFonts.DefaultFont, System.Drawing.Brushes.Red, 10, 30)
                         End If
+                        g.Dispose()
 
 
                     End If
