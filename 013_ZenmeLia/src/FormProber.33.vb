@@ -346,9 +346,8 @@ Partial Public Class FormProber
                 g_Dorrovel.SetStatusMessage("", False)
             End If
 
-            ' The background box is positioned from picAlign's client width, while the text
-            ' position uses picRealign's client width.
-            e.Graphics.FillRectangle(Brushes.LightGray, picAlign.ClientSize.Width - 50, 9, 40, SystemFonts.DefaultFont.Height + 2)
+            ' The background box and the text are both positioned from picRealign's client width.
+            e.Graphics.FillRectangle(Brushes.LightGray, picRealign.ClientSize.Width - 50, 9, 40, SystemFonts.DefaultFont.Height + 2)
             e.Graphics.DrawString((m_CameraZoom.ToString & "X").PadRight(8), SystemFonts.DefaultFont, Brushes.Black, picRealign.ClientSize.Width - 50, 10)
 
         Catch ex As Exception
