@@ -133,7 +133,7 @@ Partial Public Class FormProber
                         g_Prober.GetImagePixelSizes(eProber, g_OptHardware(29), _
                                                 IIf(ConvertToInteger(g_OptHardware(3)) > 1, True, False), _
                                                 strPixelSizeX, strPixelSizeY, _
-                                                g_OptHardware(34))
+                                                strCameraDriver)
 
 
                         'Compute size of camera image
@@ -150,6 +150,7 @@ Partial Public Class FormProber
                         Dim nOffsetX As Integer
                         Dim nOffsetY As Integer
                         Dim nOffsetZ As Integer
+                        Dim nSlot As Integer
                         ' Each distance divided by the slot's pixel size gives image pixels; for
                         ' example dZ 500 over field 0 "2.5" gives a width of 200. Text matching no
                         ' slot exits the Sub, so the zoom label is not drawn either. Val returns 0
@@ -157,18 +158,22 @@ Partial Public Class FormProber
                         ' the Catch reports.
                         Select Case cboSlot.Text
                             Case Slot(0)
+                                nSlot = 0
                                 nOffsetX = CInt(dZ / Val(strTemp(0)))
                                 nOffsetY = CInt(dY / Val(strTemp(1)))
                                 nOffsetZ = CInt(dX / Val(strTemp(1)))
                             Case Slot(1)
+                                nSlot = 1
                                 nOffsetX = CInt(dZ / Val(strTemp(2)))
                                 nOffsetY = CInt(dY / Val(strTemp(3)))
                                 nOffsetZ = CInt(dX / Val(strTemp(3)))
                             Case Slot(2)
+                                nSlot = 2
                                 nOffsetX = CInt(dZ / Val(strTemp(4)))
                                 nOffsetY = CInt(dY / Val(strTemp(5)))
                                 nOffsetZ = CInt(dX / Val(strTemp(5)))
                             Case Slot(3)
+                                nSlot = 3
                                 nOffsetX = CInt(dZ / Val(strTemp(6)))
                                 nOffsetY = CInt(dY / Val(strTemp(7)))
                                 nOffsetZ = CInt(dX / Val(strTemp(7)))
@@ -187,14 +192,14 @@ Partial Public Class FormProber
                         ' The rectangle starts at the control centre and moves horizontally by
                         ' nDirX times its width plus a fixed distance over the slot's pixel size,
                         ' scaled by n and signed by nDirY. The right probe subtracts that distance
-                        ' using field 6; the other probe adds it using field 7.
+                        ' using the slot's first field; the other probe adds it using its second.
                         If rbTeachProbeRight.Checked Then
-                            rect.X = CInt(picTeach.Width / 2) + (nDirX * nOffsetX) - CInt(nDirY * (1270 / Val(strTemp(6)) * n))
+                            rect.X = CInt(picTeach.Width / 2) + (nDirX * nOffsetX) - CInt(nDirY * (1270 / Val(strTemp(2 * nSlot)) * n))
                             rect.Y = CInt(picTeach.Height / 2) + (nDirZ * nOffsetY) + (nOffZ * nOffsetZ)
                             rect.Height = nOffsetY
                             rect.Width = nOffsetX
                         Else
-                            rect.X = CInt(picTeach.Width / 2) + (nDirX * nOffsetX) + CInt(nDirY * (1270 / Val(strTemp(7)) * n))
+                            rect.X = CInt(picTeach.Width / 2) + (nDirX * nOffsetX) + CInt(nDirY * (1270 / Val(strTemp(2 * nSlot + 1)) * n))
                             rect.Y = CInt(picTeach.Height / 2) + (nDirZ * nOffsetY) + (nOffZ * nOffsetZ)
                             rect.Height = nOffsetY
                             rect.Width = nOffsetX
@@ -216,7 +221,9 @@ Partial Public Class FormProber
                            rect.Height >= 0 AndAlso rect.Height + rect.Y <= e.Graphics.ClipBounds.Height Then
                             Dim c As Color = Color.Orange
                             c = Color.FromArgb(nOpacity, c)
-                            e.Graphics.FillRectangle(New SolidBrush(c), rect)
+                            Using br As New SolidBrush(c)
+                                e.Graphics.FillRectangle(br, rect)
+                            End Using
                         Else
                             g_Dorrovel.SetStatusMessage("No Rectangle: " & rect.X.ToString & "|" & rect.Y.ToString & "|" & rect.Width.ToString & "|" & rect.Height.ToString, False)
                         End If
@@ -272,9 +279,9 @@ Partial Public Class FormProber
 
                         'Sets where probe is from current screen position.
                         If rbTeachProbeRight.Checked Then
-                            ' The crosshair needs a taught point; while m_dTeachZ2X is 0 or less,
-                            ' nothing is drawn for this probe.
-                            If m_dTeachZ2X > 0 And m_dTeachZ2X > 0 Then
+                            ' The crosshair needs a taught point; while m_dTeachZ2X or m_dTeachZ2Y is 0 or
+                            ' less, nothing is drawn for this probe.
+                            If m_dTeachZ2X > 0 And m_dTeachZ2Y > 0 Then
                                 Dim dX As Double = Nothing
                                 Dim dY As Double = Nothing
                                 ' Reads the current stage XY. On failure a message box appears,
@@ -288,14 +295,14 @@ Partial Public Class FormProber
                                 ' point in pixels. Y uses taught minus current because image Y
                                 ' grows downward. For example, width 1280, offset 50 and pixel
                                 ' size 2.5 give 640 - 2 + 20 = 658. These coordinates are in image
-                                ' pixels and are not scaled by n.
-                                dX = (picTeach.Image.Width / 2) - 2 + ((dX - m_dTeachZ2X) / dPixelSizeX)
-                                dY = (picTeach.Image.Height / 2) - 2 + ((m_dTeachZ2Y - dY) / dPixelSizeY)
+                                ' pixels, then scaled to the screen by the zoom factor.
+                                dX = ((picTeach.Image.Width / 2) - 2 + ((dX - m_dTeachZ2X) / dPixelSizeX)) * picTeach.ClientSize.Width / picTeach.Image.Width
+                                dY = ((picTeach.Image.Height / 2) - 2 + ((m_dTeachZ2Y - dY) / dPixelSizeY)) * picTeach.ClientSize.Width / picTeach.Image.Width
                                 e.Graphics.DrawLine(p, CInt(dX), CInt(dY) - nRadius, CInt(dX), CInt(dY) + nRadius)
                                 e.Graphics.DrawLine(p, CInt(dX) - nRadius, CInt(dY), CInt(dX) + nRadius, CInt(dY))
                             End If
                         Else
-                            If m_dTeachZ1X > 0 And m_dTeachZ1X > 0 Then
+                            If m_dTeachZ1X > 0 And m_dTeachZ1Y > 0 Then
                                 Dim dX As Double = Nothing
                                 Dim dY As Double = Nothing
                                 eError = g_Prober.QueryXY(dX, dY, False)
@@ -305,8 +312,8 @@ Partial Public Class FormProber
                                 Dim p As Pen = System.Drawing.Pens.DeepSkyBlue
                                 ' Same formula against the other taught point, drawn in
                                 ' DeepSkyBlue so the two probes can be told apart.
-                                dX = (picTeach.Image.Width / 2) - 2 + ((dX - m_dTeachZ1X) / dPixelSizeX)
-                                dY = (picTeach.Image.Height / 2) - 2 + ((m_dTeachZ1Y - dY) / dPixelSizeY)
+                                dX = ((picTeach.Image.Width / 2) - 2 + ((dX - m_dTeachZ1X) / dPixelSizeX)) * picTeach.ClientSize.Width / picTeach.Image.Width
+                                dY = ((picTeach.Image.Height / 2) - 2 + ((m_dTeachZ1Y - dY) / dPixelSizeY)) * picTeach.ClientSize.Width / picTeach.Image.Width
                                 e.Graphics.DrawLine(p, CInt(dX), CInt(dY) - nRadius, CInt(dX), CInt(dY) + nRadius)
                                 e.Graphics.DrawLine(p, CInt(dX) - nRadius, CInt(dY), CInt(dX) + nRadius, CInt(dY))
                             End If
@@ -340,7 +347,9 @@ Partial Public Class FormProber
                        rect.Height >= 0 AndAlso rect.Height + rect.Y <= picTeach.ClientSize.Height Then
                             Dim c As Color = Color.Red
                             c = Color.FromArgb(nOpacity, c)
-                            e.Graphics.FillEllipse(New SolidBrush(c), rect)
+                            Using br As New SolidBrush(c)
+                                e.Graphics.FillEllipse(br, rect)
+                            End Using
                         Else
                             g_Dorrovel.SetStatusMessage("Shading Invalid Size: " & rect.X.ToString & "|" & rect.Y.ToString & "|" & rect.Width.ToString & "|" & rect.Height.ToString, False)
                         End If
