@@ -183,6 +183,7 @@ Partial Public Class FormProber
             If Not lblCameraBlue Is Nothing Then
                 lblCameraBlue.Text = Blue.ToString
             End If
+            Return True
 
         Catch ex As Exception
             DisplayException(ex)
