@@ -14,8 +14,8 @@ Partial Public Class FormProber
     ''' Every failure path returns False: an operator cancel, a prober error code, no contact with
     ''' the surface or the post, or an edge that cannot be found. bMessage only controls whether the
     ''' light-control and camera-home failures show a message. All other failures always show one.
-    ''' Every exit re-enables all panes, so a new exit path must also call EnablePanes with all
-    ''' True.
+    ''' Every exit except a call made while a scan is already in process re-enables all panes,
+    ''' so a new exit path must also call EnablePanes with all True.
     ''' </summary>
     Public Function DoAutoOffset(ByVal bMessage As Boolean) As Boolean
         Dim bSimulation As Boolean
@@ -181,7 +181,7 @@ Partial Public Class FormProber
                 ' that follows works at that zoom.
                 If MoveCameraHome(CameraZoomEnum._1x) <> DorrovelEnums.DORROVEL_ERROR_Enum.MPLUS_ERROR_SUCCESS Then
                     If bMessage = True Then
-                        DisplayMessage(g_Prober.ErrorMessage(lRet), MsgBoxStyle.OkCancel, "Auto Camera Offset", True)
+                        DisplayMessage("Unable to move the camera home", MsgBoxStyle.OkCancel, "Auto Camera Offset", True)
                     End If
                     g_Dorrovel.EnablePanes(True, True, True, True, True, True)
 
@@ -241,6 +241,7 @@ Partial Public Class FormProber
 
                     If m_bCancelAutoOffset = True Then
                         m_bCancelAutoOffset = False
+                        g_ScanInProcess = False
                         DisplayMessage("Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, Nothing, True)
                         DoScanZHome()
                         DoScanXYHome()
@@ -270,6 +271,7 @@ Partial Public Class FormProber
                 ' routine aborts and homes the station.
                 If bInContact = False Then 'can't get probes shorted
                     m_bCancelAutoOffset = False
+                    g_ScanInProcess = False
                     DisplayMessage("Unable to make probe contact, Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, False, True)
                     DoScanZHome()
                     DoScanXYHome()
@@ -292,6 +294,7 @@ Partial Public Class FormProber
                         Application.DoEvents()
                         If m_bCancelAutoOffset = True Then
                             m_bCancelAutoOffset = False
+                            g_ScanInProcess = False
                             DisplayMessage("Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, Nothing, True)
                             DoScanZHome()
                             DoScanXYHome()
@@ -323,6 +326,7 @@ Partial Public Class FormProber
                         Call g_Prober.SetMinimumY2TravelMicrons(dTestContactTopSurfaceMicrons)
                     Else 'can't get probes unshorted
                         m_bCancelAutoOffset = False
+                        g_ScanInProcess = False
                         DisplayMessage("Unable to unshort Probes Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, False, True)
                         DoScanZHome()
                         DoScanXYHome()
@@ -334,6 +338,7 @@ Partial Public Class FormProber
                     ' Reached when contact was made at the starting height without any descent
                     ' step.
                     m_bCancelAutoOffset = False
+                    g_ScanInProcess = False
                     DisplayMessage("Unable to short Probes Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, False, True)
                     DoScanZHome()
                     DoScanXYHome()
@@ -366,6 +371,7 @@ Partial Public Class FormProber
 
                     If m_bCancelAutoOffset = True Then
                         m_bCancelAutoOffset = False
+                        g_ScanInProcess = False
                         DisplayMessage("Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, False, True)
                         DoScanZHome()
                         DoScanXYHome()
@@ -534,6 +540,7 @@ Partial Public Class FormProber
                             g_Dorrovel.DoEvents(True)
                             If m_bCancelAutoOffset = True Then
                                 m_bCancelAutoOffset = False
+                                g_ScanInProcess = False
                                 DisplayMessage("Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, Nothing, True)
                                 DoScanZHome()
                                 DoScanXYHome()
@@ -609,7 +616,7 @@ Partial Public Class FormProber
                             Return False
                         End If
                         iTmp = iTmp + 1
-                    Loop Until iTmp > 8
+                    Loop Until iTmp > 9
 
                     If bInContact = True Then 'Planned Move down and found edge
 
@@ -655,6 +662,7 @@ Partial Public Class FormProber
                             g_Dorrovel.DoEvents(True)
                             If m_bCancelAutoOffset = True Then
                                 m_bCancelAutoOffset = False
+                                g_ScanInProcess = False
                                 DisplayMessage("Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, Nothing, True)
                                 DoScanZHome()
                                 DoScanXYHome()
@@ -715,7 +723,7 @@ Partial Public Class FormProber
                             End If
 
                             iTmp = iTmp + 1
-                        Loop Until iTmp > 7
+                        Loop Until iTmp > 8
 
                         If bInContact = True Then
                             ' Takes the midpoint of the two contact offsets as the rough post
@@ -782,6 +790,7 @@ Partial Public Class FormProber
                         g_Dorrovel.DoEvents(True)
                         If m_bCancelAutoOffset = True Then
                             m_bCancelAutoOffset = False
+                            g_ScanInProcess = False
                             DisplayMessage("Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, False, True)
                             DoScanZHome()
                             DoScanXYHome()
@@ -1097,6 +1106,7 @@ Partial Public Class FormProber
                             g_Dorrovel.DoEvents(True)
                             If m_bCancelAutoOffset = True Then
                                 m_bCancelAutoOffset = False
+                                g_ScanInProcess = False
                                 DisplayMessage("Auto Camera Offset Canceled Moving Home.", MsgBoxStyle.OkOnly, False, True)
                                 DoScanZHome()
                                 DoScanXYHome()
@@ -1424,11 +1434,11 @@ Partial Public Class FormProber
                                 dEdge2.ToString & vbTab & " CenterX:" & dCenterx.ToString & vbTab & _
                                 " CenterY:" & dCentery.ToString & vbCrLf
 
-                                ' Same width band for probe 2. Setting i to 18 makes Next resume
-                                ' at step 19, so probe 2's Y measurement restarts from the
-                                ' small-step-back phase.
+                                ' Same width band for probe 2. Setting i to 17 makes Next resume
+                                ' at step 18, so probe 2's Y measurement restarts from the
+                                ' large-step-back phase.
                                 If (Abs(dEdge2 - dEdge1) < dPostDiameter - 500) Or (Abs(dEdge2 - dEdge1) > dPostDiameter + 500) Then
-                                    i = 18
+                                    i = 17
                                     bSingleOffset = True
                                 End If
 
@@ -1768,6 +1778,8 @@ Partial Public Class FormProber
                     Return False
                 End If
 
+            Else
+                Return False
             End If
 
             ' The duration is the time from just after the setup prompts to now, so the time the

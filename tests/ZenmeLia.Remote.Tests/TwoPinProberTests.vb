@@ -109,6 +109,23 @@ Public Class TwoPinProberTests
     End Sub
 
     ''' <summary>
+    ''' Auto Offset while a scan holds the busy flag does nothing: it gives False and leaves the flag to the scan.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoOffset_WhileAScanIsInProcess_DoesNothing()
+        RunWithTwoPinProber(Sub(client)
+                                Assert.True(client.ProberInitHome())
+                                SetGlobal("g_ScanInProcess", True)
+                                Try
+                                    Assert.False(AutoOffset())
+                                    Assert.True(CBool(GetGlobal("g_ScanInProcess")))
+                                Finally
+                                    SetGlobal("g_ScanInProcess", False)
+                                End Try
+                            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Options > Hardware > Connect of the Access HF under a licence with the Prototype and Variable 2 Pin features: the
     ''' prober's serial number is held against the licence's and the prober connects and homes (Connect stopped on an
     ''' entry past the end of the prober list, "Index was outside the bounds of the array").
