@@ -335,6 +335,8 @@ Partial Public Class FormProber
         Catch ex As Exception 'Start error handler
             ' Any exception is shown, and the function falls through to return False.
             DisplayException(ex)
+        Finally
+            g_Dorrovel.Cursor = Cursors.Default
         End Try 'Complete error handler
         g_Dorrovel.SetStatusMessage("", False)
         Return False
