@@ -121,7 +121,7 @@ Partial Public Class FormProber
             ' probe 2's acquired point. Otherwise a blue cross shows it relative to probe 1's
             ' point. Each arm extends intBoxSize (15) pixels from the centre.
             If rbAcquireZ1.Checked = True Then
-                If m_dAcquireZ2X > 0 And m_dAcquireZ2X > 0 Then
+                If m_dAcquireZ2X > 0 And m_dAcquireZ2Y > 0 Then
 
                     'gets current stage position
                     eError = g_Prober.QueryXY(dProbeX, dProbeY, False)
@@ -146,7 +146,7 @@ Partial Public Class FormProber
                     g_Dorrovel.SetStatusMessage("Cursor dX:" & dProbeX.ToString & " dY:" & dProbeY.ToString & " aX:" & m_dAcquireZ2X.ToString & " aY:" & m_dAcquireZ2Y.ToString, False)
                 End If
             Else
-                If m_dAcquireZ1X > 0 And m_dAcquireZ1X > 0 Then
+                If m_dAcquireZ1X > 0 And m_dAcquireZ1Y > 0 Then
 
                     'gets current stage position
                     eError = g_Prober.QueryXY(dProbeX, dProbeY, False)
@@ -196,7 +196,9 @@ Partial Public Class FormProber
             If rectAcquireCircle.X >= 0 And rectAcquireCircle.X < picAcquire.ClientSize.Width And rectAcquireCircle.Y >= 0 And (rectAcquireCircle.Y < picAcquire.ClientSize.Height And rectAcquireCircle.Width >= 0 And rectAcquireCircle.Width + rectAcquireCircle.X <= picAcquire.ClientSize.Width And rectAcquireCircle.Height >= 0 And rectAcquireCircle.Height + rectAcquireCircle.Y <= picAcquire.ClientSize.Height) Then
                 colorBlendAcquire = Color.Red
                 colorBlendAcquire = Color.FromArgb(intAlphaBlend, colorBlendAcquire)
-                e.Graphics.FillEllipse(New SolidBrush(colorBlendAcquire), rectAcquireCircle)
+                Using brushAcquire As New SolidBrush(colorBlendAcquire)
+                    e.Graphics.FillEllipse(brushAcquire, rectAcquireCircle)
+                End Using
             Else
                 g_Dorrovel.SetStatusMessage("Shading Invalid Size: " & rectAcquireCircle.X.ToString & "|" & rectAcquireCircle.Y.ToString & "|" & rectAcquireCircle.Width.ToString & "|" & rectAcquireCircle.Height.ToString, False)
             End If
@@ -499,6 +501,7 @@ Partial Public Class FormProber
                 ' source rectangle at (280, 200).
                 rectSource = New Rectangle(CInt(picImage.Width / 2) - 40, CInt(picImage.Height / 2) - 40, 80, 80)
                 g.DrawImage(picImage, rectDestination, rectSource, GraphicsUnit.Pixel)
+                g.Dispose()
 
                 picImage.Dispose()
 
@@ -513,6 +516,7 @@ Partial Public Class FormProber
                 g_Dorrovel.DockWindows(True)
                 If SaveFileDialog1.ShowDialog(btnAlignSave) <> Windows.Forms.DialogResult.OK Then
                     g_Dorrovel.DockWindows(False)
+                    bmpFinal.Dispose()
                     Exit Sub
                 Else
                     g_Dorrovel.DockWindows(False)
@@ -583,7 +587,7 @@ Partial Public Class FormProber
         Dim bmpFinal As Bitmap
         Dim g As Graphics
         Dim intTabIndex As Integer
-        Dim picImage As Image
+        Dim picImage As Image = Nothing
         Dim pic As PictureBox = Nothing
         Dim rectDestination As Rectangle
 
@@ -623,9 +627,11 @@ Partial Public Class FormProber
                 rectDestination.Width = picImage.Width
                 rectDestination.Height = picImage.Height
                 g.DrawImage(picImage, rectDestination)
+                g.Dispose()
 
                 ' A clone is kept so that the loaded image and the canvas can both be disposed
                 ' here. Disposing the loaded image also releases the file that FromFile opened.
+                If m_bmpOffsetSave Is Nothing = False Then m_bmpOffsetSave.Dispose()
                 m_bmpOffsetSave = CType(bmpFinal.Clone, Bitmap)
 
                 picImage.Dispose()
@@ -639,6 +645,7 @@ Partial Public Class FormProber
             End If
 
         Catch ex As Exception
+            If picImage Is Nothing = False Then picImage.Dispose()
             DisplayException(ex)
         End Try
 
