@@ -277,7 +277,7 @@ Partial Public Class FormProber
                         If err <> TaltaRio.Prober.ProberError.None Then
                             DisplayMessage(g_Prober.ErrorMessage(err), MsgBoxStyle.OkCancel, "Update Prober Tab Pages", True)
                         End If
-                        err = g_Prober.DriveEnable24V(2, chkProbe24VDrive1.Checked, chkProbe24VDrive2.Checked, chkProbe24VDrive3.Checked, chkProbeAir.Checked)
+                        err = g_Prober.DriveEnable24V(1, chkProbe24VDrive1.Checked, chkProbe24VDrive2.Checked, chkProbe24VDrive3.Checked, chkProbeAir.Checked)
                         If err <> TaltaRio.Prober.ProberError.None Then
                             DisplayMessage(g_Prober.ErrorMessage(err), MsgBoxStyle.OkCancel, "Update Prober Tab Pages", True)
                         End If
