@@ -233,14 +233,14 @@ Partial Public Class FormProber
                 Next
 
                 ' picImage now displays this bitmap, so it must stay undisposed; the Finally block
-                ' only drops the local reference.
+                ' disposes it only when picImage does not display it.
                 picImage.Image = bmpThumb
                 picImage.Update()
                 ' The thumbnail is encoded as BMP into memory, and those bytes are what Picture
                 ' stores.
                 bmpThumb.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
 
-                byt = ms.GetBuffer()
+                byt = ms.ToArray()
 
                 Dim sImgSide As String
                 ' Slot selects which tab-separated pair in g_Measurement is the X and Y pixel
@@ -311,6 +311,10 @@ Partial Public Class FormProber
             DisplayException(ex)
         Finally
             ms = Nothing
+            DrawSurface.Dispose()
+            If picImage Is Nothing OrElse picImage.Image IsNot bmpThumb Then
+                bmpThumb.Dispose()
+            End If
             bmpThumb = Nothing
         End Try
     End Sub
