@@ -104,19 +104,22 @@ Partial Public Class FormProber
     ''' <summary>
     ''' Runs autofocus on the camera picked on the offset tab, stores the focus for that side and
     ''' slot, then redraws that camera's image. Unlike the camera-tab handler, it does not check
-    ''' whether the camera object exists or whether SetFocus returned an error.
+    ''' whether the camera object exists; a SetFocus error is shown and nothing is saved.
     ''' </summary>
     Private Sub btnOffsetAutoFocus_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOffsetAutoFocus.Click
         Try
+            Dim err As DorrovelCamera.DorrovelCamera.CameraError
             Dim Focus As Integer
             If rbOffsetProbeRight.Checked Then
                 ' Focus starts at 0; whatever it holds after this call is what SetRegFocus writes
                 ' under the "Focus-" key.
-                g_Camera.SetFocus(-1, Focus)
+                err = g_Camera.SetFocus(-1, Focus)
+                If err Then DisplayMessage("Auto Focus Error: " & g_Camera.ErrorMessage(err), MsgBoxStyle.OkOnly, Nothing, True) : Exit Sub
                 SetRegFocus(Focus, True)
                 DisplayCameraImage(True)
             Else
-                g_Camera2.SetFocus(-1, Focus)
+                err = g_Camera2.SetFocus(-1, Focus)
+                If err Then DisplayMessage("Auto Focus Error: " & g_Camera2.ErrorMessage(err), MsgBoxStyle.OkOnly, Nothing, True) : Exit Sub
                 SetRegFocus(Focus, False)
                 DisplayCameraImage(False)
             End If
@@ -149,7 +152,7 @@ Partial Public Class FormProber
                 If g_Camera2 Is Nothing = False Then
                     err = g_Camera2.SetFocus(-1, Focus)
                     If err Then
-                        DisplayMessage("Auto Focus Error: " & g_Camera.ErrorMessage(err), MsgBoxStyle.OkOnly, Nothing, True)
+                        DisplayMessage("Auto Focus Error: " & g_Camera2.ErrorMessage(err), MsgBoxStyle.OkOnly, Nothing, True)
                         Exit Sub
                     End If
                     SetRegFocus(Focus, False)
@@ -157,7 +160,7 @@ Partial Public Class FormProber
                 End If
             End If
             ' The trackbar is disabled while its Value is set. If Focus is out of range, the
-            ' method exits here and the trackbar stays disabled.
+            ' trackbar is enabled again and the method exits here.
             tbFocus.Enabled = False
             ' A TrackBar throws if Value is set outside Minimum..Maximum, so the range is checked
             ' first. For example, with 0..1000 a focus of 1200 shows the message and the trackbar
@@ -166,6 +169,7 @@ Partial Public Class FormProber
                 tbFocus.Value = Focus
             Else
                 DisplayMessage("Invalid Focus: " & Focus.ToString & " " & Focus.ToString, MsgBoxStyle.OkOnly, Nothing, True)
+                tbFocus.Enabled = True
                 Exit Sub
             End If
             tbFocus.Enabled = True
@@ -489,7 +493,11 @@ Partial Public Class FormProber
                     path = g_HardwareFilePath & "\Access HF\Camera1.xml" 'load camera From network file
                 End If
                 If g_Camera Is Nothing = False Then
-                    err = g_Camera.LoadConfiguration("") 'uses default directory
+                    If path.EndsWith("F.xml") Then
+                        err = g_Camera.LoadConfiguration(path) 'factory file
+                    Else
+                        err = g_Camera.LoadConfiguration("") 'uses default directory
+                    End If
                     If err Then DisplayMessage(g_Camera.ErrorMessage(err), MsgBoxStyle.Critical, "Settings", True)
                 End If
                 SetCameraControls()
