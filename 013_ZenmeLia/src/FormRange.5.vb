@@ -325,10 +325,10 @@ Partial Public Class FormRange
             objData(18) = ConvertToBoolean(Me.chkZ15VDrive2.Checked)
             objData(19) = ConvertToBoolean(Me.chkZ15VDrive3.Checked)
             objData(20) = ConvertToBoolean(Me.chkZ15VDrive4.Checked)
-            objData(21) = ConvertToBoolean(Me.chkZ15VDrive1.Checked)
-            objData(22) = ConvertToBoolean(Me.chkZ15VDrive2.Checked)
-            objData(23) = ConvertToBoolean(Me.chkZ15VDrive3.Checked)
-            objData(24) = ConvertToBoolean(Me.chkZ15VDrive4.Checked)
+            objData(21) = ConvertToBoolean(Me.chkZ25VDrive1.Checked)
+            objData(22) = ConvertToBoolean(Me.chkZ25VDrive2.Checked)
+            objData(23) = ConvertToBoolean(Me.chkZ25VDrive3.Checked)
+            objData(24) = ConvertToBoolean(Me.chkZ25VDrive4.Checked)
             objData(25) = ConvertToBoolean(Me.chkZ124VDrive1.Checked)
             objData(26) = ConvertToBoolean(Me.chkZ124VDrive2.Checked)
             objData(27) = ConvertToBoolean(Me.chkZ124VDrive3.Checked)
@@ -358,6 +358,7 @@ Partial Public Class FormRange
                     iId = CInt(Me.txtRangeId.Text)
                 Else
                     DisplayMessage("Error Updating Range", MsgBoxStyle.OkOnly, "Add Range", True)
+                    Exit Sub
                 End If
             Else
                 ' Inserting at position N first shifts every range of this pin numbered N or above
@@ -382,6 +383,7 @@ Partial Public Class FormRange
                     End If
                 Else
                     DisplayMessage("Error Adding Range", MsgBoxStyle.OkOnly, "Add Range", True)
+                    Exit Sub
                 End If
             End If
 
@@ -695,7 +697,7 @@ Partial Public Class FormRange
                     If m_Position > CInt(lRows) - 1 Then m_Position = m_Position - 1
                     AllowBrowse(m_Position)
                     GetRangeData()
-                    RaiseEvent RangeDataChanged(ConvertToInteger(Me.txtRangeId.Text))
+                    RaiseEvent RangeDataChanged(ConvertToInteger(Me.txtNumber.Text))
                 End If
             End If
         Catch ex As Exception

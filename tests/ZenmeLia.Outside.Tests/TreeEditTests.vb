@@ -112,4 +112,41 @@ Public Class TreeEditTests
             CloseMainWindow(main)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The named dialog once its Load has returned: Load lets timers run while it reads the board
+    ''' (ClsBase.Dispose calls DoEvents), and a dialog answered before then is half filled.
+    ''' </summary>
+    Private Shared Function IsLoaded(ByVal f As Form, ByVal sName As String) As Boolean
+        Return f.GetType().Name = sName AndAlso Not New Diagnostics.StackTrace().GetFrames().Any(Function(frame) frame.GetMethod().Name = sName & "_Load")
+    End Function
+
+    ''' <summary>
+    ''' A range added through the tree's range dialog stores the second head's 5V drive boxes in
+    ''' its Z2 columns and the first head's in its Z1 columns.
+    ''' </summary>
+    <Fact>
+    Public Sub NewRangeStoresTheSecondHeadsDriveBoxes()
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Try
+            Answer(Function(f) IsLoaded(f, "FormRange"),
+                   Sub(f)
+                       For i As Integer = 1 To 4
+                           CType(Field(f, "chkZ15VDrive" & i), CheckBox).Checked = False
+                           CType(Field(f, "chkZ25VDrive" & i), CheckBox).Checked = True
+                       Next
+                       CType(Field(f, "btnOK"), Button).PerformClick()
+                   End Sub,
+                   Sub() CallByName(Tree(main), "AddNewRange", CallType.Method, "Add Range"))
+            Dim ranges As New DataTable
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT * FROM Ranges", ranges)
+            Assert.Equal(1, ranges.Rows.Count)
+            For i As Integer = 1 To 4
+                Assert.False(CBool(ranges.Rows(0)("Z15VDrive" & i)))
+                Assert.True(CBool(ranges.Rows(0)("Z25VDrive" & i)))
+            Next
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
 End Class
