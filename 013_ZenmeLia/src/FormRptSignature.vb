@@ -35,6 +35,9 @@ Public Class FormRptSignature
 
     Private Sub TestReport()
         Try
+            If Not m_Rpt Is Nothing Then
+                ClosePreview(m_Rpt)
+            End If
             m_Rpt = New ReportSigSequence
             If Not m_Rpt Is Nothing Then
                 ReportComponent()
