@@ -27,10 +27,11 @@ Public Class FormSOLRAZOExport
 
     Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
         Try
-            ' The return value is ignored, so the form closes after any normal return, including
-            ' when a prompt was cancelled; only an exception keeps it open.
-            ExportSOLRAZOFile(txtSOLRAZOFilePath.Text())
-            Me.Close()
+            ' The form closes only when the export finished; a cancelled prompt or a failed
+            ' export keeps it open.
+            If (ExportSOLRAZOFile(txtSOLRAZOFilePath.Text()) = 0) Then
+                Me.Close()
+            End If
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -41,8 +42,8 @@ Public Class FormSOLRAZOExport
     End Sub
 
     ''' <summary>
-    ''' Returns 1 when the user cancels a prompt and 0 once the write path finishes; exceptions are
-    ''' shown here and not rethrown.
+    ''' Returns 1 when the user cancels a prompt or no file name is given, 0 once the write path
+    ''' finishes and -1 when an exception occurs; exceptions are shown here and not rethrown.
     ''' </summary>
     Private Function ExportSOLRAZOFile(ByVal sFilePath As String) As Integer
         Dim oDBObject As ClsBase = Nothing
@@ -68,10 +69,9 @@ Public Class FormSOLRAZOExport
 
             ' Make sure everything is ok to proceed.
             If (sFilePath = "") Then
-                ' Choosing OK goes on with the empty path rather than asking again.
-                If (DisplayMessage("Please enter a file name.", MsgBoxStyle.OkCancel, "SOLRAZOExport", False) = MsgBoxResult.Cancel) Then
-                    Return 1
-                End If
+                ' The export stops whichever button is chosen, since there is no path to write to.
+                DisplayMessage("Please enter a file name.", MsgBoxStyle.OkCancel, "SOLRAZOExport", False)
+                Return 1
             End If
 
             ' The board and sequence rows come from the globally selected board and sequence, and
@@ -90,6 +90,7 @@ Public Class FormSOLRAZOExport
 
             ' Write the SOLRAZO file.
             If (oExport.CreateFile(sFilePath) = 0) Then
+              Try
                 oExport.CreateFileHeader()
                 oExport.CreateFileRecord(drBoard, g_Dorrovel.GetDBName())
                 oExport.CreateRecordHeader()
@@ -124,7 +125,11 @@ Public Class FormSOLRAZOExport
                 ' Fiducials 1 and 2 are always written after every component and pin record.
                 oExport.CreateFiducialRecord(drBoard, drSequence, 2)
 
+              Finally
                 oExport.CloseFile()
+              End Try
+            Else
+                Return -1
             End If
 
             ' Clean up global variables.
@@ -134,6 +139,7 @@ Public Class FormSOLRAZOExport
             Return 0
         Catch ex As Exception
             DisplayException(ex)
+            Return -1
         End Try
 
     End Function
