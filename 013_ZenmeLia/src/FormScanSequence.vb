@@ -98,6 +98,7 @@ Public Class FormScanSequence
                     If Lines.Length < 1 Then
                         DisplayMessage("Error Scan List is empty", , , True)
                         Me.DialogResult = DialogResult.None
+                        Exit Sub
                     End If
                     'Set the items to scan to the scan list array
                     ListItems = Lines
