@@ -52,7 +52,7 @@ Partial Public Class FormSequence
             If dataView Is Nothing Then Exit Sub
             ' m_Position is a zero-based row index into the view, so with 3 rows a position of 2
             ' selects the third row.
-            If dataView.Count < m_Position Then Exit Sub
+            If dataView.Count <= m_Position Then Exit Sub
 
             ' Columns of this row are read by name, so every column named below must exist in the
             ' view's table, or the lookup throws and the Catch at the end stops the load.
@@ -233,13 +233,14 @@ Partial Public Class FormSequence
                                     ' externals are then not loaded.
                                     If clsFile.GetColumnCount(intColumnCount) = False Then
                                         DisplayMessage("Error Updating Stimulus", MsgBoxStyle.OkOnly, "Add Sequence", True)
+                                        clsFile.Dispose(True, False)
                                         Exit Sub
                                     End If
 
-                                    ' The stimulus id, as text, is passed with tblRow to receive
-                                    ' one row. Only when a row comes back are its SourcePath and
+                                    ' The first row of this stimulus's file table goes into
+                                    ' tblRow. Only when a row comes back are its SourcePath and
                                     ' Stored flag copied into slot i.
-                                    clsFile.GetDataRow(lngStimulusId.ToString, tblRow)
+                                    If tblStimulusFiles.Rows.Count > 0 Then tblRow = tblStimulusFiles.Rows(0) Else tblRow = Nothing
                                     If tblRow Is Nothing = False Then
                                         strSourcePath = ConvertToString(tblRow("SourcePath"))
                                         blnStored = ConvertToBoolean(tblRow("Stored"))
@@ -275,10 +276,10 @@ Partial Public Class FormSequence
                                     End If
                                 End If
                             End If
-                            ' Sits inside the branch where the file query succeeded. The
-                            ' instruction lookup for the same stimulus follows in that same
-                            ' branch, so a failed SetDataTable also skips that stimulus's
-                            ' instructions.
+                        End If
+                            ' Reached whether or not the file query succeeded. The
+                            ' instruction lookup for the same stimulus follows, so it runs
+                            ' even when the file SetDataTable fails.
                             clsFile.Dispose(True, False)
 
                             'Instructions_____________________________________________________________
@@ -290,10 +291,9 @@ Partial Public Class FormSequence
                                 If clsInstruction.SetDataTable("SELECT * FROM SequenceStimulusInstructions WHERE StimulusId = " & lngStimulusId.ToString) Then
                                     If clsInstruction.GetDataTable(tblStimulusInstructions) Then
                                         If tblStimulusInstructions IsNot Nothing Then
-                                            ' The stimulus id text again selects the row. Unlike
-                                            ' the sequence instructions, this lookup applies no
-                                            ' row-count test before reading it.
-                                            clsInstruction.GetDataRow(lngStimulusId.ToString, tblInstructionRow)
+                                            ' The first row of this stimulus's instruction table is
+                                            ' taken, or none when the table is empty.
+                                            If tblStimulusInstructions.Rows.Count > 0 Then tblInstructionRow = tblStimulusInstructions.Rows(0) Else tblInstructionRow = Nothing
                                             If tblInstructionRow IsNot Nothing Then
                                                 binInstructionText = ConvertToByteArray(tblInstructionRow("Instructions"))
                                                 If binInstructionText IsNot Nothing Then
@@ -360,7 +360,6 @@ Partial Public Class FormSequence
                                 ' found.
                                 clsInstruction.Dispose(True, False)
                             End If
-                        End If
                     End If
                 End If
             Next
@@ -522,7 +521,10 @@ Partial Public Class FormSequence
             ' through SetDataTable and GetDataTable with a True result required.
             clsPictures.ExecuteQuery("SELECT * FROM SequencePictures WHERE SeqId = " & lngSequenceId.ToString, tblPictures)
 
-            If tblPictures Is Nothing Then Exit Sub
+            If tblPictures Is Nothing Then
+                clsPictures.Dispose(True, False)
+                Exit Sub
+            End If
             ' A row goes to the top controls when PictureSide equals "Top" and to the bottom
             ' controls for any other value, including an empty one. With several rows for one
             ' side, the last one read wins.
@@ -574,6 +576,7 @@ Partial Public Class FormSequence
                     txtBottomOffsetY.Text = ConvertToString(tblPicturesRow("OffsetY"))
                 End If
             Next
+            clsPictures.Dispose(True, False)
 
             'SequenceExternals
             Dim tblExternals As DataTable = Nothing

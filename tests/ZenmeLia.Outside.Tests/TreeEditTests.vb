@@ -149,4 +149,37 @@ Public Class TreeEditTests
             CloseMainWindow(main)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Gives the first sequence a stimulus with a stored file whose FileId differs from the
+    ''' stimulus's id: the empty sequence's stimulus takes the first StimulusId.
+    ''' </summary>
+    Private Shared Sub AddStimulusFile(ByVal sPath As String)
+        Dim db As Object = GetGlobal("gDatabase")
+        AddRow(db, "SequenceStimuli", "StimulusId", {"SeqId", 3, "StimulusNumber", 1, "StimulusName", "STIM-EMPTY"})
+        Dim iStimulus As Integer = AddRow(db, "SequenceStimuli", "StimulusId", {"SeqId", 1, "StimulusNumber", 1, "StimulusName", "STIM-1"})
+        AddRow(db, "SequenceStimulusFiles", "FileId", {"StimulusId", iStimulus, "SourcePath", sPath, "Stored", False})
+    End Sub
+
+    ''' <summary>
+    ''' The sequence edit dialog shows a stimulus's stored file path, found by the stimulus and not
+    ''' by a file id equal to the stimulus id.
+    ''' </summary>
+    <Fact>
+    Public Sub SequenceDialogShowsTheStimulusFile()
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Try
+            AddStimulusFile("first.stm")
+            Dim sShown As String = Nothing
+            Answer(Function(f) IsLoaded(f, "FormSequence"),
+                   Sub(f)
+                       sShown = CType(Field(f, "txtStimulusPath1"), TextBox).Text
+                       CType(Field(f, "btnCancel"), Button).PerformClick()
+                   End Sub,
+                   Sub() CallByName(Tree(main), "EditData", CallType.Method))
+            Assert.Equal("first.stm", sShown)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
 End Class
