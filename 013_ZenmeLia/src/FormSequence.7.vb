@@ -239,6 +239,7 @@ Partial Public Class FormSequence
                     ' The Sequences update failed. The message is shown and no sequence
                     ' instructions are written.
                     DisplayMessage("Error Adding Sequence", , "Add Sequence")
+                    Return 0
                 End If
             Else
                 'Update the order number, if necessary
@@ -295,6 +296,7 @@ Partial Public Class FormSequence
                     ' The sequence insert failed. The message is shown and no instruction row is
                     ' written.
                     DisplayMessage("Error Adding Sequence", , "Add Sequence")
+                    Return 0
                 End If
             End If
 
@@ -534,7 +536,7 @@ Partial Public Class FormSequence
                                         aValuesS(1) = nStimulusId
                                         aValuesS(2) = strStimulusPath
                                         aValuesS(4) = bStimulusStore
-                                        If Not dsBaseStimFile.UpdateDataRow(nStimulusId.ToString, aValuesS) Then
+                                        If Not dsBaseStimFile.UpdateDataRow(ConvertToString(dtStimFile.Rows(0)("FileId")), aValuesS) Then
                                             DisplayMessage("Error Updating Stimulus File", , "Add Sequence")
                                         End If
                                     Else
@@ -664,7 +666,6 @@ Partial Public Class FormSequence
                                             aValues(9) = StringToDouble(Me.txtTopOffsetX.Text)
                                             aValues(10) = StringToDouble(Me.txtTopOffsetY.Text)
                                             aValues(18) = "Top"
-                                        End If
 
                                         If Not dsBasePict.UpdateDataRow(ConvertToString(drPict("PictureId")), aValues) Then
                                             DisplayMessage("Error Updating Picture", , "Add Sequence")
@@ -680,6 +681,7 @@ Partial Public Class FormSequence
                                             aValues(i) = Nothing
                                         Next
                                         ReDim aValues(-1)
+                                        End If
                                     End If
 
 

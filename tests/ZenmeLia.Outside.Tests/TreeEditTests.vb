@@ -159,6 +159,10 @@ Public Class TreeEditTests
         AddRow(db, "SequenceStimuli", "StimulusId", {"SeqId", 3, "StimulusNumber", 1, "StimulusName", "STIM-EMPTY"})
         Dim iStimulus As Integer = AddRow(db, "SequenceStimuli", "StimulusId", {"SeqId", 1, "StimulusNumber", 1, "StimulusName", "STIM-1"})
         AddRow(db, "SequenceStimulusFiles", "FileId", {"StimulusId", iStimulus, "SourcePath", sPath, "Stored", False})
+        ' The dialog saves the Z heights as numbers, which a sequence made by the program holds.
+        Dim sequences As New ClsBase(db, "Sequences", "SeqId")
+        sequences.ExecuteNonQuery("UPDATE Sequences SET TopZUp = 0, TopZDown = 0, BottomZUp = 0, BottomZDown = 0 WHERE SeqId = 1")
+        sequences.Dispose(False)
     End Sub
 
     ''' <summary>
@@ -178,6 +182,31 @@ Public Class TreeEditTests
                    End Sub,
                    Sub() CallByName(Tree(main), "EditData", CallType.Method))
             Assert.Equal("first.stm", sShown)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A stimulus file path changed in the sequence edit dialog is saved to that stimulus's own file
+    ''' row.
+    ''' </summary>
+    <Fact>
+    Public Sub SequenceDialogSavesTheStimulusFile()
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Try
+            AddStimulusFile("first.stm")
+            Answer(Function(f) IsLoaded(f, "FormSequence"),
+                   Sub(f)
+                       CType(Field(f, "txtStimulusPath1"), TextBox).Text = "second.stm"
+                       CType(Field(f, "btnOK"), Button).PerformClick()
+                       If f.Visible Then CType(Field(f, "btnCancel"), Button).PerformClick()
+                   End Sub,
+                   Sub() CallByName(Tree(main), "EditData", CallType.Method))
+            Dim files As New DataTable
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT * FROM SequenceStimulusFiles", files)
+            Assert.Equal(1, files.Rows.Count)
+            Assert.Equal("second.stm", CStr(files.Rows(0)("SourcePath")))
         Finally
             CloseMainWindow(main)
         End Try
