@@ -279,22 +279,26 @@ Partial Public Class FormSequence
             OpenFileDialog1.Filter = "Image Files (*.bmp;*.gif;*.jpg;*.jpeg;*.png;*.ico;*.emf;*.wmf)|*.bmp;*.gif;*.jpg;*.jpeg;*.png;*.ico;*.emf;*.wmf|All Files (*.*)|*.*"
             OpenFileDialog1.FileName = vbNullString
             If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
-                fs = New FileStream(OpenFileDialog1.FileName, FileMode.Open)
+                fs = New FileStream(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read)
                 br = New BinaryReader(fs)
-                ' The whole file is read into m_TopImgBytes, which keeps the raw bytes alongside
-                ' the decoded bitmap.
-                m_TopImgBytes = br.ReadBytes(ModGlobal.ConvertToInteger(fs.Length)) 'save filestream to image 
-                ' The previous bitmap is disposed before the new one replaces it, and the picture
-                ' box is pointed at the new bitmap just below.
-                If Not m_TopBMP Is Nothing Then m_TopBMP.Dispose()
+                Try
+                    ' The whole file is read into m_TopImgBytes, which keeps the raw bytes alongside
+                    ' the decoded bitmap.
+                    m_TopImgBytes = br.ReadBytes(ModGlobal.ConvertToInteger(fs.Length)) 'save filestream to image 
+                Finally
+                    br.Close()
+                    br = Nothing
+                    fs.Close()
+                    fs = Nothing
+                End Try
                 ' The Bitmap is built over a MemoryStream of the bytes rather than the file, so
                 ' the file can be closed at once. GDI+ needs the source stream to stay open for
                 ' the bitmap's lifetime.
-                m_TopBMP = New Bitmap(New MemoryStream(m_TopImgBytes))
-                br.Close()
-                br = Nothing
-                fs.Close()
-                fs = Nothing
+                Dim newBmp As Bitmap = New Bitmap(New MemoryStream(m_TopImgBytes))
+                ' The previous bitmap is disposed before the new one replaces it, and the picture
+                ' box is pointed at the new bitmap just below.
+                If Not m_TopBMP Is Nothing Then m_TopBMP.Dispose()
+                m_TopBMP = newBmp
             Else : Exit Sub
             End If
             picTopBoardImage.Image = m_TopBMP
@@ -340,15 +344,19 @@ Partial Public Class FormSequence
             OpenFileDialog1.Filter = "Image Files (*.bmp;*.gif;*.jpg;*.jpeg;*.png;*.ico;*.emf;*.wmf)|*.bmp;*.gif;*.jpg;*.jpeg;*.png;*.ico;*.emf;*.wmf|All Files (*.*)|*.*"
             OpenFileDialog1.FileName = vbNullString
             If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
-                fs = New FileStream(OpenFileDialog1.FileName, FileMode.Open)
+                fs = New FileStream(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read)
                 br = New BinaryReader(fs)
-                m_BottomImgBytes = br.ReadBytes(ModGlobal.ConvertToInteger(fs.Length)) 'save filestream to image 
+                Try
+                    m_BottomImgBytes = br.ReadBytes(ModGlobal.ConvertToInteger(fs.Length)) 'save filestream to image 
+                Finally
+                    br.Close()
+                    br = Nothing
+                    fs.Close()
+                    fs = Nothing
+                End Try
+                Dim newBmp As Bitmap = New Bitmap(New MemoryStream(m_BottomImgBytes))
                 If Not m_BottomBMP Is Nothing Then m_BottomBMP.Dispose()
-                m_BottomBMP = New Bitmap(New MemoryStream(m_BottomImgBytes))
-                br.Close()
-                br = Nothing
-                fs.Close()
-                fs = Nothing
+                m_BottomBMP = newBmp
             Else : Exit Sub
             End If
             picBottomBoardImage.Image = m_BottomBMP
@@ -383,8 +391,10 @@ Partial Public Class FormSequence
                 ' rows, nothing is deleted and the screen stays as it is.
                 If DBase.SetDataTable("SELECT * FROM SequencePictures WHERE PictureSide = 'Top' and SeqId = " & ConvertToInteger(g_Sequence.GetId())) AndAlso DBase.GetDataTable(DT) AndAlso DT IsNot Nothing AndAlso DT.Rows.Count = 1 Then
                     ' A failed delete only shows a message, and the picture and fields below are
-                    ' cleared anyway.
-                    If Not DBase.DeleteDataRow(ConvertToString(DT.Rows(0).Item("PictureId"))) Then DisplayMessage("Error Deleting Picture", MsgBoxStyle.OkOnly, "Add Sequence", True)
+                    ' left as they are.
+                    If Not DBase.DeleteDataRow(ConvertToString(DT.Rows(0).Item("PictureId"))) Then
+                        DisplayMessage("Error Deleting Picture", MsgBoxStyle.OkOnly, "Add Sequence", True)
+                    Else
 
                     picTopBoardImage.Image.Dispose()
                     picTopBoardImage.Image = Nothing
@@ -401,6 +411,7 @@ Partial Public Class FormSequence
                     txtTopOffsetY.Text = ""
                     Me.Refresh()
                     m_bTopImageLoaded = False
+                    End If
                 End If
                 DBase.Dispose(True, False)
             End If
@@ -423,7 +434,9 @@ Partial Public Class FormSequence
             ' Acts only when exactly one Bottom row matches the current sequence id.
             If DBase.SetDataTable("SELECT * FROM SequencePictures WHERE PictureSide = 'Bottom' and SeqId = " & ConvertToInteger(g_Sequence.GetId())) AndAlso DBase.GetDataTable(DT) AndAlso DT IsNot Nothing AndAlso DT.Rows.Count = 1 Then
 
-                If Not DBase.DeleteDataRow(ConvertToString(DT.Rows(0).Item("PictureId"))) Then DisplayMessage("Error Deleting Picture", MsgBoxStyle.OkOnly, "Add Sequence", True)
+                If Not DBase.DeleteDataRow(ConvertToString(DT.Rows(0).Item("PictureId"))) Then
+                    DisplayMessage("Error Deleting Picture", MsgBoxStyle.OkOnly, "Add Sequence", True)
+                Else
 
                 picBottomBoardImage.Image.Dispose()
                 picBottomBoardImage.Image = Nothing
@@ -438,6 +451,7 @@ Partial Public Class FormSequence
                 txtBottomOffsetY.Text = ""
                 Me.Refresh()
                 m_bBottomImageLoaded = False
+                End If
             End If
             ' Runs whether or not a row was found, so DBase is released on every path that does
             ' not throw.
