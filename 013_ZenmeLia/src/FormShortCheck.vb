@@ -580,10 +580,10 @@ Public Class FormShortCheck
                                 m_Shorts = Trim(ConvertToString(m_dtPins.Rows(iCommonPin)("PinNumber"))) & "/" &
                                                 Trim(ConvertToString(m_dtPins.Rows(iTestPin)("PinNumber")))
                             Else
-                                ' A comma and the common pin are added only when the shorted test
-                                ' pin is the row right after the common pin; otherwise only
-                                ' "/test" is appended to the group already open.
-                                If iTestPin = iCommonPin + 1 Then
+                                ' A comma and the common pin are added for the common pin's first
+                                ' short; otherwise only "/test" is appended to the group already
+                                ' open.
+                                If strShortedPins Is Nothing Then
                                     m_Shorts &= "," & Trim(ConvertToString(m_dtPins.Rows(iCommonPin)("PinNumber")))
                                 End If
                                 m_Shorts &= "/" &
