@@ -87,12 +87,9 @@ Public Class FormSigAssist
             bRes1Col = False
             bRes2Col = False
             ' The range resistance comes from the first signature row, and from the hardware row
-            ' only when there is no signature table at all; it stays 0 when the table exists but
-            ' is empty.
-            If m_dtSignature IsNot Nothing Then
-                If m_dtSignature.Rows.Count > 0 Then
-                    dResistance = ModGlobal.g_ResistanceValue(ConvertToString(m_dtSignature.Rows(0)("Resistance")))
-                End If
+            ' when there are no signature rows.
+            If m_dtSignature IsNot Nothing AndAlso m_dtSignature.Rows.Count > 0 Then
+                dResistance = ModGlobal.g_ResistanceValue(ConvertToString(m_dtSignature.Rows(0)("Resistance")))
             ElseIf m_HardwareSig IsNot Nothing Then
                 dResistance = ModGlobal.g_ResistanceValue(ConvertToString(m_HardwareSig("Resistance"))) 'doesnt need the TW2001 correction
             End If
@@ -354,8 +351,7 @@ Public Class FormSigAssist
         Try
             bRes1Col = False
             bRes2Col = False
-            If m_dtSignature IsNot Nothing Then
-                If m_dtSignature.Rows.Count > 0 Then
+            If m_dtSignature IsNot Nothing AndAlso m_dtSignature.Rows.Count > 0 Then
                     sRes = ConvertToString(m_dtSignature.Rows(0)("Resistance"))
                     ' The named ranges map to fixed ohm values, so "Med1" gives 1200; any other
                     ' text is read as a number of ohms, with a trailing K multiplying by 1000, so
@@ -380,13 +376,14 @@ Public Class FormSigAssist
                                 dResistance = ConvertToInteger(m_dtSignature.Rows(0)("Resistance"))
                             End If
                     End Select
-                End If
+            ElseIf m_HardwareSig IsNot Nothing Then
+                dResistance = ModGlobal.g_ResistanceValue(ConvertToString(m_HardwareSig("Resistance")))
             End If
 
             sMessage = ""
 
-            ' The range resistance is worked out only from signature rows here, so hardware-only
-            ' data leaves it at 0 for the current column.
+            ' The range resistance comes from the signature rows, or from the hardware row when
+            ' there are no signature rows.
             If m_HardwareSig IsNot Nothing Then
                 sMessage &= CreateSigAssistRow(m_HardwareSig, dResistance, True)
                 If m_HardwareStoredSig IsNot Nothing Then
