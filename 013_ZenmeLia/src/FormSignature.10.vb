@@ -11,6 +11,8 @@ Partial Public Class FormSignature
     ''' DisplayException, and the box is left partly painted.
     ''' </summary>
     Private Sub DrawSignature(ByVal p As System.Windows.Forms.PictureBox, ByVal g As System.Drawing.Graphics, Optional ByVal drRange As DataRow = Nothing)
+        Dim b1 As SolidBrush = Nothing
+        Dim f1 As Font = Nothing
         Try
             ' A collapsed box has nothing to paint, so return before any data is read or pens are
             ' recolored.
@@ -35,8 +37,6 @@ Partial Public Class FormSignature
 
             Dim c2 As Color
             Dim s As Integer
-            Dim b1 As SolidBrush
-            Dim f1 As Font
             Dim sf1 As System.Drawing.PointF
             Dim OldDeviation As Integer
             Dim OldArea As Integer
@@ -92,7 +92,9 @@ Partial Public Class FormSignature
                                                 ' Catch.
                                                 MS = New System.IO.MemoryStream
                                                 MS.Write(b, 0, b.Length)
-                                                img = Image.FromStream(MS)
+                                                Using decoded As Image = Image.FromStream(MS)
+                                                    img = New Bitmap(decoded)
+                                                End Using
                                                 MS.Dispose()
                                             End If
                                         End If
@@ -138,7 +140,9 @@ Partial Public Class FormSignature
                                             If b Is Nothing = False Then
                                                 MS = New System.IO.MemoryStream
                                                 MS.Write(b, 0, b.Length)
-                                                img = Image.FromStream(MS)
+                                                Using decoded As Image = Image.FromStream(MS)
+                                                    img = New Bitmap(decoded)
+                                                End Using
                                                 MS.Dispose()
                                             End If
                                         End If
@@ -154,7 +158,9 @@ Partial Public Class FormSignature
                                                         If b Is Nothing = False Then
                                                             MS = New System.IO.MemoryStream
                                                             MS.Write(b, 0, b.Length)
-                                                            picImg = Image.FromStream(MS)
+                                                            Using decoded As Image = Image.FromStream(MS)
+                                                                picImg = New Bitmap(decoded)
+                                                            End Using
                                                             MS.Dispose()
                                                         End If
                                                     End If
@@ -366,6 +372,7 @@ Partial Public Class FormSignature
                         DrawSignatureData(m_SigH, m_SigV, p2, g)
 
                     End If
+                    If p2 IsNot m_PenStoredSig AndAlso p2 IsNot m_PenCurrentSig Then p2.Dispose()
                 Next
 
                 ' This is the same compare pass as before the row loop, drawn last so compare
@@ -827,6 +834,9 @@ Partial Public Class FormSignature
             ' Errors from any step, such as bad image bytes, a short hardware array or a missing
             ' column, are shown through DisplayException, and the rest of the paint is abandoned.
             DisplayException(ex)
+        Finally
+            If f1 IsNot Nothing Then f1.Dispose()
+            If b1 IsNot Nothing Then b1.Dispose()
         End Try
     End Sub
 
