@@ -272,12 +272,16 @@ Partial Public Class FormSignature
                                 dtPinExt.Clear()
                                 dtPinExt.Dispose()
                                 dtPinExt = Nothing
-                                dtCompExt.Clear()
-                                dtCompExt.Dispose()
-                                dtCompExt = Nothing
-                                dtSeqExt.Clear()
-                                dtSeqExt.Dispose()
-                                dtSeqExt = Nothing
+                                If Not dtCompExt Is Nothing Then
+                                    dtCompExt.Clear()
+                                    dtCompExt.Dispose()
+                                    dtCompExt = Nothing
+                                End If
+                                If Not dtSeqExt Is Nothing Then
+                                    dtSeqExt.Clear()
+                                    dtSeqExt.Dispose()
+                                    dtSeqExt = Nothing
+                                End If
                             End If
 
 
@@ -350,6 +354,7 @@ Partial Public Class FormSignature
                         g.Clear(System.Drawing.Color.DarkGray)
                     Catch
                     End Try
+                    g.Dispose()
                 End If
             Next
 
@@ -649,9 +654,9 @@ Partial Public Class FormSignature
 
     Private Sub EnableRadioButtons(ByVal flag As Boolean)
         Try
-            radio1.Enabled = True
-            radio2.Enabled = True
-            radio3.Enabled = True
+            radio1.Enabled = flag
+            radio2.Enabled = flag
+            radio3.Enabled = flag
 
         Catch ex As Exception
             DisplayException(ex)
