@@ -388,9 +388,25 @@ Partial Public Class FormSignature
             Return True
 
         Catch ex As Exception
-            ' An exception after the descent returns False with m_ZDown still True, and the head
-            ' is not raised by this method.
+            ' An exception while the head is down powers the Z motor, raises the head and resets
+            ' the prober commons and drives before returning False.
             DisplayException(ex)
+            If m_ZDown AndAlso bSupportsAllConnections Then
+                Try
+                    g_Dorrovel.DoScanZMotorPower(True)
+                    g_Dorrovel.DoScanZHome()
+                    m_ZDown = False
+                    If Not g_Prober Is Nothing Then
+                        g_Prober.SetCommons(0, 0)
+                        g_Prober.DriveEnable24V(1, False, False, False, False)
+                        g_Prober.DriveEnable5V(1, False, False, False, False)
+                        g_Prober.DriveEnable24V(2, False, False, False, False)
+                        g_Prober.DriveEnable5V(2, False, False, False, False)
+                    End If
+                Catch exRestore As Exception
+                    DisplayException(exRestore)
+                End Try
+            End If
             Return False
         End Try
 
