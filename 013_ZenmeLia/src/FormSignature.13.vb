@@ -55,9 +55,11 @@ Partial Public Class FormSignature
                         Dim strQuery As String = "UPDATE Signatures SET Picture = @Data1 WHERE SigId = " & strSigId
                         Dim Values(1) As Object
                         m_Signatures(sigNumber).HardwareImage.Save(mstrStream, ImageFormat.Bmp)
-                        SigBytes = mstrStream.GetBuffer()
+                        SigBytes = mstrStream.ToArray()
                         Values(1) = SigBytes
                         g_Signature.ExecuteNonQuery(strQuery, Values)
+                        m_Signatures(sigNumber).HardwareSet = False
+                        m_Signatures(sigNumber).sig.Invalidate()
                         m_Signatures(sigNumber).dtSigData.Rows(0).Item("Picture") = SigBytes
                         Exit Sub
                     End If
@@ -149,9 +151,11 @@ Partial Public Class FormSignature
                         Dim strQuery As String = "UPDATE Signatures SET Picture = @Data1 WHERE SigId = " & strSigId
                         Dim Values(1) As Object
                         m_SigsTS(sigNumber).HardwareImage.Save(mstrStream, ImageFormat.Bmp)
-                        SigBytes = mstrStream.GetBuffer()
+                        SigBytes = mstrStream.ToArray()
                         Values(1) = SigBytes
                         g_Signature.ExecuteNonQuery(strQuery, Values)
+                        m_SigsTS(sigNumber).HardwareSet = False
+                        m_SigsTS(sigNumber).sig.Invalidate()
                         m_SigsTS(sigNumber).dtSigData.Rows(0).Item("Picture") = SigBytes
                         Exit Sub
                     End If
@@ -293,9 +297,12 @@ Partial Public Class FormSignature
         Dim drPin As DataRow = Nothing
         Dim drComp As DataRow = Nothing
         Dim drSeq As DataRow = Nothing
+        Dim bm As Bitmap = Nothing
+        Dim g As Graphics = Nothing
+        Dim pn As Pen = Nothing
         Try
-            Dim bm As New Bitmap(m_CurrentSig.Width, m_CurrentSig.Height, Imaging.PixelFormat.Format32bppArgb)
-            Dim g As Graphics = Graphics.FromImage(bm)
+            bm = New Bitmap(m_CurrentSig.Width, m_CurrentSig.Height, Imaging.PixelFormat.Format32bppArgb)
+            g = Graphics.FromImage(bm)
             Dim p As PictureBox = m_CurrentSig
             Dim r As Rectangle
             r.Width = m_CurrentSig.Width : r.Height = m_CurrentSig.Height
@@ -307,7 +314,7 @@ Partial Public Class FormSignature
                 g.Clear(m_SigBackColor)
             Catch
             End Try
-            Dim pn As New Pen(Color.Gray)
+            pn = New Pen(Color.Gray)
             ' Width - 1 and Height - 1 keep the right and bottom edges of the gray frame inside
             ' the bitmap.
             g.DrawRectangle(pn, 0, 0, m_CurrentSig.Width - 1, m_CurrentSig.Height - 1)
@@ -386,10 +393,12 @@ Partial Public Class FormSignature
                     End If
                     Clipboard.SetImage(bm)
             End Select
-            g.Dispose()
-            bm.Dispose()
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            If pn IsNot Nothing Then pn.Dispose()
+            If g IsNot Nothing Then g.Dispose()
+            If bm IsNot Nothing Then bm.Dispose()
         End Try
     End Sub
     ''' <summary>
