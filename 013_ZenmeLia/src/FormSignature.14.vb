@@ -45,6 +45,7 @@ Partial Public Class FormSignature
                         BufferHorizontal(i) = m_TrackerSigData(i)
                         BufferVertical(i) = m_TrackerSigData(i + 100)
                     Next
+                End If
 
                     'Create Columns for DataTable.
                     clmColumn = New DataColumn("Horizontal", System.Type.GetType("System.Object"))
@@ -92,9 +93,12 @@ Partial Public Class FormSignature
                     objSig(10) = ""
                     objSig(11) = g_HardwareUsed.ToString
 
+                If UBound(m_TrackerSigData) >= 199 Then
                     drSigData = dtSigData.NewRow
                     drSigData.ItemArray = objSig
                     dtSigData.Rows.Add(drSigData)
+                    BufferHorizontal = New Byte(99) {}
+                    BufferVertical = New Byte(99) {}
                 End If
 
                 ' Tab 3 compares the live curve with m_StoredTrackerSigData. A missing or short
@@ -376,9 +380,9 @@ Partial Public Class FormSignature
                     If m_RangeMode Then
                         TruncVBar = ConvertToInteger(TruncVBar / m_SigTSRows)
                     Else
-                        ' Unlike tab 0, the page here is the plain quotient without the -1 and +1
-                        ' steps. For example, 16 with 2 rows and 4 columns gives 16 / 8 = 2.
-                        TruncVBar = ConvertToInteger(TruncVBar / (m_SigTSRows * m_SigTSColumns))
+                        ' As on tab 0, the page is 1-based. For example, 16 with 2 rows and 4
+                        ' columns gives (16 - 1) / 8 = 1.875, truncated to 1, plus 1 = 2.
+                        TruncVBar = ConvertToInteger(Math.Truncate(CDbl(TruncVBar - 1) / CDbl(m_SigTSRows * m_SigTSColumns))) + 1
                     End If
 
                     'Check bounds of VBarTS and HBarTS.
