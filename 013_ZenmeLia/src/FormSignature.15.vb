@@ -653,6 +653,7 @@ Partial Public Class FormSignature
                 'Copy the picturebox contents to the clipboard
                 '  and paste it into the temporary rich text box
                 If ForPrinter Then
+                    Call SigCopy()
                     nColumns = 5
                 Else
                     ' SigCopy puts this box's image on the clipboard, so the Paste below inserts
