@@ -118,8 +118,8 @@ Partial Public Class FormSignature
             End If
 
         Catch ex As Exception
-            lstFailedItems.DataSource = Nothing
-            lstFailedItems.Enabled = False
+            lstPassedItems.DataSource = Nothing
+            lstPassedItems.Enabled = False
             ModGlobal.DisplayException(ex)
         End Try
 
@@ -221,8 +221,8 @@ Partial Public Class FormSignature
             End If
 
         Catch ex As Exception
-            lstFailedItems.DataSource = Nothing
-            lstFailedItems.Enabled = False
+            lstRemovedItems.DataSource = Nothing
+            lstRemovedItems.Enabled = False
             ModGlobal.DisplayException(ex)
         End Try
 
