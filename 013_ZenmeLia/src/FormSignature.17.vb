@@ -188,21 +188,21 @@ Partial Public Class FormSignature
                         lstNoRefItems.SelectedIndex -= 1
                     Else
                         If lstPassedItems.Items.Count > 0 Then
-                            lstPassedItems.ClearSelected()
+                            lstNoRefItems.ClearSelected()
 
                             lNewList = TroubleShootingList.Passed
                             lstPassedItems.SelectedIndex = lstPassedItems.Items.Count - 1
                             tcTroublesheet.SelectTab(tabPassed)
 
                         ElseIf lstRemovedItems.Items.Count > 0 Then
-                            lstPassedItems.ClearSelected()
+                            lstNoRefItems.ClearSelected()
 
                             lNewList = TroubleShootingList.Removed
                             lstRemovedItems.SelectedIndex = lstRemovedItems.Items.Count - 1
                             tcTroublesheet.SelectTab(tabRemoved)
 
                         ElseIf lstFailedItems.Items.Count > 0 Then
-                            lstPassedItems.ClearSelected()
+                            lstNoRefItems.ClearSelected()
 
                             lNewList = TroubleShootingList.Failed
 
