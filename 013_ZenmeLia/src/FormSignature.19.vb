@@ -72,18 +72,18 @@ Partial Public Class FormSignature
                 Case 4
                     'Truncated Positive Square
                     iData(0) = &H800
-                    For I = 0 To &H1F3
+                    For I = 1 To &H1F3
                         iData(I) = &HD9A
                     Next
                     For I = &H1F4 To &H3E6
-                        iData(&H3E7) = &H800
+                        iData(I) = &H800
                     Next
                     iData(&H3E7) = &H800
                 Case 5
                     'Truncated PositiveNegative Square
                     iData(0) = &H800
                     For I = 1 To &H1F3
-                        iData(0) = &H800
+                        iData(I) = &H800
                     Next
                     For I = &H1F4 To &H3E6
                         iData(I) = &H266
@@ -101,7 +101,7 @@ Partial Public Class FormSignature
                         iData(I) = 1434 - (I - &HFA) * 5.759036144578313
                     Next
                     For I = &H1F4 To &H2ED
-                        iData(I) = &H800 - I * 1434 / &HF9
+                        iData(I) = &H800 - (I - &H1F4) * 1434 / &HF9
                     Next
                     For I = &H2EE To &H3E7
                         ' Climbs with the same 1434 / 249 slope, from 614 at I = 750 to 2048 at I
@@ -119,23 +119,23 @@ Partial Public Class FormSignature
                         iData(I) = 1434 - (I - &HFA) * 5.759036144578313
                     Next
                     For I = &H1F4 To &H2ED
-                        iData(0) = &H800
+                        iData(I) = &H800
                     Next
                     For I = &H2EE To &H3E7
-                        iData(0) = &H800
+                        iData(I) = &H800
                     Next
                 Case 8
                     'Positive Clipped PWM
                     For I = 0 To &HF9
-                        iData(0) = &H800
+                        iData(I) = &H800
                     Next
                     For I = &HFA To &H1F3
-                        iData(0) = &H800
+                        iData(I) = &H800
                     Next
                     For I = &H1F4 To &H2ED
                         ' The last two segments use the same formulas as Case 6's third and fourth
                         ' segments.
-                        iData(I) = &H800 - I * 1434 / &HF9
+                        iData(I) = &H800 - (I - &H1F4) * 1434 / &HF9
                     Next
                     For I = &H2EE To &H3E7
                         iData(I) = 614 + (I - &H2EE) * 5.759036144578313
@@ -158,12 +158,12 @@ Partial Public Class FormSignature
                         iData(I) = I * 3
                     Next
                     For I = &H1F4 To &H3E7
-                        iData(0) = &H800
+                        iData(I) = &H800
                     Next
                 Case 11
                     'Positive Truncated2 PWM
                     For I = 0 To &H1F3
-                        iData(0) = &H800
+                        iData(I) = &H800
                     Next
                     For I = &H1F4 To &H3E7
                         ' Uses the same second-half ramp as Case 9.
@@ -454,7 +454,7 @@ Partial Public Class FormSignature
         End Try
 
     End Sub
-    Private Sub chkFilter_gotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkFilter.CheckedChanged
+    Private Sub chkFilter_gotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkFilter.GotFocus
 
         Try
             Me.chkRealtime.Checked = m_bRealTime
@@ -507,7 +507,10 @@ Partial Public Class FormSignature
 
             m_StoredTrackerSigData = Nothing
 
-            QuerySignature(m_TrackerSigData)
+            If Not QuerySignature(m_TrackerSigData) Then
+                Me.chkRealtime.Checked = m_bRealTime
+                Exit Sub
+            End If
             picTrackerSignature.Invalidate()
             ' Update forces the pending repaint to run immediately, so the captured reading is on
             ' screen before the copy.
