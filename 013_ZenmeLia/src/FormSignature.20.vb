@@ -24,6 +24,7 @@ Partial Public Class FormSignature
             ' Warns when the package type is one that the relay lookup in SetTestRelay also skips.
             If cboPackage.Text.ToUpper = "PROBE" Or cboPackage.Text.ToUpper = "MULTI" Or cboPackage.Text.ToUpper = "MULTISIP" Then
                 DisplayMessage("The package type " & cboPackage.Text & " is not supported by the scanner.", MsgBoxStyle.Critical, "Scanner Scan")
+                Exit Sub
             End If
 
             btnStop.Text = StopScan
@@ -348,14 +349,14 @@ Partial Public Class FormSignature
                         End If
                     End If
                 End If
-                ' On the last pin the pass or fail uses m_AltDeviation, the deviation of this
-                ' final comparison, and store mode shows no result at all; either way the scan
+                ' On the last pin the pass or fail uses m_ScanDeviation, the worst deviation of
+                ' the scan, and store mode shows no result at all; either way the scan
                 ' then stops.
                 If ConvertToInteger(cboTestRelay.Text) >= ConvertToInteger(cboNumberOfPins.Text) Then
                     If m_StoreMode = False Then
                         Dim sGeneralDefaults() As String
                         sGeneralDefaults = Split(g_Defaults.GetGeneralDefaults, vbTab)
-                        If m_AltDeviation > 0 Then
+                        If m_ScanDeviation > 0 Then
                             If chkScannerSOD.Checked Then
                                 HandleScannerStopOnDifference(True)
                                 Return
@@ -454,13 +455,15 @@ Partial Public Class FormSignature
                                                Handles btnStore.Click
         Try
             If btnStore.Text = "Scan &Hold" Then
+                ' Relay 0 is selected before store mode is on, so that change stores nothing; the
+                ' first tick then moves to relay 1 and stores pin 1.
+                cboTestRelay.Text = "0"
                 m_StoreMode = True
                 btnStore.Text = "&Cancel"
                 EnableTrackerScannerControls(False, m_StoreMode)
                 btnStop.Enabled = False
                 btnStop.Text = StopScan
                 lblScanResults.Text = ""
-                cboTestRelay.Text = "1"
                 timerScan.Enabled = True
             Else
                 m_StoreMode = False
