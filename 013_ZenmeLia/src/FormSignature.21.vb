@@ -287,6 +287,10 @@ Partial Public Class FormSignature
                         chkScanContinuous.Enabled = False
                         chkScanList.Enabled = False
                         chkStopOnFailureSCAN.Enabled = False
+                        g_ScanInProcess = False
+                        g_Dorrovel.EnablePanes(True, True, True, True, True, True)
+                        g_Dorrovel.TreeFormGridEnable(True, 4)
+                        g_Dorrovel.TreeFormGridUpdate(4, False)
                         Return False
                     End If
 
@@ -370,7 +374,7 @@ Partial Public Class FormSignature
                     Result = False
                 End If
             Else
-                Result = False
+                Return False
             End If
         Catch ex As Exception
             ' Any exception, including a failed field conversion, stops the elapsed timer and
@@ -380,9 +384,9 @@ Partial Public Class FormSignature
             Result = False
         End Try
 
-        ' Shared cleanup reached after a finished run, a No answer, a scan already in progress or
-        ' an exception; the early validation returns never reach it, and they run before the scan
-        ' flag is raised.
+        ' Shared cleanup reached after a finished run, a No answer or an exception; the early
+        ' validation returns and a scan already in progress never reach it, and the validation
+        ' returns run before the scan flag is raised.
         g_ScanInProcess = False
 
         g_Dorrovel.EnablePanes(True, True, True, True, True, True)
@@ -470,8 +474,8 @@ Partial Public Class FormSignature
                 End If
             End If
 
-            ' The scan flag is raised before the prompt; a No answer or a scan already in progress
-            ' leaves Result False and reaches the cleanup below.
+            ' The scan flag is raised before the prompt; a No answer leaves Result False and reaches
+            ' the cleanup below, and a scan already in progress returns False at once.
             If Not g_ScanInProcess Then
                 g_ScanInProcess = True
 
@@ -578,6 +582,9 @@ Partial Public Class FormSignature
                         chkScanContinuous.Enabled = False
                         chkScanList.Enabled = False
                         chkStopOnFailureSCAN.Enabled = False
+                        g_ScanInProcess = False
+                        g_Dorrovel.TreeFormGridEnable(True, 4)
+                        g_Dorrovel.TreeFormGridUpdate(4, False)
                         Return Nothing
                     End If
 
@@ -657,7 +664,7 @@ Partial Public Class FormSignature
                     Result = False
                 End If
             Else
-                Result = False
+                Return False
             End If
 
         Catch ex As Exception
