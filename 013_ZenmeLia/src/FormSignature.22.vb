@@ -185,7 +185,7 @@ Partial Public Class FormSignature
         Dim liter As Integer
         Try
             '--- disallow another press if already in the middle of a long scan
-            If g_ScanInProcess Then Exit Try
+            If g_ScanInProcess Then Exit Sub
 
             ' A sequence with a non-empty id other than "0" is required; these exits come before
             ' any control is disabled, so nothing needs restoring.

@@ -67,4 +67,23 @@ Public Class SignaturePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Start pressed again while a scan runs (its g_ScanInProcess raised) starts nothing and leaves the running
+    ''' scan's flag set, so the scan keeps Start blocked until it ends.
+    ''' </summary>
+    <Fact>
+    Public Sub StartDuringAScanLeavesTheScanRunning()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            OpenBoard(main, MakeBoard())
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            SetGlobal("g_ScanInProcess", True)
+            sig.GetType().GetMethod("btnStartSCAN_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(sig, New Object() {Nothing, EventArgs.Empty})
+            Assert.True(CBool(GetGlobal("g_ScanInProcess")))
+        Finally
+            SetGlobal("g_ScanInProcess", False)
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
 End Class
