@@ -74,6 +74,7 @@ Partial Public Class FormSignature
         Dim sStimText As String
         Dim bTimePIN As Boolean
         Dim aTempStimulus As Byte()
+        Dim bScanError As Boolean = False
         ' The resets below run at the start of every call, so nothing carries over from an earlier
         ' DoScan on the same form.
         Iter = 0
@@ -1069,19 +1070,18 @@ Partial Public Class FormSignature
                                     picScanningSignature.Refresh()
                                 End If
                             End If
+                            ' As in the sequence runs, the worst stimulus pass sets the component
+                            ' result.
+                            If dbDeviation > dbTotalDeviation Then dbTotalDeviation = dbDeviation
+
                             ' With Stop On Failure ticked, a positive running total ends
-                            ' continuous scanning after this pass. This test runs before the
-                            ' current pass's deviation is added, so a first failing pass is only
-                            ' caught on the next check.
+                            ' continuous scanning after this pass. This test runs after the
+                            ' current pass's deviation is added, so a first failing pass is
+                            ' caught at once.
                             If (dbTotalDeviation > 0 And chkStopOnFailureSCAN.Checked = True) Or m_CancelScanning = True Then
                                 chkScanContinuous.Checked = False
 
                             End If
-
-
-                            ' As in the sequence runs, the worst stimulus pass sets the component
-                            ' result.
-                            If dbDeviation > dbTotalDeviation Then dbTotalDeviation = dbDeviation
 
                             If StimNum >= iEstimatedSequence Or StimIter = -1 Or m_CancelScanning Then Exit Do
 
@@ -1201,6 +1201,9 @@ Partial Public Class FormSignature
             Catch ex As Exception
                 DisplayException(ex)
                 m_CancelScanning = True
+                bScanError = True
+                timerScanningElapsed.Enabled = FALSE
+                m_ScanInfo.StartScan.Enabled = TRUE
 
             End Try
 
@@ -1222,7 +1225,7 @@ Partial Public Class FormSignature
             ' caught.
             g_Dorrovel.ScanUpdate(-1)
 
-            Return TRUE
+            Return Not bScanError
 
         Catch ex As Exception
             timerScanningElapsed.Enabled = FALSE
