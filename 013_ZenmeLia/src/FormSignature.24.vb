@@ -15,9 +15,9 @@ Partial Public Class FormSignature
         Try
             ' set up row to be added to database
             Dim iCount As Integer
-            ' The array length is taken from g_Sequence's column count, so the indexes used below
+            ' The array length is taken from g_SeqScan's column count, so the indexes used below
             ' must fit within that count.
-            g_Sequence.GetColumnCount(iCount)
+            g_SeqScan.GetColumnCount(iCount)
             ' The array upper bound is iCount - 1, so there is one slot per column; slots 0 and 2
             ' and everything past 6 stay Nothing.
             Dim newrow(iCount - 1) As Object
@@ -118,6 +118,8 @@ Partial Public Class FormSignature
         Dim sLevel As String = ""
         Dim bStorePassed As Boolean
         Dim rowGeneral As DataRow = Nothing
+        Dim outfile As FileStream = Nothing
+        Dim writer As StreamWriter = Nothing
 
         Try
             ' There is no sequence to read settings from if g_Sequence is missing, its id is
@@ -142,10 +144,10 @@ Partial Public Class FormSignature
                 If bStoreASCII Then
                     If sFileName <> "" Then
                         ' get output stream
-                        Dim outfile As New FileStream(sFileName, FileMode.Append)
+                        outfile = New FileStream(sFileName, FileMode.Append)
 
                         ' prepare file for write
-                        Dim writer As New StreamWriter(outfile)
+                        writer = New StreamWriter(outfile)
                         writer.BaseStream.Seek(0, SeekOrigin.End)
 
                         ' store ascii
@@ -174,6 +176,8 @@ Partial Public Class FormSignature
 
                 ' Runs on every exit from the inner Try, including the early Return False.
                 g_Dorrovel.Cursor = Cursors.Default
+                If writer IsNot Nothing Then writer.Close()
+                If outfile IsNot Nothing Then outfile.Close()
             End Try
             ' Reached only after the inner Catch has shown an exception.
             Return False
@@ -582,9 +586,9 @@ QuitScanSequence:
             DisplayException(ex)
         End Try
 
-        ' Reached only after an exception; the function then ends with no Return, so its Integer
-        ' result is 0.
+        ' Reached only after an exception; the function then returns -1.
         g_Dorrovel.SetStatusMessage("", False)
+        Return -1
 
     End Function
 #End Region
@@ -868,10 +872,11 @@ QuitScanList:
             Return iFailCount
 
         Catch ex As Exception
-            ' After an exception the function ends with no Return, so the caller receives 0, and
-            ' the scan counters are left as they were.
+            ' After an exception the caller receives -1, and the scan counters are left as they
+            ' were.
             DisplayException(ex)
         End Try
+        Return -1
 
     End Function
 
