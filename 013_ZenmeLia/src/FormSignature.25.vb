@@ -5,7 +5,7 @@ Partial Public Class FormSignature
     ''' Scans the listed items in order, starting at the item whose CompNetId equals lCompNetId;
     ''' earlier items are skipped. Returns the number of components with a positive deviation, or -1
     ''' on a scan error or a stop. dSequenceDeviation is raised to the largest deviation seen. If an
-    ''' exception is caught it is displayed and the function returns 0.
+    ''' exception is caught it is displayed and the function returns -1.
     ''' </summary>
     Private Function ContinueScanList(ByVal saItems() As String,
     ByVal lCompNetId As Long,
@@ -39,7 +39,7 @@ ByRef iFailed As Integer) As Integer
             ' resumes at index 2. After a Retry from the completion dialog, bRestart skips that
             ' extra step, so the same item is scanned again.
             For iNdx = saItems.GetLowerBound(0) To saItems.GetUpperBound(0)
-                If bRedo AndAlso iNdx > 0 Then
+                If bRedo Then
                     If bRestart = False Then iNdx = iNdx - 1
                     bRestart = False
                     bRedo = False
@@ -209,6 +209,8 @@ ScanComplete:
 
         Catch ex As Exception
             DisplayException(ex)
+            iFailed = -1
+            Return iFailed
         End Try
 
 
@@ -219,7 +221,7 @@ ScanComplete:
     ''' stimulus pass, starting at the component whose CompNetId equals lCompNetId. Returns 1 when
     ''' the stimulus instructions are cancelled or a scan error occurs, -1 when stopped (after
     ''' saving the state), and 0 otherwise. iFailed and dSequenceDeviation accumulate through ByRef.
-    ''' After a caught exception, the status message is cleared and 0 is returned.
+    ''' After a caught exception, the status message is cleared and 1 is returned.
     ''' </summary>
     Private Function ContinueScanSequence(ByVal lCompNetId As Long, ByRef dSequenceDeviation As Double, ByVal iStimulusid As Integer,
     ByVal iStimulusCount As Integer, ByVal lSeqScanId As Long, ByRef iFailed As Integer) As Integer
@@ -304,6 +306,7 @@ ScanComplete:
                                     chkStopOnFailureSCAN.Enabled = False
                                     m_StopScanning = True
                                     Me.RefreshSignaturesTab(False)
+                                    frmInst.Dispose()
                                     Return 1
                                 End If
                             End If
@@ -480,12 +483,12 @@ ScanComplete:
                                 End Select
 
 
-' Unlike the list scan, the deviation here is counted even after a redo result, so a redone
-' component can add to iFailed more than once.
+' As in the list scan, the deviation is not counted after a redo result, so a redone
+' component adds to iFailed once.
 ScanComplete:
 
                                 'check for compnet fail
-                                If dDeviation > 0.0# Then iFailed += 1
+                                If bRedo = False AndAlso dDeviation > 0.0# Then iFailed += 1
                                 If dSequenceDeviation < dDeviation Then dSequenceDeviation = dDeviation
 
                                 ' Same deletion and NewScanId reload as in the list scan; then the
@@ -540,9 +543,10 @@ ScanComplete:
                             End If
                         End If
 
-                        ' Returns after the stimulus cleanup but before frmInst is disposed and
+                        ' Returns after the stimulus cleanup and after frmInst is disposed, but
                         ' before the prober is homed.
                         If bScanError Then
+                            frmInst.Dispose()
                             Return 1
                         End If
 
@@ -598,9 +602,10 @@ ScanComplete:
             DisplayException(ex)
         End Try
 
-        ' Reached only after an exception is caught; the function then returns 0, the default for
-        ' Integer.
+        ' Reached only after an exception is caught; the function then returns 1, as for a scan
+        ' error.
         g_Dorrovel.SetStatusMessage("", False)
+        Return 1
 
 
     End Function
