@@ -268,9 +268,9 @@ Partial Public Class FormSignature
                 sCommonPin = " Connect the black probe to Component " & RTrim(ConvertToString(drCompNet("Name"))) & ", Pin " & RTrim(ConvertToString(drRange("CommonPin1"))) & " as Common Pin 1"
             End If
             ' The second common pin is appended to the first. If only CommonPin2 is set, the text
-            ' starts with " and connect".
+            ' starts with " Connect".
             If ConvertToInteger(drRange("CommonPin2")) <> 0 Then
-                sCommonPin = sCommonPin & " and connect the black probe to Component " & RTrim(ConvertToString(drCompNet("Name"))) & ", Pin " & RTrim(ConvertToString(drRange("CommonPin2"))) & " as Common Pin 2"
+                sCommonPin = If(sCommonPin Is Nothing, " Connect", sCommonPin & " and connect") & " the black probe to Component " & RTrim(ConvertToString(drCompNet("Name"))) & ", Pin " & RTrim(ConvertToString(drRange("CommonPin2"))) & " as Common Pin 2"
             End If
             ' When neither common pin is set, the text tells the operator to use the board's
             ' common instead.
