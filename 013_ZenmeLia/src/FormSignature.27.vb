@@ -345,6 +345,11 @@ Partial Public Class FormSignature
                                     drConn = dtPin.Rows.Item(index)
                                 End If
                             Loop Until (((index <= 0) Or (ConvertToBoolean(drConn.Item("ScanPin")) = True)))
+
+                            If (index < 0) Then
+                                index = 0
+                                drConn = dtPin.Rows.Item(index)
+                            End If
                         Else
                             index = 0
                             drConn = dtPin.Rows.Item(index)
@@ -409,6 +414,7 @@ Partial Public Class FormSignature
                                         ' whole scan.
                                         If (ConvertToBoolean(drConn.Item("Pause")) = True) Then
 
+                                            bin = Nothing
                                             objPinInstructions = New ClsBase(gDatabaseObject, "PinInstructions", "InstId")
                                             If Not (objPinInstructions Is Nothing) Then
 
@@ -811,11 +817,12 @@ Partial Public Class FormSignature
 
                                                                 GoTo PinChange_ConnectDone
                                                             Case OpenCheckType(2)
-                                                                g_Dorrovel.DoScanZMotorPower(True)
 
                                                                 ' if open, repeat the move up and the move down by the recheck depth
                                                                 ' if not open then move on to the next range
                                                                 If (IsOpen(m_TrackerSigData) = True) Then
+                                                                    g_Dorrovel.DoScanZMotorPower(True)
+
                                                                     ' With general default 12 at 0 the body never runs,
                                                                     ' and the second reading is taken without another
                                                                     ' touch-down. Exit For here leaves only this loop,
@@ -903,7 +910,9 @@ PinChange_ConnectDone:
                                                     ' current scan id unless scan default 10 suppresses
                                                     ' records.
                                                     If (TabControl.SelectedIndex = 1) Then
-                                                        DrawGraticuleAndSignature(picScanningSignature, picScanningSignature.CreateGraphics(), drRange)
+                                                        Using gSig As System.Drawing.Graphics = picScanningSignature.CreateGraphics()
+                                                            DrawGraticuleAndSignature(picScanningSignature, gSig, drRange)
+                                                        End Using
                                                     End If
 
                                                     If (ConvertToBoolean(arrScan(10)) = False) Then
@@ -923,6 +932,7 @@ PinChange_ConnectDone:
                                                 ' get the pin range setting external
                                                 sSql = "SELECT * FROM PinExternals WHERE PinId = " & ConvertToLong(drRange.Item("PinId")).ToString & " AND ExternalNumber = " & compId.ToString
                                                 dtPinExternal = New DataTable()
+                                                drPinExternal = Nothing
 
                                                 If g_PinExternal.ExecuteQuery(sSql, dtPinExternal) = True Then
                                                     If dtPinExternal IsNot Nothing Then
@@ -935,6 +945,7 @@ PinChange_ConnectDone:
                                                 ' get the component range setting
                                                 sSql = "SELECT * FROM ComponentExternals WHERE CompNetId = " & ConvertToString(drCompNet.Item("CompNetId")) & " AND ExternalNumber = " & compId.ToString
                                                 dtCompExternal = New DataTable()
+                                                drCompExternal = Nothing
 
                                                 If g_CompExternal.ExecuteQuery(sSql, dtCompExternal) = True Then
                                                     If dtCompExternal IsNot Nothing Then
@@ -947,6 +958,7 @@ PinChange_ConnectDone:
                                                 ' get the sequence range setting
                                                 sSql = "SELECT * FROM SequenceExternals WHERE SeqId = " & g_Sequence.GetId() & " AND ExternalNumber = " & compId.ToString
                                                 dtSeqExternal = New DataTable()
+                                                drSeqExternal = Nothing
 
                                                 If g_SeqExternal.ExecuteQuery(sSql, dtSeqExternal) = True Then
                                                     If dtSeqExternal IsNot Nothing Then
@@ -956,7 +968,9 @@ PinChange_ConnectDone:
                                                     End If
                                                 End If
 
-                                                DrawExternalGraticuleAndSignature(picScanningSignature, picScanningSignature.CreateGraphics(), 0, 0, drRange, drPinExternal, drCompExternal, drSeqExternal, 0)
+                                                Using gExt As System.Drawing.Graphics = picScanningSignature.CreateGraphics()
+                                                    DrawExternalGraticuleAndSignature(picScanningSignature, gExt, 0, 0, drRange, drPinExternal, drCompExternal, drSeqExternal, 0)
+                                                End Using
                                                 dtPinExternal.Clear()
                                                 dtPinExternal.Dispose()
                                                 dtPinExternal = Nothing
