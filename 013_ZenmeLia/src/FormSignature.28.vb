@@ -82,7 +82,9 @@ Partial Public Class FormSignature
             If g_Tracker IsNot Nothing Then
                 ' The signature is drawn only while the second tab (index 1) is selected.
                 If TabControl.SelectedIndex = 1 Then
-                    DrawGraticuleAndSignature(Me.picScanningSignature, Me.picScanningSignature.CreateGraphics(), drRange)
+                    Using gSig As System.Drawing.Graphics = Me.picScanningSignature.CreateGraphics()
+                        DrawGraticuleAndSignature(Me.picScanningSignature, gSig, drRange)
+                    End Using
                 End If
             End If
         Else
@@ -90,7 +92,7 @@ Partial Public Class FormSignature
             ' with sRangeSystemNumber. If no row is found, the matching variable stays Nothing.
             sSQL = "SELECT * FROM PinExternals WHERE PinId = " & ConvertToLong(drRange.Item("PinId")).ToString() & " AND ExternalNumber = " & sRangeSystemNumber.ToString()
             dth = New DataTable()
-            If Not g_PinExternal.ExecuteQuery(sSQL, dth) Then
+            If g_PinExternal.ExecuteQuery(sSQL, dth) Then
                 If dth IsNot Nothing AndAlso dth.Rows.Count > 0 Then drTrackerpbE = dth.Rows(0)
             End If
             sSQL = "SELECT * FROM ComponentExternals WHERE CompNetId = " & ConvertToLong(drCompNet.Item("CompNetId")).ToString() & " AND ExternalNumber = " & sRangeSystemNumber.ToString()
@@ -104,7 +106,9 @@ Partial Public Class FormSignature
                 If dts IsNot Nothing AndAlso dts.Rows.Count > 0 Then drSeqEx = dts.Rows(0)
             End If
             ' Any external row that was not found is passed as Nothing.
-            DrawExternalGraticuleAndSignature(Me.picScanningSignature, Me.picScanningSignature.CreateGraphics(), 0, 0, drRange, drTrackerpbE, drCompEx, drSeqEx, 0)
+            Using gExt As System.Drawing.Graphics = Me.picScanningSignature.CreateGraphics()
+                DrawExternalGraticuleAndSignature(Me.picScanningSignature, gExt, 0, 0, drRange, drTrackerpbE, drCompEx, drSeqEx, 0)
+            End Using
             ' All three tables are created on this path, so they can be cleared and disposed
             ' without null checks.
             dth.Clear()
