@@ -350,7 +350,7 @@ Partial Public Class FormSignature
 
                 If m_ExternalImage IsNot Nothing Then
                     m_ExternalImage.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
-                    bPicture = ms.GetBuffer
+                    bPicture = ms.ToArray()
 
                     If m_ExternalWaveform IsNot Nothing Then
                         ' Preserve keeps the waveform in slot 1 while adding the picture in slot
