@@ -934,11 +934,12 @@ Partial Public Class FormSignature
                 ModGlobal.g_Dorrovel.DrawImageCurrentScan(m_TSScanDateTime, m_TSStimulus, m_TSSeqScanId.ToString, m_TSScanId.ToString)
             End If
 
-            ModGlobal.g_Dorrovel.Cursor = Cursors.Default
-
         Catch ex As Exception
             ModGlobal.DisplayException(ex)
         End Try
+
+        ModGlobal.g_Dorrovel.Cursor = Cursors.Default
+        ModGlobal.g_Dorrovel.TreeFormGridEnable(True, 4)
 
         m_bTSEnabled = True
         TSTabEnable(True)
