@@ -313,9 +313,7 @@ Partial Public Class FormSignature
                             ' straight from the component's ConnectionType column instead of from
                             ' GetConnectionTypePromptAlignment.
                             If bUseConnectionType Then
-                                If GetConnectionTypePromptAlignment(MyDataRowComp, bUseScanner, bUseTracker, False) = False Then Exit Function
-
-                                Return TimeTemp
+                                If GetConnectionTypePromptAlignment(MyDataRowComp, bUseScanner, bUseTracker, False) = True Then Exit Function
                             Else
                                 sConnectionType = ConvertToString(MyDataRowComp.Item("ConnectionType"))
 
@@ -443,6 +441,7 @@ Partial Public Class FormSignature
                                             If bReadingFromDB Then
                                                 If myDataTableRange IsNot Nothing Then
                                                     For Each MyDataRowRangeOrder In myDataTableRange.Rows
+                                                        iRangeDelay = 0
                                                         ' An empty Tester or "Tracker" marks an internal
                                                         ' range. It costs 250 ms to connect plus its Delay
                                                         ' column, plus the drain delay from field 16 of the

@@ -68,6 +68,29 @@ Public Class SignaturePaneTests
     End Sub
 
     ''' <summary>
+    ''' The scan time estimated for a component, with the connection-type option the sequence estimates use,
+    ''' counts its scan pins: two pins with neither a tracker nor a scanner take 5 s each.
+    ''' </summary>
+    <Fact>
+    Public Sub ComponentEstimateCountsItsPins()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim sBoard As String = MakeBoard()
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim iRows As Integer
+            db.ExecuteNonQuery("UPDATE Sequences SET Type = 'Components' WHERE Name = 'SEQ-1'", iRows)
+            db.ExecuteNonQuery("UPDATE Pins SET ScanPin = 1 WHERE CompNetId = @Data1", New Object() {Nothing, ScannedComponentId}, iRows)
+            db.Dispose()
+            OpenBoard(main, sBoard)
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            Assert.Equal(TimeSpan.FromSeconds(10), CType(CallByName(sig, "EstimatedComponentScanTime", CallType.Method, CStr(ScannedComponentId), "U11"), TimeSpan))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Start pressed again while a scan runs (its g_ScanInProcess raised) starts nothing and leaves the running
     ''' scan's flag set, so the scan keeps Start blocked until it ends.
     ''' </summary>
