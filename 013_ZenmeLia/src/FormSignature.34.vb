@@ -670,6 +670,7 @@ Partial Public Class FormSignature
 
 					If nStoredP <= nComplexityP Then
 						nScan = nComplexity
+						nComplexityP = nStoredP
 						lCompScanId = ConvertToLong(Int(drCompTemp("CompScanId")))
 					End If
 				Next drCompTemp
