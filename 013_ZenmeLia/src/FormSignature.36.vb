@@ -208,6 +208,7 @@ Partial Public Class FormSignature
 
         Catch ex As Exception
             DisplayException(ex)
+            Return 3000.0#
         End Try
     End Function
 
@@ -236,6 +237,9 @@ Partial Public Class FormSignature
             ' Both file names are fixed, so each call overwrites the files written by the previous
             ' one.
             bTempImage.Save(g_BoardFilePath & "\TempCompare.bmp")
+            gImage.Dispose()
+            bTempImage.Dispose()
+            bStoredImage.Dispose()
 
             bCurrentImage = New Bitmap(New MemoryStream(baCurrentImage))
             bCurrentImage.Save(g_BoardFilePath & "\SourceCompare.bmp")
@@ -270,6 +274,8 @@ Partial Public Class FormSignature
             dArea = dDeviation
 
         Catch ex As Exception
+            dDeviation = 999
+            dArea = 99999
             DisplayException(ex)
         End Try
     End Sub
@@ -500,6 +506,7 @@ Partial Public Class FormSignature
 
         Catch ex As Exception
             DisplayException(ex)
+            Return 3000.0#
         End Try
 
     End Function
