@@ -56,10 +56,10 @@ Partial Public Class FormSignature
             g_Dorrovel.UpdateScanDataGrid()
             g_Dorrovel.SelectScanById(sCompScanId)
             RefreshSignaturesTab(True)
-            g_Dorrovel.Cursor = Cursors.Default
         Catch ex As Exception
             DisplayException(ex)
         End Try
+        g_Dorrovel.Cursor = Cursors.Default
         m_bTSEnabled = True
         TSTabEnable(True)
 
@@ -287,10 +287,10 @@ Partial Public Class FormSignature
                     ' Remaining is estimate minus elapsed. E.g. 00:30:00 less 00:05:12.3 leaves
                     ' 00:24:47.7.
                     RemainingTimeSpan = EstimatedTimeSpan.Subtract(ElapsedTimeSpan)
-                    ' The first 8 characters of a TimeSpan string are hours, minutes and seconds,
-                    ' so 00:05:12.3456789 shows as 00:05:12.
-                    m_ScanInfo.ElapsedTime.Text = ConvertToString(ElapsedTimeSpan).Substring(0, 8)
-                    m_ScanInfo.RemainingTime.Text = ConvertToString(RemainingTimeSpan).Substring(0, 8)
+                    ' Hours, minutes and seconds are shown, so 00:05:12.3456789 shows as
+                    ' 00:05:12.
+                    m_ScanInfo.ElapsedTime.Text = FormatTimeSpan(ElapsedTimeSpan)
+                    m_ScanInfo.RemainingTime.Text = FormatTimeSpan(RemainingTimeSpan)
                     m_ScanInfo.ElapsedTime.Refresh()
                     m_ScanInfo.RemainingTime.Refresh()
                 End If
@@ -301,6 +301,14 @@ Partial Public Class FormSignature
             DisplayException(ex)
         End Try
     End Sub
+
+    Private Function FormatTimeSpan(ByVal Span As TimeSpan) As String
+        Dim sSign As String = ""
+        If Span < TimeSpan.Zero Then sSign = "-"
+        Dim Whole As TimeSpan = Span.Duration()
+        Return sSign & String.Format("{0:00}:{1:00}:{2:00}", Math.Floor(Whole.TotalHours), Whole.Minutes, Whole.Seconds)
+    End Function
+
     ''' <summary>
     ''' Builds a parenthesised, comma-separated list of component scan ids, such as (12, 15, 20),
     ''' for an SQL IN clause. The bits of UserSelection pick which ids.
@@ -346,6 +354,7 @@ Partial Public Class FormSignature
                     ' appended.
                     dtTable = New DataTable
                     g_Scan.ExecuteQuery(strQuery, dtTable)
+                    strCompScanIds = Nothing
                     For Each drRow As DataRow In dtTable.Rows
                         If strCompScanIds Is Nothing Then
                             strCompScanIds = ConvertToString(drRow(0))
@@ -575,6 +584,7 @@ Partial Public Class FormSignature
         Catch ex As Exception
             DisplayException(ex)
         End Try
+        g_Dorrovel.TreeFormGridEnable(True, 4)
         m_bTSEnabled = True
         TSTabEnable(True)
         ' For the GoldDisk software types the merge button takes the focus after marking.
