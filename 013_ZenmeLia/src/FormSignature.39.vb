@@ -443,7 +443,7 @@ Partial Public Class FormSignature
                                 Next
 
                                 If iMinr < iSignature Then
-                                    iSignature = iMin
+                                    iSignature = iMinr
                                 End If
                             End If
                         End If
@@ -724,7 +724,12 @@ Partial Public Class FormSignature
             If tb.Rows.Count = 1 Then
                 dataRowComponent = tb.Rows(0)
             End If
-            If dataRowComponent Is Nothing Then Exit Sub
+            If dataRowComponent Is Nothing Then
+                g_Dorrovel.TreeFormGridEnable(True, 4)
+                g_Dorrovel.TreeFormGridEnable(True, 3)
+                g_Dorrovel.TreeFormGridEnable(True, 2)
+                Exit Sub
+            End If
 
             dataRowSignature = GetSignatureDataRow()
             sPinId = ConvertToString(ConvertToLong(dataRowSignature("PinId")))
@@ -787,7 +792,12 @@ Partial Public Class FormSignature
             If tb.Rows.Count = 1 Then
                 dataRowComponent = tb.Rows(0)
             End If
-            If dataRowComponent Is Nothing Then Exit Sub
+            If dataRowComponent Is Nothing Then
+                g_Dorrovel.TreeFormGridEnable(True, 4)
+                g_Dorrovel.TreeFormGridEnable(True, 3)
+                g_Dorrovel.TreeFormGridEnable(True, 2)
+                Exit Sub
+            End If
 
             dataRowSignature = GetSignatureDataRow()
             sPinId = ConvertToString(ConvertToLong(dataRowSignature("PinId")))

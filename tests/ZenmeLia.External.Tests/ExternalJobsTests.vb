@@ -236,6 +236,7 @@ Public Class ExternalJobsTests
             CloseSlots()
         End Try
     End Sub
+    End Sub
 End Class
 
 ''' <summary>The main window, started once for the tests, behind the activation dialog.</summary>

@@ -109,4 +109,28 @@ Public Class SignaturePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Group Edit on a cleared Troublesheet (no component to edit) opens no dialog and leaves the tree's pin, range
+    ''' and scan grids enabled.
+    ''' </summary>
+    <Fact>
+    Public Sub TroublesheetGroupEditWithoutAComponentLeavesTheGridsEnabled()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            OpenBoard(main, MakeBoard())
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            CallByName(sig, "ClearTroublesheet", CallType.Method)
+            sig.GetType().GetMethod("TSGroupEdit", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(sig, New Object() {Nothing, EventArgs.Empty})
+            For Each sGrid As String In {"dgPin", "dgRange", "dgScan"}
+                Assert.True(CType(Field(Field(main, "m_TreeForm"), sGrid), Control).Enabled, sGrid)
+            Next
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
 End Class

@@ -211,4 +211,8 @@ Public Class TreeEditTests
             CloseMainWindow(main)
         End Try
     End Sub
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
 End Class
