@@ -190,9 +190,9 @@ Partial Public Class FormSignature
                             cboFrequency.Text = Frequency2800(iFreq1)
                     End Select
                 Case "SODMIN"
-                    ' Picks the larger of the two half-winners' indexes. For example, iFreq1 = 3
-                    ' and iFreq2 = 5 selects entry 5, and equal indexes select iFreq1.
-                    If iFreq1 < iFreq2 Then
+                    ' Picks the smaller of the two half-winners' indexes. For example, iFreq1 = 3
+                    ' and iFreq2 = 5 selects entry 3, and equal indexes select iFreq1.
+                    If iFreq1 > iFreq2 Then
                         Select Case g_SoftwareTester
                             Case SoftwareTester.Normal
                                 If ConvertToBoolean(sBoardRange(30)) Then
@@ -215,7 +215,7 @@ Partial Public Class FormSignature
                                 cboFrequency.Text = Frequency2800(iFreq1)
                         End Select
                     End If
-                ' Uses the same rule as SODMIN, taking the larger of iFreq1 and iFreq2.
+                ' Takes the larger of iFreq1 and iFreq2.
                 Case "SODMAX"
                     If iFreq1 < iFreq2 Then
                         Select Case g_SoftwareTester
