@@ -513,7 +513,7 @@ Partial Public Class FormProber
             bmpTarget.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
             bmpTarget.Dispose()
             GC.Collect()
-            Dim arrBytes As Byte() = ms.GetBuffer()
+            Dim arrBytes As Byte() = ms.ToArray()
 
             Dim dX1, dY1, dX2, dY2 As Double
             ' Fills the four stored alignment coordinates by reference. They are passed with the

@@ -188,10 +188,10 @@ Partial Public Class FormSignature
 
                                                 stream.SetLength(0)
                                                 ' The hardware image is saved as a BMP into the
-                                                ' stream, and the stream's buffer is sent as @Data1.
+                                                ' stream, and the stream's contents are sent as @Data1.
                                                 curSig.HardwareImage.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
 
-                                                byImage = stream.GetBuffer()
+                                                byImage = stream.ToArray()
                                                 ' Slot 0 of Arguments is left empty. Slot 1 matches
                                                 ' @Data1 and, in the curve update, slot 2 matches
                                                 ' @Data2.
@@ -303,6 +303,7 @@ Partial Public Class FormSignature
                             If DisplayMessage("No Troublesheet Signatures", MsgBoxStyle.YesNo, "Replace Signature", False) = MsgBoxResult.No Then
                                 Return False
                             End If
+                            Exit Select
                         End If
 
                         ' On this tab the component is looked up by m_TSCompNetId, not by the
@@ -332,7 +333,7 @@ Partial Public Class FormSignature
                                                 stream.SetLength(0)
                                                 curSig.HardwareImage.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
 
-                                                byImage = stream.GetBuffer()
+                                                byImage = stream.ToArray()
                                                 ReDim Arguments(1)
                                                 Arguments(1) = byImage
                                                 If Not g_Signature.ExecuteNonQuery(sSQL, Arguments) Then

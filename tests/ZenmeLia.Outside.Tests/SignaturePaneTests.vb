@@ -129,6 +129,44 @@ Public Class SignaturePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Replace Pin on a pin that stores pictures writes the picture taken into its signature's Picture, byte for byte
+    ''' the bitmap as saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ReplacePinStoresThePictureAsSaved()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            OpenBoard(main, MakeBoard())
+            Dim db As Object = GetGlobal("gDatabaseObject")
+            Dim pins As New DataTable
+            db.ExecuteQuery("SELECT PinId FROM Pins WHERE Name = 'U11-1'", pins)
+            Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", pins.Rows(0)(0), "RangeNumber", 1})
+            Dim iSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iRange})
+            Dim data As New DataTable
+            data.Columns.Add("PinId", GetType(Integer))
+            data.Columns.Add("GetImage", GetType(Boolean))
+            data.Columns.Add("SigId", GetType(Integer))
+            data.Rows.Add(pins.Rows(0)(0), True, iSig)
+            Dim picture As New Drawing.Bitmap(10, 10)
+            Dim saved() As Byte
+            Using stream As New IO.MemoryStream
+                picture.Save(stream, Drawing.Imaging.ImageFormat.Bmp)
+                saved = stream.ToArray()
+            End Using
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            sig.GetType().GetField("m_Signatures", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(sig, New FormSignature.StructSig() {New FormSignature.StructSig With {.dtSigData = data, .HardwareImage = picture, .HardwareSet = True}})
+            CType(Field(sig, "TabControl"), TabControl).SelectedIndex = 0
+            Dim replace As MethodInfo = sig.GetType().GetMethod("SigReplacePin", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(Integer), GetType(Boolean)}, Nothing)
+            Assert.True(CBool(replace.Invoke(sig, New Object() {0, False})))
+            Dim stored As New DataTable
+            db.ExecuteQuery("SELECT Picture FROM Signatures WHERE SigId = " & iSig, stored)
+            Assert.Equal(saved, CType(stored.Rows(0)(0), Byte()))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
             CloseMainWindow(main)
         End Try
     End Sub
