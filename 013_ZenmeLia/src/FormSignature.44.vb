@@ -437,7 +437,7 @@ Partial Public Class FormSignature
                     ' GetComponentSelectionValues(1, k) for each list and
                     ' GetComponentSettingDefaults(1) for each default.
                     SelectionTooltips = g_External.GetComponentSelectionTooltips(1)
-                    pbExternal2.ContextMenu = SigContextMenu
+                    pbExternal1.ContextMenu = SigContextMenu
                     If SelectionNames(0) <> "" Then
                         lblExternal1CompSelection0.Text = SelectionNames(0)
                         lblExternal1CompSelection0.Visible = True
@@ -597,7 +597,7 @@ Partial Public Class FormSignature
                     ' tooltips come from GetPinSelectionNames and GetPinSelectionTooltips, and the
                     ' lists from GetPinSelectionValues(1, k).
                     SelectionTooltips = g_External.GetPinSelectionTooltips(1)
-                    pbExternal2.ContextMenu = SigContextMenu
+                    pbExternal1.ContextMenu = SigContextMenu
                     If SelectionNames(0) <> "" Then
                         lblExternal1PinSelection0.Text = SelectionNames(0)
                         lblExternal1PinSelection0.Visible = True
