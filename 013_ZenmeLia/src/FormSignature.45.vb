@@ -73,8 +73,11 @@ Partial Public Class FormSignature
             ' Motor power is switched off only for the length of the query and switched back on as
             ' soon as it returns, whatever code it returns.
             g_Dorrovel.DoScanZMotorPower(False)
-            ReturnCode = g_External.QueryReading(1, ReadScaled, Voltage, Current, strPartNumber, strPartDescription, strPartDeviceName, 0)
-            g_Dorrovel.DoScanZMotorPower(True)
+            Try
+                ReturnCode = g_External.QueryReading(1, ReadScaled, Voltage, Current, strPartNumber, strPartDescription, strPartDeviceName, 0)
+            Finally
+                g_Dorrovel.DoScanZMotorPower(True)
+            End Try
 
             ' A nonzero code is the instrument's failure signal, and ErrorMessage turns that code,
             ' for this same instrument index, into the text shown to the user.
@@ -180,8 +183,11 @@ Partial Public Class FormSignature
             g_Dorrovel.DoScanZMotorPower(False)
             ' QueryWaveform receives the already sized field for instrument 1, so the buffer
             ' length depends entirely on the limits read just before.
-            ReturnCode = g_External.QueryWaveform(1, m_External1Waveform, 0)
-            g_Dorrovel.DoScanZMotorPower(True)
+            Try
+                ReturnCode = g_External.QueryWaveform(1, m_External1Waveform, 0)
+            Finally
+                g_Dorrovel.DoScanZMotorPower(True)
+            End Try
             If (ReturnCode <> 0) Then
                 DisplayMessage("Unable to Query Waveform:" & vbCr & g_External.ErrorMessage(1, ReturnCode), MsgBoxStyle.Critical, "Query External Waveform", True)
                 Return False
@@ -261,8 +267,11 @@ Partial Public Class FormSignature
 
             ' Motor power is off only around the instrument 2 query.
             g_Dorrovel.DoScanZMotorPower(False)
-            ReturnCode = g_External.QueryReading(2, ReadScaled, Voltage, Current, strPartNumber, strPartDescription, strPartDeviceName, 0)
-            g_Dorrovel.DoScanZMotorPower(True)
+            Try
+                ReturnCode = g_External.QueryReading(2, ReadScaled, Voltage, Current, strPartNumber, strPartDescription, strPartDeviceName, 0)
+            Finally
+                g_Dorrovel.DoScanZMotorPower(True)
+            End Try
 
             If (ReturnCode <> 0) Then
                 DisplayMessage("Unable to Query Reading:" & vbCr & g_External.ErrorMessage(2, ReturnCode), MsgBoxStyle.Critical, "Query External Reading", True)
@@ -359,8 +368,11 @@ Partial Public Class FormSignature
             End If
             g_Dorrovel.DoScanZMotorPower(False)
             ' The motor is unpowered only while this query runs.
-            ReturnCode = g_External.QueryWaveform(2, m_External2Waveform, 0)
-            g_Dorrovel.DoScanZMotorPower(True)
+            Try
+                ReturnCode = g_External.QueryWaveform(2, m_External2Waveform, 0)
+            Finally
+                g_Dorrovel.DoScanZMotorPower(True)
+            End Try
             If (ReturnCode <> 0) Then
                 DisplayMessage("Unable to Query Waveform:" & vbCr & g_External.ErrorMessage(2, ReturnCode), MsgBoxStyle.Critical, "Query External Reading", True)
                 Return False
@@ -424,8 +436,11 @@ Partial Public Class FormSignature
 
             ' Motor power is off only around the instrument 3 query.
             g_Dorrovel.DoScanZMotorPower(False)
-            ReturnCode = g_External.QueryReading(3, ReadScaled, Voltage, Current, strPartNumber, strPartDescription, strPartDeviceName, 0)
-            g_Dorrovel.DoScanZMotorPower(True)
+            Try
+                ReturnCode = g_External.QueryReading(3, ReadScaled, Voltage, Current, strPartNumber, strPartDescription, strPartDeviceName, 0)
+            Finally
+                g_Dorrovel.DoScanZMotorPower(True)
+            End Try
 
             ' A nonzero code returns False after a message built from ErrorMessage for index 3.
             If (ReturnCode <> 0) Then
@@ -512,8 +527,11 @@ Partial Public Class FormSignature
             End If
             ' The motor is unpowered only while this query runs.
             g_Dorrovel.DoScanZMotorPower(False)
-            ReturnCode = g_External.QueryWaveform(3, m_External3Waveform, 0)
-            g_Dorrovel.DoScanZMotorPower(True)
+            Try
+                ReturnCode = g_External.QueryWaveform(3, m_External3Waveform, 0)
+            Finally
+                g_Dorrovel.DoScanZMotorPower(True)
+            End Try
             If (ReturnCode <> 0) Then
                 DisplayMessage("Unable to Query Waveform:" & vbCr & g_External.ErrorMessage(3, ReturnCode), MsgBoxStyle.Critical, "Query External Reading", True)
                 Return False
@@ -587,8 +605,11 @@ Partial Public Class FormSignature
             Dim Current As Double
             ' Motor power is off only around the instrument 4 query.
             g_Dorrovel.DoScanZMotorPower(False)
-            ReturnCode = g_External.QueryReading(4, ReadScaled, Voltage, Current, strPartNumber, strPartDescription, strPartDeviceName, 0)
-            g_Dorrovel.DoScanZMotorPower(True)
+            Try
+                ReturnCode = g_External.QueryReading(4, ReadScaled, Voltage, Current, strPartNumber, strPartDescription, strPartDeviceName, 0)
+            Finally
+                g_Dorrovel.DoScanZMotorPower(True)
+            End Try
 
             ' A nonzero code returns False after a message built from ErrorMessage for index 4.
             If (ReturnCode <> 0) Then
@@ -901,8 +922,11 @@ Partial Public Class FormSignature
 
             ' The motor is unpowered only while this query runs.
             g_Dorrovel.DoScanZMotorPower(False)
-            ReturnCode = g_External.QueryWaveform(4, m_External4Waveform, 0)
-            g_Dorrovel.DoScanZMotorPower(True)
+            Try
+                ReturnCode = g_External.QueryWaveform(4, m_External4Waveform, 0)
+            Finally
+                g_Dorrovel.DoScanZMotorPower(True)
+            End Try
             ' A nonzero code returns False after a message built from ErrorMessage for index 4.
             If (ReturnCode <> 0) Then
                 DisplayMessage("Unable to Query Waveform:" & vbCr & g_External.ErrorMessage(4, ReturnCode), MsgBoxStyle.Critical, "Query External Reading", True)
