@@ -25,7 +25,7 @@ Partial Public Class FormSignature
         Dim iDacBitsMax As Integer
         Dim dPixelsPerVolt, dPixelsPerPoint, dPixelsPerTick As Double
         Dim i As Integer
-        Dim gWave As Graphics
+        Dim gWave As Graphics = Nothing
         Dim dVerticalMin As Double = Double.MaxValue
         Dim dVerticalMax As Double = Double.MinValue
         Dim dVoltageMin As Double = Double.MinValue
@@ -167,6 +167,8 @@ Partial Public Class FormSignature
             ' limits expect, are shown to the operator and turned into False rather than thrown.
             DisplayException(er)
             Return False
+        Finally
+            If gWave IsNot Nothing Then gWave.Dispose()
         End Try
     End Function
 
