@@ -63,7 +63,7 @@ Partial Public Class FormSignature
                 g_External.SetSequenceConfiguration(4, sCommands, sValues, bFlag)
 
                 '***************************************************************************
-                g_External.GetWaveformLimits(1, dMaxX, dMinX, dMaxY, dMinY, iNumX, iNumY, bTimeSeries, iPhase, iNumF)
+                g_External.GetWaveformLimits(4, dMaxX, dMinX, dMaxY, dMinY, iNumX, iNumY, bTimeSeries, iPhase, iNumF)
 
                 ' Time-series waveforms carry only Y samples; otherwise X and Y values are stored
                 ' together. Example: iNumX = 100 and iNumY = 100 give 200 slots (0 to 199); a time
