@@ -41,10 +41,11 @@ Partial Public Class FormSignature
         Dim imgPicture As Image = Nothing
         Dim imgStoredPicture As Image = Nothing
         Dim lBestCompScanId As Long
-        ' One stream serves both picture loads of a signature. It is replaced rather than reset
-        ' afterwards, so images already built from it keep their stream alive, as Image.FromStream
-        ' requires for the image's lifetime.
+        ' Each picture load of a signature has its own stream. Both are replaced rather than reset
+        ' after the comparison, once the images built from them are disposed, as Image.FromStream
+        ' requires the stream for the image's lifetime.
         Dim msImage As New System.IO.MemoryStream()
+        Dim msStoredImage As New System.IO.MemoryStream()
         Dim strSQL As String
 
         Try
@@ -99,7 +100,7 @@ Partial Public Class FormSignature
                                                     ' without conversion, so an 800-byte blob fills 100
                                                     ' values.
                                                     bytWaveform = ModGlobal.ConvertToByteArray(drSig("Waveform"))
-                                                    ReDim dWaveform(ModGlobal.ConvertToInteger(Buffer.ByteLength(bytWaveform) / 8))
+                                                    ReDim dWaveform((Buffer.ByteLength(bytWaveform) + 7) \ 8 - 1)
                                                     Buffer.BlockCopy(bytWaveform, 0, dWaveform, 0, Buffer.ByteLength(bytWaveform))
                                                 End If
                                                 If drStoredSig("Waveform") Is DBNull.Value Then
@@ -108,35 +109,29 @@ Partial Public Class FormSignature
                                                     ' Same decoding for the reference waveform. A DBNull
                                                     ' column gives Nothing rather than an empty array.
                                                     bytWaveform = ModGlobal.ConvertToByteArray(drStoredSig("Waveform"))
-                                                    ReDim dStoredWaveform(ModGlobal.ConvertToInteger(Buffer.ByteLength(bytWaveform) / 8))
+                                                    ReDim dStoredWaveform((Buffer.ByteLength(bytWaveform) + 7) \ 8 - 1)
                                                     Buffer.BlockCopy(bytWaveform, 0, dStoredWaveform, 0, Buffer.ByteLength(bytWaveform))
                                                 End If
                                                 If drSig("Picture") Is DBNull.Value Then
                                                     imgPicture = Nothing
                                                 Else
-                                                    ' The stream receives m_ExternalImage's BMP bytes
-                                                    ' and then the signature's picture blob before
-                                                    ' Image.FromStream reads it.
-                                                    m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                    ' The stream receives the signature's picture blob
+                                                    ' and is rewound before Image.FromStream reads it.
                                                     bytPicture = ModGlobal.ConvertToByteArray(drSig("Picture"))
                                                     msImage.Write(bytPicture, 0, bytPicture.Length)
+                                                    msImage.Position = 0
                                                     imgPicture = Image.FromStream(msImage)
                                                 End If
                                                 If drStoredSig("Picture") Is DBNull.Value Then
                                                     imgStoredPicture = Nothing
                                                 Else
-                                                    ' The reference picture is written into the same
-                                                    ' stream used for the new picture just above. The
-                                                    ' stream is swapped only after both images exist.
-                                                    m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                    ' The reference picture is written into its own
+                                                    ' stream, so each image has a separate source.
                                                     bytPicture = ModGlobal.ConvertToByteArray(drStoredSig("Picture"))
-                                                    msImage.Write(bytPicture, 0, bytPicture.Length)
-                                                    imgStoredPicture = Image.FromStream(msImage)
+                                                    msStoredImage.Write(bytPicture, 0, bytPicture.Length)
+                                                    msStoredImage.Position = 0
+                                                    imgStoredPicture = Image.FromStream(msStoredImage)
                                                 End If
-                                                ' Fresh stream for the next signature. The two
-                                                ' images built above still refer to the previous
-                                                ' one.
-                                                msImage = New System.IO.MemoryStream()
                                                 ' The range row is fetched per signature. Anything
                                                 ' other than exactly one row leaves drRange Nothing,
                                                 ' and that Nothing is still passed on.
@@ -157,6 +152,7 @@ Partial Public Class FormSignature
                                                 ' text and parsed with StringToDouble. False tells
                                                 ' it a reference signature exists.
                                                 CompareExternal(dReading, dStoredReading, dWaveform, dStoredWaveform, imgPicture, imgStoredPicture, ModGlobal.StringToDouble(ModGlobal.ConvertToString(drSig("PositiveTolerance"))), ModGlobal.StringToDouble(ModGlobal.ConvertToString(drSig("NegativeTolerance"))), dCompare, dCompare2, ModGlobal.ConvertToString(drSig("Tester")).Trim(), drRange, False)
+                                                ReleaseComparisonImages(imgPicture, imgStoredPicture, msImage, msStoredImage)
                                                 ' A new range table is created per signature, so
                                                 ' each one is cleared and disposed right after use.
                                                 dtRange.Clear()
@@ -166,7 +162,7 @@ Partial Public Class FormSignature
                                         End If
                                         ' Keeps the largest score seen for this candidate,
                                         ' together with the dCompare2 produced alongside it.
-                                        If dCompare > dMax Then
+                                        If bFound AndAlso dCompare > dMax Then
                                             dMax = dCompare
                                             dMax2 = dCompare2
                                         End If
@@ -231,33 +227,32 @@ Partial Public Class FormSignature
                                                 dWaveform = Nothing
                                             Else
                                                 bytWaveform = ModGlobal.ConvertToByteArray(drPinSig("Waveform"))
-                                                ReDim dWaveform(ModGlobal.ConvertToInteger(Buffer.ByteLength(bytWaveform) / 8))
+                                                ReDim dWaveform((Buffer.ByteLength(bytWaveform) + 7) \ 8 - 1)
                                                 Buffer.BlockCopy(bytWaveform, 0, dWaveform, 0, Buffer.ByteLength(bytWaveform))
                                             End If
                                             If drStoredPinSig("Waveform") Is DBNull.Value Then
                                                 dStoredWaveform = Nothing
                                             Else
                                                 bytWaveform = ModGlobal.ConvertToByteArray(drStoredPinSig("Waveform"))
-                                                ReDim dStoredWaveform(ModGlobal.ConvertToInteger(Buffer.ByteLength(bytWaveform) / 8))
+                                                ReDim dStoredWaveform((Buffer.ByteLength(bytWaveform) + 7) \ 8 - 1)
                                                 Buffer.BlockCopy(bytWaveform, 0, dStoredWaveform, 0, Buffer.ByteLength(bytWaveform))
                                             End If
                                             If drPinSig("Picture") Is DBNull.Value Then
                                                 imgPicture = Nothing
                                             Else
-                                                m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                                 bytPicture = ModGlobal.ConvertToByteArray(drPinSig("Picture"))
                                                 msImage.Write(bytPicture, 0, bytPicture.Length)
+                                                msImage.Position = 0
                                                 imgPicture = Image.FromStream(msImage)
                                             End If
                                             If drStoredPinSig("Picture") Is DBNull.Value Then
                                                 imgStoredPicture = Nothing
                                             Else
-                                                m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                                 bytPicture = ModGlobal.ConvertToByteArray(drStoredPinSig("Picture"))
-                                                msImage.Write(bytPicture, 0, bytPicture.Length)
-                                                imgStoredPicture = Image.FromStream(msImage)
+                                                msStoredImage.Write(bytPicture, 0, bytPicture.Length)
+                                                msStoredImage.Position = 0
+                                                imgStoredPicture = Image.FromStream(msStoredImage)
                                             End If
-                                            msImage = New System.IO.MemoryStream()
                                             ' Range settings are fetched again per signature,
                                             ' exactly as in the selection pass.
                                             strSQL = "SELECT *FROM Ranges WHERE RangeId = " & ModGlobal.ConvertToString(drPinSig("RangeId"))
@@ -272,6 +267,7 @@ Partial Public Class FormSignature
                                             ' False again, because a reference row was found for
                                             ' this signature.
                                             CompareExternal(dReading, dStoredReading, dWaveform, dStoredWaveform, imgPicture, imgStoredPicture, ModGlobal.StringToDouble(ModGlobal.ConvertToString(drPinSig("PositiveTolerance"))), ModGlobal.StringToDouble(ModGlobal.ConvertToString(drPinSig("NegativeTolerance"))), dCompare, dCompare2, ModGlobal.ConvertToString(drPinSig("Tester")).Trim(), drRange, False)
+                                            ReleaseComparisonImages(imgPicture, imgStoredPicture, msImage, msStoredImage)
                                             dtRange.Clear()
                                             dtRange.Dispose()
                                             dtRange = Nothing
@@ -323,33 +319,32 @@ Partial Public Class FormSignature
                                             dWaveform = Nothing
                                         Else
                                             bytWaveform = ModGlobal.ConvertToByteArray(drSig("Waveform"))
-                                            ReDim dWaveform(ModGlobal.ConvertToInteger(Buffer.ByteLength(bytWaveform) / 8))
+                                            ReDim dWaveform((Buffer.ByteLength(bytWaveform) + 7) \ 8 - 1)
                                             Buffer.BlockCopy(bytWaveform, 0, dWaveform, 0, Buffer.ByteLength(bytWaveform))
                                         End If
                                         If drStoredSig("Waveform") Is DBNull.Value Then
                                             dStoredWaveform = Nothing
                                         Else
                                             bytWaveform = ModGlobal.ConvertToByteArray(drStoredSig("Waveform"))
-                                            ReDim dStoredWaveform(ModGlobal.ConvertToInteger(Buffer.ByteLength(bytWaveform) / 8))
+                                            ReDim dStoredWaveform((Buffer.ByteLength(bytWaveform) + 7) \ 8 - 1)
                                             Buffer.BlockCopy(bytWaveform, 0, dStoredWaveform, 0, Buffer.ByteLength(bytWaveform))
                                         End If
                                         If drSig("Picture") Is DBNull.Value Then
                                             imgPicture = Nothing
                                         Else
-                                            m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                             bytPicture = ModGlobal.ConvertToByteArray(drSig("Picture"))
                                             msImage.Write(bytPicture, 0, bytPicture.Length)
+                                            msImage.Position = 0
                                             imgPicture = Image.FromStream(msImage)
                                         End If
                                         If drStoredSig("Picture") Is DBNull.Value Then
                                             imgStoredPicture = Nothing
                                         Else
-                                            m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                             bytPicture = ModGlobal.ConvertToByteArray(drStoredSig("Picture"))
-                                            msImage.Write(bytPicture, 0, bytPicture.Length)
-                                            imgStoredPicture = Image.FromStream(msImage)
+                                            msStoredImage.Write(bytPicture, 0, bytPicture.Length)
+                                            msStoredImage.Position = 0
+                                            imgStoredPicture = Image.FromStream(msStoredImage)
                                         End If
-                                        msImage = New System.IO.MemoryStream()
                                         strSQL = "SELECT *FROM Ranges WHERE RangeId = " & ModGlobal.ConvertToString(drSig("RangeId"))
                                         dtRange = New DataTable()
                                         ModGlobal.g_Range.ExecuteQuery(strSQL, dtRange)
@@ -362,6 +357,7 @@ Partial Public Class FormSignature
                                         ' bNoStored is False on this path because a reference row
                                         ' exists.
                                         CompareExternal(dReading, dStoredReading, dWaveform, dStoredWaveform, imgPicture, imgStoredPicture, ModGlobal.StringToDouble(ModGlobal.ConvertToString(drSig("PositiveTolerance"))), ModGlobal.StringToDouble(ModGlobal.ConvertToString(drSig("NegativeTolerance"))), dCompare, dCompare2, ModGlobal.ConvertToString(drSig("Tester")).Trim(), drRange, bNoStored)
+                                        ReleaseComparisonImages(imgPicture, imgStoredPicture, msImage, msStoredImage)
                                         dtRange.Clear()
                                         dtRange.Dispose()
                                         dtRange = Nothing
@@ -387,15 +383,15 @@ Partial Public Class FormSignature
                                         dWaveform = Nothing
                                     Else
                                         bytWaveform = ModGlobal.ConvertToByteArray(drSig("Waveform"))
-                                        ReDim dWaveform(ModGlobal.ConvertToInteger(Buffer.ByteLength(bytWaveform) / 8))
+                                        ReDim dWaveform((Buffer.ByteLength(bytWaveform) + 7) \ 8 - 1)
                                         Buffer.BlockCopy(bytWaveform, 0, dWaveform, 0, Buffer.ByteLength(bytWaveform))
                                     End If
                                     If drSig("Picture") Is DBNull.Value Then
                                         imgPicture = Nothing
                                     Else
-                                        m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                         bytPicture = ModGlobal.ConvertToByteArray(drSig("Picture"))
                                         msImage.Write(bytPicture, 0, bytPicture.Length)
+                                        msImage.Position = 0
                                         imgPicture = Image.FromStream(msImage)
                                     End If
                                     strSQL = "SELECT *FROM Ranges WHERE RangeId = " & ModGlobal.ConvertToString(drSig("RangeId"))
@@ -410,6 +406,7 @@ Partial Public Class FormSignature
                                     ' bNoStored is True here, telling CompareExternal there is no
                                     ' reference signature for this range.
                                     CompareExternal(dReading, dStoredReading, dWaveform, dStoredWaveform, imgPicture, imgStoredPicture, ModGlobal.StringToDouble(ModGlobal.ConvertToString(drSig("PositiveTolerance"))), ModGlobal.StringToDouble(ModGlobal.ConvertToString(drSig("NegativeTolerance"))), dCompare, dCompare2, ModGlobal.ConvertToString(drSig("Tester")).Trim(), drRange, bNoStored)
+                                    ReleaseComparisonImages(imgPicture, imgStoredPicture, msImage, msStoredImage)
                                     ' Same pass rule as with a reference: a score of zero or below
                                     ' passes.
                                     If dCompare <= 0 Then
@@ -479,6 +476,25 @@ Partial Public Class FormSignature
         ' Reached only when g_External is Nothing or an exception was caught.
         Return 99999900000.0
     End Function
+
+    ''' <summary>
+    ''' Disposes the two images of one comparison and the streams they were read from, then gives
+    ''' each stream a fresh replacement.
+    ''' </summary>
+    Private Shared Sub ReleaseComparisonImages(ByRef imgPicture As Image, ByRef imgStoredPicture As Image, ByRef msImage As System.IO.MemoryStream, ByRef msStoredImage As System.IO.MemoryStream)
+        If imgPicture IsNot Nothing Then
+            imgPicture.Dispose()
+            imgPicture = Nothing
+        End If
+        If imgStoredPicture IsNot Nothing Then
+            imgStoredPicture.Dispose()
+            imgStoredPicture = Nothing
+        End If
+        msImage.Dispose()
+        msImage = New System.IO.MemoryStream()
+        msStoredImage.Dispose()
+        msStoredImage = New System.IO.MemoryStream()
+    End Sub
 
 #End Region
 
