@@ -69,8 +69,6 @@ Partial Public Class FormSignature
                 'BestCompSigId
                 Dim lBestCompSigId As Long
                 Dim lBestCompCondition As Long
-                'Memory Stream for resizing image
-                Dim msImage As New System.IO.MemoryStream
 
                 'First get list of pins
                 strSQL = "SELECT PinNumber, PinId " & _
@@ -169,7 +167,7 @@ Partial Public Class FormSignature
                                                         ' The Waveform column holds raw bytes that are
                                                         ' copied unchanged into a Double array. Each 8 bytes
                                                         ' become one sample in the machine's byte order.
-                                                        ReDim dWaveCurrent(ConvertToInteger(System.Buffer.ByteLength(baWave) / 8))
+                                                        ReDim dWaveCurrent((System.Buffer.ByteLength(baWave) + 7) \ 8 - 1)
                                                         System.Buffer.BlockCopy(baWave, 0, dWaveCurrent, 0, System.Buffer.ByteLength(baWave))
                                                     End If
                                                     'Get the waveform data
@@ -178,36 +176,32 @@ Partial Public Class FormSignature
                                                     Else
                                                         'Copy the byte array to double array
                                                         baWave = ConvertToByteArray(rowBestRange.Item("Waveform"))
-                                                        ReDim dWaveBest(ConvertToInteger(System.Buffer.ByteLength(baWave) / 8))
+                                                        ReDim dWaveBest((System.Buffer.ByteLength(baWave) + 7) \ 8 - 1)
                                                         System.Buffer.BlockCopy(baWave, 0, dWaveBest, 0, System.Buffer.ByteLength(baWave))
                                                     End If
                                                     'Get the picture
+                                                    If Not imgCurrent Is Nothing Then imgCurrent.Dispose()
                                                     If (rowSig.Item("Picture") Is System.DBNull.Value) Then
                                                         ' A DBNull picture passes Nothing to CompareExternal
                                                         ' as the measured image.
                                                         imgCurrent = Nothing
                                                     Else
-                                                        Me.m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                                         baPicture = ConvertToByteArray(rowSig.Item("Picture"))
-                                                        msImage.Write(baPicture, 0, baPicture.Length)
 
-                                                        imgCurrent = Image.FromStream(msImage)
+                                                        imgCurrent = Image.FromStream(New System.IO.MemoryStream(baPicture))
 
                                                     End If
 
                                                     ' A DBNull picture on the stored row passes Nothing
                                                     ' as the reference image.
+                                                    If Not imgBest Is Nothing Then imgBest.Dispose()
                                                     If (rowBestRange.Item("Picture") Is System.DBNull.Value) Then
                                                         imgBest = Nothing
                                                     Else
-                                                        Me.m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                                         baPicture = ConvertToByteArray(rowBestRange.Item("Picture"))
-                                                        msImage.Write(baPicture, 0, baPicture.Length)
 
-                                                        imgBest = Image.FromStream(msImage)
+                                                        imgBest = Image.FromStream(New System.IO.MemoryStream(baPicture))
                                                     End If
-
-                                                    msImage = Nothing
 
                                                     ' Full range settings for the measured signature's
                                                     ' RangeId, passed on to the settings call and the
@@ -252,11 +246,13 @@ Partial Public Class FormSignature
                                                 'Force the comparsion to be bad
                                                 dBestCompResultCurrentCompScan = Double.MaxValue
                                                 dBestCompResultCurrentCompScan2 = Double.MaxValue
+                                                Exit For
                                             End If
                                         Else
                                             'Force the comparsion to be bad
                                             dBestCompResultCurrentCompScan = Double.MaxValue
                                             dBestCompResultCurrentCompScan2 = Double.MaxValue
+                                            Exit For
                                         End If
 
                                     Next
@@ -334,7 +330,7 @@ Partial Public Class FormSignature
                                                 baWave = ConvertToByteArray(rowBestSig.Item("Waveform"))
                                                 ' Raw waveform bytes are copied into the Double
                                                 ' array as 8-byte values.
-                                                ReDim dWaveCurrent(ConvertToInteger(System.Buffer.ByteLength(baWave) / 8))
+                                                ReDim dWaveCurrent((System.Buffer.ByteLength(baWave) + 7) \ 8 - 1)
                                                 System.Buffer.BlockCopy(baWave, 0, dWaveCurrent, 0, System.Buffer.ByteLength(baWave))
                                             End If
                                             'Get the waveform data
@@ -343,32 +339,28 @@ Partial Public Class FormSignature
                                             Else
                                                 'Copy the byte array to double array
                                                 baWave = ConvertToByteArray(rowBestRange.Item("Waveform"))
-                                                ReDim dWaveBest(ConvertToInteger(System.Buffer.ByteLength(baWave) / 8))
+                                                ReDim dWaveBest((System.Buffer.ByteLength(baWave) + 7) \ 8 - 1)
                                                 System.Buffer.BlockCopy(baWave, 0, dWaveBest, 0, System.Buffer.ByteLength(baWave))
                                             End If
                                             'Get the picture
+                                            If Not imgCurrent Is Nothing Then imgCurrent.Dispose()
                                             If (rowBestSig.Item("Picture") Is System.DBNull.Value) Then
                                                 imgCurrent = Nothing
                                             Else
-                                                Me.m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                                 baPicture = ConvertToByteArray(rowBestSig.Item("Picture"))
-                                                msImage.Write(baPicture, 0, baPicture.Length)
 
-                                                imgCurrent = Image.FromStream(msImage)
+                                                imgCurrent = Image.FromStream(New System.IO.MemoryStream(baPicture))
 
                                             End If
 
+                                            If Not imgBest Is Nothing Then imgBest.Dispose()
                                             If (rowBestRange.Item("Picture") Is System.DBNull.Value) Then
                                                 imgBest = Nothing
                                             Else
-                                                Me.m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                                 baPicture = ConvertToByteArray(rowBestRange.Item("Picture"))
-                                                msImage.Write(baPicture, 0, baPicture.Length)
 
-                                                imgBest = Image.FromStream(msImage)
+                                                imgBest = Image.FromStream(New System.IO.MemoryStream(baPicture))
                                             End If
-
-                                            msImage = Nothing
 
                                             ' Range row for the comparison settings. It is Nothing
                                             ' unless exactly one row matches.
@@ -491,7 +483,7 @@ Partial Public Class FormSignature
                                                 baWave = ConvertToByteArray(rowBestSig.Item("Waveform"))
                                                 ' Waveform bytes are copied as 8-byte doubles, as in
                                                 ' the earlier passes.
-                                                ReDim dWaveCurrent(ConvertToInteger(System.Buffer.ByteLength(baWave) / 8))
+                                                ReDim dWaveCurrent((System.Buffer.ByteLength(baWave) + 7) \ 8 - 1)
                                                 System.Buffer.BlockCopy(baWave, 0, dWaveCurrent, 0, System.Buffer.ByteLength(baWave))
                                             End If
                                             'Get the waveform data
@@ -500,32 +492,28 @@ Partial Public Class FormSignature
                                             Else
                                                 'Copy the byte array to double array
                                                 baWave = ConvertToByteArray(rowBestRange.Item("Waveform"))
-                                                ReDim dWaveBest(ConvertToInteger(System.Buffer.ByteLength(baWave) / 8))
+                                                ReDim dWaveBest((System.Buffer.ByteLength(baWave) + 7) \ 8 - 1)
                                                 System.Buffer.BlockCopy(baWave, 0, dWaveBest, 0, System.Buffer.ByteLength(baWave))
                                             End If
                                             'Get the picture
+                                            If Not imgCurrent Is Nothing Then imgCurrent.Dispose()
                                             If (rowBestSig.Item("Picture") Is System.DBNull.Value) Then
                                                 imgCurrent = Nothing
                                             Else
-                                                Me.m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                                 baPicture = ConvertToByteArray(rowBestSig.Item("Picture"))
-                                                msImage.Write(baPicture, 0, baPicture.Length)
 
-                                                imgCurrent = Image.FromStream(msImage)
+                                                imgCurrent = Image.FromStream(New System.IO.MemoryStream(baPicture))
 
                                             End If
 
+                                            If Not imgBest Is Nothing Then imgBest.Dispose()
                                             If (rowBestRange.Item("Picture") Is System.DBNull.Value) Then
                                                 imgBest = Nothing
                                             Else
-                                                Me.m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                                 baPicture = ConvertToByteArray(rowBestRange.Item("Picture"))
-                                                msImage.Write(baPicture, 0, baPicture.Length)
 
-                                                imgBest = Image.FromStream(msImage)
+                                                imgBest = Image.FromStream(New System.IO.MemoryStream(baPicture))
                                             End If
-
-                                            msImage = Nothing
 
                                             ' Range row for settings and comparison. It is Nothing
                                             ' unless exactly one row matches.
@@ -570,17 +558,17 @@ Partial Public Class FormSignature
                                             bCompResultPass = False
                                         End If
 
-                                    End If
-
-                                    ' Pass rule applied again, using the same threshold of zero.
-                                    If dCompResult <= 0 Then
-                                        'Comparsion passed
-                                        bCompResultPass = True
                                     Else
-                                        bCompResultPass = False
+                                        ' Pass rule for a range with no stored match, using the same threshold of zero.
+                                        If dCompResult <= 0 Then
+                                            'Comparsion passed
+                                            bCompResultPass = True
+                                        Else
+                                            bCompResultPass = False
+                                        End If
+                                        lBestCompSigId = 0
+                                        lBestCompCondition = 0
                                     End If
-                                    lBestCompSigId = 0
-                                    lBestCompCondition = 0
                                 End If
 
                                 'Do the write signature comparison
@@ -603,24 +591,21 @@ Partial Public Class FormSignature
                                             baWave = ConvertToByteArray(rowBestSig.Item("Waveform"))
                                             ' Measured waveform bytes are copied into the Double
                                             ' array as 8-byte values.
-                                            ReDim dWaveCurrent(ConvertToInteger(System.Buffer.ByteLength(baWave) / 8))
+                                            ReDim dWaveCurrent((System.Buffer.ByteLength(baWave) + 7) \ 8 - 1)
                                             System.Buffer.BlockCopy(baWave, 0, dWaveCurrent, 0, System.Buffer.ByteLength(baWave))
                                         End If
 
                                         'Get the picture
+                                        If Not imgCurrent Is Nothing Then imgCurrent.Dispose()
                                         If (rowBestSig.Item("Picture") Is System.DBNull.Value) Then
                                             imgCurrent = Nothing
                                         Else
-                                            Me.m_ExternalImage.Save(msImage, System.Drawing.Imaging.ImageFormat.Bmp)
                                             baPicture = ConvertToByteArray(rowBestSig.Item("Picture"))
-                                            msImage.Write(baPicture, 0, baPicture.Length)
 
-                                            imgCurrent = Image.FromStream(msImage)
+                                            imgCurrent = Image.FromStream(New System.IO.MemoryStream(baPicture))
 
                                         End If
 
-
-                                        msImage = Nothing
 
                                         ' Range row for this signature. It is Nothing unless
                                         ' exactly one row matches.
@@ -642,6 +627,7 @@ Partial Public Class FormSignature
 
                                         'Update best Signature
                                         CompareExternal(dCurrentReading, dBestReading, dWaveCurrent, dWaveBest, imgCurrent, imgBest, StringToDouble(ConvertToString(rowBestSig.Item("PositiveTolerance"))), StringToDouble(ConvertToString(rowBestSig.Item("NegativeTolerance"))), dCompResult, dCompResult2, ConvertToString(rowBestSig.Item("Tester")).Trim, rowRange, bCurrentSigWasSpecialCondition)
+                                        bCompResultPass = (dCompResult <= 0)
 
                                         ' Range table released after the comparison.
                                         If Not tabRanges Is Nothing Then
@@ -703,6 +689,9 @@ Partial Public Class FormSignature
                     tabPins.Clear()
                     tabPins.Dispose()
                     tabPins = Nothing
+
+                    If Not imgCurrent Is Nothing Then imgCurrent.Dispose()
+                    If Not imgBest Is Nothing Then imgBest.Dispose()
 
                 End If
 

@@ -236,6 +236,45 @@ Public Class ExternalJobsTests
             CloseSlots()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A pin compared with a stored scan on the external path, its signatures with pictures as an image
+    ''' tester stores them: the scanned signature is saved with the stored signature it was compared with.
+    ''' </summary>
+    <Fact>
+    Public Sub PinComparison_SavesTheStoredSignatureItWasComparedWith()
+        Dim prototype As FieldInfo = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.Activation").GetField("bPrototype", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim sBoard As String = MakeBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iPin As Integer = AddRow(db, "Pins", "PinId", {"CompNetId", ScannedComponentId, "Name", "U11-3", "PinNumber", 3, "NetName", "NET3", "OrderNumber", 3})
+        Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", iPin, "RangeNumber", 1, "Tester", ""})
+        AddRow(db, "RangeExternals", "ExtId", {"RangeId", iRange, "ExternalNumber", 1, "PositiveTolerance", "0.1", "NegativeTolerance", "0.1"})
+        Dim iStored As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "ScanDateTime", New Date(2026, 11, 30, 9, 0, 0), "SerialNumber", "SN-4710", "Operator", "h2", "Passed", True, "Compare", False, "Merged", False})
+        Dim ms As New IO.MemoryStream
+        Using bmp As New Drawing.Bitmap(4, 4)
+            bmp.Save(ms, Drawing.Imaging.ImageFormat.Bmp)
+        End Using
+        Dim iStoredSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", iStored, "RangeId", iRange, "Compare", False, "SigMin", False, "SigMax", False, "Reading", 1.0, "Picture", ms.ToArray()})
+        Dim iSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iRange, "Compare", False, "SigMin", False, "SigMax", False, "Reading", 1.0, "Picture", ms.ToArray()})
+        db.Dispose()
+        OpenBoard(m_Main, sBoard)
+        Dim dtStored As New DataTable
+        dtStored.Columns.Add("CompScanId", GetType(Integer))
+        dtStored.Rows.Add(iStored)
+        m_Signature.GetType().GetField("m_dtStoredScan", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(m_Signature, dtStored)
+        Dim bBefore As Object = prototype.GetValue(Nothing)
+        prototype.SetValue(Nothing, True)
+        Try
+            Run(m_Signature, "DoExternalPinComparison", New Object() {CLng(ScannedComponentId), CLng(ScanId)})
+        Finally
+            prototype.SetValue(Nothing, bBefore)
+        End Try
+        Dim dt As New DataTable
+        CType(GetGlobal("g_Signature"), ClsBase).ExecuteQuery("SELECT CompareMinSigId FROM Signatures WHERE SigId = " & iSig, dt)
+        Assert.Equal(iStoredSig.ToString(), dt.Rows(0).Item("CompareMinSigId").ToString())
+    End Sub
+
     End Sub
 End Class
 
