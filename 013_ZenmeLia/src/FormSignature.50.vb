@@ -213,13 +213,15 @@ Partial Public Class FormSignature
                                             ' least one flagged reference row is returned.
                                             g_Signature.ExecuteQuery(sQuery, dtComp)
                                             bFirstPass = True
+                                            drMin = Nothing
+                                            drMax = Nothing
                                             If dtComp Is Nothing = False Then
                                                 'If a min or max exists then get it
                                                 If dtComp.Rows.Count > 0 Then
                                                     ' Only the first two returned rows are inspected. A
                                                     ' row flagged as both min and max becomes both drMin
                                                     ' and drMax. When the flag for one side is missing,
-                                                    ' that variable keeps whatever row it held before.
+                                                    ' that variable stays Nothing.
                                                     bFirstPass = False
 
                                                     ' drTemp ends up as the last of the (up to two) rows
@@ -240,11 +242,11 @@ Partial Public Class FormSignature
                                                         dReading = ConvertToDouble(drChipSig.Item("Reading"))
                                                         ' The external comparison uses the scanned Reading
                                                         ' together with the Reading of the min and max
-                                                        ' references. These reads assume drMin and drMax
-                                                        ' hold rows at this point.
+                                                        ' references. Each reference read is made only when
+                                                        ' that reference row is present.
                                                         dSigReading = ConvertToDouble(drTemp.Item("Reading"))
-                                                        dMinReading = ConvertToDouble(drMin.Item("Reading"))
-                                                        dMaxReading = ConvertToDouble(drMax.Item("Reading"))
+                                                        If drMin Is Nothing = False Then dMinReading = ConvertToDouble(drMin.Item("Reading"))
+                                                        If drMax Is Nothing = False Then dMaxReading = ConvertToDouble(drMax.Item("Reading"))
                                                         If drChipSig.Item("Waveform") Is System.DBNull.Value Then
                                                             drWfmChip = Nothing
                                                         Else
@@ -254,36 +256,37 @@ Partial Public Class FormSignature
                                                             ' divided by 8, and BlockCopy then reinterprets the
                                                             ' raw bytes as doubles in memory order. For example,
                                                             ' an 800-byte blob fills 100 values.
-                                                            ReDim drWfmChip(ConvertToInteger(System.Buffer.ByteLength(Buffer) / 8))
+                                                            ReDim drWfmChip((System.Buffer.ByteLength(Buffer) + 7) \ 8 - 1)
                                                             System.Buffer.BlockCopy(Buffer, 0, drWfmChip, 0, System.Buffer.ByteLength(Buffer))
                                                         End If
                                                         If drTemp.Item("Waveform") Is System.DBNull.Value Then
                                                             drWfmMin = Nothing
                                                         Else
                                                             Buffer = ConvertToByteArray(drTemp.Item("Waveform"))
-                                                            ReDim drWfmMin(ConvertToInteger(System.Buffer.ByteLength(Buffer) / 8))
+                                                            ReDim drWfmMin((System.Buffer.ByteLength(Buffer) + 7) \ 8 - 1)
                                                             System.Buffer.BlockCopy(Buffer, 0, drWfmMin, 0, System.Buffer.ByteLength(Buffer))
                                                         End If
 
                                                         ' The min and max reference waveforms are decoded
                                                         ' the same way so that CompareMergeExternal can test
                                                         ' the scanned waveform against both bounds.
-                                                        If drMin.Item("Waveform") Is System.DBNull.Value Then
+                                                        If drMin Is Nothing OrElse drMin.Item("Waveform") Is System.DBNull.Value Then
                                                             drWfmMinRef = Nothing
                                                         Else
                                                             Buffer = ConvertToByteArray(drMin.Item("Waveform"))
-                                                            ReDim drWfmMinRef(ConvertToInteger(System.Buffer.ByteLength(Buffer) / 8))
+                                                            ReDim drWfmMinRef((System.Buffer.ByteLength(Buffer) + 7) \ 8 - 1)
                                                             System.Buffer.BlockCopy(Buffer, 0, drWfmMinRef, 0, System.Buffer.ByteLength(Buffer))
                                                         End If
 
-                                                        If drMax.Item("Waveform") Is System.DBNull.Value Then
+                                                        If drMax Is Nothing OrElse drMax.Item("Waveform") Is System.DBNull.Value Then
                                                             drWfmMaxRef = Nothing
                                                         Else
                                                             Buffer = ConvertToByteArray(drMax.Item("Waveform"))
-                                                            ReDim drWfmMaxRef(ConvertToInteger(System.Buffer.ByteLength(Buffer) / 8))
+                                                            ReDim drWfmMaxRef((System.Buffer.ByteLength(Buffer) + 7) \ 8 - 1)
                                                             System.Buffer.BlockCopy(Buffer, 0, drWfmMaxRef, 0, System.Buffer.ByteLength(Buffer))
                                                         End If
                                                         'get the chip image
+                                                        DisposeImage(mImage)
                                                         If drChipSig.Item("Picture") Is System.DBNull.Value Then
                                                             mImage = Nothing
                                                         Else
@@ -302,6 +305,7 @@ Partial Public Class FormSignature
                                                         End If
 
                                                         'as well as the sig image
+                                                        DisposeImage(miSigMin)
                                                         If drTemp.Item("Picture") Is System.DBNull.Value Then
                                                             miSigMin = Nothing
                                                         Else
@@ -318,21 +322,30 @@ Partial Public Class FormSignature
                                                         oStream = Nothing
 
                                                         'as well as the min reference image
-                                                        If drMin.Item("Picture") Is System.DBNull.Value Then
+                                                        DisposeImage(miSigRefMin)
+                                                        If drMin Is Nothing OrElse drMin.Item("Picture") Is System.DBNull.Value Then
                                                             miSigRefMin = Nothing
                                                         Else
-                                                            ' Unlike the scanned and examined pictures, the min
-                                                            ' reference picture is not decoded through a
-                                                            ' MemoryStream. The column value is cast directly to
-                                                            ' Image.
-                                                            miSigRefMin = CType(drMin.Item("Picture"), Image)
+                                                            ' Like the scanned and examined pictures, the min
+                                                            ' reference picture is decoded through a
+                                                            ' MemoryStream.
+                                                            Buffer = ConvertToByteArray(drMin.Item("Picture"))
+                                                            oStream = New MemoryStream
+                                                            oStream.Write(Buffer, 0, Buffer.Length)
+                                                            miSigRefMin = Image.FromStream(oStream)
+                                                            oStream.Dispose()
                                                         End If
 
                                                         'as well as the max reference image
-                                                        If drMax.Item("Picture") Is System.DBNull.Value Then
+                                                        DisposeImage(miSigRefMax)
+                                                        If drMax Is Nothing OrElse drMax.Item("Picture") Is System.DBNull.Value Then
                                                             miSigRefMax = Nothing
                                                         Else
-                                                            miSigRefMax = CType(drMax.Item("Picture"), Image)
+                                                            Buffer = ConvertToByteArray(drMax.Item("Picture"))
+                                                            oStream = New MemoryStream
+                                                            oStream.Write(Buffer, 0, Buffer.Length)
+                                                            miSigRefMax = Image.FromStream(oStream)
+                                                            oStream.Dispose()
                                                         End If
 
                                                     End If
@@ -452,17 +465,17 @@ Partial Public Class FormSignature
                                                 End If
 
                                                 ' No flagged reference exists for this stimulus. The
-                                                ' scanned signature is still compared, using drMin's
-                                                ' picture for image pins, but dMin is not merged
+                                                ' scanned signature is still compared on the external
+                                                ' path, but dMin is not merged
                                                 ' into the range minimum here. The bFirstPass test
                                                 ' after the Else is reached as well.
                                                 If bFirstPass Then
                                                     If GetNFSAFeature() = True Or GetAccessRFFeature() = True Or GetEMEFeature() = True Or GetL3ScopeFeature() = True Or GetNIScopeFeature() = True Or GetWorkstationSDKFeature() = True Or GetPrototypeFeature() = True Then
                                                         If ConvertToBoolean(drChipPin.Item("GetImage")) And g_External.SupportsImages(ModGlobal.GetSystemNumber(ConvertToString(drChipSig.Item("Tester")).Trim)) = False Then
-                                                            ' drMin here is whatever row the variable held
-                                                            ' before this signature, because nothing assigned it
-                                                            ' in this pass.
-                                                            CompareImage(ConvertToByteArray(drChipSig.Item("Picture")), ConvertToByteArray(drMin.Item("Picture")), drRange, dMin, dMax)
+                                                            ' drMin was reset for this signature and no flagged
+                                                            ' row assigned it, so the picture comparison runs
+                                                            ' only when a row is present.
+                                                            If drMin Is Nothing = False Then CompareImage(ConvertToByteArray(drChipSig.Item("Picture")), ConvertToByteArray(drMin.Item("Picture")), drRange, dMin, dMax)
                                                         Else
                                                             sQuery = "SELECT *FROM Ranges WHERE RangeId = " & ConvertToString(drChipSig.Item("RangeId"))
                                                             dtSigRange = New DataTable
@@ -520,17 +533,18 @@ Partial Public Class FormSignature
                                                                         drWfmChip = Nothing
                                                                     Else
                                                                         Buffer = ConvertToByteArray(drChipSig.Item("Waveform"))
-                                                                        ReDim drWfmChip(ConvertToInteger(System.Buffer.ByteLength(Buffer) / 8))
+                                                                        ReDim drWfmChip((System.Buffer.ByteLength(Buffer) + 7) \ 8 - 1)
                                                                         System.Buffer.BlockCopy(Buffer, 0, drWfmChip, 0, System.Buffer.ByteLength(Buffer))
                                                                     End If
                                                                     If drTemp.Item("Waveform") Is System.DBNull.Value Then
                                                                         drWfmMin = Nothing
                                                                     Else
                                                                         Buffer = ConvertToByteArray(drTemp.Item("Waveform"))
-                                                                        ReDim drWfmMin(ConvertToInteger(System.Buffer.ByteLength(Buffer) / 8))
+                                                                        ReDim drWfmMin((System.Buffer.ByteLength(Buffer) + 7) \ 8 - 1)
                                                                         System.Buffer.BlockCopy(Buffer, 0, drWfmMin, 0, System.Buffer.ByteLength(Buffer))
                                                                     End If
                                                                     'get the chip image
+                                                                    DisposeImage(mImage)
                                                                     If drChipSig.Item("Picture") Is System.DBNull.Value Then
                                                                         mImage = Nothing
                                                                     Else
@@ -544,6 +558,7 @@ Partial Public Class FormSignature
                                                                     End If
 
                                                                     'as well as the sig image
+                                                                    DisposeImage(miSigMin)
                                                                     If drTemp.Item("Picture") Is System.DBNull.Value Then
                                                                         miSigMin = Nothing
                                                                     Else
@@ -619,10 +634,11 @@ Partial Public Class FormSignature
                                                     drWfmChip = Nothing
                                                 Else
                                                     Buffer = ConvertToByteArray(drChipSig.Item("Waveform"))
-                                                    ReDim drWfmChip(ConvertToInteger(System.Buffer.ByteLength(Buffer) / 8))
+                                                    ReDim drWfmChip((System.Buffer.ByteLength(Buffer) + 7) \ 8 - 1)
                                                     System.Buffer.BlockCopy(Buffer, 0, drWfmChip, 0, System.Buffer.ByteLength(Buffer))
                                                 End If
                                                 'get the chip image
+                                                DisposeImage(mImage)
                                                 If drChipSig.Item("Picture") Is System.DBNull.Value Then
                                                     mImage = Nothing
                                                 Else
@@ -762,6 +778,10 @@ Partial Public Class FormSignature
                 End If
 
                 'calculate and return the pin difference
+                DisposeImage(mImage)
+                DisposeImage(miSigMin)
+                DisposeImage(miSigRefMin)
+                DisposeImage(miSigRefMax)
                 Return UpdateScanFromSignatures(lScanId, lCompNetId)
             End If
         Catch ex As Exception
@@ -773,6 +793,11 @@ Partial Public Class FormSignature
         ' path returns the value from UpdateScanFromSignatures instead.
         Return 9.99999E+10
     End Function
+
+    Private Sub DisposeImage(ByRef oImage As Image)
+        If oImage Is Nothing = False Then oImage.Dispose()
+        oImage = Nothing
+    End Sub
 
 
 End Class
