@@ -527,9 +527,9 @@ Partial Public Class FormSignature
 						numberLoc.Y = iGraticuleYOffset - ConvertToInteger(fontText.Height / 2)
 						g.DrawString(sStr, fontText, brTxt, numberLoc)
 
-						' The middle label is (max − |min|) / 2; for example, max 10 and min −2
+						' The middle label is (max + min) / 2; for example, max 10 and min −2
 						' gives 4.
-						sStr = DoubleToString((dWaveUnitYMax - Math.Abs(dWaveUnitYMin)) / 2) & " " & sWaveUnitYName
+						sStr = DoubleToString((dWaveUnitYMax + dWaveUnitYMin) / 2) & " " & sWaveUnitYName
 						numberLoc.X = iGraticuleXOffset - CInt(g.MeasureString(sStr, fontText).Width * 1.1)
 						numberLoc.Y = iGraticuleYOffset + ConvertToInteger(m_GraticuleHeight / 2) - ConvertToInteger(fontText.Height / 2)
 						g.DrawString(sStr, fontText, brTxt, numberLoc)
@@ -553,6 +553,8 @@ Partial Public Class FormSignature
 						numberLoc.X = iGraticuleXOffset + m_GraticuleWidth - CInt(g.MeasureString(sStr, fontText).Width / 2 * 1.1)
 						numberLoc.Y = CInt(m_VCenter + (m_GraticuleHeight / 2) + 2)
 						g.DrawString(sStr, fontText, brTxt, numberLoc)
+						brTxt.Dispose()
+						fontText.Dispose()
 					End If
 				End If
 
