@@ -75,8 +75,8 @@ Partial Public Class FormSignature
         Dim p_dblCompReading2 As Double
         Dim p_dblCompReading3 As Double
         Dim p_drTable As DataRow = Nothing
-        Dim p_sbrushText As SolidBrush
-        Dim p_fontText As Font
+        Dim p_sbrushText As SolidBrush = Nothing
+        Dim p_fontText As Font = Nothing
         Dim p_ptfText As PointF
         Dim p_dblDeviation As Double
         Dim p_dblPinArea As Double
@@ -89,7 +89,7 @@ Partial Public Class FormSignature
         Dim p_intVerticalAxisX As Integer
         Dim p_intHorizontalAxisY As Integer
         Dim p_intTextSize As Integer
-        Dim p_memMemoryStream As IO.MemoryStream
+        Dim p_memMemoryStream As IO.MemoryStream = Nothing
         Dim p_intSystemSetup As Integer
         Dim p_sngAreaLimit1 As Double
         Dim p_sngAreaLimit2 As Double
@@ -353,8 +353,8 @@ Partial Public Class FormSignature
                                     'Write the byte array to the MemoryStream object
                                     p_memMemoryStream.Write(p_bytImage, 0, p_bytImage.Length)
                                     'Create a Bitmap image from the MemoryStream
+                                    p_memMemoryStream.Position = 0
                                     p_imgCompSig = Image.FromStream(p_memMemoryStream)
-                                    p_memMemoryStream.Dispose()
                                 End If
                             End If
                         End If
@@ -381,8 +381,8 @@ Partial Public Class FormSignature
                                     'Write the byte array to the MemoryStream object
                                     p_memMemoryStream.Write(p_bytImage, 0, p_bytImage.Length)
                                     'Create a Bitmap image from the MemoryStream
+                                    p_memMemoryStream.Position = 0
                                     p_imgSig = Image.FromStream(p_memMemoryStream)
-                                    p_memMemoryStream.Dispose()
                                 End If
                             End If
                         End If
@@ -462,8 +462,8 @@ Partial Public Class FormSignature
                                         'Write the byte array to the MemoryStream object
                                         p_memMemoryStream.Write(p_bytImage, 0, p_bytImage.Length)
                                         'Create a Bitmap image from the MemoryStream
+                                        p_memMemoryStream.Position = 0
                                         p_imgCompSig = Image.FromStream(p_memMemoryStream)
-                                        p_memMemoryStream.Dispose()
                                     End If
                                 End If
                                 ' The stream reference is dropped after every compare row, and a
@@ -513,6 +513,10 @@ Partial Public Class FormSignature
                                         DrawExternalSignatureData(p_dblCompReading, p_dblCompReading2, p_dblCompReading3, p_decSigYData, p_dblXMax, p_dblXMin, p_sngYMax, p_sngYMin, p_intXMaxPrecision, p_intYMaxPrecision, p_blnWaveformOverTime, p_imgCompSig, p_penSignature, g, p, p_strTester, ConvertToLong(p_ssSignature(p_intSigLoop).dtSigData.Rows(p_intX).Item("RangeId")), p_strCompText, p_strCompText2, p_strCompText3, False)
 
                                     End If
+                                End If
+                                If p_imgCompSig IsNot Nothing Then
+                                    p_imgCompSig.Dispose()
+                                    p_imgCompSig = Nothing
                                 End If
                             Next
                         End If
@@ -659,8 +663,8 @@ Partial Public Class FormSignature
                                 'Write the byte array to the MemoryStream object
                                 p_memMemoryStream.Write(p_bytImage, 0, p_bytImage.Length)
                                 'Create a Bitmap image from the MemoryStream
+                                p_memMemoryStream.Position = 0
                                 p_imgSig = Image.FromStream(p_memMemoryStream)
-                                p_memMemoryStream.Dispose()
                             End If
                         End If
 
@@ -698,6 +702,17 @@ Partial Public Class FormSignature
                             'identifiers contained in the DataRow object passed into the Sub
                             'into the Picture Box being refreshed
                             DrawExternalSignatureData(p_dblReading, p_dblReading2, p_dblReading3, p_decHardwareYData, p_dblXMax, p_dblXMin, p_sngYMax, p_sngYMin, p_intXMaxPrecision, p_intYMaxPrecision, p_blnWaveformOverTime, p_imgSig, p_penSignature, g, p, p_strTester, ConvertToLong(p_ssSignature(p_intSigLoop).dtSigData.Rows(p_intX).Item("RangeId")), p_strPinText, p_strText2, p_strText3, False)
+                        End If
+
+                        ' Release this row's own pen, picture and its stream once drawn; the form pens are kept.
+                        If p_penSignature IsNot m_PenStoredSig AndAlso p_penSignature IsNot m_PenCurrentSig Then p_penSignature.Dispose()
+                        If p_imgSig IsNot Nothing Then
+                            p_imgSig.Dispose()
+                            p_imgSig = Nothing
+                        End If
+                        If p_memMemoryStream IsNot Nothing Then
+                            p_memMemoryStream.Dispose()
+                            p_memMemoryStream = Nothing
                         End If
 
                     Next
@@ -750,8 +765,8 @@ Partial Public Class FormSignature
                                         'Write the byte array to the MemoryStream object
                                         p_memMemoryStream.Write(p_bytImage, 0, p_bytImage.Length)
                                         'Create a Bitmap image from the MemoryStream
-                                        p_imgSig = Image.FromStream(p_memMemoryStream)
-                                        p_memMemoryStream.Dispose()
+                                        p_memMemoryStream.Position = 0
+                                        p_imgCompSig = Image.FromStream(p_memMemoryStream)
                                     End If
                                 End If
 
@@ -787,6 +802,10 @@ Partial Public Class FormSignature
                                     'into the Picture Box being refreshed
                                     DrawExternalSignatureData(p_dblCompReading, p_dblCompReading2, p_dblCompReading3, p_decSigYData, p_dblXMax, p_dblXMin, p_sngYMax, p_sngYMin, p_intXMaxPrecision, p_intYMaxPrecision, p_blnWaveformOverTime, p_imgCompSig, p_penSignature, g, p, p_strTester, ConvertToLong(p_ssSignature(p_intSigLoop).dtCompareSigData.Rows(p_intX).Item("RangeId")), p_strCompText, p_strCompText2, p_strCompText3, False)
 
+                                End If
+                                If p_imgCompSig IsNot Nothing Then
+                                    p_imgCompSig.Dispose()
+                                    p_imgCompSig = Nothing
                                 End If
                             Next
                         End If
@@ -1291,11 +1310,11 @@ Partial Public Class FormSignature
                                                         p_drRangeExt = p_dtTable.Select("RangeId = " & g_Range.GetId & " AND ExternalNumber = " & p_intSysNum.ToString)
                                                     Case Else
                                                         ' Only the first field reports an unknown kind, with
-                                                        ' a message box. p_drRangeExt stays Nothing
+                                                        ' a debug trace line. p_drRangeExt stays Nothing
                                                         ' afterwards, so nothing is appended. The other
                                                         ' three fields have no Case Else and skip an unknown
                                                         ' kind silently.
-                                                        DisplayMessage("Case Else", MsgBoxStyle.OkOnly, Nothing, True)
+                                                        System.Diagnostics.Debug.WriteLine("Case Else")
                                                 End Select
 
                                                 If p_drRangeExt IsNot Nothing Then
@@ -1596,6 +1615,7 @@ Partial Public Class FormSignature
                                 m_ExternalReadingUnits, m_ExternalReading2Units, m_ExternalReading3Units, False)
 
                                 'Retrieve the waveform units for the external tester
+                                p_intSysNum = GetSystemNumber(m_Tester)
                                 g_External.GetWaveformUnits(p_intSysNum, p_strXLeft, p_strXRight, p_sngAreaLimit1, p_sngAreaLimit2, p_sngYMaxLimit, p_sngYMinLimit)
 
                                 'Display the reading in the lower left corner of the panel
@@ -1747,6 +1767,12 @@ Partial Public Class FormSignature
             ' carries on with whatever was drawn.
             DisplayException(ex)
 
+        Finally
+            If p_imgSig IsNot Nothing Then p_imgSig.Dispose()
+            If p_imgCompSig IsNot Nothing Then p_imgCompSig.Dispose()
+            If p_memMemoryStream IsNot Nothing Then p_memMemoryStream.Dispose()
+            If p_fontText IsNot Nothing Then p_fontText.Dispose()
+            If p_sbrushText IsNot Nothing Then p_sbrushText.Dispose()
         End Try
 
     End Sub
