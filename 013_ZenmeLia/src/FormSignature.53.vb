@@ -274,7 +274,7 @@ Partial Public Class FormSignature
             ' The pin row is found through the PinId of the box's first data row, so the box at
             ' idx must have at least one data row.
             g_Pin.ExecuteQuery("SELECT * FROM Pins WHERE PinId = " & ConvertToString(SigSelected(idx).dtSigData.Rows(0).Item("PinId")), dtPins)
-            drPinData = dtPins.Rows(0)
+            If dtPins.Rows.Count > 0 Then drPinData = dtPins.Rows(0) Else drPinData = Nothing
 
             If drPinData Is Nothing Then
                 dtPins.Clear()
@@ -540,6 +540,24 @@ Partial Public Class FormSignature
         Catch ex As Exception
             ' Any exception is shown to the user and the method returns False.
             DisplayException(ex)
+            Try
+                If bPromptAlignment AndAlso m_ZDown Then
+                    g_Dorrovel.DoScanZMotorPower(True)
+                    g_Dorrovel.DoScanZHome()
+                    m_ZDown = False
+                    If Not (g_Prober Is Nothing) Then
+                        g_Prober.SetCommons(0, 0)
+                        g_Prober.DriveEnable24V(1, False, False, False, False)
+                        g_Prober.DriveEnable5V(1, False, False, False, False)
+                        g_Prober.DriveEnable24V(2, False, False, False, False)
+                        g_Prober.DriveEnable5V(2, False, False, False, False)
+                    End If
+                End If
+                If bSetCommon Then SetTestRelay(0, "A")
+                If bSetCommon Then SetCommonRelays(0, 0)
+            Catch exCleanup As Exception
+                DisplayException(exCleanup)
+            End Try
 
         End Try
         Return False
