@@ -82,7 +82,7 @@ Partial Public Class FormSignature
                 ' The waveform array is copied as raw bytes into a Byte array so it can be passed
                 ' as a binary parameter; Buffer.ByteLength and BlockCopy only accept arrays of
                 ' primitive element types and throw otherwise.
-                ReDim bWaveform(Buffer.ByteLength(mSig.HardwareWaveform))
+                ReDim bWaveform(Buffer.ByteLength(mSig.HardwareWaveform) - 1)
                 Buffer.BlockCopy(mSig.HardwareWaveform, 0, bWaveform, 0, Buffer.ByteLength(mSig.HardwareWaveform))
 
                 ReDim varArray(1)
@@ -91,9 +91,9 @@ Partial Public Class FormSignature
 
             If mSig.HardwareImage Is Nothing = False Then
                 ms = New MemoryStream
-                ' The image is stored as BMP bytes taken from the memory stream's buffer.
+                ' The image is stored as BMP bytes taken from the memory stream's contents.
                 mSig.HardwareImage.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
-                bPicture = ms.GetBuffer
+                bPicture = ms.ToArray
                 ' Parameter numbering depends on whether a waveform was added: with one, the
                 ' picture becomes @Data2 and ReDim Preserve keeps the waveform at index 1; without
                 ' one, the picture takes @Data1 and the array is rebuilt with a single used slot.
@@ -310,7 +310,7 @@ Partial Public Class FormSignature
 
                             If mSig.HardwareWaveform Is Nothing = False Then
                                 strQuery += "Waveform = @Data1, "
-                                ReDim bWaveform(Buffer.ByteLength(mSig.HardwareWaveform))
+                                ReDim bWaveform(Buffer.ByteLength(mSig.HardwareWaveform) - 1)
                                 Buffer.BlockCopy(mSig.HardwareWaveform, 0, bWaveform, 0, Buffer.ByteLength(mSig.HardwareWaveform))
 
                                 ReDim varArray(1)
@@ -320,7 +320,7 @@ Partial Public Class FormSignature
                             If mSig.HardwareImage Is Nothing = False Then
                                 ms = New MemoryStream
                                 mSig.HardwareImage.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
-                                bPicture = ms.GetBuffer
+                                bPicture = ms.ToArray
                                 If mSig.HardwareWaveform Is Nothing = False Then
                                     strQuery += "Picture = @Data2, "
 
@@ -455,14 +455,16 @@ Partial Public Class FormSignature
 
             End Select
 
-            ' This final pass runs whichever tab is active and covers every signature with data in
-            ' arrSigs, not only those on the pin: each row is passed to TSUpdateSigData and
+            ' This final pass covers every signature with data in arrSigs, not only those on the
+            ' pin: on the trouble-sheet tab each row is passed to TSUpdateSigData and
             ' m_SigsTS(signatureIndex) is cleared, while only boxes on the selected pin are
             ' repainted.
             For Each mSig In arrSigs
                 If mSig.dtSigData Is Nothing = False AndAlso mSig.dtSigData.Rows.Count > 0 Then
-                    TSUpdateSigData(mSig.dtSigData.Rows(0))
-                    m_SigsTS(signatureIndex).HardwareSet = False
+                    If TabControl.SelectedIndex = FORM_TAB.TroubleSheets Then
+                        TSUpdateSigData(mSig.dtSigData.Rows(0))
+                        m_SigsTS(signatureIndex).HardwareSet = False
+                    End If
 
                     If ConvertToString(mSig.dtSigData.Rows(0).Item("PinId")) = ConvertToString(arrSigs(signatureIndex).dtSigData.Rows(0).Item("PinId")) Then
                         mSig.sig.Invalidate()
