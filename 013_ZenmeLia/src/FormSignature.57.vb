@@ -251,7 +251,7 @@ Partial Public Class FormSignature
 				sqlCommand = "SELECT SequenceScanId, ScanDateTime, CompScanId FROM ComponentScans WHERE CompScanId = " & ConvertToString(lstScans.SelectedValue)
 				dt = New System.Data.DataTable
 				g_Scan.ExecuteQuery(sqlCommand, dt)
-				If dt IsNot Nothing Then
+				If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
 					' The page switch and the date assignment both come before RaiseEvent, so
 					' handlers run with the page selected and m_ScanDateTime already set.
 					TabControl.SelectedIndex = 2
@@ -287,7 +287,7 @@ Partial Public Class FormSignature
 			End If
 
 			If bRedim = True Then
-				Array.Clear(ssSignatures, 0, ssSignatures.Length)
+				If ssSignatures IsNot Nothing Then Array.Clear(ssSignatures, 0, ssSignatures.Length)
 				ReDim ssSignatures(iSize)
 			End If
 
@@ -544,6 +544,8 @@ Partial Public Class FormSignature
 			' Copies the source rectangle of the camera bitmap to the top-left corner of the new
 			' bitmap, measured in pixels.
 			grNew.DrawImage(bMap, 0, 0, rect, GraphicsUnit.Pixel)
+			grNew.Dispose()
+			bMap.Dispose()
 
 			' When the camera gives no bitmap, iImage is left as the caller passed it.
 			iImage = bmpNew
