@@ -19,6 +19,8 @@ Partial Class FormSignature
     Private Function DrawImage(ByVal iImage As Image, ByRef p As PictureBox, ByRef g As Graphics, ByRef drSig As DataRow, _
                                ByVal bSideBySide As Boolean, ByVal iHardwareImage As Image, ByVal iCurrentImage As Image, ByVal iReferenceImage As Image) As Integer
         'This function will draw an image  
+        Dim b As SolidBrush = Nothing
+        Dim f As Font = Nothing
         Try
             Dim i As Integer
             Dim sText As String
@@ -36,7 +38,7 @@ Partial Class FormSignature
             ' width of 400 gives -200.
             Dim fVOffset As Integer = ConvertToInteger(-(m_GraticuleWidth / 2))
             Dim fHOffset As Integer = ConvertToInteger(m_GraticuleHeight / 2)
-            Dim b As New SolidBrush(Color.Black)
+            b = New SolidBrush(Color.Black)
 
 
             ' With no target control or surface, the function returns before it changes any
@@ -68,7 +70,7 @@ Partial Class FormSignature
 
             ' The font is created on every call and is used for all labels, so every text offset
             ' below moves with f.Height.
-            Dim f As Font = New Font("Arial", iHeading)
+            f = New Font("Arial", iHeading)
 
             ' The whole source image is always used, and DrawImage scales it into whichever
             ' destination rectangle is chosen.
@@ -369,6 +371,9 @@ Partial Class FormSignature
             ' Any error is reported and then swallowed, so the caller gets 0 and the surface may
             ' be partly drawn.
             DisplayException(ex)
+        Finally
+            If Not f Is Nothing Then f.Dispose()
+            If Not b Is Nothing Then b.Dispose()
         End Try
 
     End Function
