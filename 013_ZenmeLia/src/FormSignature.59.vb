@@ -64,7 +64,7 @@ Partial Public Class FormSignature
                 ' conditions must all hold: a key has changed, both sentinels have been replaced,
                 ' and a scan row was found at some point. StimulusName still holds the previous
                 ' row's name here, because it is reloaded only after this check.
-                If (CompNetIdTS <> CompNetIdLast Or StimulusName <> StimulusNameLast) AndAlso (CompNetIdLast <> -1 And StimulusNameLast <> "~|@") AndAlso drCompScan IsNot Nothing Then
+                If (CompNetIdTS <> CompNetIdLast Or ConvertToString(rowTS.Item("StimulusName")) <> StimulusName) AndAlso (CompNetIdLast <> -1 And StimulusNameLast <> "~|@") AndAlso drCompScan IsNot Nothing Then
                     g_Dorrovel.SetStatusMessage("Update Scan " & ConvertToString(CompScanId1), False)
                     ' The CompDeviation, CompArea and CompStatus strings are the ones left by the
                     ' last signature update of the group. Single quotes are doubled so text values
@@ -109,12 +109,14 @@ Partial Public Class FormSignature
                     dtCompScan = New DataTable
                     g_Scan.ExecuteQuery(CompQuery, dtCompScan)
 
-                    ' When no scan matches, drCompScan and CompScanId1 keep the values from the
-                    ' previous group. The signatures below are then looked up under that earlier
-                    ' scan id.
+                    ' When no scan matches, drCompScan is cleared and CompScanId1 is set to 0, so
+                    ' no signatures are found and the previous group's scan is left untouched.
                     If dtCompScan.Rows.Count > 0 Then
                         drCompScan = dtCompScan.Rows(0)
                         CompScanId1 = ConvertToLong(drCompScan("CompScanId"))
+                    Else
+                        drCompScan = Nothing
+                        CompScanId1 = 0
                     End If
                     dtCompScan.Clear()
                     dtCompScan.Dispose()
@@ -127,7 +129,7 @@ Partial Public Class FormSignature
                 Dim tCompareMaxSigId As String
                 ' Selects every signature of the current scan whose range belongs to a pin with
                 ' this row's pin number, together with the range's external tolerances.
-                CompQuery = "SELECT Signatures.SigId, RangeExternals.PositiveTolerance, RangeExternals.NegativeTolerance FROM Signatures, Ranges, RangeExternals, Pins WHERE Signatures.RangeId = Ranges.RangeId AND Ranges.PinId = Pins.PinId AND Signatures.ScanId = " & CompScanId1 & " AND Pins.PinNumber = " & CStr(ConvertToLong(rowTS.Item("PinNumber")))
+                CompQuery = "SELECT Signatures.SigId, RangeExternals.PositiveTolerance, RangeExternals.NegativeTolerance FROM Signatures, Ranges, RangeExternals, Pins WHERE Signatures.RangeId = Ranges.RangeId AND RangeExternals.RangeId = Ranges.RangeId AND Ranges.PinId = Pins.PinId AND Signatures.ScanId = " & CompScanId1 & " AND Pins.PinNumber = " & CStr(ConvertToLong(rowTS.Item("PinNumber")))
 
                 dtSig = New DataTable
                 g_Scan.ExecuteQuery(CompQuery, dtSig)
@@ -138,8 +140,8 @@ Partial Public Class FormSignature
                     ' A deviation is kept only when the value lies outside the negative/positive
                     ' tolerance band. Inside the band the deviation is forced to 0. For example,
                     ' Deviation 12 with a tolerance of 10 gives 2, while any in-band case gives 0.
-                    If ConvertToDouble(AreaPercent) < ConvertToDouble(drSig("NegativeTolerance")) Or ConvertToDouble(AreaPercent) > ConvertToDouble(drSig("PositiveTolerance")) Then
-                        NewDeviation = ConvertToDouble(rowTS.Item("Deviation")) - ConvertToDouble(drSig("ExternalPositiveTolerance"))
+                    If ConvertToDouble(rowTS.Item("Deviation")) < ConvertToDouble(drSig("NegativeTolerance")) Or ConvertToDouble(rowTS.Item("Deviation")) > ConvertToDouble(drSig("PositiveTolerance")) Then
+                        NewDeviation = ConvertToDouble(rowTS.Item("Deviation")) - ConvertToDouble(drSig("PositiveTolerance"))
                     Else
                         NewDeviation = 0
                     End If

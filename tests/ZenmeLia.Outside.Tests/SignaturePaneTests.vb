@@ -167,6 +167,47 @@ Public Class SignaturePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A troublesheet row from an external system whose deviation lies past its range's positive tolerance writes
+    ''' what lies beyond it to the pin's signature, and returns it as the largest deviation.
+    ''' </summary>
+    <Fact>
+    Public Sub ExternalTroublesheetWritesTheDeviationPastTheTolerance()
+        Dim main As Form = StartMainWindow(True)
+        Dim external As Object = GetGlobal("g_External")
+        Try
+            Dim sBoard As String = MakeBoard()
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim dPinId, dSeqId As Double
+            db.ExecuteScalarQuery("SELECT PinId FROM Pins WHERE PinNumber = 1 AND CompNetId = @Data1", New Object() {ScannedComponentId}, dPinId)
+            db.ExecuteScalarQuery("SELECT SeqId FROM Components WHERE CompNetId = @Data1", New Object() {ScannedComponentId}, dSeqId)
+            Dim iStim As Integer = AddRow(db, "SequenceStimuli", "StimulusId", {"SeqId", CInt(dSeqId), "StimulusNumber", 1, "StimulusName", "Stim 1"})
+            Dim iRows As Integer
+            db.ExecuteNonQuery("UPDATE ComponentScans SET StimulusId = @Data1 WHERE CompScanId = @Data2", New Object() {Nothing, iStim, ScanId}, iRows)
+            Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", CInt(dPinId), "RangeNumber", 1, "Enable", True})
+            AddRow(db, "RangeExternals", "ExtId", {"RangeId", iRange, "ExternalNumber", 1, "PositiveTolerance", "10", "NegativeTolerance", "-10"})
+            Dim iSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iRange, "SigMin", False, "SigMax", False, "Passed", True})
+            db.Dispose()
+            OpenBoard(main, sBoard)
+            SetGlobal("g_External", Activator.CreateInstance(m_ModGlobal.GetField("g_External").FieldType))
+            Dim ts As New DataTable
+            For Each sColumn As String In {"CompNetId", "StimulusId", "StimulusName", "Name", "PinNumber", "Deviation", "Status", "CompareMinSigId", "CompareMaxSigId"}
+                ts.Columns.Add(sColumn)
+            Next
+            ts.Rows.Add(ScannedComponentId, iStim, "Stim 1", "U11", 1, 12, "Fail", 0, 0)
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            Dim update As MethodInfo = sig.GetType().GetMethod("UpdateExternalTroublesheet", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Assert.Equal(2.0, CDbl(update.Invoke(sig, New Object() {1, ts, Date.Now, "", CStr(ScanId)})))
+            Dim dDeviation As Double
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteScalarQuery("SELECT Deviation FROM Signatures WHERE SigId = " & iSig, dDeviation)
+            Assert.Equal(2.0, dDeviation)
+        Finally
+            SetGlobal("g_External", external)
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
             CloseMainWindow(main)
         End Try
     End Sub
