@@ -241,8 +241,8 @@ Partial Public Class FormSignature
                                 TroublesheetInfoDataTable = New DataTable()
                                 If (g_Signature.ExecuteQuery(m_Query, TroublesheetInfoDataTable) = True) Then
 
-                                    ' A troublesheet is processed only when GetOnlyCompareMerges
-                                    ' is True for this external function and at least one loaded
+                                    ' When GetOnlyCompareMerges is True for this external function,
+                                    ' a troublesheet is processed only if at least one loaded
                                     ' row has MinMax = True. This is checked with DataTable.Select
                                     ' over the rows already in memory.
                                     Dim TroubleSheetValid As Boolean = True
@@ -252,9 +252,8 @@ Partial Public Class FormSignature
                                         End If
                                     Else
                                         ' If GetOnlyCompareMerges is False, the sheet is marked
-                                        ' invalid regardless of its rows. The stimulus then ends
-                                        ' with TotalErrors = -1.
-                                        TroubleSheetValid = False
+                                        ' valid regardless of its rows.
+                                        TroubleSheetValid = True
                                     End If
 
                                     If (TroubleSheetValid = True) Then
