@@ -68,6 +68,8 @@ Partial Public Class FormSignature
                 dtSeq = Nothing
             End If
 
+            Return True
+
         Catch ex As Exception
             ' After the message is shown, the function falls through and returns its default value
             ' of False.
@@ -301,7 +303,6 @@ Partial Public Class FormSignature
             If sLastCompId = CompId Then Return True
 
             '// Setup the SQL string
-            sLastCompId = CompId
             g_Dorrovel.SetStatusMessage("Get Component Signature Data", False)
             ' This query matches the troublesheet signature query but adds DISTINCT and filters by
             ' sequence and component instead of by scan.
@@ -322,6 +323,7 @@ Partial Public Class FormSignature
                 Return False
             End If
 
+            sLastCompId = CompId
             g_Dorrovel.SetStatusMessage("", False)
             Return True
 
