@@ -45,10 +45,14 @@ Partial Public Class FormSignature
                 ElseIf (GetNFSAFeature() Or GetL3ScopeFeature() Or GetEMEFeature() Or GetAccessRFFeature() Or GetNIScopeFeature() Or GetWorkstationSDKFeature() Or GetPrototypeFeature()) AndAlso (ConvertToBoolean(drSequence("EnableExternal1")) = True Or ConvertToBoolean(drSequence("EnableExternal2")) = True Or ConvertToBoolean(drSequence("EnableExternal3")) = True Or ConvertToBoolean(drSequence("EnableExternal4")) = True) Then
 
                     ' This branch is reached only with tracking off and at least one external
-                    ' input on. When none of the listed features is present, the If ends with no
-                    ' Return and the function yields the Double default 0, whereas the Pin and
-                    ' Range cases return 999 in that state.
+                    ' input on. When none of the listed features is present, the function
+                    ' returns 999, as the Pin and Range cases do in that state.
                     Return DoExternalRangeComparisonFast(lCompNetId, bMinMax, lScanId)
+
+                Else
+
+                    'Return 999 if external is disabled
+                    Return 999
 
                 End If
 
@@ -67,14 +71,19 @@ Partial Public Class FormSignature
 
                         ElseIf (GetNFSAFeature() Or GetAccessRFFeature() Or GetL3ScopeFeature() Or GetEMEFeature() Or GetNIScopeFeature() Or GetWorkstationSDKFeature() Or GetPrototypeFeature()) AndAlso (ConvertToBoolean(drSequence("EnableExternal1")) = True Or ConvertToBoolean(drSequence("EnableExternal2")) = True Or ConvertToBoolean(drSequence("EnableExternal3")) = True Or ConvertToBoolean(drSequence("EnableExternal4")) = True) Then
 
-                            ' As in the bMinMax path, externals on with no listed feature falls
-                            ' through to a return of 0 rather than 999.
+                            ' As in the bMinMax path, externals on with no listed feature
+                            ' returns 999.
                             Return DoExternalCompNetComparisonFast(lCompNetId, lScanId)
+
+                        Else
+
+                            'Return 999 if external is disabled
+                            Return 999
 
                         End If
 
-                    ' Unlike Component/Net, this case tests the feature flags alone, so every
-                    ' combination of flags ends in an explicit Return.
+                    ' This case tests the feature flags alone first, and every combination of
+                    ' flags ends in an explicit Return.
                     Case "Pin"
 
                         'Check if external

@@ -208,6 +208,25 @@ Public Class SignaturePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A merged (min/max) comparison in a sequence with an external input on, where no external system's feature is
+    ''' present, gives the 999 of no comparison, as the pin and range modes do, not the 0 of a perfect match.
+    ''' </summary>
+    <Fact>
+    Public Sub ExternalComparisonWithoutItsFeatureIsNoMatch()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim sBoard As String = MakeBoard()
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim iRows As Integer
+            db.ExecuteNonQuery("UPDATE Sequences SET EnableTracker = 0, EnableExternal1 = 1", iRows)
+            db.Dispose()
+            OpenBoard(main, sBoard)
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            Dim compare As MethodInfo = sig.GetType().GetMethod("DoComparisonFast", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Assert.Equal(999.0, CDbl(compare.Invoke(sig, New Object() {CLng(ScannedComponentId), True, CLng(ScanId), ""})))
+        Finally
             CloseMainWindow(main)
         End Try
     End Sub
