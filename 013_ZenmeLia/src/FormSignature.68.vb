@@ -221,7 +221,7 @@ Partial Public Class FormSignature
 
                         ' Re-reads the pin's scanned signatures for the second pass. Each range is
                         ' compared only against lPinScanId now, not against every stored scan.
-                        sSql = "SELECT Picture, SigId, Signatures.RangeId, Tolerance FROM Signatures INNER JOIN Ranges ON Ranges.RangeId = Signatures.RangeId INNER JOIN Pins ON Pins.PinId = Ranges.PinId WHERE Signatures.ScanId = " & ConvertToString(lScanId) & " AND Pins.PinId = " & ConvertToString(dtPin("PinId"))
+                        sSql = "SELECT Picture, Vertical, SigId, Signatures.RangeId, Tolerance FROM Signatures INNER JOIN Ranges ON Ranges.RangeId = Signatures.RangeId INNER JOIN Pins ON Pins.PinId = Ranges.PinId WHERE Signatures.ScanId = " & ConvertToString(lScanId) & " AND Pins.PinId = " & ConvertToString(dtPin("PinId"))
                         dtTempSignatures = New DataTable
                         g_Signature.ExecuteQuery(sSql, dtTempSignatures)
 
