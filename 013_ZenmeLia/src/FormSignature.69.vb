@@ -132,6 +132,8 @@ Partial Public Class FormSignature
                             iRangeTopTotal = 30000
                             lBottomStoredSigId = 0
                             lTopStoredSigId = 0
+                            rowMinSignature = Nothing
+                            rowMaxSignature = Nothing
                             ' GetImage decides which data is compared: Picture images through the
                             ' image routines, or the Horizontal trace through the signature
                             ' routines. Only the Horizontal path runs the open check.
