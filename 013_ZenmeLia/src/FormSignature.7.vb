@@ -57,6 +57,7 @@ Partial Public Class FormSignature
 
         ' Each system type check enables preview, tracker and scanning and appends both names. For
         ' example, tracker "T1" and scanner "S1" give "Signature – Tracker: T1  Scanner: S1".
+        If strHardwareList(0) <> "" AndAlso strHardwareList(1) <> "" Then
         If g_HardwareUsed = SystemType.ProbeStation200 Then
           tabPreview.Enabled = True
           tabTracker.Enabled = True
@@ -140,6 +141,7 @@ Partial Public Class FormSignature
           tabScanner.Enabled = True
           tabScanning.Enabled = True
           TitleInfo &= " – Tracker: " & strHardwareList(0) & "  Scanner: " & strHardwareList(1)
+        End If
         End If
 
 
