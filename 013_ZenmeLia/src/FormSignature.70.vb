@@ -62,8 +62,8 @@ Partial Public Class FormSignature
             Dim imgNewCheck As Image
             Dim dblRefReading, dblRefReading2, dblRefReading3, dblNewReading, dblNewReading2, dblNewReading3 As Double
 
-            ' One stream is shared by the picture loads and is replaced after each pair of loads
-            ' in the matched paths. The old stream is never closed, and an Image made by
+            ' Each picture load gets a new stream, and the variable is also replaced after each pair
+            ' of loads in the matched paths. The old stream is never closed, and an Image made by
             ' Image.FromStream needs its stream kept open for as long as the image is used.
             Dim memoryStream As New IO.MemoryStream
 
@@ -126,41 +126,41 @@ Partial Public Class FormSignature
                                                 Else
                                                     bByte = ConvertToByteArray(rowExternal("Waveform"))
                                                     ' The blob holds raw 8-byte doubles. With 800 bytes,
-                                                    ' 800 / 8 = 100, and ReDim dblNew(100) makes 101
+                                                    ' 800 / 8 = 100, and ReDim dblNew(99) makes 100
                                                     ' elements because VB takes the upper bound.
-                                                    ' BlockCopy then fills indexes 0 to 99 and the last
-                                                    ' element stays 0.
-                                                    ReDim dblNew(ConvertToInteger(Buffer.ByteLength(bByte) / 8))
+                                                    ' BlockCopy then fills indexes 0 to 99.
+                                                    ReDim dblNew((Buffer.ByteLength(bByte) + 7) \ 8 - 1)
                                                     Buffer.BlockCopy(bByte, 0, dblNew, 0, Buffer.ByteLength(bByte))
                                                 End If
                                                 If rowExternalCondition("Waveform") Is System.DBNull.Value Then
                                                     dblRef = Nothing
                                                 Else
                                                     bByte = ConvertToByteArray(rowExternalCondition("Waveform"))
-                                                    ReDim dblRef(ConvertToInteger(Buffer.ByteLength(bByte) / 8))
+                                                    ReDim dblRef((Buffer.ByteLength(bByte) + 7) \ 8 - 1)
                                                     Buffer.BlockCopy(bByte, 0, dblRef, 0, Buffer.ByteLength(bByte))
                                                 End If
                                                 If rowExternal("Picture") Is System.DBNull.Value Then
                                                     imgNewCheck = Nothing
                                                 Else
-                                                    ' The stream receives a BMP of m_ExternalImage first
-                                                    ' and the stored picture bytes after it, and
-                                                    ' Image.FromStream decodes from that combined
-                                                    ' stream. The stored-side picture below is appended
-                                                    ' to the same stream after this one.
-                                                    m_ExternalImage.Save(memoryStream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                    ' Each picture gets its own stream holding only the
+                                                    ' stored picture bytes, and Image.FromStream decodes
+                                                    ' it from the start. The stored-side picture below
+                                                    ' is loaded the same way into another stream.
+                                                    memoryStream = New IO.MemoryStream
 
                                                     bByte = ConvertToByteArray(rowExternal("Picture"))
                                                     memoryStream.Write(bByte, 0, bByte.Length)
+                                                    memoryStream.Position = 0
                                                     imgNewCheck = System.Drawing.Image.FromStream(memoryStream)
                                                 End If
                                                 If rowExternalCondition("Picture") Is System.DBNull.Value Then
                                                     imgRefCheck = Nothing
                                                 Else
-                                                    m_ExternalImage.Save(memoryStream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                    memoryStream = New IO.MemoryStream
 
                                                     bByte = ConvertToByteArray(rowExternalCondition("Picture"))
                                                     memoryStream.Write(bByte, 0, bByte.Length)
+                                                    memoryStream.Position = 0
                                                     imgRefCheck = System.Drawing.Image.FromStream(memoryStream)
                                                 End If
                                                 ' A fresh stream keeps the next range's pictures
@@ -196,7 +196,7 @@ Partial Public Class FormSignature
                                         ' Keeps the largest window check seen for this candidate.
                                         ' For example, results 0.4, -1.2 and 2.0 leave dCheck at
                                         ' 2.0 and dscore at the dblRefCheck paired with 2.0.
-                                        If dblWinCheck > dCheck Then
+                                        If bFound AndAlso dblWinCheck > dCheck Then
                                             dCheck = dblWinCheck
                                             dscore = dblRefCheck
                                         End If
@@ -265,32 +265,34 @@ Partial Public Class FormSignature
                                                 dblNew = Nothing
                                             Else
                                                 bByte = ConvertToByteArray(rowExternal("Waveform"))
-                                                ReDim dblNew(ConvertToInteger(Buffer.ByteLength(bByte) / 8))
+                                                ReDim dblNew((Buffer.ByteLength(bByte) + 7) \ 8 - 1)
                                                 Buffer.BlockCopy(bByte, 0, dblNew, 0, Buffer.ByteLength(bByte))
                                             End If
                                             If rowExternalCondition("Waveform") Is System.DBNull.Value Then
                                                 dblRef = Nothing
                                             Else
                                                 bByte = ConvertToByteArray(rowExternalCondition("Waveform"))
-                                                ReDim dblRef(ConvertToInteger(Buffer.ByteLength(bByte) / 8))
+                                                ReDim dblRef((Buffer.ByteLength(bByte) + 7) \ 8 - 1)
                                                 Buffer.BlockCopy(bByte, 0, dblRef, 0, Buffer.ByteLength(bByte))
                                             End If
                                             If rowExternal("Picture") Is System.DBNull.Value Then
                                                 imgNewCheck = Nothing
                                             Else
-                                                m_ExternalImage.Save(memoryStream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                memoryStream = New IO.MemoryStream
 
                                                 bByte = ConvertToByteArray(rowExternal("Picture"))
                                                 memoryStream.Write(bByte, 0, bByte.Length)
+                                                memoryStream.Position = 0
                                                 imgNewCheck = System.Drawing.Image.FromStream(memoryStream)
                                             End If
                                             If rowExternalCondition("Picture") Is System.DBNull.Value Then
                                                 imgRefCheck = Nothing
                                             Else
-                                                m_ExternalImage.Save(memoryStream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                memoryStream = New IO.MemoryStream
 
                                                 bByte = ConvertToByteArray(rowExternalCondition("Picture"))
                                                 memoryStream.Write(bByte, 0, bByte.Length)
+                                                memoryStream.Position = 0
                                                 imgRefCheck = System.Drawing.Image.FromStream(memoryStream)
                                             End If
                                             memoryStream = New IO.MemoryStream
@@ -355,32 +357,34 @@ Partial Public Class FormSignature
                                             dblNew = Nothing
                                         Else
                                             bByte = ConvertToByteArray(rowExternal("Waveform"))
-                                            ReDim dblNew(ConvertToInteger(Buffer.ByteLength(bByte) / 8))
+                                            ReDim dblNew((Buffer.ByteLength(bByte) + 7) \ 8 - 1)
                                             Buffer.BlockCopy(bByte, 0, dblNew, 0, Buffer.ByteLength(bByte))
                                         End If
                                         If rowExternalCondition("Waveform") Is System.DBNull.Value Then
                                             dblRef = Nothing
                                         Else
                                             bByte = ConvertToByteArray(rowExternalCondition("Waveform"))
-                                            ReDim dblRef(ConvertToInteger(Buffer.ByteLength(bByte) / 8))
+                                            ReDim dblRef((Buffer.ByteLength(bByte) + 7) \ 8 - 1)
                                             Buffer.BlockCopy(bByte, 0, dblRef, 0, Buffer.ByteLength(bByte))
                                         End If
                                         If rowExternal("Picture") Is System.DBNull.Value Then
                                             imgNewCheck = Nothing
                                         Else
-                                            m_ExternalImage.Save(memoryStream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                            memoryStream = New IO.MemoryStream
 
                                             bByte = ConvertToByteArray(rowExternal("Picture"))
                                             memoryStream.Write(bByte, 0, bByte.Length)
+                                            memoryStream.Position = 0
                                             imgNewCheck = System.Drawing.Image.FromStream(memoryStream)
                                         End If
                                         If rowExternalCondition("Picture") Is System.DBNull.Value Then
                                             imgRefCheck = Nothing
                                         Else
-                                            m_ExternalImage.Save(memoryStream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                            memoryStream = New IO.MemoryStream
 
                                             bByte = ConvertToByteArray(rowExternalCondition("Picture"))
                                             memoryStream.Write(bByte, 0, bByte.Length)
+                                            memoryStream.Position = 0
                                             imgRefCheck = System.Drawing.Image.FromStream(memoryStream)
                                         End If
                                         memoryStream = New IO.MemoryStream
@@ -421,16 +425,17 @@ Partial Public Class FormSignature
                                             dblNew = Nothing
                                         Else
                                             bByte = ConvertToByteArray(rowExternal("Waveform"))
-                                            ReDim dblNew(ConvertToInteger(Buffer.ByteLength(bByte) / 8))
+                                            ReDim dblNew((Buffer.ByteLength(bByte) + 7) \ 8 - 1)
                                             Buffer.BlockCopy(bByte, 0, dblNew, 0, Buffer.ByteLength(bByte))
                                         End If
                                         If rowExternal("Picture") Is System.DBNull.Value Then
                                             imgNewCheck = Nothing
                                         Else
-                                            m_ExternalImage.Save(memoryStream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                            memoryStream = New IO.MemoryStream
 
                                             bByte = ConvertToByteArray(rowExternal("Picture"))
                                             memoryStream.Write(bByte, 0, bByte.Length)
+                                            memoryStream.Position = 0
                                             imgNewCheck = System.Drawing.Image.FromStream(memoryStream)
                                         End If
                                         sSQL = "SELECT *FROM Ranges WHERE RangeId = " & ConvertToString(rowExternal("RangeId"))
