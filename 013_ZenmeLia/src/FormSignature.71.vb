@@ -137,7 +137,7 @@ Partial Public Class FormSignature
                                                         ' blob gives 100 samples. A null Waveform is passed
                                                         ' on as Nothing.
                                                         abytTraces = ConvertToByteArray(drSignature("Waveform"))
-                                                        ReDim dblXSig(ConvertToInteger(Buffer.ByteLength(abytTraces) / 8))
+                                                        ReDim dblXSig((Buffer.ByteLength(abytTraces) + 7) \ 8 - 1)
                                                         Buffer.BlockCopy(abytTraces, 0, dblXSig, 0, Buffer.ByteLength(abytTraces))
                                                     End If
 
@@ -145,29 +145,30 @@ Partial Public Class FormSignature
                                                         dblYSig = Nothing
                                                     Else
                                                         abytTraces = ConvertToByteArray(drCompSignature("Waveform"))
-                                                        ReDim dblYSig(ConvertToInteger(Buffer.ByteLength(abytTraces) / 8))
+                                                        ReDim dblYSig((Buffer.ByteLength(abytTraces) + 7) \ 8 - 1)
                                                         Buffer.BlockCopy(abytTraces, 0, dblYSig, 0, Buffer.ByteLength(abytTraces))
                                                     End If
 
                                                     If drSignature("Picture") Is DBNull.Value Then
                                                         ImageSigTraceSn = Nothing
                                                     Else
-                                                        ' The picture is rebuilt by writing m_ExternalImage
-                                                        ' as a BMP into the stream, appending the stored
-                                                        ' bytes and reading an image back from the same
-                                                        ' stream.
-                                                        m_ExternalImage.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                        ' The picture is rebuilt by writing the stored
+                                                        ' bytes into a new stream and reading an image
+                                                        ' back from the start of that stream.
+                                                        stream = New System.IO.MemoryStream()
                                                         abytTraces = ConvertToByteArray(drSignature("Picture"))
                                                         stream.Write(abytTraces, 0, abytTraces.Length)
+                                                        stream.Position = 0
                                                         ImageSigTraceSn = System.Drawing.Image.FromStream(stream)
                                                     End If
 
                                                     If drCompSignature("Picture") Is DBNull.Value Then
                                                         ImageSigTraceLib = Nothing
                                                     Else
-                                                        m_ExternalImage.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                        stream = New System.IO.MemoryStream()
                                                         abytTraces = ConvertToByteArray(drCompSignature("Picture"))
                                                         stream.Write(abytTraces, 0, abytTraces.Length)
+                                                        stream.Position = 0
                                                         ImageSigTraceLib = System.Drawing.Image.FromStream(stream)
                                                     End If
 
@@ -279,7 +280,7 @@ Partial Public Class FormSignature
                                                 dblXSig = Nothing
                                             Else
                                                 abytTraces = ConvertToByteArray(drSignature("Waveform"))
-                                                ReDim dblXSig(ConvertToInteger(Buffer.ByteLength(abytTraces) / 8))
+                                                ReDim dblXSig((Buffer.ByteLength(abytTraces) + 7) \ 8 - 1)
                                                 Buffer.BlockCopy(abytTraces, 0, dblXSig, 0, Buffer.ByteLength(abytTraces))
                                             End If
 
@@ -287,25 +288,27 @@ Partial Public Class FormSignature
                                                 dblYSig = Nothing
                                             Else
                                                 abytTraces = ConvertToByteArray(drCompSignature("Waveform"))
-                                                ReDim dblYSig(ConvertToInteger(Buffer.ByteLength(abytTraces) / 8))
+                                                ReDim dblYSig((Buffer.ByteLength(abytTraces) + 7) \ 8 - 1)
                                                 Buffer.BlockCopy(abytTraces, 0, dblYSig, 0, Buffer.ByteLength(abytTraces))
                                             End If
 
                                             If drSignature("Picture") Is DBNull.Value Then
                                                 ImageSigTraceSn = Nothing
                                             Else
-                                                m_ExternalImage.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                stream = New System.IO.MemoryStream()
                                                 abytTraces = ConvertToByteArray(drSignature("Picture"))
                                                 stream.Write(abytTraces, 0, abytTraces.Length)
+                                                stream.Position = 0
                                                 ImageSigTraceSn = System.Drawing.Image.FromStream(stream)
                                             End If
 
                                             If drCompSignature("Picture") Is DBNull.Value Then
                                                 ImageSigTraceLib = Nothing
                                             Else
-                                                m_ExternalImage.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                stream = New System.IO.MemoryStream()
                                                 abytTraces = ConvertToByteArray(drCompSignature("Picture"))
                                                 stream.Write(abytTraces, 0, abytTraces.Length)
+                                                stream.Position = 0
                                                 ImageSigTraceLib = System.Drawing.Image.FromStream(stream)
                                             End If
 
@@ -401,7 +404,7 @@ Partial Public Class FormSignature
                                                 dblXSig = Nothing
                                             Else
                                                 abytTraces = ConvertToByteArray(drSignature("Waveform"))
-                                                ReDim dblXSig(ConvertToInteger(Buffer.ByteLength(abytTraces) / 8))
+                                                ReDim dblXSig((Buffer.ByteLength(abytTraces) + 7) \ 8 - 1)
                                                 Buffer.BlockCopy(abytTraces, 0, dblXSig, 0, Buffer.ByteLength(abytTraces))
                                             End If
 
@@ -409,25 +412,27 @@ Partial Public Class FormSignature
                                                 dblYSig = Nothing
                                             Else
                                                 abytTraces = ConvertToByteArray(drCompSignature("Waveform"))
-                                                ReDim dblYSig(ConvertToInteger(Buffer.ByteLength(abytTraces) / 8))
+                                                ReDim dblYSig((Buffer.ByteLength(abytTraces) + 7) \ 8 - 1)
                                                 Buffer.BlockCopy(abytTraces, 0, dblYSig, 0, Buffer.ByteLength(abytTraces))
                                             End If
 
                                             If drSignature("Picture") Is DBNull.Value Then
                                                 ImageSigTraceSn = Nothing
                                             Else
-                                                m_ExternalImage.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                stream = New System.IO.MemoryStream()
                                                 abytTraces = ConvertToByteArray(drSignature("Picture"))
                                                 stream.Write(abytTraces, 0, abytTraces.Length)
+                                                stream.Position = 0
                                                 ImageSigTraceSn = System.Drawing.Image.FromStream(stream)
                                             End If
 
                                             If drCompSignature("Picture") Is DBNull.Value Then
                                                 ImageSigTraceLib = Nothing
                                             Else
-                                                m_ExternalImage.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                                stream = New System.IO.MemoryStream()
                                                 abytTraces = ConvertToByteArray(drCompSignature("Picture"))
                                                 stream.Write(abytTraces, 0, abytTraces.Length)
+                                                stream.Position = 0
                                                 ImageSigTraceLib = System.Drawing.Image.FromStream(stream)
                                             End If
 
@@ -463,17 +468,15 @@ Partial Public Class FormSignature
                                         Else
                                             bResult = False
                                         End If
-                                    End If
-                                    ' Whichever branch ran above, once the lookup table exists the
-                                    ' flag is set again from dMinXSig here, and the reference
-                                    ' SigId and lPos are set to 0.
-                                    If dMinXSig <= 0 Then
-                                        bResult = True
                                     Else
+                                        ' No reference row: the same worst-case values as in the
+                                        ' maximum pass, and the reference SigId and lPos are 0.
                                         bResult = False
+                                        dMinXSig = Double.MaxValue
+                                        dMinYSig = Double.MaxValue
+                                        lSigScanId = 0
+                                        lPos = 0
                                     End If
-                                    lSigScanId = 0
-                                    lPos = 0
                                 End If
                                 ' Runs only when no reference row was found and a feature is on.
                                 ' It compares this scan's own reading, trace and picture, with
@@ -499,16 +502,17 @@ Partial Public Class FormSignature
                                         dblXSig = Nothing
                                     Else
                                         abytTraces = ConvertToByteArray(drSignature("Waveform"))
-                                        ReDim dblXSig(ConvertToInteger(Buffer.ByteLength(abytTraces) / 8))
+                                        ReDim dblXSig((Buffer.ByteLength(abytTraces) + 7) \ 8 - 1)
                                         Buffer.BlockCopy(abytTraces, 0, dblXSig, 0, Buffer.ByteLength(abytTraces))
                                     End If
 
                                     If drSignature("Picture") Is DBNull.Value Then
                                         ImageSigTraceSn = Nothing
                                     Else
-                                        m_ExternalImage.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+                                        stream = New System.IO.MemoryStream()
                                         abytTraces = ConvertToByteArray(drSignature("Picture"))
                                         stream.Write(abytTraces, 0, abytTraces.Length)
+                                        stream.Position = 0
                                         ImageSigTraceSn = System.Drawing.Image.FromStream(stream)
                                     End If
 
@@ -528,6 +532,12 @@ Partial Public Class FormSignature
                                                     StringToDouble(ConvertToString(drSignature("PositiveTolerance"))), StringToDouble(ConvertToString(drSignature("NegativeTolerance"))), _
                                                     dMinXSig, dMinYSig, ConvertToString(drSignature("Tester")).Trim, drRange, bNoTolerance)
 
+                                    ' The flag follows the deviation from this comparison.
+                                    If dMinXSig <= 0 Then
+                                        bResult = True
+                                    Else
+                                        bResult = False
+                                    End If
                                     ' Releases this signature's range table before the values are
                                     ' clamped and saved.
                                     If Not dtTempRange Is Nothing Then

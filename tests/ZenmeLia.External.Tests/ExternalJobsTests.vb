@@ -275,6 +275,31 @@ Public Class ExternalJobsTests
         Assert.Equal(iStoredSig.ToString(), dt.Rows(0).Item("CompareMinSigId").ToString())
     End Sub
 
+    ''' <summary>
+    ''' A scan scored pin by pin against a stored scan (FormSignature.DoExternalPinComparisonFast, the Pin
+    ''' mode of an external sequence) records on its signature the stored signature it was compared with.
+    ''' </summary>
+    <Fact>
+    Public Sub PinComparison_RecordsTheStoredSignatureComparedWith()
+        Dim sBoard As String = MakeBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iPin As Integer = AddRow(db, "Pins", "PinId", {"CompNetId", ScannedComponentId, "Name", "U11-3", "PinNumber", 3, "OrderNumber", 3})
+        Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", iPin, "RangeNumber", 1, "Enable", True, "Tester", External.GetName(3)})
+        AddRow(db, "RangeExternals", "ExtId", {"RangeId", iRange, "ExternalNumber", 3, "PositiveTolerance", "0.1", "NegativeTolerance", "0.1"})
+        Dim iStoredScan As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "ScanDateTime", New Date(2026, 11, 1, 9, 0, 0), "SerialNumber", "SN-4700", "Operator", "h3", "Passed", True, "Compare", False, "Merged", False})
+        Dim iSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iRange, "Reading", 1.0})
+        Dim iStoredSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", iStoredScan, "RangeId", iRange, "Reading", 1.0})
+        db.Dispose()
+        OpenBoard(m_Main, sBoard)
+        Dim dtStored As New DataTable
+        dtStored.Columns.Add("CompScanId", GetType(Integer))
+        dtStored.Rows.Add(iStoredScan)
+        m_Signature.GetType().GetField("m_dtStoredScan", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(m_Signature, dtStored)
+        Run(m_Signature, "DoExternalPinComparisonFast", New Object() {CLng(ScannedComponentId), CLng(ScanId)})
+        Dim dt As New DataTable
+        CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT CompareMinSigId FROM Signatures WHERE SigId = " & iSig, dt)
+        Assert.Equal(iStoredSig, CInt(dt.Rows(0)("CompareMinSigId")))
     End Sub
 End Class
 
