@@ -55,8 +55,8 @@ Partial Public Class FormSignature
             Dim drSigArea As DataRow
             Dim sQ As String
             ' drMin and drMax are filled only from reference rows flagged SigMin or SigMax. They
-            ' are declared once for the whole call and are not cleared inside the loops, so they
-            ' keep their last row across signatures, ranges and pins.
+            ' are declared once for the whole call and are cleared for each signature, so they
+            ' never carry a row over from an earlier signature, range or pin.
             Dim drMin As DataRow = Nothing
             Dim drMax As DataRow = Nothing
             ' dMax tracks the highest range score seen on the current pin, and dMin holds the best
@@ -209,6 +209,8 @@ Partial Public Class FormSignature
                                 For Each drSignature In dtSignature.Rows
                                     dScoreY = Double.MaxValue
                                     dBestScoreY = Double.MaxValue
+                                    drMin = Nothing
+                                    drMax = Nothing
                                     ' With bMinMax, the references are the flagged minimum and
                                     ' maximum signatures of this range in every scan sharing the
                                     ' StimulusId. Because the current scan carries that same
@@ -256,45 +258,45 @@ Partial Public Class FormSignature
                                                     ' Readings that CompareExternal and
                                                     ' CompareMergeExternal receive next to the
                                                     ' signature's own Reading.
-                                                    sngMinValue = ConvertToDouble(drMin("Reading"))
-                                                    sngMaxValue = ConvertToDouble(drMax("Reading"))
+                                                    If drMin IsNot Nothing Then sngMinValue = ConvertToDouble(drMin("Reading"))
+                                                    If drMax IsNot Nothing Then sngMaxValue = ConvertToDouble(drMax("Reading"))
                                                     If drSignature("Waveform") Is System.DBNull.Value Then
                                                         dwHorizontal = Nothing
                                                     Else
                                                         sHorizontal = ConvertToByteArray(drSignature("Waveform"))
                                                         ' Waveform blobs hold packed 8-byte doubles. ReDim
                                                         ' takes an upper bound, so a 16000-byte blob gives a
-                                                        ' bound of 2000 and an array of 2001 elements.
-                                                        ' BlockCopy fills elements 0 to 1999 and the last
-                                                        ' element stays 0.
-                                                        ReDim dwHorizontal(ConvertToInteger(Buffer.ByteLength(sHorizontal) / 8))
+                                                        ' bound of 1999 and an array of 2000 elements.
+                                                        ' BlockCopy fills elements 0 to 1999.
+                                                        ReDim dwHorizontal((Buffer.ByteLength(sHorizontal) + 7) \ 8 - 1)
                                                         Buffer.BlockCopy(sHorizontal, 0, dwHorizontal, 0, Buffer.ByteLength(sHorizontal))
                                                     End If
                                                     If drPinSignature("Waveform") Is System.DBNull.Value Then
                                                         dwPinHorizontal = Nothing
                                                     Else
                                                         sHorizontal = ConvertToByteArray(drPinSignature("Waveform"))
-                                                        ReDim dwPinHorizontal(ConvertToInteger(Buffer.ByteLength(sHorizontal) / 8))
+                                                        ReDim dwPinHorizontal((Buffer.ByteLength(sHorizontal) + 7) \ 8 - 1)
                                                         Buffer.BlockCopy(sHorizontal, 0, dwPinHorizontal, 0, Buffer.ByteLength(sHorizontal))
                                                     End If
-                                                    If drMin("Waveform") Is System.DBNull.Value Then
+                                                    If drMin Is Nothing OrElse drMin("Waveform") Is System.DBNull.Value Then
                                                         dwArray = Nothing
                                                     Else
                                                         sHorizontal = ConvertToByteArray(drMin("Waveform"))
-                                                        ReDim dwArray(ConvertToInteger(Buffer.ByteLength(sHorizontal) / 8))
+                                                        ReDim dwArray((Buffer.ByteLength(sHorizontal) + 7) \ 8 - 1)
                                                         Buffer.BlockCopy(sHorizontal, 0, dwArray, 0, Buffer.ByteLength(sHorizontal))
                                                     End If
-                                                    If drMax("Waveform") Is System.DBNull.Value Then
+                                                    If drMax Is Nothing OrElse drMax("Waveform") Is System.DBNull.Value Then
                                                         dwPinArray = Nothing
                                                     Else
                                                         sHorizontal = ConvertToByteArray(drMax("Waveform"))
-                                                        ReDim dwPinArray(ConvertToInteger(Buffer.ByteLength(sHorizontal) / 8))
+                                                        ReDim dwPinArray((Buffer.ByteLength(sHorizontal) + 7) \ 8 - 1)
                                                         Buffer.BlockCopy(sHorizontal, 0, dwPinArray, 0, Buffer.ByteLength(sHorizontal))
                                                     End If
                                                     ' Picture blobs are decoded into images through a
                                                     ' MemoryStream. A database null leaves the image as
                                                     ' Nothing, and so does a conversion that returns
                                                     ' Nothing.
+                                                    If bmpImage1 IsNot Nothing Then bmpImage1.Dispose() : bmpImage1 = Nothing
                                                     If drSignature("Picture") Is System.DBNull.Value Then
                                                         bmpImage1 = Nothing
                                                     Else
@@ -302,10 +304,11 @@ Partial Public Class FormSignature
                                                         If sPicture IsNot Nothing Then
                                                             ms = New MemoryStream()
                                                             ms.Write(sPicture, 0, sPicture.Length)
-                                                            bmpImage1 = System.Drawing.Image.FromStream(ms)
+                                                            bmpImage1 = CopyImageFromStream(ms)
                                                             ms.Dispose()
                                                         End If
                                                     End If
+                                                    If bmpPinImage1 IsNot Nothing Then bmpPinImage1.Dispose() : bmpPinImage1 = Nothing
                                                     If drPinSignature("Picture") Is System.DBNull.Value Then
                                                         bmpPinImage1 = Nothing
                                                     Else
@@ -313,20 +316,22 @@ Partial Public Class FormSignature
                                                         If sPicture IsNot Nothing Then
                                                             ms = New MemoryStream()
                                                             ms.Write(sPicture, 0, sPicture.Length)
-                                                            bmpPinImage1 = System.Drawing.Image.FromStream(ms)
+                                                            bmpPinImage1 = CopyImageFromStream(ms)
                                                             ms.Dispose()
                                                         End If
                                                     End If
                                                     ms = Nothing
-                                                    If drMin("Picture") Is System.DBNull.Value Then
+                                                    If bmpImage2 IsNot Nothing Then bmpImage2.Dispose() : bmpImage2 = Nothing
+                                                    If drMin Is Nothing OrElse drMin("Picture") Is System.DBNull.Value Then
                                                         bmpImage2 = Nothing
                                                     Else
-                                                        bmpImage2 = CType(drMin("Picture"), System.Drawing.Image)
+                                                        bmpImage2 = System.Drawing.Image.FromStream(New MemoryStream(ConvertToByteArray(drMin("Picture"))))
                                                     End If
-                                                    If drMax("Picture") Is System.DBNull.Value Then
+                                                    If bmpPinImage2 IsNot Nothing Then bmpPinImage2.Dispose() : bmpPinImage2 = Nothing
+                                                    If drMax Is Nothing OrElse drMax("Picture") Is System.DBNull.Value Then
                                                         bmpPinImage2 = Nothing
                                                     Else
-                                                        bmpPinImage2 = CType(drMax("Picture"), System.Drawing.Image)
+                                                        bmpPinImage2 = System.Drawing.Image.FromStream(New MemoryStream(ConvertToByteArray(drMax("Picture"))))
                                                     End If
                                                 End If
                                                 ' With no SigMax reference, the signature is scored
@@ -343,7 +348,12 @@ Partial Public Class FormSignature
                                                             ' tester goes through the image compare or the
                                                             ' external instrument compare.
                                                             If ConvertToString(drSignature("Tester")).Trim = "Tracker" Or ConvertToString(drSignature("Tester")).Trim = "" Then
-                                                                CompareSignature(ConvertToByteArray(drSignature("Horizontal")), ConvertToByteArray(drMin("Horizontal")), ConvertToInteger(drSignature("Tolerance")), ConvertToInteger(dScoreY), ConvertToInteger(dBestScoreY))
+                                                                ' The scores start at Integer.MaxValue, as Double.MaxValue does not fit an Integer;
+                                                                ' a compare that sets nothing leaves dScoreY at Double.MaxValue.
+                                                                Dim iScoreY As Integer = Integer.MaxValue
+                                                                Dim iBestScoreY As Integer = Integer.MaxValue
+                                                                CompareSignature(ConvertToByteArray(drSignature("Horizontal")), ConvertToByteArray(drMin("Horizontal")), ConvertToInteger(drSignature("Tolerance")), iScoreY, iBestScoreY)
+                                                                If iScoreY < Integer.MaxValue Then dScoreY = iScoreY : dBestScoreY = iBestScoreY
                                                             Else
                                                                 '->get range for this signature
                                                                 sQ = "SELECT *FROM Ranges WHERE RangeId = " & ConvertToString(drSignature("RangeId"))
@@ -458,7 +468,7 @@ Partial Public Class FormSignature
                                                         'for instrument independent, 
                                                         'for min, use Picture and SigMin Picture values 
                                                         'compare the signature images only
-                                                        CompareImage(ConvertToByteArray(drSignature("Picture")), ConvertToByteArray(drMin("Picture")), drRange, dScoreY, dBestScoreY)
+                                                        If drMin IsNot Nothing Then CompareImage(ConvertToByteArray(drSignature("Picture")), ConvertToByteArray(drMin("Picture")), drRange, dScoreY, dBestScoreY)
                                                     Else
                                                         ' Reads the range row again so that
                                                         ' CompareMergeExternal receives drRangeX, as on the
@@ -516,16 +526,17 @@ Partial Public Class FormSignature
                                                                 dwHorizontal = Nothing
                                                             Else
                                                                 sHorizontal = ConvertToByteArray(drSignature("Waveform"))
-                                                                ReDim dwHorizontal(ConvertToInteger(Buffer.ByteLength(sHorizontal) / 8))
+                                                                ReDim dwHorizontal((Buffer.ByteLength(sHorizontal) + 7) \ 8 - 1)
                                                                 Buffer.BlockCopy(sHorizontal, 0, dwHorizontal, 0, Buffer.ByteLength(sHorizontal))
                                                             End If
                                                             If drPinSignature("Waveform") Is System.DBNull.Value Then
                                                                 dwPinHorizontal = Nothing
                                                             Else
                                                                 sHorizontal = ConvertToByteArray(drPinSignature("Waveform"))
-                                                                ReDim dwPinHorizontal(ConvertToInteger(Buffer.ByteLength(sHorizontal) / 8))
+                                                                ReDim dwPinHorizontal((Buffer.ByteLength(sHorizontal) + 7) \ 8 - 1)
                                                                 Buffer.BlockCopy(sHorizontal, 0, dwPinHorizontal, 0, Buffer.ByteLength(sHorizontal))
                                                             End If
+                                                            If bmpImage1 IsNot Nothing Then bmpImage1.Dispose() : bmpImage1 = Nothing
                                                             If drSignature("Picture") Is System.DBNull.Value Then
                                                                 bmpImage1 = Nothing
                                                             Else
@@ -533,10 +544,11 @@ Partial Public Class FormSignature
                                                                 If sPicture IsNot Nothing Then
                                                                     ms = New MemoryStream()
                                                                     ms.Write(sPicture, 0, sPicture.Length)
-                                                                    bmpImage1 = System.Drawing.Image.FromStream(ms)
+                                                                    bmpImage1 = CopyImageFromStream(ms)
                                                                     ms.Dispose()
                                                                 End If
                                                             End If
+                                                            If bmpPinImage1 IsNot Nothing Then bmpPinImage1.Dispose() : bmpPinImage1 = Nothing
                                                             If drPinSignature("Picture") Is System.DBNull.Value Then
                                                                 bmpPinImage1 = Nothing
                                                             Else
@@ -544,7 +556,7 @@ Partial Public Class FormSignature
                                                                 If sPicture IsNot Nothing Then
                                                                     ms = New MemoryStream()
                                                                     ms.Write(sPicture, 0, sPicture.Length)
-                                                                    bmpPinImage1 = System.Drawing.Image.FromStream(ms)
+                                                                    bmpPinImage1 = CopyImageFromStream(ms)
                                                                     ms.Dispose()
                                                                 End If
                                                             End If
@@ -608,19 +620,20 @@ Partial Public Class FormSignature
                                                 dwHorizontal = Nothing
                                             Else
                                                 sHorizontal = ConvertToByteArray(drSignature("Waveform"))
-                                                ReDim dwHorizontal(ConvertToInteger(Buffer.ByteLength(sHorizontal) / 8))
+                                                ReDim dwHorizontal((Buffer.ByteLength(sHorizontal) + 7) \ 8 - 1)
                                                 Buffer.BlockCopy(sHorizontal, 0, dwHorizontal, 0, Buffer.ByteLength(sHorizontal))
                                             End If
                                             ' Unlike the earlier blocks, this one does not check
                                             ' the converted bytes for Nothing before writing them
                                             ' to the stream.
+                                            If bmpImage1 IsNot Nothing Then bmpImage1.Dispose() : bmpImage1 = Nothing
                                             If drSignature("Picture") Is System.DBNull.Value Then
                                                 bmpImage1 = Nothing
                                             Else
                                                 ms = New MemoryStream()
                                                 sPicture = ConvertToByteArray(drSignature("Picture"))
                                                 ms.Write(sPicture, 0, sPicture.Length)
-                                                bmpImage1 = System.Drawing.Image.FromStream(ms)
+                                                bmpImage1 = CopyImageFromStream(ms)
                                                 ms.Dispose()
                                             End If
                                             '->get range for this signature
@@ -690,9 +703,9 @@ Partial Public Class FormSignature
                                 ' After a range's signatures are scored, the range with the
                                 ' highest score becomes the pin's worst, and dMin takes that
                                 ' range's best score. With ranges scoring 0.2 and 4.0, dMax ends
-                                ' at 4.0. A range with no signatures keeps Double.MaxValue and
-                                ' wins outright.
-                                If dScore > dMax Then
+                                ' at 4.0. A range with no signatures is skipped and changes
+                                ' neither value.
+                                If dtSignature.Rows.Count > 0 AndAlso dScore > dMax Then
                                     dMax = dScore
                                     dMin = dBestScore
                                 End If
@@ -746,6 +759,10 @@ Partial Public Class FormSignature
             End If
             ' Runs only after every signature record and pin value has been written, so the scan
             ' result it returns is built from the updated signatures.
+            If bmpImage1 IsNot Nothing Then bmpImage1.Dispose()
+            If bmpPinImage1 IsNot Nothing Then bmpPinImage1.Dispose()
+            If bmpImage2 IsNot Nothing Then bmpImage2.Dispose()
+            If bmpPinImage2 IsNot Nothing Then bmpPinImage2.Dispose()
             Return UpdateScanFromSignatures(lScanId, lCompNetId)
 
         Catch ex As Exception
@@ -753,6 +770,11 @@ Partial Public Class FormSignature
             ' pin and range tables read before the failure are not cleared on this path.
             DisplayException(ex)
         End Try
+    End Function
+
+    ' Decodes the image in ms onto its own copy of the bytes, so ms may be disposed afterwards.
+    Private Shared Function CopyImageFromStream(ByVal ms As MemoryStream) As System.Drawing.Image
+        Return System.Drawing.Image.FromStream(New MemoryStream(ms.ToArray()))
     End Function
 
 End Class
