@@ -115,11 +115,11 @@ Partial Public Class FormSignature
 #End Region
 
     ''' <summary>
-    ''' Update repaints the checkbox at once, so the unchecked state shows before any long work that
+    ''' Update repaints the checkbox at once, so the new state shows before any long work that
     ''' follows on the UI thread.
     ''' </summary>
     Sub SignatureTrackerRealtime(ByVal bEnable As Boolean)
-        chkRealtime.CheckState = CheckState.Unchecked
+        chkRealtime.CheckState = If(bEnable, CheckState.Checked, CheckState.Unchecked)
         chkRealtime.Update()
     End Sub
 
