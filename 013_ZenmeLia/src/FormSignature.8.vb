@@ -166,7 +166,7 @@ Partial Public Class FormSignature
                             Diffs = "0"
                             Tolerance = "0"
 
-                            If Not (m_TrackerSigData Is Nothing) Then
+                            If Not (m_PreviewSigData Is Nothing) Then
 
                                 ' Bytes 0-99 fill the first array and bytes 100-199 the second, so
                                 ' the source must hold at least 200 bytes.
@@ -293,6 +293,7 @@ Partial Public Class FormSignature
                 ' live row's place and the stored row beside it.
                 sigfrmAssist = New FormSigAssist(PinName, RangeName, tol, AreaValue, dev, Diffs, Tolerance, Nothing, drpreview, drstored, Nothing, Me.TabControl.SelectedIndex)
                 ShowModalDialog(sigfrmAssist, False)
+                sigfrmAssist.Dispose()
 
                 'RangeMode / multi-sig assist --- end
             ElseIf (Not (m_CurrentSig Is Nothing)) Then
