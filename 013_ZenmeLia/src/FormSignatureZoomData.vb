@@ -422,7 +422,7 @@ Public Class FormSignatureZoomData
         strDBQ = ""
         dblWaveform = Nothing
         Dim sig As String
-        Dim OutputFile As System.IO.StreamWriter
+        Dim OutputFile As System.IO.StreamWriter = Nothing
         Dim Count As Int32
         Dim i As Int32
         Dim SerialNumber As String
@@ -445,14 +445,14 @@ Public Class FormSignatureZoomData
                 OutputFile = New System.IO.StreamWriter(strDBQV, True)
 
                 ' Export non-binary data to the file.
-                If g_HardwareUsed <> 1 Then
+                If (m_dtSignature.Rows.Count < 1 AndAlso g_HardwareUsed <> 1) OrElse (m_dtSignature.Rows.Count > 0 AndAlso ConvertToInteger(m_dtSignature.Rows(0)("HWUsed")) <> 1) Then
                     SerialPlusDateTime = SerialPlusDateTime.PadRight(34)
                     ' Start after Pin column
                     pointer = 34
                     OnlySignatureText = txtData.Text
                     ' Check if first value was printed in this line
                     first = False
-                    If g_HardwareUsed <> 1 Then
+                    If (m_dtSignature.Rows.Count < 1 AndAlso g_HardwareUsed <> 1) OrElse (m_dtSignature.Rows.Count > 0 AndAlso ConvertToInteger(m_dtSignature.Rows(0)("HWUsed")) <> 1) Then
                         ' The chunk width matches the 4-character cells built by Load; each value
                         ' is written with its leading spaces, for example "  12".
                         TextLength = 4
@@ -498,7 +498,7 @@ Public Class FormSignatureZoomData
                         For Count = 0 To m_dWaveform.Length - 1
                             ' Each Double is converted to text and wrapped in double quotes.
                             strTempOutput = """" + ConvertToString(m_dWaveform(Count)) + """"
-                            If Count < m_dWaveform.Length Then
+                            If Count < m_dWaveform.Length - 1 Then
                                 strTempOutput = strTempOutput + ","
                             End If
                             strDBStr = strDBStr + strTempOutput
@@ -521,16 +521,16 @@ Public Class FormSignatureZoomData
                         ' Rows whose Waveform is DBNull are skipped, so they produce no line.
                         If Not m_dtSignature.Rows(Count)("Waveform") Is System.DBNull.Value Then
                             bytesWaveForm = ConvertToByteArray(m_dtSignature.Rows(Count)("Waveform"))
-                            ' The array size comes from the byte count divided by 8, the size of a
-                            ' Double, and BlockCopy reinterprets the stored bytes as Doubles in
-                            ' machine byte order.
-                            ReDim dblWaveform(ConvertToInteger(Buffer.ByteLength(bytesWaveForm) / 8))
-                            Buffer.BlockCopy(bytesWaveForm, 0, dblWaveform, 0, Buffer.ByteLength(bytesWaveForm))
+                            ' The array holds the whole 8-byte Doubles of the byte count (a stray
+                            ' trailing byte is left out), and BlockCopy reinterprets the stored
+                            ' bytes as Doubles in machine byte order.
+                            ReDim dblWaveform(Buffer.ByteLength(bytesWaveForm) \ 8 - 1)
+                            Buffer.BlockCopy(bytesWaveForm, 0, dblWaveform, 0, Buffer.ByteLength(dblWaveform))
 
                             If Not dblWaveform Is Nothing Then
                                 For i = 0 To dblWaveform.Length - 1
                                     strTempOutput = """" + ConvertToString(dblWaveform(i)) + """"
-                                    If i < dblWaveform.Length Then
+                                    If i < dblWaveform.Length - 1 Then
                                         strTempOutput = strTempOutput + ","
                                     End If
                                     strDBStr = strDBStr + strTempOutput
@@ -541,14 +541,14 @@ Public Class FormSignatureZoomData
                                 ' while Min, Max, Hardware and Stored stay in a single unquoted
                                 ' field.
                                 If ConvertToBoolean(m_dtSignature.Rows(Count)("SigMin")) Then
-                                    strWriteTmp = "Min         "
+                                    strWriteTmp = "Min         ,"
                                 ElseIf ConvertToBoolean(m_dtSignature.Rows(Count)("SigMax")) Then
-                                    strWriteTmp = "Max         "
+                                    strWriteTmp = "Max         ,"
                                 Else
                                     If ConvertToString(m_dtSignature.Rows(Count)("SigType")) = "Hardware" Then
-                                        strWriteTmp = "Hardware"
+                                        strWriteTmp = "Hardware,"
                                     ElseIf ConvertToString(m_dtSignature.Rows(Count)("SigType")) = "Stored" Then
-                                        strWriteTmp = "Stored"
+                                        strWriteTmp = "Stored,"
                                     Else
                                         SerialNumber = ConvertToString(m_dtSignature.Rows(Count)("SerialNumber"))
                                         If SerialNumber.Length > 10 Then
@@ -579,27 +579,27 @@ Public Class FormSignatureZoomData
                         For Count = 0 To m_CompareSignature.Rows.Count - 1
 
                             bytesWaveForm = ConvertToByteArray(m_CompareSignature.Rows(Count)("Waveform"))
-                            ReDim dblWaveform(ConvertToInteger(Buffer.ByteLength(bytesWaveForm) / 8))
-                            Buffer.BlockCopy(bytesWaveForm, 0, dblWaveform, 0, Buffer.ByteLength(bytesWaveForm))
+                            ReDim dblWaveform(Buffer.ByteLength(bytesWaveForm) \ 8 - 1)
+                            Buffer.BlockCopy(bytesWaveForm, 0, dblWaveform, 0, Buffer.ByteLength(dblWaveform))
 
                             If Not dblWaveform Is Nothing Then
                                 For i = 0 To dblWaveform.Length - 1
                                     strTempOutput = """" + ConvertToString(dblWaveform(i)) + """"
-                                    If i < dblWaveform.Length Then
+                                    If i < dblWaveform.Length - 1 Then
                                         strTempOutput = strTempOutput + ","
                                     End If
                                     strDBStr = strDBStr + strTempOutput
                                 Next
 
                                 If ConvertToBoolean(m_CompareSignature.Rows(Count)("SigMin")) Then
-                                    strWriteTmp = "Min         "
+                                    strWriteTmp = "Min         ,"
                                 ElseIf ConvertToBoolean(m_CompareSignature.Rows(Count)("SigMax")) Then
-                                    strWriteTmp = "Max         "
+                                    strWriteTmp = "Max         ,"
                                 Else
                                     If ConvertToString(m_CompareSignature.Rows(Count)("SigType")) = "Hardware" Then
-                                        strWriteTmp = "Hardware"
+                                        strWriteTmp = "Hardware,"
                                     ElseIf ConvertToString(m_CompareSignature.Rows(Count)("SigType")) = "Stored" Then
-                                        strWriteTmp = "Stored"
+                                        strWriteTmp = "Stored,"
                                     Else
                                         SerialNumber = ConvertToString(m_CompareSignature.Rows(Count)("SerialNumber"))
                                         If SerialNumber.Length > 10 Then
@@ -622,8 +622,8 @@ Public Class FormSignatureZoomData
 
                     End If
 
-                    ' The writer is closed only on this path, after all main and comparison rows
-                    ' are written.
+                    ' On this path the writer is closed after all main and comparison rows are
+                    ' written.
                     OutputFile.Close()
                 End If
             End If
@@ -631,6 +631,7 @@ Public Class FormSignatureZoomData
         Catch excpt As Exception
             ' Errors from the dialog, the file or the row data are reported through
             ' DisplayException, and no error is raised to the caller.
+            If Not OutputFile Is Nothing Then OutputFile.Close()
             DisplayException(excpt)
         End Try
 

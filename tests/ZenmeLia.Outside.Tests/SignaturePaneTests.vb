@@ -168,6 +168,36 @@ Public Class SignaturePaneTests
     End Sub
 
     ''' <summary>
+    ''' The zoom data's CSV export of a row taken with an external tester (HWUsed 1) writes its stored waveform as
+    ''' one line: the label in a field of its own, then each stored value once, with no empty field at the end.
+    ''' </summary>
+    <Fact>
+    Public Sub ZoomDataCsvWritesTheStoredWaveform()
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "h4-zoom-data.csv")
+        IO.File.Delete(sFile)
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim dt As New DataTable
+            For Each sColumn As String In {"Name", "NetName", "HWUsed", "SigMin", "SigMax", "SigType", "SerialNumber", "ScanDateTime"}
+                dt.Columns.Add(sColumn)
+            Next
+            dt.Columns.Add("Waveform", GetType(Byte()))
+            Dim bWaveform(15) As Byte
+            Buffer.BlockCopy(New Double() {1, 2}, 0, bWaveform, 0, 16)
+            dt.Rows.Add("R1", "N1", 1, False, False, "Stored", "", "", bWaveform)
+            Dim zoom As New FormSignatureZoomData(dt, "Scanner")
+            Answer(Function(f) f.GetType().Namespace = "System.Windows.Forms" AndAlso f.GetType().Name <> "MessageBoxForm",
+                   Sub(f) BoardFileTests.ChooseFile(f, sFile, "Save"),
+                   Sub() zoom.GetType().GetMethod("btnCSV_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(zoom, New Object() {Nothing, EventArgs.Empty}))
+            zoom.Dispose()
+            Assert.Equal(New String() {"Stored,""1"",""2"""}, IO.File.ReadAllLines(sFile))
+        Finally
+            CloseMainWindow(main)
+            IO.File.Delete(sFile)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A troublesheet row from an external system whose deviation lies past its range's positive tolerance writes
     ''' what lies beyond it to the pin's signature, and returns it as the largest deviation.
     ''' </summary>
