@@ -12,8 +12,8 @@ Public Class FormStoreTroublesheet
 	Private m_drScan As DataRow
 
 	Private Sub btnStoreASCII_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStoreASCII.Click
-		Dim sw As IO.StreamWriter
-		Dim fs As IO.FileStream
+		Dim sw As IO.StreamWriter = Nothing
+		Dim fs As IO.FileStream = Nothing
 		Dim fileName As String
 
 		Try
@@ -69,6 +69,8 @@ Public Class FormStoreTroublesheet
 			' Runs on every exit path, including the empty-path message, so the cursor is always
 			' put back to the default.
 			g_Dorrovel.Cursor = Cursors.Default
+			If sw IsNot Nothing Then sw.Close()
+			If fs IsNot Nothing Then fs.Close()
 		End Try
 	End Sub
 
