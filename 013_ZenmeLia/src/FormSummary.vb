@@ -74,7 +74,7 @@ Public Class FormSummary
             Else
                 sSQL = "SELECT COUNT(*) FROM Components WHERE SeqId = " & g_Sequence.GetId & " AND CompNetId IN (SELECT CompNetId FROM ComponentScans WHERE CompScanId = " & m_CompScanId & " AND Passed = False AND (CompArea >= " & tmpNetMin.ToString & " OR CompArea <= " & tmpNetMax.ToString & "))"
             End If
-            g_Component.GetScalar(sSQL, m_dtDateTime, RecordCount)
+            g_Component.GetScalar(sSQL, RecordCount)
             txtNoRef.Text = ConvertToString(RecordCount)  'No Reference
 
             If Val(m_SeqScanId) > 0 Then
