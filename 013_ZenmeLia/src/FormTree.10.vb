@@ -65,8 +65,8 @@ Partial Public Class FormTree
         Dim Nextc As Integer
 
         Try
-            ' The wait cursor covers the whole merge; the statement after the Try block puts back
-            ' the default cursor.
+            ' The wait cursor covers the whole merge; the Finally block puts back the default
+            ' cursor.
             g_Dorrovel.Cursor = System.Windows.Forms.Cursors.WaitCursor
             CompRows = Nothing
             ReferenceColumn = Nothing
@@ -89,8 +89,8 @@ Partial Public Class FormTree
                 type = 2
             End If
 
-            ' Answering No leaves before any query or status change, so declining the prompt has
-            ' no side effects.
+            ' Answering No leaves before any query or merge, so declining the prompt changes no
+            ' data.
             If DisplayMessage(Question, MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Update Reference Column", False) = vbNo Then Exit Sub
             If g_Scan Is Nothing Then Exit Sub
             ' GetCurrentDataRow is expected to set aRow to the selected scan row. If it leaves
@@ -195,6 +195,7 @@ Partial Public Class FormTree
                                     ' The query runner is no longer needed once every stimulus has
                                     ' passed the check.
                                     aComponent.Dispose(True, False)
+                                    aComponent = Nothing
                                     'do it
                                     For Count = 0 To RowCount - 1
 
@@ -817,9 +818,13 @@ Partial Public Class FormTree
             ' Any failure from a query or a merge step is shown here. Signatures saved before the
             ' failure are not undone by this method.
             DisplayException(ex)
+        Finally
+            ' Runs after the Try block ends normally, returns early, or after an exception has been shown.
+            If Not ReferenceColumn Is Nothing Then ReferenceColumn.Dispose()
+            If Not aComponent Is Nothing Then aComponent.Dispose(True, False)
+            g_Dorrovel.SetStatusMessage("", False)
+            g_Dorrovel.Cursor = System.Windows.Forms.Cursors.Default
         End Try
-        ' Runs after the Try block ends normally or after an exception has been shown.
-        g_Dorrovel.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
 End Class
