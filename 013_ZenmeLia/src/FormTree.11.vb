@@ -497,7 +497,7 @@ Partial Public Class FormTree
                 Picture = Nothing
             End If
 
-            Data(m_RowHeight) = Picture
+            Data(23) = Picture
 
             Data(24) = DBNull.Value
 
@@ -533,7 +533,7 @@ Partial Public Class FormTree
                 Picture = Nothing
             End If
 
-            Data(m_RowHeight) = Picture
+            Data(23) = Picture
 
             Data(24) = DBNull.Value
             Data(25) = m.SigMax.Reading
