@@ -555,6 +555,8 @@ Partial Public Class FormTree
                         ' records.
                         g_Dorrovel.CloseDatabase(True)
                         g_Dorrovel.LoadFromDatabase(False, False)
+                    Else
+                        g_Dorrovel.Cursor = Cursors.Default
                     End If
 
                 Case 1                                  'Repeat the selected Component
@@ -593,6 +595,7 @@ Partial Public Class FormTree
                     Cursor = Cursors.WaitCursor
                     g_Dorrovel.UpdateImagePane(True, False, False, False, sDefaults.Length >= 25 AndAlso sDefaults(24) = "True")         'show the images
                     Cursor = Cursors.Default
+                    g_Dorrovel.Cursor = Cursors.Default
 
                 ' Pins, ranges, component scans and any other index repeat nothing; they only
                 ' restore the cursor set at the start.
