@@ -313,7 +313,7 @@ Partial Public Class FormTree
                     g_Dorrovel.Focus()
                     Me.Cursor = Cursors.WaitCursor
                     ' The wait cursor covers the image pane refresh and is reset right after it.
-                    g_Dorrovel.UpdateImagePane(False, False, True, False, vDefaults.Length >= 25 And vDefaults(24) = "True")
+                    g_Dorrovel.UpdateImagePane(False, False, True, False, vDefaults.Length >= 25 AndAlso vDefaults(24) = "True")
                     Me.Cursor = Cursors.Default
                     ' Closing and reloading the database is the step the prompt at the start of
                     ' this case refers to.
@@ -343,16 +343,17 @@ Partial Public Class FormTree
                     dgComponent.CurrentRowIndex = (dgComponentCell.RowNumber)
                     g_Dorrovel.Focus()
                     Me.Cursor = Cursors.WaitCursor
-                    g_Dorrovel.UpdateImagePane(True, False, False, False, vDefaults.Length >= 25 And vDefaults(24) = "True")
+                    g_Dorrovel.UpdateImagePane(True, False, False, False, vDefaults.Length >= 25 AndAlso vDefaults(24) = "True")
                     Me.Cursor = Cursors.Default
                 Case 2
                 Case 3
                 Case 4
             End Select
-            ' The cursor is reset here only when no exception was thrown.
-            g_Dorrovel.Cursor = Cursors.Default
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            ' The cursor is reset here whether or not an exception was thrown.
+            g_Dorrovel.Cursor = Cursors.Default
         End Try
     End Sub
 
@@ -621,10 +622,10 @@ Partial Public Class FormTree
             ' last two are the current sequence id and False; CopyComponent passes True there.
             m_TempDB = New ClsTempDB(m_TempDBName, sGroupSql, sSeqExternalSQL, sSeqAlignmentSQL, sSeqButtonsSQL, sSeqFilesSQL, _
                                     sSeqInstructSQL, sSeqPictureSQL, sSeqScanSQL, sSeqScanArchSQL, sSeqScanListSQL, sSeqStimSQL, _
-                                    sSeqStimFilesSQL, sSeqStimInstSQL, sCompSql, sCompExternSql, sCompButidSql, sCompInstSql, sCompPicsSql, _
+                                    sSeqStimFilesSQL, sSeqStimInstSQL, sCompSql, sCompExternSql, sCompButsSql, sCompInstSql, sCompPicsSql, _
                                     sSignMastArchSql, sPinsSql, sPinExternSql, sPinInstSql, sPinPicsSql, sRangesSql, sRangeExternSql, _
                                     sSignMastSql, sIGMasterArchSql, sIGMasterSql, sSeqInstIdsSql, sSeqStimInstIdSQL, sCompInstIdsSql, _
-                                    sPinInstIdsSql, sSeqButIdsSQL, sCompButsSql, CInt(g_Sequence.GetId()), False)
+                                    sPinInstIdsSql, sSeqButIdsSQL, sCompButidSql, CInt(g_Sequence.GetId()), False)
         Catch ex As Exception
             DisplayException(ex)
         End Try

@@ -211,6 +211,39 @@ Public Class TreeEditTests
             CloseMainWindow(main)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A copied and pasted sequence brings its components' buttons along, whole and under the
+    ''' pasted component.
+    ''' </summary>
+    <Fact>
+    Public Sub PastedSequenceKeepsItsComponentButtons()
+        ' The copy starts from the empty board file beside the running program, here the test host (shared by
+        ' parallel runs): the build's copy is put there when it is not, renamed into place whole.
+        Dim sTemplate As String = IO.Path.Combine(Application.StartupPath, "Template.HWDB")
+        If Not IO.File.Exists(sTemplate) Then
+            Dim sPart As String = sTemplate & "." & Process.GetCurrentProcess().Id
+            IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location), "Template.HWDB"), sPart, True)
+            Try
+                IO.File.Move(sPart, sTemplate)
+            Catch ex As IO.IOException
+                IO.File.Delete(sPart)
+            End Try
+        End If
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Try
+            AddRow(GetGlobal("gDatabase"), "ComponentButtons", "ButtonId", {"CompNetId", ScannedComponentId, "ButtonNumber", 1, "Caption", "SCOPE"})
+            CallByName(Tree(main), "CopyData", CallType.Method)
+            CallByName(Tree(main), "PasteData", CallType.Method)
+            Dim buttons As New DataTable
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT Components.Name, ComponentButtons.Caption FROM ComponentButtons INNER JOIN Components ON ComponentButtons.CompNetId = Components.CompNetId", buttons)
+            Assert.Equal(2, buttons.Rows.Count)
+            Assert.All(buttons.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal("U11 SCOPE", CStr(r(0)) & " " & CStr(r(1))))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
         Finally
             CloseMainWindow(main)
         End Try
