@@ -753,6 +753,9 @@ Partial Public Class FormTree
     ''' </summary>
     Private Function PasteRange(ByVal OldPinId As Long, ByVal NewPinId As Long, Optional ByVal iaCompScanIds(,) As Integer = Nothing, Optional ByVal bLoad As Boolean = True) As Integer
 
+        Dim iRangeBase As ClsBase = Nothing
+        Dim iSigBase As ClsBase = Nothing
+
         Try
 
             Dim RangeRowCount As Integer ' number of columns in Range
@@ -836,9 +839,9 @@ Partial Public Class FormTree
 
             ' Both ClsBase objects are opened once per call and shared by all ranges, then
             ' disposed after the loop.
-            Dim iRangeBase As New ClsBase(gDatabaseObject, "RangeExternals", "ExtId")
+            iRangeBase = New ClsBase(gDatabaseObject, "RangeExternals", "ExtId")
 
-            Dim iSigBase As New ClsBase(gDatabaseObject, "Signatures", "SigId")
+            iSigBase = New ClsBase(gDatabaseObject, "Signatures", "SigId")
 
             For Each Rangerow In Rangerows
 
@@ -982,8 +985,8 @@ Partial Public Class FormTree
 
                                         Dim SigId As Integer
                                         SigId = Val(RangeExternalColumnNames(0))
-                                        Dim SigCompScanIdR As Integer
-                                        Dim SigCompScanIdL As Integer
+                                        Dim SigCompScanIdR As Integer = 0
+                                        Dim SigCompScanIdL As Integer = 0
                                         ' CompScanId to Left and to Right
 
                                         If Not RangeExternalColumnNames(20) Is DBNull.Value Then ' CompIdL
@@ -1077,6 +1080,9 @@ Partial Public Class FormTree
         Catch ex As System.Exception
             DisplayException(ex)
 
+        Finally
+            If iSigBase IsNot Nothing Then iSigBase.Dispose(True, False)
+            If iRangeBase IsNot Nothing Then iRangeBase.Dispose(True, False)
         End Try
 
         ' Reached only after an exception has been shown, so callers get 0 in that case.
@@ -1149,7 +1155,7 @@ Partial Public Class FormTree
             End If
 
             ' dispose of temp scan datatable
-            ScanTable.Dispose()
+            If ScanTable IsNot Nothing Then ScanTable.Dispose()
             ScanTable = Nothing
 
         Catch ex As System.Exception
