@@ -135,13 +135,13 @@ Partial Public Class FormTree
 
     ''' <summary>
     ''' Builds the confirmation text for the selected tab, with wording that depends on whether the
-    ''' action is a cut or a delete. The noun is taken by tab index from vPrompt. Unlike
-    ''' ReloadDatagrid's order, vPrompt's third entry is "Range(s)".
+    ''' action is a cut or a delete. The noun is taken by tab index from vPrompt, in
+    ''' ReloadDatagrid's order.
     ''' </summary>
     Public Function DeletePrompt(Optional ByVal pCutData As Boolean = False) As String
         Dim sData, sText, sMsg As String
 
-        Dim vPrompt As String() = {"Sequence(s)", "Component/Net(s)", "Range(s)", "Component Scan(s)"}
+        Dim vPrompt As String() = {"Sequence(s)", "Component/Net(s)", "Pin(s)", "Range(s)", "Component Scan(s)"}
 
         sText = vPrompt(TabControl.SelectedIndex)
         If pCutData Then
