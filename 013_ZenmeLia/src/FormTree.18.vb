@@ -63,13 +63,25 @@ Partial Public Class FormTree
                     ' column of Ranges. For the Tolerance column, value 5 and pin id 12, this
                     ' gives "UPDATE Ranges SET Tolerance = 5 WHERE PinId IN (SELECT PinId FROM
                     ' Pins WHERE PinId = 12)", which touches every range row of that pin.
-                    Sql = "UPDATE Ranges SET " & m_ColMappingName & " = " & Value & " WHERE  PinId IN (SELECT PinId FROM Pins WHERE PinId = " & g_Pin.GetId() & ")"
+                    If InStr(MIParent.Text, "Default") = 0 Then
+                        Sql = "UPDATE Ranges SET " & m_ColMappingName & " = " & Value & " WHERE  PinId IN (SELECT PinId FROM Pins WHERE PinId = " & g_Pin.GetId() & ")"
+                    Else
+                        ' Each range takes the default of its own range number, so one statement
+                        ' is built per grid row, separated by line feeds.
+                        Dim DV As DataView = dg.DataSource
+                        For iRow As Integer = 0 To DV.Count - 1
+                            If Sql <> "" Then Sql &= vbLf
+                            Sql &= "UPDATE Ranges SET " & m_ColMappingName & " = " & BuildDefaultParameter(dg, iRow) & " WHERE  PinId IN (SELECT PinId FROM Pins WHERE PinId = " & g_Pin.GetId() & ") AND RangeNumber = " & ConvertToInteger(dg.Item(iRow, 0))
+                        Next
+                    End If
                 Case XTREECONTROL.eXTScan
             End Select
 
             ' Sql stays empty on every tab except Range, so nothing is written or reloaded there.
             If (Sql <> "") Then
-                g_Range.ExecuteNonQuery(Sql, False)
+                For Each strSql As String In Split(Sql, vbLf)
+                    g_Range.ExecuteNonQuery(strSql, False)
+                Next
                 Reload()
                 ' Reload refreshes the grid from the database first, and the saved range number is
                 ' then turned back into the range's id for RangeUpdate.
@@ -147,9 +159,10 @@ Partial Public Class FormTree
     ''' matches m_ColMappingName. Text-like fields are wrapped in single quotes without doubling
     ''' embedded quotes, and the others are returned raw. A Tag or column not listed here returns
     ''' "". A defaults string with too few fields throws IndexOutOfRangeException, which
-    ''' DoAllRange's Catch reports.
+    ''' DoAllRange's Catch reports. A range's defaults are taken from row iRow, or from the
+    ''' current row when iRow is left out.
     ''' </summary>
-    Private Function BuildDefaultParameter(ByVal dg As DataGrid) As String
+    Private Function BuildDefaultParameter(ByVal dg As DataGrid, Optional ByVal iRow As Integer = -1) As String
         Dim strParam As String = ""
         Dim strDefaults() As String
         Dim strName As String = ConvertToString(dg.Tag)
@@ -241,7 +254,8 @@ Partial Public Class FormTree
             Case "Range"
                 strDefaults = Split(ModGlobal.g_Defaults.GetRangeDefaults(), vbTab)
                 ' RangeNumber - 1 then times 8[RangeNumber starts from 1 but strDefaults index starts from 0]
-                iIndex = ConvertToInteger(dg.Item(dg.CurrentRowIndex, 0)) - 1
+                If iRow < 0 Then iRow = dg.CurrentRowIndex
+                iIndex = ConvertToInteger(dg.Item(iRow, 0)) - 1
                 ' Each range owns eight consecutive default fields. Column 0 of the range grid
                 ' must hold the 1-based range number. For example, range 3 gives an index of 2 and
                 ' a base of 16, so Voltage comes from field 17 and Delay from field 23.

@@ -244,6 +244,46 @@ Public Class TreeEditTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Default All on the Ranges of a pin sets each range to the default of its own range number:
+    ''' the fourth range's default is disabled, the first's enabled.
+    ''' </summary>
+    <Fact>
+    Public Sub DefaultAllRangesGivesEachRangeItsOwnDefault()
+        Dim sBoard As String = MakeBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim pins As New DataTable
+        db.ExecuteQuery("SELECT PinId FROM Pins WHERE Name = 'U11-1'", pins)
+        For Each iRange As Integer In {1, 4}
+            AddRow(db, "Ranges", "RangeId", {"PinId", pins.Rows(0)(0), "RangeNumber", iRange, "Enable", True})
+        Next
+        db.Dispose()
+        Dim main As Form = StartMainWindow(True, sBoard)
+        Try
+            CType(Field(Tree(main), "TabControl"), TabControl).SelectedIndex = 3
+            Pump(300)
+            Tree(main).GetType().GetField("m_ColMappingName", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Tree(main), "Enable")
+            Dim item As New MenuItem("Ranges")
+            Dim parent As New MenuItem("Default All", {item})
+            ' The handler goes on only on a Yes, which control mode never answers.
+            SetGlobal("g_SoftwareMode", 4)
+            Try
+                Answer(Function(f) f.GetType().Name = "MessageBoxForm",
+                       Sub(f) f.DialogResult = DialogResult.Yes,
+                       Sub() Tree(main).GetType().GetMethod("DoAllRange", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Tree(main), New Object() {item, EventArgs.Empty}))
+            Finally
+                SetGlobal("g_SoftwareMode", 6)
+            End Try
+            Dim ranges As New DataTable
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT Enable FROM Ranges ORDER BY RangeNumber", ranges)
+            Assert.True(CBool(ranges.Rows(0)(0)))
+            Assert.False(CBool(ranges.Rows(1)(0)))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
         Finally
             CloseMainWindow(main)
         End Try
