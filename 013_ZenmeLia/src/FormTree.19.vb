@@ -303,11 +303,14 @@ Partial Public Class FormTree
          strName = ""
       End If
 
-      If iZera > 0 Then
+      If DigitPos > 0 Then
          Dim defau As Integer
          Dim strOriginal As String
 
          defau = iZera + 1
+         If iZera = 0 Then
+            zFound = zFound - 1
+         End If
          ' Example: "R099" gives iZera 99 and defau 100. The string length grows from 2 to 3, so
          ' zFound drops from 1 to 0 and no padding zero is added.
          If ConvertToString(defau).Length > ConvertToString(iZera).Length Then
