@@ -658,9 +658,9 @@ Partial Public Class FormTree
     ''' </summary>
     Private Function GetColumnWidth(ByVal dg As DataGrid, ByVal s As String, Optional ByVal iBoxWidth As Integer = 0) As Integer
         Try
-            Dim g As Graphics
-            g = Graphics.FromHwnd(dg.Handle)
-            Return ConvertToInteger(g.MeasureString(s & "MMM", dg.Font).Width)
+            Using g As Graphics = Graphics.FromHwnd(dg.Handle)
+                Return ConvertToInteger(g.MeasureString(s & "MMM", dg.Font).Width)
+            End Using
         Catch ex As Exception
             DisplayException(ex)
         End Try
