@@ -283,7 +283,7 @@ Partial Public Class FormTree
 
                     dtStimuli = New DataTable
                     g_Scan.ExecuteQuery(szSqlRanges, dtStimuli)
-                    If (dtStimuli Is Nothing) Then
+                    If (dtStimuli Is Nothing) OrElse (dtStimuli.Rows.Count = 0) Then
 
                         DisplayMessage("There are no Stimuli, Merge can not be created.",
                                        MsgBoxStyle.OkOnly, "Merge All")
@@ -399,7 +399,7 @@ Partial Public Class FormTree
                                         & "Components.SeqId = SequenceExternals.SeqId AND " _
                                         & "Components.CompNetId = Pins.CompNetId AND " _
                                         & "ComponentScans.StimulusId = " & szStimulusId _
-                                        & " AND ((ComponentScans.MinMax = True) AND (ComponentScans.Compare = True)) AND " _
+                                        & " AND ((ComponentScans.MinMax = True) OR (ComponentScans.Compare = True)) AND " _
                                         & "ComponentScans.CompNetId = " & g_Component.GetId() _
                                         & " ORDER BY ComponentScans.MinMax ASC, ComponentScans.ScanDateTime ASC, Components.Grid ASC, ComponentScans.StimulusId DESC, Pins.CompNetId ASC, Pins.OrderNumber ASC"
                                 End If
