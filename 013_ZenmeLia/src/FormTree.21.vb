@@ -66,6 +66,7 @@ Partial Public Class FormTree
                 LastStimulusName = ConvertToString(dr.Item("StimulusName"))
                 If CurrentCompNetId <> CompNetId Or LastStimulusName <> CurrentStimulusName Then
                     CompNetId = CurrentCompNetId
+                    CompScanId = -1
                     ' A merge row with CompNetId 0 is looked up under the last grid component of
                     ' the current sequence instead of its own id.
                     If CurrentCompNetId = 0 Then
@@ -94,9 +95,11 @@ Partial Public Class FormTree
                         ' text is converted by GetSystemNumber and passed to GetWaveformLimits.
                         strQuery = "SELECT Tester FROM ComponentScans, Components, Pins, Ranges " & _
                             "WHERE ComponentScans.CompNetId = Components.CompNetId AND " & _
-                            "Pins.CompNetId = Components.CompNetId AND Ranges.PinId = Pins.PinId"
-                        dtTester = New DataTable
-                        g_Signature.ExecuteQuery(strQuery, dtTester)
+                            "Pins.CompNetId = Components.CompNetId AND Ranges.PinId = Pins.PinId" & _
+                            " AND ComponentScans.CompScanId = @Data1"
+                        Dim dsTester As New DataSet
+                        dtTester = dsTester.Tables.Add("Ranges")
+                        g_Signature.GetDataSet("Ranges", strQuery, dsTester, New Object() {CompScanId})
                         Dim Tester As Integer
                         If Not dtTester Is Nothing Then
                             If dtTester.Rows.Count > 0 Then
@@ -208,9 +211,9 @@ Partial Public Class FormTree
         Dim fnt As Font
         Dim tp As TabPage = TabControl.TabPages(e.Index)
         Dim rect As Rectangle = TabControl.GetTabRect(e.Index)
-        Dim BackBrush As SolidBrush = New SolidBrush(Color.Red)
-        Dim ForeBrush As SolidBrush = New SolidBrush(Color.Black)
-        Dim StrFormat As StringFormat = New StringFormat
+        Dim BackBrush As SolidBrush = Nothing
+        Dim ForeBrush As SolidBrush = Nothing
+        Dim StrFormat As StringFormat = Nothing
 
         Try
             If sender Is Nothing Then Exit Sub
@@ -249,11 +252,12 @@ Partial Public Class FormTree
                 rect = Nothing
                 e.Graphics.ResetTransform()
             End If
-            BackBrush.Dispose()
-            ForeBrush.Dispose()
-            StrFormat.Dispose()
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            If Not BackBrush Is Nothing Then BackBrush.Dispose()
+            If Not ForeBrush Is Nothing Then ForeBrush.Dispose()
+            If Not StrFormat Is Nothing Then StrFormat.Dispose()
         End Try
     End Sub
 
