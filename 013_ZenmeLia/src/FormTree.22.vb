@@ -89,9 +89,8 @@ Partial Public Class FormTree
                     If g_Scan.GetId <> "0" AndAlso g_Scan.GetId IsNot Nothing Then
                         If dgScan.CurrentRowIndex >= 0 Then
                             g_Scan.SetId(ConvertToString(dgScan.Item(dgScan.CurrentRowIndex, m_ScanIdColIdx)))
-                            ' The scan name is read from row 0, column 0, whatever the current
-                            ' scan row is.
-                            g_Scan.SetName(ConvertToString(dgScan.Item(0, 0)))
+                            ' The scan name is read from column 0 of the current scan row.
+                            g_Scan.SetName(ConvertToString(dgScan.Item(dgScan.CurrentRowIndex, 0)))
                         End If
                     End If
             End Select
@@ -429,7 +428,7 @@ Partial Public Class FormTree
     ''' one row, restores the range and pin scroll positions and re-runs the tab's update. It
     ''' returns False when the new row is row 0 or no move was possible.
     ''' </summary>
-    Public Function PreviousComponent(ByVal bFirstComp As Boolean) As Boolean
+    Public Function PreviousComponent(ByRef bFirstComp As Boolean) As Boolean
         Dim BoardRangeMultiFunctionHPos As Point
         Dim PinMultiFunctionHPos As Point
 
@@ -769,7 +768,7 @@ Partial Public Class FormTree
                     dgPin.Select(dgPin.CurrentRowIndex)
                     m_MultiSel(TREE_PIN).Reset()
                     SetSBarHPos(dgRange, PinRangeMultiFunctionHPos)
-                    ' Only the pin and range tabs get a post-move update here, and the image pane
+                    ' The pin, range and scan tabs get a post-move update here, and the image pane
                     ' is refreshed under the same field-24 check as NextPin.
                     Select Case TabControl.SelectedIndex
                         Case TREE_PIN
@@ -786,6 +785,8 @@ Partial Public Class FormTree
                                 g_Dorrovel.UpdateImagePane(False, False, False, True, True)
                                 Me.Cursor = Cursors.Default
                             End If
+                        Case TREE_SCAN
+                            ScanUpdate(0)
                     End Select
                     ' True is returned after any move up, including a move onto row 0.
                     Return True
