@@ -618,7 +618,6 @@ Partial Public Class FormTree
                                 If g_Range.SetDataTable("SELECT * FROM Ranges WHERE PinId = " & g_Pin.GetId & " ORDER BY " & sSort) = True Then
                                     dgRange.DataSource = g_Range.GetDataView()
                                 End If
-                                If lRestoreRowIndex > -1 Then dgRange.CurrentRowIndex = lRestoreRowIndex : dgRange.Select(dgRange.CurrentRowIndex)
                                 If lRestoreRowIndex > -1 Then
                                     g_Range.GetRowCount(lCount)
                                     If lRestoreRowIndex < CInt(lCount) Then
