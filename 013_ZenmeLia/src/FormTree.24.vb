@@ -305,8 +305,7 @@ Partial Public Class FormTree
     Private Function SortByLocation(ByVal bUseProbes As Boolean) As Boolean
         ' The band size uses the process line from Camera Setup -> Advanced tab
         Dim l_High_X As Double
-        ' Board extents in pin Z1 coordinates. The two low values are clamped at zero further
-        ' down.
+        ' Board extents in pin Z1 coordinates. The low X value is clamped at zero further down.
         Dim l_Low_X As Double
         Dim l_High_Y As Double
         Dim l_Low_Y As Double
@@ -362,13 +361,13 @@ Partial Public Class FormTree
                     l_PinSelect = "Components.TopPin = LTRIM(STR(Pins.PinNumber))"
                     l_AllTopPinNet = "Components.TopPin = 'All'"
                     l_NonePinNet = "Components.TopPin = '0' and Pins.PinNumber = 1"
-                    l_VirtualProbeSelect = "Components.TopPin = LTRIM(STR(Pins.PinNumber)) and IIF(ISNUMERIC(Pins.Name), ConvertToInteger(Pins.Name), 0) > 0"
+                    l_VirtualProbeSelect = "Components.TopPin = LTRIM(STR(Pins.PinNumber)) and IIF(ISNUMERIC(Pins.Name), CAST(Pins.Name AS INT), 0) > 0"
                 Else
                     l_BackgroundBoxName = "Pins.CompNetId"
                     l_PinSelect = "Components.BottomPin = LTRIM(STR(Pins.PinNumber))"
                     l_AllTopPinNet = "Components.BottomPin = 'All'"
                     l_NonePinNet = "Components.BottomPin = '0' and Pins.PinNumber = 1"
-                    l_VirtualProbeSelect = "(Components.BottomPin = LTRIM(STR(Pins.PinNumber))) AND IIF(ISNUMERIC(Pins.Name), ConvertToInteger(Pins.Name), 0) > 0"
+                    l_VirtualProbeSelect = "(Components.BottomPin = LTRIM(STR(Pins.PinNumber))) AND IIF(ISNUMERIC(Pins.Name), CAST(Pins.Name AS INT), 0) > 0"
                     l_Confirm = "The selected to sort the. Are you sure?"
                 End If
 
@@ -396,33 +395,30 @@ Partial Public Class FormTree
             End If
 
             g_Dorrovel.SetStatusMessage("Sort Calculating Board Extents Minimum X", False)
-            ' These four queries list Components and Pins without a join condition, so the extents
-            ' cover every pin row the query returns, limited by the sequence filter on Components.
-            l_HighLowQuery = "SELECT MIN(Pins.Z1X) AS [MINIMUM_X] FROM Components, Pins WHERE Components.SeqId = " & g_Sequence.GetId
+            ' These four queries join Components and Pins, so the extents cover the pins of the
+            ' components in the current sequence.
+            l_HighLowQuery = "SELECT MIN(Pins.Z1X) AS [MINIMUM_X] FROM Components INNER JOIN Pins ON Components.CompNetId = Pins.CompNetId WHERE Components.SeqId = " & g_Sequence.GetId
             g_Component.GetScalar(l_HighLowQuery, l_Low_X)
             g_Dorrovel.SetStatusMessage("Sort Calculating Board Extents Maximum X", False)
-            l_HighLowQuery = "SELECT MAX(Pins.Z1X) AS [MAXIMUM_X] FROM Components, Pins WHERE Components.SeqId = " & g_Sequence.GetId
+            l_HighLowQuery = "SELECT MAX(Pins.Z1X) AS [MAXIMUM_X] FROM Components INNER JOIN Pins ON Components.CompNetId = Pins.CompNetId WHERE Components.SeqId = " & g_Sequence.GetId
             g_Component.GetScalar(l_HighLowQuery, l_High_X)
             g_Dorrovel.SetStatusMessage("Sort Calculating Board Extents Minimum Y", False)
-            l_HighLowQuery = "SELECT MIN(Pins.Z1Y) AS [MINIMUM_Y] FROM Components, Pins WHERE Components.SeqId = " & g_Sequence.GetId
+            l_HighLowQuery = "SELECT MIN(Pins.Z1Y) AS [MINIMUM_Y] FROM Components INNER JOIN Pins ON Components.CompNetId = Pins.CompNetId WHERE Components.SeqId = " & g_Sequence.GetId
             g_Component.GetScalar(l_HighLowQuery, l_Low_Y)
             g_Dorrovel.SetStatusMessage("Sort Calculating Board Extents Maximum Y", False)
-            l_HighLowQuery = "SELECT MAX(Pins.Z1Y) AS [MAXIMUM_Y] FROM Components, Pins WHERE Components.SeqId = " & g_Sequence.GetId
+            l_HighLowQuery = "SELECT MAX(Pins.Z1Y) AS [MAXIMUM_Y] FROM Components INNER JOIN Pins ON Components.CompNetId = Pins.CompNetId WHERE Components.SeqId = " & g_Sequence.GetId
             g_Component.GetScalar(l_HighLowQuery, l_High_Y)
 
-            ' Negative minimums are clamped to 0, so the first band never starts below Y = 0.
+            ' A negative X minimum is clamped to 0. The Y minimum is kept, so the first band starts
+            ' at the lowest pin.
             If l_Low_X < 0.0# Then
                 l_Low_X = 0.0#
             End If
 
-            If l_Low_Y < 0.0# Then
-                l_Low_Y = 0.0#
-            End If
-
-            ' The band count is based on High_Y alone, not on High_Y minus Low_Y. For example,
-            ' with High_Y 45 and bandwidth 10, if ConvertToInteger gives 4, the loops run bands 0
+            ' The band count is based on High_Y minus Low_Y. For example, with High_Y 45, Low_Y 0
+            ' and bandwidth 10, if ConvertToInteger gives 4, the loops run bands 0
             ' through 4. That is five bands, and the last one starts at 40 + Low_Y.
-            l_Num_Bands = ConvertToInteger(l_High_Y / l_Bandwidth)
+            l_Num_Bands = ConvertToInteger((l_High_Y - l_Low_Y) / l_Bandwidth)
             ' Numbering starts at 1 for both components and pins.
             l_ComponentCount = 1
             l_PinCount = 1
@@ -533,8 +529,8 @@ Partial Public Class FormTree
 
     ''' <summary>
     ''' Numbers the unnumbered components or nets whose selected pin lies in one band, nearest first
-    ''' from the point (dBandX, dBandY). ComponentCount comes back advanced by one for each row
-    ''' found.
+    ''' from the point (dBandX, dBandY). ComponentCount comes back advanced by one for each component
+    ''' or net numbered.
     ''' </summary>
     Private Function DoComponentSort(ByVal sSelect As String, ByVal sWhere As String, ByVal dBandX As Double, ByVal dBandY As Double, ByVal dBandWidth As Double, ByRef ComponentCount As Long) As Boolean
 
@@ -580,13 +576,14 @@ Partial Public Class FormTree
                 ' l_Component ends up nearest-first.
                 Array.Sort(l_Distance, l_Component)
 
-                ' The rows are fetched before any update. If one CompNetId appears in two rows,
-                ' both rows write, the later (farther) number stays, and the counter still goes up
-                ' twice.
+                ' The rows are fetched before any update. If one CompNetId appears in several rows,
+                ' only its first (nearest) row writes, and the counter goes up once.
                 For l_Band = 0 To l_Component.Length - 1
-                    l_HighLowQuery = "UPDATE Components SET OrderNumber = " & ConvertToString(ComponentCount) & " WHERE CompNetId = " & ConvertToString(l_Component(l_Band))
-                    g_Pin.ExecuteNonQuery(l_HighLowQuery, False)
-                    ComponentCount = ComponentCount + 1
+                    If Array.IndexOf(l_Component, l_Component(l_Band)) = l_Band Then
+                        l_HighLowQuery = "UPDATE Components SET OrderNumber = " & ConvertToString(ComponentCount) & " WHERE CompNetId = " & ConvertToString(l_Component(l_Band))
+                        g_Pin.ExecuteNonQuery(l_HighLowQuery, False)
+                        ComponentCount = ComponentCount + 1
+                    End If
                 Next
 
             End If

@@ -284,6 +284,25 @@ Public Class TreeEditTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Sort by location numbers every component of a component sequence, the one whose pin 1 lies
+    ''' below Y = 0 as well: the bands start at the sequence's lowest pin.
+    ''' </summary>
+    <Fact>
+    Public Sub SortByLocationNumbersAComponentBelowYZero()
+        Dim sBoard As String = MakeBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        db.ExecuteNonQuery("UPDATE Sequences SET Type = 'Components'", 0)
+        db.ExecuteNonQuery("UPDATE Pins SET Z1X = PinNumber, Z1Y = CompNetId * 10 - 15", 0)
+        db.Dispose()
+        Dim main As Form = StartMainWindow(True, sBoard)
+        Try
+            CType(GetGlobal("g_OptSequence"), String())(0) = "10"
+            Tree(main).GetType().GetMethod("SortByLocation", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Tree(main), New Object() {False})
+            Dim components As New DataTable
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT OrderNumber FROM Components WHERE SeqId = 1 ORDER BY CompNetId", components)
+            Assert.Equal({1, 2}, components.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("OrderNumber"))))
         Finally
             CloseMainWindow(main)
         End Try
