@@ -319,6 +319,7 @@ Partial Public Class FormTree
             For Each drSeq In dtSeq.Rows
                 Dim sSeqId As String = ConvertToString(ConvertToLong(drSeq.Item("SeqId")))
                 Dim sSlot As String = ConvertToString(drSeq.Item("Slot"))
+                Dim bTopSide As Boolean = (ConvertToString(drSeq.Item("Side")) = "Top")
                 ' The value stored for the sequence's Slot is split on tabs, with "0", tab, "0",
                 ' tab, "0" as the default. Only the first two fields are used, as the X and Y
                 ' center.
@@ -361,7 +362,7 @@ Partial Public Class FormTree
                         Dim sCompNetId As String = ConvertToString(ConvertToLong(drComp.Item("CompNetId")))
                         Dim values As Object() = drComp.ItemArray
                         values(0) = Nothing
-                        If bTopImage IsNot Nothing Then
+                        If bTopImage IsNot Nothing AndAlso (bBtmImage Is Nothing OrElse bTopSide) Then
                             values(30) = bTopImage
                             values(36) = dTopImagePX
                             values(37) = dTopImagePY
@@ -372,9 +373,9 @@ Partial Public Class FormTree
                         End If
 
                         ' The bottom block writes to the same columns 30 and 36 to 39 as the top
-                        ' block. When a sequence has both images, the bottom values are the ones
-                        ' saved.
-                        If bBtmImage IsNot Nothing Then
+                        ' block. When a sequence has both images, the sequence's Side decides
+                        ' which image is saved.
+                        If bBtmImage IsNot Nothing AndAlso (bTopImage Is Nothing OrElse Not bTopSide) Then
                             values(30) = bBtmImage
                             values(36) = dBtmImagePX
                             values(37) = dBtmImagePY
