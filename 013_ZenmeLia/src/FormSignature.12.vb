@@ -393,16 +393,7 @@ Partial Public Class FormSignature
             DisplayException(ex)
             If m_ZDown AndAlso bSupportsAllConnections Then
                 Try
-                    g_Dorrovel.DoScanZMotorPower(True)
-                    g_Dorrovel.DoScanZHome()
-                    m_ZDown = False
-                    If Not g_Prober Is Nothing Then
-                        g_Prober.SetCommons(0, 0)
-                        g_Prober.DriveEnable24V(1, False, False, False, False)
-                        g_Prober.DriveEnable5V(1, False, False, False, False)
-                        g_Prober.DriveEnable24V(2, False, False, False, False)
-                        g_Prober.DriveEnable5V(2, False, False, False, False)
-                    End If
+                    RaiseProbeAfterError()
                 Catch exRestore As Exception
                     DisplayException(exRestore)
                 End Try
@@ -411,6 +402,23 @@ Partial Public Class FormSignature
         End Try
 
     End Function
+
+    ''' <summary>
+    ''' After an error with the head down: powers the Z motor, raises the head and resets the
+    ''' prober commons and drives.
+    ''' </summary>
+    Private Sub RaiseProbeAfterError()
+        g_Dorrovel.DoScanZMotorPower(True)
+        g_Dorrovel.DoScanZHome()
+        m_ZDown = False
+        If Not g_Prober Is Nothing Then
+            g_Prober.SetCommons(0, 0)
+            g_Prober.DriveEnable24V(1, False, False, False, False)
+            g_Prober.DriveEnable5V(1, False, False, False, False)
+            g_Prober.DriveEnable24V(2, False, False, False, False)
+            g_Prober.DriveEnable5V(2, False, False, False, False)
+        End If
+    End Sub
 
 
     ''' <summary>

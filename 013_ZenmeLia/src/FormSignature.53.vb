@@ -541,18 +541,7 @@ Partial Public Class FormSignature
             ' Any exception is shown to the user and the method returns False.
             DisplayException(ex)
             Try
-                If bPromptAlignment AndAlso m_ZDown Then
-                    g_Dorrovel.DoScanZMotorPower(True)
-                    g_Dorrovel.DoScanZHome()
-                    m_ZDown = False
-                    If Not (g_Prober Is Nothing) Then
-                        g_Prober.SetCommons(0, 0)
-                        g_Prober.DriveEnable24V(1, False, False, False, False)
-                        g_Prober.DriveEnable5V(1, False, False, False, False)
-                        g_Prober.DriveEnable24V(2, False, False, False, False)
-                        g_Prober.DriveEnable5V(2, False, False, False, False)
-                    End If
-                End If
+                If bPromptAlignment AndAlso m_ZDown Then RaiseProbeAfterError()
                 If bSetCommon Then SetTestRelay(0, "A")
                 If bSetCommon Then SetCommonRelays(0, 0)
             Catch exCleanup As Exception
