@@ -559,15 +559,16 @@ Partial Public Class FormSignature
                                         End If
 
                                     Else
-                                        ' Pass rule for a range with no stored match, using the same threshold of zero.
-                                        If dCompResult <= 0 Then
-                                            'Comparsion passed
-                                            bCompResultPass = True
-                                        Else
-                                            bCompResultPass = False
-                                        End If
                                         lBestCompSigId = 0
                                         lBestCompCondition = 0
+                                    End If
+
+                                    ' Pass rule applied again, using the same threshold of zero.
+                                    If dCompResult <= 0 Then
+                                        'Comparsion passed
+                                        bCompResultPass = True
+                                    Else
+                                        bCompResultPass = False
                                     End If
                                 End If
 
