@@ -444,15 +444,17 @@ Public Class FormSignatureZoomData
                 ' it does not exist.
                 OutputFile = New System.IO.StreamWriter(strDBQV, True)
 
-                ' Export non-binary data to the file.
-                If (m_dtSignature.Rows.Count < 1 AndAlso g_HardwareUsed <> 1) OrElse (m_dtSignature.Rows.Count > 0 AndAlso ConvertToInteger(m_dtSignature.Rows(0)("HWUsed")) <> 1) Then
+                ' Export non-binary data to the file: the shown signature's own HWUsed decides, or the
+                ' current hardware when none is shown.
+                Dim bTextData As Boolean = (m_dtSignature.Rows.Count < 1 AndAlso g_HardwareUsed <> 1) OrElse (m_dtSignature.Rows.Count > 0 AndAlso ConvertToInteger(m_dtSignature.Rows(0)("HWUsed")) <> 1)
+                If bTextData Then
                     SerialPlusDateTime = SerialPlusDateTime.PadRight(34)
                     ' Start after Pin column
                     pointer = 34
                     OnlySignatureText = txtData.Text
                     ' Check if first value was printed in this line
                     first = False
-                    If (m_dtSignature.Rows.Count < 1 AndAlso g_HardwareUsed <> 1) OrElse (m_dtSignature.Rows.Count > 0 AndAlso ConvertToInteger(m_dtSignature.Rows(0)("HWUsed")) <> 1) Then
+                    If bTextData Then
                         ' The chunk width matches the 4-character cells built by Load; each value
                         ' is written with its leading spaces, for example "  12".
                         TextLength = 4
