@@ -209,7 +209,7 @@ Partial Public Class FormTree
     ''' zeros, False and a Nothing picture.
     ''' </summary>
     Public Function GetSequenceAlignments(ByVal bTopSide As Boolean, ByVal bZ As Boolean, ByVal iPoint As Integer, ByRef dX As Double, ByRef dY As Double, ByRef bmpBytes() As Byte, ByRef iROIX As Integer, ByRef iROIY As Integer, ByRef iScore As Integer, ByRef iMinimumContrast As Integer, ByRef bSubPixel As Boolean, ByVal bInMicrons As Boolean) As Boolean
-        Dim clsAlignments As ClsBase
+        Dim clsAlignments As ClsBase = Nothing
         Dim dr As DataRow
         Dim drFound As DataRow = Nothing
         Dim dt As DataTable
@@ -279,6 +279,8 @@ Partial Public Class FormTree
 
         Catch ex As Exception
             DisplayException(ex)
+        Finally
+            If clsAlignments IsNot Nothing Then clsAlignments.Dispose(True, False)
         End Try
         ' Reached when no row matched or after an exception has been displayed.
         Return False
@@ -291,7 +293,7 @@ Partial Public Class FormTree
     ''' the last character for the point number.
     ''' </summary>
     Public Function SetSequenceAlignments(ByVal bTopSide As Boolean, ByVal bZ As Boolean, ByVal iPoint As Integer, ByVal dX As Double, ByVal dY As Double, ByVal bmpBytes() As Byte, ByVal iROIX As Integer, ByVal iROIY As Integer, ByVal iScore As Integer, ByVal iMinimumContrast As Integer, ByVal bSubPixel As Boolean) As Boolean
-        Dim clsAlignments As ClsBase
+        Dim clsAlignments As ClsBase = Nothing
         Dim dr As DataRow
         Dim drFound As DataRow = Nothing
         Dim dt As DataTable
@@ -419,6 +421,8 @@ Partial Public Class FormTree
             ' displayed and reported as False.
             DisplayException(ex)
             Return False
+        Finally
+            If clsAlignments IsNot Nothing Then clsAlignments.Dispose(True, False)
         End Try
     End Function
 
@@ -447,6 +451,7 @@ Partial Public Class FormTree
                                 ' Encoding.Unicode is UTF-16 little-endian, so every two stored
                                 ' bytes become one character of the returned text.
                                 Dim strInstructions As String = System.Text.Encoding.Unicode.GetString(sBinary)
+                                clsInstructions.Dispose(True, False)
                                 Return strInstructions
                             End If
                         End If
@@ -492,6 +497,7 @@ Partial Public Class FormTree
                                 ' bytes or the SourcePath.
                                 bStored = ConvertToBoolean(dt.Rows(0)("Stored"))
                                 baFileData = ConvertToByteArray(dt.Rows(0)("FileData"))
+                                clsInstructions.Dispose(True, False)
                                 Return True
                             End If
                         End If
@@ -564,6 +570,7 @@ Partial Public Class FormTree
     ''' </summary>
     Public Function SaveBoardInstructions(ByRef sInstructions As String) As Boolean
         Dim sBinary() As Byte
+        Dim bWritten As Boolean
         Dim bSuccess As Boolean
         Dim clsInstructions As ClsBase
         Dim dt As DataTable = Nothing
@@ -601,7 +608,8 @@ Partial Public Class FormTree
                                 oArray(2) = sBinary
 
                                 ' Add flavor(values)
-                                If Not clsInstructions.AddDataRow(oArray, lId) Then
+                                bWritten = clsInstructions.AddDataRow(oArray, lId)
+                                If Not bWritten Then
                                     DisplayMessage("Error Adding Instructions", MsgBoxStyle.OkOnly, "Board Instructions", True)
                                 End If
 
@@ -612,7 +620,7 @@ Partial Public Class FormTree
                                     oArray(i) = Nothing
                                 Next
                                 oArray = New Object() {}
-                                bSuccess = True
+                                bSuccess = bWritten
                             End If
 
                             ' One existing row is replaced through its own InstId, so the board
@@ -632,7 +640,8 @@ Partial Public Class FormTree
                                 oArray(2) = sBinary
 
                                 ' Add flavor(values)
-                                If Not clsInstructions.UpdateDataRow(ConvertToString(dt.Rows(0)("InstId")), oArray) Then
+                                bWritten = clsInstructions.UpdateDataRow(ConvertToString(dt.Rows(0)("InstId")), oArray)
+                                If Not bWritten Then
                                     DisplayMessage("Error Updating Instructions", MsgBoxStyle.OkOnly, "Board Instructions", True)
                                 End If
 
@@ -641,7 +650,7 @@ Partial Public Class FormTree
                                     oArray(i) = Nothing
                                 Next
                                 oArray = New Object() {}
-                                bSuccess = True
+                                bSuccess = bWritten
                             End If
 
                             ' Duplicate rows are reported and not touched, and bSuccess stays
@@ -719,6 +728,7 @@ Partial Public Class FormTree
     ''' </summary>
     Public Function SaveSequenceInstructions(ByRef sInstructions As String) As Boolean
         Dim sBinary() As Byte
+        Dim bWritten As Boolean
         Dim bSuccess As Boolean
         Dim clsInstructions As ClsBase
         Dim dt As DataTable = Nothing
@@ -750,7 +760,8 @@ Partial Public Class FormTree
                                 oArray(2) = sBinary
 
                                 ' Add flavor(values)
-                                If Not clsInstructions.AddDataRow(oArray, lId) Then
+                                bWritten = clsInstructions.AddDataRow(oArray, lId)
+                                If Not bWritten Then
                                     DisplayMessage("Error Adding Instructions", MsgBoxStyle.OkOnly, "Sequence Instructions", True)
                                 End If
 
@@ -759,7 +770,7 @@ Partial Public Class FormTree
                                     oArray(i) = Nothing
                                 Next
                                 oArray = New Object() {}
-                                bSuccess = True
+                                bSuccess = bWritten
                             ElseIf dt.Rows.Count = 1 Then
                                 ' Use Update Data Row
                                 If Not clsInstructions.GetColumnCount(iColumnCount) Then
@@ -775,7 +786,8 @@ Partial Public Class FormTree
                                 oArray(2) = sBinary
 
                                 ' Add flavor(values)
-                                If Not clsInstructions.UpdateDataRow(ConvertToString(dt.Rows(0)("InstId")), oArray) Then
+                                bWritten = clsInstructions.UpdateDataRow(ConvertToString(dt.Rows(0)("InstId")), oArray)
+                                If Not bWritten Then
                                     DisplayMessage("Error Updating Instructions", MsgBoxStyle.OkOnly, "Sequence Instructions", True)
                                 End If
 
@@ -784,7 +796,7 @@ Partial Public Class FormTree
                                     oArray(i) = Nothing
                                 Next
                                 oArray = New Object() {}
-                                bSuccess = True
+                                bSuccess = bWritten
                             End If
 
                             ' A sequence with several instruction rows is reported and left
