@@ -287,6 +287,9 @@ Partial Public Class FormTree
 				
 				If Not DB.AddDataRow(n, lInsert) Then
                     DisplayMessage("Error Adding Instructions", MsgBoxStyle.OkOnly, "Component  Instructions", True)
+                    dt.Dispose()
+                    DB.Dispose(True, False)
+                    Return False
 				End If
 				
 				Dim i As Integer
@@ -317,6 +320,9 @@ Partial Public Class FormTree
                 ' The update finds the row by the InstId read from the single existing record.
                 If Not DB.UpdateDataRow(ConvertToString(dt.Rows(0).Item("InstId")), n) Then
                     DisplayMessage("Error Updating Instructions", MsgBoxStyle.OkOnly, "Component Instructions", True)
+                    dt.Dispose()
+                    DB.Dispose(True, False)
+                    Return False
                 End If
 
                 Dim i As Integer
@@ -479,6 +485,9 @@ Partial Public Class FormTree
 
                 If Not DB.AddDataRow(n, lInsert) Then
                     DisplayMessage("Error Adding Instructions", MsgBoxStyle.OkOnly, "Pin Instructions", True)
+                    dt.Dispose()
+                    DB.Dispose(True, False)
+                    Return False
                 End If
 
                 Dim i As Integer
@@ -507,6 +516,9 @@ Partial Public Class FormTree
 
                 If Not DB.UpdateDataRow(ConvertToString(dt.Rows(0).Item("InstId")), n) Then
                     DisplayMessage("Error Updating Instructions", MsgBoxStyle.OkOnly, "Pin Instructions", True)
+                    dt.Dispose()
+                    DB.Dispose(True, False)
+                    Return False
                 End If
 
                 Dim i As Integer
