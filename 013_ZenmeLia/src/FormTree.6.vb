@@ -968,7 +968,7 @@ Partial Public Class FormTree
                     AddHandler eZ224VDrive3.OnCellPaint, AddressOf DefineBrushes
                     m_tsRange.GridColumnStyles.Add(eZ224VDrive3)
                     eZ224VDrive3.Dispose()
-                    m_colEZ224V4ColIdx = shtInd
+                    m_colEZ224V3ColIdx = shtInd
                     shtInd = shtInd + 1
 
                     ' Z2,24V, DriverName 4
