@@ -627,6 +627,8 @@ Partial Public Class FormTree
                     End If
                 End If
                 ClassObj.Dispose(True, False)
+            Else
+                ClassObj.Dispose(True, False)
             End If
             ClassObj = Nothing
         End If
