@@ -147,11 +147,12 @@ Partial Public Class FormTree
 
                         'Adjust the width of the Name column in the component datagrid
                         SqlString = "SELECT TOP 1 Name FROM Components " & _
-                                    "WHERE LEN(RTRIM(Name)) = (SELECT MAX(LEN(RTRIM(Name))) FROM Components)"
-                        rs2 = New DataTable
-                        g_Component.ExecuteQuery(SqlString, rs2)
-                        ' The subquery finds the greatest trimmed name length in the Components
-                        ' table; the first name of that length is measured to size column 0.
+                                    "WHERE SeqId = @Data1 AND LEN(RTRIM(Name)) = (SELECT MAX(LEN(RTRIM(Name))) FROM Components WHERE SeqId = @Data2)"
+                        Dim dsName As New DataSet
+                        rs2 = dsName.Tables.Add("Components")
+                        g_Component.GetDataSet("Components", SqlString, dsName, New Object() {CInt(g_Sequence.GetId), CInt(g_Sequence.GetId)})
+                        ' The subquery finds the greatest trimmed name length among the current
+                        ' sequence's components; the first name of that length is measured to size column 0.
                         ' Rows(0) exists because at least one component row was loaded.
                         dgComponent.TableStyles(0).GridColumnStyles(0).Width = GetColumnWidth(dgComponent, ConvertToString(rs2.Rows(0).Item(0)), 0)
 
@@ -491,8 +492,8 @@ Partial Public Class FormTree
 
                             Else
 
-                                ' For WLCSP the "0" to "2048" entries are added first and the
-                                ' pin-count loop below still runs after them.
+                                ' For WLCSP the "0" to "2048" entries are added; other
+                                ' packages use the pin-count loop below.
                                 If ComponentPackage = ModGlobal.Package(PackageType.WLCSP) Then
 
                                     For I = 0 To 2048
@@ -500,13 +501,15 @@ Partial Public Class FormTree
                                         Y.ColumnComboBox.Items.Add(ConvertToString(I))
                                     Next
 
-                                End If
+                                Else
 
                                 'The component package is not BGA but we do have pins
                                 For I = 0 To NumberOfPins
                                     X.ColumnComboBox.Items.Add(ConvertToString(I))
                                     Y.ColumnComboBox.Items.Add(ConvertToString(I))
                                 Next
+
+                                End If
 
                             End If
 
