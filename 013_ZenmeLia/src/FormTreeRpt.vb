@@ -30,13 +30,24 @@ Public Class FormTreeRpt
         cboDetailLevel.SelectedIndex = 0
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        ' Only the board report's preview is closed here; the subreport fields keep their
-        ' references.
+        ReleaseReports()
+        Me.Close()
+    End Sub
+
+    Private Sub ReleaseReports()
         If m_RptBoard Is Nothing = False Then
             m_RptBoard.ClosePreview()
+            m_RptBoard.Dispose()
             m_RptBoard = Nothing
         End If
-        Me.Close()
+        If m_RptSequence Is Nothing = False Then m_RptSequence.Dispose()
+        If m_RptComponent Is Nothing = False Then m_RptComponent.Dispose()
+        If m_RptPin Is Nothing = False Then m_RptPin.Dispose()
+        If m_RptRange Is Nothing = False Then m_RptRange.Dispose()
+        m_RptSequence = Nothing
+        m_RptComponent = Nothing
+        m_RptPin = Nothing
+        m_RptRange = Nothing
     End Sub
 
     '------------------------------------------------------------------------------------------------------------------------
@@ -53,6 +64,7 @@ Public Class FormTreeRpt
         Dim nCount As Int64
 
         Try
+            ReleaseReports()
             ' The detail flag is a plain text comparison, so any text other than exactly "Full"
             ' gives the basic form.
             m_RptBoard = New ReportBoard(cboDetail.Text = "Full", "Tree")
