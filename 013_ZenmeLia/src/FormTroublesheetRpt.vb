@@ -190,7 +190,7 @@ Public Class FormTroublesheetRpt
                 If (m_ReportOption And 2) > 0 Then
                     ' The PDF goes to the Dorrovel\Troublesheets folder under My Documents. A
                     ' backslash is added first when the path doesn't already end in one. The
-                    ' folder is never created here, so if it doesn't exist the path is cleared.
+                    ' folder is created here if it doesn't exist yet.
                     sFilePath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
 
                     If sFilePath <> "" Then
@@ -200,7 +200,7 @@ Public Class FormTroublesheetRpt
 
                         sFilePath = sFilePath & "Dorrovel\Troublesheets"
 
-                        If Not IO.Directory.Exists(sFilePath) Then sFilePath = ""
+                        If Not IO.Directory.Exists(sFilePath) Then IO.Directory.CreateDirectory(sFilePath)
                     End If
 
                     ' The name is the board, sequence, serial number and scan date/time joined by
