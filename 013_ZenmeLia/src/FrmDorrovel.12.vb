@@ -240,9 +240,9 @@ Partial Public Class frmDorrovel
                     Dim lErr As TaltaRio.Prober.ProberError
                     lErr = g_Prober.TrackerConnection(False, True, True, False, False, False, False, False, False)
                     ' The code treats a nonzero ProberError as a failure. It shows the prober's
-                    ' text for that error but keeps going whatever the user answers.
+                    ' text for that error and stops if the user presses Cancel.
                     If lErr Then
-                        DisplayMessage(g_Prober.ErrorMessage(lErr), vbOKCancel, "ProTrack Maintenance", True)
+                        If DisplayMessage(g_Prober.ErrorMessage(lErr), vbOKCancel, "ProTrack Maintenance", True) = vbCancel Then Exit Try
                     End If
                 End If
             End If
@@ -325,10 +325,12 @@ Partial Public Class frmDorrovel
                 Dim MessageStr As String
                 Dim WBN As String = SaveFileDialog1.FileName
                 ' Picking the same path would make the copy source and target the same file. The
-                ' request is refused with a message and the method returns at once.
-                If m_dbName = WBN Then
+                ' request is refused with a message, the windows are undocked and the method returns.
+                If String.Equals(m_dbName, WBN, StringComparison.OrdinalIgnoreCase) Then
                     MessageStr = "Save As does not allow saving as the same name [" & WBN & "]. Save As again and select another name"
                     DisplayMessage(MessageStr, vbOKOnly, "Save Board As", False)
+                    g_Dorrovel.DockWindows(False)
+                    Call EnableFileMenuItems(True)
                     Exit Sub
                 Else
                     'Display a message to notify user of the impact
@@ -809,7 +811,7 @@ Partial Public Class frmDorrovel
     ''' </summary>
     Public Function DoScanPinZZXYXYZZMove(ByVal bZHome As Boolean, ByVal TestProbeZUp As Double, ByVal CommonProbeZUp As Double, ByVal TestProbeX As Double, ByVal TestProbeY As Double, ByVal CommonProbeX As Double, ByVal CommonProbeY As Double, ByVal TestProbeZDown As Double, ByVal CommonProbeZDown As Double, ByVal CorrectionSteps As Integer, ByVal bMoveTestProbe As Boolean, ByVal bMoveCommonProbe As Boolean, ByVal bApplyXYOffset As Boolean) As Boolean
         Try
-            Return m_ProberForm.DoScanPinZZXYXYZZMove(bZHome, CommonProbeZUp, TestProbeZUp, TestProbeX, TestProbeY, CommonProbeX, CommonProbeY, TestProbeZDown, CommonProbeZDown, CorrectionSteps, bMoveTestProbe, bMoveCommonProbe, bApplyXYOffset, False)
+            Return m_ProberForm.DoScanPinZZXYXYZZMove(bZHome, TestProbeZUp, CommonProbeZUp, TestProbeX, TestProbeY, CommonProbeX, CommonProbeY, TestProbeZDown, CommonProbeZDown, CorrectionSteps, bMoveTestProbe, bMoveCommonProbe, bApplyXYOffset, False)
         Catch ex As Exception
             DisplayException(ex)
         End Try
