@@ -399,6 +399,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Invalid Tracker and Scanner Combination", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -408,6 +409,7 @@ Partial Module ModGlobal
                                 ' QueryStatus fills bScannerPresent through its third argument.
                                 ' For Scanner(1), any status error fails the connection.
                                 If g_Tracker.QueryStatus(, , bScannerPresent) <> DorrovelTracker.TrackerError.NONE Then
+                                    g_Tracker.Close(True)
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Tracker Not Connected, Cannot Query Status", MsgBoxStyle.Critical, "Hardware Connect Error")
@@ -421,6 +423,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Tracker Not Connected, No Scanner found", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -434,17 +437,16 @@ Partial Module ModGlobal
                             Case Scanner(2), Scanner(3)
                                 ' See if Tracker Initialized for this scanner
                                 If enuTracker <> DorrovelTracker.TrackerType.TRACKER8500 Then
-                                    ' The rejection here clears g_Tracker without closing it
-                                    ' first.
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Invalid Tracker and Scanner Combination", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
                                 End If
                                 ' Make sure Scanner is still attached; else error
-                                Dim WFRPresent As Boolean = (g_HardwareUsed = HardwareUsedType.TRACKER32_AND_3200S)
+                                Dim WFRPresent As Boolean = (g_HardwareUsed = HardwareUsedType.TRACKER8500)
                                 ' Starting at False means a scanner is reported present only if
                                 ' QueryStatus sets it.
                                 Dim bScannerPresent As Boolean = False
@@ -456,16 +458,16 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Tracker Not Connected, Cannot Query Status", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
                                 End If
-                                ' Even when a status error was ignored above, this presence check
-                                ' still uses whatever value QueryStatus left in bScannerPresent.
                                 If bScannerPresent = False Then
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Tracker Not Connected, No Scanner found, Check Scanner Power", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -483,12 +485,13 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Invalid Tracker and Scanner Combination", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
                                 End If
                                 ' Make sure Scanner is still attached; else error
-                                Dim WFRPresent As Boolean = (g_HardwareUsed = HardwareUsedType.TRACKER32_AND_3200S)
+                                Dim WFRPresent As Boolean = (g_HardwareUsed = HardwareUsedType.TRACKERACCESS)
                                 ' The same present-flag and status steps follow as for Scanner(2)
                                 ' and Scanner(3).
                                 Dim bScannerPresent As Boolean = False
@@ -499,6 +502,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Tracker Not Connected, Cannot Query Status", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -509,6 +513,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Tracker Not Connected, No Scanner found, Check Scanner Power", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -526,6 +531,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                             " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                             "Invalid Tracker and Scanner Combination", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -542,6 +548,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                            " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                            "Tracker Not Connected, Cannot Query Status", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -552,6 +559,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                           " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                           "Tracker Not Connected, No Scanner found, Check Scanner Power", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -568,6 +576,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                                           " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                                           "Invalid Tracker and Scanner Combination", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -583,6 +592,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                                          " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                                          "Tracker Not Connected, Cannot Query Status", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
@@ -593,6 +603,7 @@ Partial Module ModGlobal
                                     DisplayMessage("Tracker (" & sTracker & ") and Scanner (" & sScanner & _
                                                          " on " & TrackerPort(sTrackerPort) & ")" & vbCrLf & Chr(13) & _
                                                          "Tracker Not Connected, No Scanner found, Check Scanner Power", MsgBoxStyle.Critical, "Hardware Connect Error")
+                                    g_Tracker.Close(True)
                                     g_Tracker = Nothing
                                     g_HardwareUsed = -1
                                     Return False
