@@ -198,6 +198,7 @@ Partial Module ModGlobal
                         iErr = g_Prober.QueryModel(sModel)
                         If iErr <> ProberError.NoError Then
                             DisplayMessage(g_Prober.ErrorMessage(iErr), MsgBoxStyle.Critical, "Initialize Model Query", True)
+                            g_Prober.Close()
                             g_Prober = Nothing
                             Return iErr
                         End If
@@ -206,8 +207,9 @@ Partial Module ModGlobal
                         ' are sent.
                         If sModel <> "Access Prober" Then
                             DisplayMessage("The Prober selected does not match the model of the connected Access Prober. Select the proper model.", MsgBoxStyle.OkOnly, "Initialize Model Query", False)
+                            g_Prober.Close()
                             g_Prober = Nothing
-                            InitProber = iErr
+                            InitProber = 1
                             Exit Function
                         End If
                         ' Builds the firmware folder with exactly one separator. For example, a
@@ -224,25 +226,27 @@ Partial Module ModGlobal
                             Case ProberError.NoError
                             Case ProberError.ErrorChangeFW
                                 DisplayMessage(g_Prober.ErrorMessage(iErr), MsgBoxStyle.Critical, "Initialize Prober Firmware Query", True)
+                                g_Prober.Close()
                                 g_Prober = Nothing
                                 Return iErr
                             Case Else
                                 DisplayMessage(g_Prober.ErrorMessage(iErr), MsgBoxStyle.Critical, "Prober Firmware", True)
                         End Select
 
-                    ' Same steps as the previous branch. These two branches release g_Prober
-                    ' without calling Close on failure.
+                    ' Same steps as the previous branch.
                     Case ProberType.Access2Prober
                         iErr = g_Prober.QueryModel(sModel)
                         If iErr <> ProberError.NoError Then
                             DisplayMessage(g_Prober.ErrorMessage(iErr), MsgBoxStyle.Critical, "Initialize Model Query", True)
+                            g_Prober.Close()
                             g_Prober = Nothing
                             Return iErr
                         End If
                         If sModel <> "Access 2 Prober" Then
                             DisplayMessage("The Prober selected does not match the model of the connected Access 2 Prober. Select the proper model.", MsgBoxStyle.OkOnly, "Initialize Model Query", False)
+                            g_Prober.Close()
                             g_Prober = Nothing
-                            InitProber = iErr
+                            InitProber = 1
                             Exit Function
                         End If
                         sPath = System.Windows.Forms.Application.StartupPath
@@ -253,6 +257,7 @@ Partial Module ModGlobal
                             Case ProberError.NoError
                             Case ProberError.ErrorChangeFW
                                 DisplayMessage(g_Prober.ErrorMessage(iErr), MsgBoxStyle.Critical, "Initialize Prober Firmware Query", True)
+                                g_Prober.Close()
                                 g_Prober = Nothing
                                 Return iErr
                             Case Else
@@ -266,13 +271,15 @@ Partial Module ModGlobal
                         iErr = g_Prober.QueryModel(sModel)
                         If iErr <> ProberError.NoError Then
                             DisplayMessage(g_Prober.ErrorMessage(iErr), MsgBoxStyle.Critical, "Initialize Model Query", True)
+                            g_Prober.Close()
                             g_Prober = Nothing
                             Return iErr
                         End If
                         If sModel <> "Access DH2" Then
                             DisplayMessage("The Prober selected does not match the model of the connected Access DH2. Select the proper model.", MsgBoxStyle.OkOnly, "Initialize Model Query", False)
+                            g_Prober.Close()
                             g_Prober = Nothing
-                            InitProber = iErr
+                            InitProber = 1
                             Exit Function
                         End If
                         sPath = System.Windows.Forms.Application.StartupPath
@@ -284,6 +291,7 @@ Partial Module ModGlobal
                             ' outcome is the same: only ErrorChangeFW stops here.
                             Case ProberError.ErrorChangeFW
                                 DisplayMessage(g_Prober.ErrorMessage(iErr), MsgBoxStyle.Critical, "Initialize Prober Firmware Query", True)
+                                g_Prober.Close()
                                 g_Prober = Nothing
                                 Return iErr
                             Case ProberError.NoError
@@ -342,7 +350,7 @@ Partial Module ModGlobal
                             DisplayMessage("The Prober selected does not match the model of the connected Access 3. Select the proper model.", MsgBoxStyle.OkOnly, "Initialize Model Query", False)
                             g_Prober.Close()
                             g_Prober = Nothing
-                            InitProber = iErr
+                            InitProber = 1
                             Exit Function
                         End If
                         sPath = System.Windows.Forms.Application.StartupPath
@@ -374,7 +382,7 @@ Partial Module ModGlobal
                             DisplayMessage("The Prober selected does not match the model of the connected Access HF. Select the proper model.", MsgBoxStyle.OkOnly, "Initialize Model Query", False)
                             g_Prober.Close()
                             g_Prober = Nothing
-                            InitProber = iErr
+                            InitProber = 1
                             Exit Function
                         End If
                         sPath = System.Windows.Forms.Application.StartupPath
@@ -544,7 +552,10 @@ Partial Module ModGlobal
                     g_Measurement2 = String.Join(vbTab, sRegValue)
                     SetRegKey(sRegSubKey, g_Measurement2, "Measurement2", Nothing)
                 End If
+            Case Else
+                Return False
         End Select
+        Return True
     End Function
 
     ' Purpose : Initialize starting state of the PCAT power.
