@@ -55,7 +55,7 @@ Partial Module ModGlobal
                     If iPin > iHalfPins Then iRelay = (iMaxRelays - iHalfPins) + (iPin - iHalfPins)
 
                     If bCommon = True Then
-                        If strChannel = "B" Then iRelay = iRelay + iMaxRelays
+                        If strChannel = "B" Then iRelay = If(iRelay = 0, CInt(iPin), iRelay) + iMaxRelays
                     End If
 
                 Case "BOTH"
@@ -64,7 +64,7 @@ Partial Module ModGlobal
                     If iPin > iHalfPins Then iRelay = (iMaxRelays) - (iPin - (iHalfPins + 1))
 
                     If bCommon = True Then
-                        If strChannel = "B" Then iRelay = iRelay + iMaxRelays
+                        If strChannel = "B" Then iRelay = If(iRelay = 0, CInt(iPin), iRelay) + iMaxRelays
                     End If
 
                 Case "SIP"

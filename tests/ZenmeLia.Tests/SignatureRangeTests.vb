@@ -16,4 +16,15 @@ Public Class SignatureRangeTests
         Assert.Equal(table("1K"), table("Med2"))
     End Sub
 
+    ''' <summary>
+    ''' A range's common on a first-row pin of a DIP on channel B takes that pin's relay in the B bank.
+    ''' </summary>
+    <Fact>
+    Public Sub CommonOnChannelBTakesThePinsRelay()
+        SetGlobal("g_HardwareUsed", -1)
+        Dim args() As Object = {"DIP", 16, CShort(3), "B", 0, True}
+        CallGlobal("g_GetRelayNumber", args)
+        Assert.Equal(3 + 64, CInt(args(4)))
+    End Sub
+
 End Class
