@@ -219,7 +219,7 @@ Partial Module ModGlobal
                                         "AND Signatures.ScanId = ComponentScans.CompScanId  AND SequenceScanId = " & CStr(CLng(Val(SeqScanId))) & _
                                         " AND Pins.PinId = " & ConvertToString(ConvertToLong(drPin.Item("PinId"))) & _
                                         " AND Signatures.Deviation = " & _
-                                        ConvertToString(drPin.Item("Dev"))
+                                        Convert.ToDouble(drPin.Item("Dev")).ToString("R", Globalization.CultureInfo.InvariantCulture)
                             Else
                                 ' Component-scan lookup used when no sequence scan id is given. It
                                 ' has the same joins and pass/fail labelling but filters on a
@@ -236,7 +236,7 @@ Partial Module ModGlobal
                                         "WHERE ComponentScans.CompScanId = " & CStr(CLng(Val(CompScanId))) & _
                                         " AND Pins.PinId = " & ConvertToString(ConvertToLong(drPin.Item("PinId"))) & _
                                         " AND Signatures.Deviation = " & _
-                                        ConvertToString(drPin.Item("Dev"))
+                                        Convert.ToDouble(drPin.Item("Dev")).ToString("R", Globalization.CultureInfo.InvariantCulture)
                             End If
 
                             ' A new table is filled for each pin, and only its first row is
