@@ -102,7 +102,7 @@ Partial Module ModGlobal
                 ' removed reads "Passed" here.
                 sSql = "SELECT Name, Type, PartNumber, CompDeviation, CompArea, IIF(Passed = True, 'Passed', IIF(Removed = True, 'Removed', 'Failed')) AS ScanPassed " & _
                                                            "FROM Components INNER JOIN ComponentScans ON ComponentScans.CompNetId = Components.CompNetId " & _
-                                                           "WHERE Components.SeqId = " & g_Sequence.GetId() & sCondition & "AND SequenceScanId = " & CLng(Val(SeqScanId))
+                                                           "WHERE Components.SeqId = " & g_Sequence.GetId() & " " & sCondition & "AND SequenceScanId = " & CLng(Val(SeqScanId))
             Else
                 sSql = "SELECT Name, Type, PartNumber, CompDeviation, CompArea, IIF(Passed = True, 'Passed', IIF(Removed = True, 'Removed', 'Failed')) AS ScanPassed " & _
                                                          "FROM Components INNER JOIN ComponentScans ON ComponentScans.CompNetId = Components.CompNetId " & _
