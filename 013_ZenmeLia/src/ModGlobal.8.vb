@@ -530,7 +530,6 @@ Partial Module ModGlobal
         Catch ex As Exception
             DisplayException(ex)
         End Try
-        g_Tracker = Nothing
         Return False
     End Function
     ''' <summary>
