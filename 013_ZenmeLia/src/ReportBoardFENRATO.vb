@@ -404,11 +404,11 @@ Public Class ReportBoardFENRATO
         Try
             ' Column names must match those in m_sql, including the Database_Name alias. BoardId,
             ' Unit and Manufacturer are selected but bound to no cell.
-            Dim boardName As New XRBinding("Text", Me.DataSource, "Name")
-            Dim revision As New XRBinding("Text", Me.DataSource, "Revision")
-            Dim goldDisk As New XRBinding("Text", Me.DataSource, "GoldDisk")
-            Dim system As New XRBinding("Text", Me.DataSource, "BoardSystem")
-            Dim DBName As New XRBinding("Text", Me.DataSource, "Database_Name")
+            Dim boardName As New XRBinding("Text", Me.DataSource, "Boards.Name")
+            Dim revision As New XRBinding("Text", Me.DataSource, "Boards.Revision")
+            Dim goldDisk As New XRBinding("Text", Me.DataSource, "Boards.GoldDisk")
+            Dim system As New XRBinding("Text", Me.DataSource, "Boards.BoardSystem")
+            Dim DBName As New XRBinding("Text", Me.DataSource, "Boards.Database_Name")
             clName.DataBindings.Add(boardName)
             clRevision.DataBindings.Add(revision)
             clGoldDisk.DataBindings.Add(goldDisk)
