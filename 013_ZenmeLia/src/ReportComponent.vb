@@ -1011,6 +1011,8 @@ Public Class ReportComponent
             tblComponent.Rows.Remove(rowNumberOfScans)
             height = height - 17
             tblFull.Location = New Point(tblFull.Location.X, tblFull.Location.Y - 17)
+            Subreport1.Location = New Point(0, height - Subreport1.Height)
+            Detail.Height = height
         Else
             ' Without the location table, the 34-high tblFull comes off the band. Example, tree
             ' layout: 227 - 34 - 17 = 176.
@@ -1021,7 +1023,7 @@ Public Class ReportComponent
                 tblComponent.Rows.Remove(rowOpenRecheckDepth)
                 tblComponent.Rows.Remove(rowNumberOfMerges)
                 tblComponent.Rows.Remove(rowNumberOfScans)
-                height = height - 102
+                height = height - 85
             ElseIf (m_RptName = "Scan") Then
                 tblComponent.Rows.Remove(rowType)
                 tblComponent.Rows.Remove(rowPartNumber)
@@ -1030,15 +1032,15 @@ Public Class ReportComponent
                 tblComponent.Rows.Remove(rowOpenCheckType)
                 tblComponent.Rows.Remove(rowOpenRecheckDepth)
                 tblComponent.Rows.Remove(rowNumberOfMerges)
-                height = height - 136
+                height = height - 119
             Else
                 tblComponent.Rows.Remove(rowNumberOfScans)
                 height = height - 17
             End If
             tblFull.Dispose()
 
-            ' Detail.Bottom is read here, before the band height is changed on the next line.
-            Subreport1.Location = New Point(0, Detail.Bottom)
+            ' The subreport sits at the bottom of the reduced band, just under the remaining table.
+            Subreport1.Location = New Point(0, height - Subreport1.Height)
             Detail.Height = height
         End If
     End Sub
