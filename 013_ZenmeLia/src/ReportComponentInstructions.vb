@@ -115,8 +115,10 @@ Public Class ReportComponentInstructions
         Try
             ' Force the Instructions to be updated for each row (Component)
             b = ConvertToByteArray(Me.GetCurrentColumnValue("Instructions"))
-            If b IsNot Nothing Then
+            If b IsNot Nothing AndAlso b.Length > 0 Then
                 clInstructions.Rtf = System.Text.Encoding.Unicode.GetString(b)
+            Else
+                clInstructions.Text = String.Empty
             End If
             Me.GetCurrentColumnValue("Instructions")
 
