@@ -251,9 +251,9 @@ Public Class ReportPin
                 ' Get rid of the table
                 tblFull.Dispose()
                 ' h is now the detail height less tblFull's height (about 166 − 41 = 125 with the
-                ' designer sizes), and it is used both as the subreport's new top offset and as
+                ' designer sizes); the subreport moves up by the removed height and h becomes
                 ' the new detail height.
-                Subreport1.Location = New System.Drawing.Point(0, Me.Detail.Top + h)
+                Subreport1.Location = New System.Drawing.Point(0, Subreport1.Top - (Me.Detail.Height - h))
                 Me.Detail.Height = h
             End If
         Catch ex As Exception
