@@ -379,16 +379,16 @@ Public Class ReportPinFENRATO
 
       'bind the report elements
       Dim clPinName As XRBinding = New XRBinding("Text", Me.DataSource, _
-                                                    "Name")
+                                                    PinTable & ".Name")
       Dim clChannel As XRBinding = New XRBinding("Text", Me.DataSource, _
-                                                    "Channel")
+                                                    PinTable & ".Channel")
       ' Scan_Pin holds the text from the query's iif, so a true ScanPin prints as "Yes".
       Dim clScanPin As XRBinding = New XRBinding("Text", Me.DataSource, _
-                                                    "Scan_Pin")
+                                                    PinTable & ".Scan_Pin")
       Dim clPulse As XRBinding = New XRBinding("Text", Me.DataSource, _
-                                                    "Pulse")
+                                                    PinTable & ".Pulse")
       Dim clPinNumber As XRBinding = New XRBinding("Text", Me.DataSource, _
-                                                    "PinNumber")
+                                                    PinTable & ".PinNumber")
 
 
       Me.clPinName.DataBindings.Add(clPinName)
