@@ -1219,10 +1219,10 @@ Public Class ReportRange
                 Dim bZ224VDrive1 As New XRBinding("Text", DataSource, "Z224VDrive1")
                 Dim bZ224VDrive2 As New XRBinding("Text", DataSource, "Z224VDrive2")
                 Dim bZ224VDrive3 As New XRBinding("Text", DataSource, "Z224VDrive3")
-                ' The relay bindings use the names Common1RelayNumber and Common2RelayNumber as
-                ' given here; each binding reads whichever column name it is given.
-                Dim bCommon1RelayNumber As New XRBinding("Text", DataSource, "Common1RelayNumber")
-                Dim bCommon2RelayNumber As New XRBinding("Text", DataSource, "Common2RelayNumber")
+                ' The relay bindings read the Common1Relay and Common2Relay columns selected by the
+                ' SQL text; each binding reads whichever column name it is given.
+                Dim bCommon1RelayNumber As New XRBinding("Text", DataSource, "Common1Relay")
+                Dim bCommon2RelayNumber As New XRBinding("Text", DataSource, "Common2Relay")
 
                 clTester.DataBindings.Add(bTester)
                 clZ15VDrive1.DataBindings.Add(bZ15VDrive1)
