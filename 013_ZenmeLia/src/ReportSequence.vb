@@ -176,7 +176,7 @@ Public Class ReportSequence
         Dim bindingExternal2Enabled As XRBinding = New XRBinding("Text", DataSource, "EnableExternal2")
         Dim bindingExternal3Enabled As XRBinding = New XRBinding("Text", DataSource, "EnableExternal3")
         Dim bindingExternal4Enabled As XRBinding = New XRBinding("Text", DataSource, "EnableExternal4")
-        Dim bindingEnableTHP As XRBinding = New XRBinding("Text", DataSource, "EnabledTHP")
+        Dim bindingEnableTHP As XRBinding = New XRBinding("Text", DataSource, "EnableDH")
 
         clSequenceName.DataBindings.Add(bindingName)
         clSequenceId.DataBindings.Add(bindingSeqId)
@@ -193,7 +193,7 @@ Public Class ReportSequence
         clAutoStorePassed.DataBindings.Add(bindingAutoStorePass)
         clShowInstructions.DataBindings.Add(bindingShowInstructions)
         clTrackerEnabled.DataBindings.Add(bindingTrackerEnabled)
-        clTHPEnabled.DataBindings.Add(bindingTrackerEnabled)
+        clTHPEnabled.DataBindings.Add(bindingEnableTHP)
         clExt1Enabled.DataBindings.Add(bindingExternal1Enabled)
         clExt2Eanbled.DataBindings.Add(bindingExternal2Enabled)
         clExt3Enabled.DataBindings.Add(bindingExternal3Enabled)
