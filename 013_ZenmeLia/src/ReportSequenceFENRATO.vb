@@ -45,7 +45,7 @@ Public Class ReportSequenceFENRATO
                 cmd &= " ORDER BY OrderNumber ASC"
             End If
             '------------------TEST TEST TEST------------------------
-            MsgBox(cmd)
+            System.Diagnostics.Debug.WriteLine(cmd)
             '------------------TEST TEST TEST------------------------
             'DataSet   - handles one or more table
             m_DataSet = New DataSet
