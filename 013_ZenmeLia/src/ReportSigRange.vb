@@ -1171,7 +1171,7 @@ Public Class ReportSigRange
                             ' RangeExternals row exists, they keep the text from the previous
                             ' range row.
                             clTolerenacePos.Text = ConvertToString(dr("PositiveTolerance"))
-                            clToleranceNeg.Text = ConvertToString(dr("PositiveTolerance"))
+                            clToleranceNeg.Text = ConvertToString(dr("NegativeTolerance"))
                         End If
                         ' Clear 
                         dt.Clear()
@@ -1186,6 +1186,14 @@ Public Class ReportSigRange
                     Dim SelectionNames() As String = g_External.GetSelectionNames(SystemId)
                     Dim TextNames() As String = g_External.GetTextNames(SystemId)
                     Dim BooleanNames() As String = g_External.GetBooleanNames(SystemId)
+
+                    ' Cells hidden for an earlier range row are shown again before this row's
+                    ' names decide which of them stay visible.
+                    For Each SettingRow As XRTableRow In New XRTableRow() {XrTableRow4, XrTableRow5, XrTableRow6, XrTableRow7, XrTableRow8, XrTableRow9}
+                        For Each SettingCell As XRTableCell In SettingRow.Cells
+                            SettingCell.Visible = True
+                        Next
+                    Next
 
                     ' Setting name 0 goes to row 0. Example: if SelectionNames(2) is empty,
                     ' TextNames(2) is "Gain" and BooleanNames(2) is empty, row 2 is shown with
