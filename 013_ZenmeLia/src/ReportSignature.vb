@@ -170,16 +170,18 @@ Public Class ReportSignature
             ' later row is deleted. For ScanIds 7, 7, 9: row 1's curve goes into row 0's SigMax
             ' columns, row 1 is deleted, and row 2 starts a new scan.
             Dim oldScanId As Long = 0
+            Dim iKeepRow As Integer = 0
             For iRow As Integer = 0 To m_DataSet.Tables(sTable).Rows.Count - 1
                 ' SigMaxH/SigMaxV arrive as copies of the row's own curve, so they are cleared
                 ' first. Otherwise every row would draw its own curve a second time.
                 m_DataSet.Tables(sTable).Rows(iRow).Item("SigMaxH") = baH
                 m_DataSet.Tables(sTable).Rows(iRow).Item("SigMaxV") = baH
                 If ConvertToLong(m_DataSet.Tables(sTable).Rows(iRow).Item("ScanId")) = oldScanId Then
-                    m_DataSet.Tables(sTable).Rows(iRow - 1).Item("SigMaxH") = m_DataSet.Tables(sTable).Rows(iRow).Item("Horizontal")
-                    m_DataSet.Tables(sTable).Rows(iRow - 1).Item("SigMaxV") = m_DataSet.Tables(sTable).Rows(iRow).Item("Vertical")
+                    m_DataSet.Tables(sTable).Rows(iKeepRow).Item("SigMaxH") = m_DataSet.Tables(sTable).Rows(iRow).Item("Horizontal")
+                    m_DataSet.Tables(sTable).Rows(iKeepRow).Item("SigMaxV") = m_DataSet.Tables(sTable).Rows(iRow).Item("Vertical")
                     m_DataSet.Tables(sTable).Rows(iRow).Delete()
                 Else
+                    iKeepRow = iRow
                     oldScanId = ConvertToLong(m_DataSet.Tables(sTable).Rows(iRow).Item("ScanId"))
                 End If
             Next
@@ -207,7 +209,6 @@ Public Class ReportSignature
         ' Bind the cells to Data
         clSerialNumber.DataBindings.Add(New DevExpress.XtraReports.UI.XRBinding("Text", Me.DataSource, "SerialNumber"))
         clCapacitance.DataBindings.Add(New DevExpress.XtraReports.UI.XRBinding("Text", Me.DataSource, "Capacitance"))
-        clFwdBrkDwn.DataBindings.Add(bindScanDateTime)
         ' These three columns hold the Yes/No text made by iif in the query, not the raw flags.
         clMerged.DataBindings.Add(New DevExpress.XtraReports.UI.XRBinding("Text", Me.DataSource, "_Merged"))
         clReference.DataBindings.Add(New DevExpress.XtraReports.UI.XRBinding("Text", Me.DataSource, "_Compare"))
@@ -284,10 +285,11 @@ Public Class ReportSignature
                     DrawReportSignature(baH, baV, pTrackerPen, g)
                 End If
 
-                ' The bitmap goes to the picture control, and only the Graphics object is
+                ' The bitmap goes to the picture control, and the Graphics object and pen are
                 ' disposed.
                 xrPicture.Image = m_Bitmap
                 g.Dispose()
+                pTrackerPen.Dispose()
 
             Else
                 ' **************************************
@@ -359,9 +361,12 @@ Public Class ReportSignature
                         m_Bitmap, pRslt1Pen, g, pb, m_Tester, ConvertToLong(m_RangeId), reading1Units, reading2Units, reading3Units, False)
 
                         xrPicture.Image = m_Bitmap
+                    Else
+                        m_Bitmap.Dispose()
                     End If
 
                     g.Dispose()
+                    pRslt1Pen.Dispose()
                 End If
             End If
         Catch ex As Exception

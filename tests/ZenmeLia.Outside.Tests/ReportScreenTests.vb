@@ -84,6 +84,22 @@ Public Class ReportScreenTests
         Assert.Contains(SerialNumber, text)
         Assert.Contains("SEQ-1", text)
     End Sub
+
+    ''' <summary>Three signatures of one scan in one range are merged into one row of the signature report.</summary>
+    <Fact>
+    Public Sub SignatureReportShowsThreeSignaturesOfOneScan()
+        Dim db As Object = GetGlobal("gDatabaseObject")
+        Dim pins As New DataTable
+        db.ExecuteQuery("SELECT PinId FROM Pins WHERE Name = 'U11-2'", pins)
+        Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", pins.Rows(0)(0), "RangeNumber", 1})
+        For i As Integer = 1 To 3
+            AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iRange, "Capacitance", 98760.0 + i})
+        Next
+        Dim screen As New FormRptSignature
+        screen.Show()
+        CType(Field(screen, "cboScan"), ComboBox).Text = "All"
+        Assert.Contains("98761", PreviewText(screen, "btnPreview"))
+    End Sub
 End Class
 
 ''' <summary>The main window with the small board open, shared by the report screen tests.</summary>
