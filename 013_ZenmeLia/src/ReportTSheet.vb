@@ -222,11 +222,16 @@ Partial Public Class ReportTSheet
                 sSQL = "SELECT * FROM Sequences WHERE SeqId = " + ConvertToString(SequenceId)
                 g_Sequence.ExecuteQuery(sSQL, dt)
 
-                If dt IsNot Nothing Then
+                If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                     dr = dt.Rows(0)
+                Else
+                    tblSequence.Dispose()
+                    Exit Sub
                 End If
             Else
-                g_Sequence.GetRowCount(lSeqCount)
+                If g_Sequence IsNot Nothing Then
+                    g_Sequence.GetRowCount(lSeqCount)
+                End If
                 If g_Sequence IsNot Nothing AndAlso lSeqCount > 0 Then
                     g_Sequence.GetCurrentDataRow(dr)
                 Else
@@ -410,7 +415,8 @@ Partial Public Class ReportTSheet
             g_Scan.ExecuteQuery(sSql, dt)
             If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                 ' Date, serial number and operator come from the single row for this scan. The
-                ' result, by contrast, is judged over every row that shares its SequenceScanId.
+                ' result, by contrast, is judged over every row that shares its SequenceScanId,
+                ' or over this scan alone when there is no SequenceScanId.
                 dr = dt.Rows(0)
                 If dr IsNot Nothing Then
                     ScanDateTime = ConvertToDate(dr("ScanDateTime"))
@@ -419,7 +425,8 @@ Partial Public Class ReportTSheet
                 End If
                 dt.Dispose()
 
-                sSql = "SELECT * FROM  ComponentScans WHERE SequenceScanId = " + m_SeqScanId.ToString
+                ' Without a SequenceScanId, sSql still holds the query for this scan alone.
+                If m_SeqScanId > 0 Then sSql = "SELECT * FROM  ComponentScans WHERE SequenceScanId = " + m_SeqScanId.ToString
                 dt = New DataTable
                 g_Scan.ExecuteQuery(sSql, dt)
                 If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
