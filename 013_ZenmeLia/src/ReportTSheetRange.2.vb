@@ -69,9 +69,8 @@ Partial Public Class ReportTSheetRange
         MyBase.Dispose(disposing)
         ' The two pens are disposed outside the disposing check, so this also runs when disposing
         ' is False.
-        m_PenStoredSig.Dispose()
-        m_PenCurrentSig.Dispose()
-        MyBase.Dispose(disposing)
+        If Not m_PenStoredSig Is Nothing Then m_PenStoredSig.Dispose()
+        If Not m_PenCurrentSig Is Nothing Then m_PenCurrentSig.Dispose()
     End Sub
 
     ''' <summary>

@@ -143,10 +143,8 @@ Public Class ReportTSheetRangeSimple
         MyBase.Dispose(disposing)
         ' The pens were created in InitRangeReport and shared by every drawn row, so they are
         ' released here, after the base disposal.
-        m_PenStoredSig.Dispose()
-        m_PenCurrentSig.Dispose()
-
-        MyBase.Dispose(disposing)
+        If Not m_PenStoredSig Is Nothing Then m_PenStoredSig.Dispose()
+        If Not m_PenCurrentSig Is Nothing Then m_PenCurrentSig.Dispose()
     End Sub
 
     'Required by the Designer
