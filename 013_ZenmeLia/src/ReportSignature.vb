@@ -349,9 +349,9 @@ Public Class ReportSignature
                     If Not GetCurrentColumnValue("Waveform") Is DBNull.Value And Not GetCurrentColumnValue("Waveform") Is Nothing Then
                         Dim byteRslt1 As Byte() = ConvertToByteArray(GetCurrentColumnValue("Waveform"))
                         ' iElement is a Double array, so each element takes 8 bytes. An 800-byte
-                        ' blob gives ReDim iElement(100), which is 101 elements. BlockCopy fills
-                        ' the first 100, and the last stays 0.
-                        ReDim iElement(ConvertToInteger(System.Buffer.ByteLength(byteRslt1) / 8))
+                        ' blob gives ReDim iElement(99), which is 100 elements, all filled by
+                        ' BlockCopy.
+                        ReDim iElement((System.Buffer.ByteLength(byteRslt1) + 7) \ 8 - 1)
                         System.Buffer.BlockCopy(byteRslt1, 0, iElement, 0, System.Buffer.ByteLength(byteRslt1))
                         ' The axis limits, the sizes and the over-time flag are all read from the
                         ' current row, together with the three readings and their units.

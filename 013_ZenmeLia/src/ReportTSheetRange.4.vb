@@ -55,6 +55,13 @@ Partial Public Class ReportTSheetRange
                 XrTableRow18.Visible = False
                 XrTableRow19.Visible = False
                 XrTableRow20.Visible = False
+                XrTableRow2.Visible = True
+                XrTableRow4.Visible = True
+                XrTableRow13.Visible = True
+                XrTableRow5.Visible = True
+                XrTableRow14.Visible = True
+                XrTableRow6.Visible = True
+                XrTableRow15.Visible = True
 
                 ' The slot for the stored signature depends on g_OptSignature(1). When it is
                 ' "Current", the stored signature goes to slot 1 and the current one to slot 0, so
@@ -102,6 +109,7 @@ Partial Public Class ReportTSheetRange
                     g = Graphics.FromImage(bmp)
 
                     If Not g Is Nothing Then
+                        Try
                         pb = New PictureBox
 
                         If Not pb Is Nothing Then
@@ -130,7 +138,9 @@ Partial Public Class ReportTSheetRange
                             xrPicture.Image = bmp
                         End If
 
-                        g.Dispose()
+                        Finally
+                            g.Dispose()
+                        End Try
                     End If
 
                     ' Nothing follows this If block in the handler, so this exit only skips
@@ -387,6 +397,8 @@ Partial Public Class ReportTSheetRange
                     If sText0(0) <> "" Then
                         ShowRow0 = True
                         clSetting0Lbl.Text = sText0(0)
+                        clSetting0Lbl.Visible = True
+                        clSetting0.Visible = True
                         clSetting0.Text = sText(0)
                     Else
                         clSetting0Lbl.Visible = False
@@ -396,6 +408,8 @@ Partial Public Class ReportTSheetRange
                     If sText0(1) <> "" Then
                         ShowRow1 = True
                         clSetting1Lbl.Text = sText0(1)
+                        clSetting1Lbl.Visible = True
+                        clSetting1.Visible = True
                         clSetting1.Text = sText(1)
                     Else
                         clSetting1Lbl.Visible = False
@@ -405,6 +419,8 @@ Partial Public Class ReportTSheetRange
                     If sText0(2) <> "" Then
                         ShowRow2 = True
                         clSetting2Lbl.Text = sText0(2)
+                        clSetting2Lbl.Visible = True
+                        clSetting2.Visible = True
                         clSetting2.Text = sText(2)
                     Else
                         clSetting2Lbl.Visible = False
@@ -414,6 +430,8 @@ Partial Public Class ReportTSheetRange
                     If sText0(3) <> "" Then
                         ShowRow3 = True
                         clSetting3Lbl.Text = sText0(3)
+                        clSetting3Lbl.Visible = True
+                        clSetting3.Visible = True
                         clSetting3.Text = sText(3)
                     Else
                         clSetting3Lbl.Visible = False
@@ -423,6 +441,8 @@ Partial Public Class ReportTSheetRange
                     If sText0(4) <> "" Then
                         ShowRow4 = True
                         clSetting4Lbl.Text = sText0(4)
+                        clSetting4Lbl.Visible = True
+                        clSetting4.Visible = True
                         clSetting4.Text = sText(4)
                     Else
                         clSetting4Lbl.Visible = False
@@ -432,6 +452,8 @@ Partial Public Class ReportTSheetRange
                     If sText0(5) <> "" Then
                         ShowRow5 = True
                         clSetting5Lbl.Text = sText0(5)
+                        clSetting5Lbl.Visible = True
+                        clSetting5.Visible = True
                         clSetting5.Text = sText(5)
                     Else
                         clSetting5Lbl.Visible = False
@@ -443,6 +465,8 @@ Partial Public Class ReportTSheetRange
                     If sTexts0(0) <> "" Then
                         ShowRow0 = True
                         clText0Lbl.Text = sTexts0(0)
+                        clText0Lbl.Visible = True
+                        clText0.Visible = True
                         clText0.Text = sTexts(0)
                     Else
                         clText0Lbl.Visible = False
@@ -452,6 +476,8 @@ Partial Public Class ReportTSheetRange
                     If sTexts0(1) <> "" Then
                         ShowRow1 = True
                         clText1Lbl.Text = sTexts0(1)
+                        clText1Lbl.Visible = True
+                        clText1.Visible = True
                         clText1.Text = sTexts(1)
                     Else
                         clText1Lbl.Visible = False
@@ -461,6 +487,8 @@ Partial Public Class ReportTSheetRange
                     If sTexts0(2) <> "" Then
                         ShowRow2 = True
                         clText2Lbl.Text = sTexts0(2)
+                        clText2Lbl.Visible = True
+                        clText2.Visible = True
                         clText2.Text = sTexts(2)
                     Else
                         clText2Lbl.Visible = False
@@ -470,6 +498,8 @@ Partial Public Class ReportTSheetRange
                     If sTexts0(3) <> "" Then
                         ShowRow3 = True
                         clText3Lbl.Text = sTexts0(3)
+                        clText3Lbl.Visible = True
+                        clText3.Visible = True
                         clText3.Text = sTexts(3)
                     Else
                         clText3Lbl.Visible = False
@@ -479,6 +509,8 @@ Partial Public Class ReportTSheetRange
                     If sTexts0(4) <> "" Then
                         ShowRow4 = True
                         clText4Lbl.Text = sTexts0(4)
+                        clText4Lbl.Visible = True
+                        clText4.Visible = True
                         clText4.Text = sTexts(4)
                     Else
                         clText4Lbl.Visible = False
@@ -488,6 +520,8 @@ Partial Public Class ReportTSheetRange
                     If sTexts0(5) <> "" Then
                         ShowRow5 = True
                         clText5Lbl.Text = sTexts0(5)
+                        clText5Lbl.Visible = True
+                        clText5.Visible = True
                         clText5.Text = sTexts(5)
                     Else
                         clText5Lbl.Visible = False
@@ -500,6 +534,8 @@ Partial Public Class ReportTSheetRange
                     If bBoolean0(0) <> "" Then
                         ShowRow0 = True
                         clBoolean0Lbl.Text = bBoolean0(0)
+                        clBoolean0Lbl.Visible = True
+                        clBoolean0.Visible = True
                         clBoolean0.Text = bBoolean(0).ToString
                     Else
                         clBoolean0Lbl.Visible = False
@@ -509,6 +545,8 @@ Partial Public Class ReportTSheetRange
                     If bBoolean0(1) <> "" Then
                         ShowRow1 = True
                         clBoolean1Lbl.Text = bBoolean0(1)
+                        clBoolean1Lbl.Visible = True
+                        clBoolean1.Visible = True
                         clBoolean1.Text = bBoolean(1).ToString
                     Else
                         clBoolean1Lbl.Visible = False
@@ -518,6 +556,8 @@ Partial Public Class ReportTSheetRange
                     If bBoolean0(2) <> "" Then
                         ShowRow2 = True
                         clBoolean2Lbl.Text = bBoolean0(2)
+                        clBoolean2Lbl.Visible = True
+                        clBoolean2.Visible = True
                         clBoolean2.Text = bBoolean(2).ToString
                     Else
                         clBoolean2Lbl.Visible = False
@@ -527,6 +567,8 @@ Partial Public Class ReportTSheetRange
                     If bBoolean0(3) <> "" Then
                         ShowRow3 = True
                         clBoolean3Lbl.Text = bBoolean0(3)
+                        clBoolean3Lbl.Visible = True
+                        clBoolean3.Visible = True
                         clBoolean3.Text = bBoolean(3).ToString
                     Else
                         clBoolean3Lbl.Visible = False
@@ -536,6 +578,8 @@ Partial Public Class ReportTSheetRange
                     If bBoolean0(4) <> "" Then
                         ShowRow4 = True
                         clBoolean4Lbl.Text = bBoolean0(4)
+                        clBoolean4Lbl.Visible = True
+                        clBoolean4.Visible = True
                         clBoolean4.Text = bBoolean(4).ToString
                     Else
                         clBoolean4Lbl.Visible = False
@@ -545,6 +589,8 @@ Partial Public Class ReportTSheetRange
                     If bBoolean0(5) <> "" Then
                         ShowRow5 = True
                         clBoolean5Lbl.Text = bBoolean0(5)
+                        clBoolean5Lbl.Visible = True
+                        clBoolean5.Visible = True
                         clBoolean5.Text = bBoolean(5).ToString
                     Else
                         clBoolean5Lbl.Visible = False
@@ -560,6 +606,8 @@ Partial Public Class ReportTSheetRange
                     XrTableRow12.Visible = ShowRow3
                     XrTableRow17.Visible = ShowRow4
                     XrTableRow18.Visible = ShowRow5
+                    XrTableRow19.Visible = True
+                    XrTableRow20.Visible = True
 
                     ' These rows are always hidden on the external-system path, whatever the
                     ' instrument reports.
@@ -593,6 +641,7 @@ Partial Public Class ReportTSheetRange
                         g = Graphics.FromImage(bmp)
 
                         If Not g Is Nothing Then
+                            Try
                             pb = New PictureBox
 
                             If Not pb Is Nothing Then
@@ -645,7 +694,7 @@ Partial Public Class ReportTSheetRange
                                         ' each. For example, an 800-byte blob fills 100 doubles.
                                         ' If the column is DBNull, Signature keeps what it held
                                         ' before, which here is Nothing.
-                                        ReDim Signature(ConvertToInteger((Buffer.ByteLength(byStoredSignature) / 8)))
+                                        ReDim Signature((Buffer.ByteLength(byStoredSignature) + 7) \ 8 - 1)
                                         Buffer.BlockCopy(byStoredSignature, 0, Signature, 0, Buffer.ByteLength(byStoredSignature))
                                     End If
 
@@ -685,11 +734,11 @@ Partial Public Class ReportTSheetRange
                                 Reading2Units = ConvertToString(Me.GetCurrentColumnValue("Reading2Units"))
                                 Reading3Units = ConvertToString(Me.GetCurrentColumnValue("Reading3Units"))
 
-                                ' If Waveform is DBNull, Signature still holds the stored waveform
-                                ' when that was loaded first, or else Nothing.
+                                ' If Waveform is DBNull, Signature is left as Nothing.
+                                Signature = Nothing
                                 If Me.GetCurrentColumnValue("Waveform") IsNot DBNull.Value Then
                                     byStoredSignature = ConvertToByteArray(Me.GetCurrentColumnValue("Waveform"))
-                                    ReDim Signature(ConvertToInteger((Buffer.ByteLength(byStoredSignature) / 8)))
+                                    ReDim Signature((Buffer.ByteLength(byStoredSignature) + 7) \ 8 - 1)
                                     Buffer.BlockCopy(byStoredSignature, 0, Signature, 0, Buffer.ByteLength(byStoredSignature))
                                 End If
 
@@ -723,9 +772,10 @@ Partial Public Class ReportTSheetRange
                                     Reading2Units = ConvertToString(Me.GetCurrentColumnValue("Reading2Units_1"))
                                     Reading3Units = ConvertToString(Me.GetCurrentColumnValue("Reading3Units_1"))
 
+                                    Signature = Nothing
                                     If Me.GetCurrentColumnValue("Waveform_1") IsNot DBNull.Value Then
                                         byStoredSignature = ConvertToByteArray(Me.GetCurrentColumnValue("Waveform_1"))
-                                        ReDim Signature(ConvertToInteger((Buffer.ByteLength(byStoredSignature) / 8)))
+                                        ReDim Signature((Buffer.ByteLength(byStoredSignature) + 7) \ 8 - 1)
                                         Buffer.BlockCopy(byStoredSignature, 0, Signature, 0, Buffer.ByteLength(byStoredSignature))
                                     End If
 
@@ -749,9 +799,12 @@ Partial Public Class ReportTSheetRange
                                 xrPicture.Image = bmp
                             End If
 
-                            ' The Graphics is disposed only after all drawing calls are done. The
-                            ' bitmap stays alive because the report picture now holds it.
+                            Finally
+                            ' The Graphics is disposed once the drawing calls end, even when one
+                            ' of them throws. The bitmap stays alive because the report picture
+                            ' now holds it.
                             g.Dispose()
+                            End Try
                         End If
                     End If
                 End If

@@ -1312,12 +1312,12 @@ Public Class ReportTSheetRangeSimple
 
                         ' *** Create a new parameter string ***
 
-                        ReDim param(ConvertToInteger(Buffer.ByteLength(ByteArray2) / 8))
+                        ReDim param((Buffer.ByteLength(ByteArray2) + 7) \ 8 - 1)
 
                         ' Buffer.BlockCopy copies the raw bytes into the Double array, so the blob
                         ' is read as consecutive 8-byte Doubles in machine byte order. For a
-                        ' 160-byte blob, the ReDim above gives param(20), which has 21 elements;
-                        ' the copy fills indices 0 to 19 and leaves the last element at 0.
+                        ' 160-byte blob, the ReDim above gives param(19), which has 20 elements;
+                        ' the copy fills indices 0 to 19.
                         Buffer.BlockCopy(ByteArray2, 0, param, 0, Buffer.ByteLength(ByteArray2))
                     End If
 
@@ -1370,7 +1370,7 @@ Public Class ReportTSheetRangeSimple
 
                     ' *** Create a new parameter string ***
 
-                    ReDim param(ConvertToInteger(Buffer.ByteLength(ByteArray2) / 8))
+                    ReDim param((Buffer.ByteLength(ByteArray2) + 7) \ 8 - 1)
 
                     Buffer.BlockCopy(ByteArray2, 0, param, 0, Buffer.ByteLength(ByteArray2))
                 End If
@@ -1421,7 +1421,7 @@ Public Class ReportTSheetRangeSimple
 
                         ' *** Create a new parameter string ***
 
-                        ReDim param(ConvertToInteger(Buffer.ByteLength(ByteArray2) / 8))
+                        ReDim param((Buffer.ByteLength(ByteArray2) + 7) \ 8 - 1)
 
                         Buffer.BlockCopy(ByteArray2, 0, param, 0, Buffer.ByteLength(ByteArray2))
                     End If
