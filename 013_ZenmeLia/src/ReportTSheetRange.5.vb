@@ -39,10 +39,10 @@ Partial Public Class ReportTSheetRange
     End Sub
 
     ''' <summary>
-    ''' This handler is bound to clResistance's event but writes the text into clSigResistance; the
+    ''' The signature's own Resistance goes into clSigResistance, on that cell's own event; the
     ''' unit " Ohm" has a leading space, unlike F, W and V.
     ''' </summary>
-    Private Sub clResistance_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles clResistance.BeforePrint
+    Private Sub clSigResistance_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles clSigResistance.BeforePrint
         CType(Me.clSigResistance, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = ModGlobal.DoubleToScaledString(ModGlobal.ConvertToDouble(Me.GetCurrentColumnValue("Resistance"))) & " Ohm"
     End Sub
 
