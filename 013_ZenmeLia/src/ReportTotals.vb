@@ -11,7 +11,7 @@ Imports DevExpress.XtraReports.Parameters
 ''' </summary>
 Public Class ReportTotals
     ''' <summary>
-    ''' Per-sequence estimated scan time, keyed by the SeqId value as the query returned it. Only
+    ''' Per-sequence estimated scan time, keyed by the SeqId converted to Long. Only
     ''' the board path fills it. Because it is Shared, it outlives this report, so a sequence report
     ''' built afterwards in the same process reads from it instead of querying again.
     ''' </summary>
@@ -118,15 +118,12 @@ Public Class ReportTotals
     End Sub
 
     ''' <summary>
-    ''' Estimates every sequence, caches each result, and adds up only the Hours, Minutes and
-    ''' Seconds parts. The TimeSpan constructor then carries any overflow, e.g. 50 s + 20 s gives 70
-    ''' s, which becomes 00:01:10.
+    ''' Estimates every sequence, caches each result, and adds up each whole TimeSpan, days and
+    ''' milliseconds included, e.g. 50 s + 20 s gives 00:01:10.
     ''' </summary>
     Private Sub SetBoardEstimatedScanTime()
-        Dim nHours As Integer = 0
-        Dim nMinutes As Integer = 0
-        Dim nSeconds As Integer = 0
         Dim ts As TimeSpan
+        Dim tsTotal As TimeSpan = TimeSpan.Zero
 
         ' If there are no sequences, the cache is left as it was and the cell shows a zero
         ' TimeSpan.
@@ -140,18 +137,16 @@ Public Class ReportTotals
                 m_htEstimatedTime = New System.Collections.Hashtable
                 For Each row As DataRow In dt.Rows
                     ts = SequenceEstimatedScanTime(ConvertToString(row("SeqId")))
-                    m_htEstimatedTime.Add(row("SeqId"), ts)
-                    nHours += ts.Hours
-                    nMinutes += ts.Minutes
-                    nSeconds += ts.Seconds
+                    m_htEstimatedTime.Add(ConvertToLong(row("SeqId")), ts)
+                    tsTotal = tsTotal.Add(ts)
                 Next
             End If
             dt.Clear()
             dt.Dispose()
             dt = Nothing
         End If
-        ' Totals above 59 in the seconds or minutes are carried into the next unit here.
-        ts = New TimeSpan(nHours, nMinutes, nSeconds)
+        ' The summed TimeSpan is shown as it is.
+        ts = tsTotal
         clEstimatedScanTime.Text = ConvertToString(ts)
     End Sub
 
@@ -219,12 +214,11 @@ Public Class ReportTotals
         Dim ts As TimeSpan
 
         ' The cache exists only after a board report has run in this process; in that case no
-        ' query is made. A missing key makes the Hashtable return Nothing, and CType turns that
-        ' into a zero TimeSpan.
-        If m_htEstimatedTime Is Nothing Then
+        ' query is made for a cached sequence. A sequence missing from the cache is queried.
+        If m_htEstimatedTime Is Nothing OrElse Not m_htEstimatedTime.ContainsKey(ConvertToLong(SeqId)) Then
             clEstimatedScanTime.Text = ConvertToString(SequenceEstimatedScanTime(SeqId))
         Else
-            ts = CType(m_htEstimatedTime(ConvertToInteger(SeqId)), TimeSpan)
+            ts = CType(m_htEstimatedTime(ConvertToLong(SeqId)), TimeSpan)
             clEstimatedScanTime.Text = ConvertToString(ts)
         End If
     End Sub
@@ -305,7 +299,7 @@ Public Class ReportTotals
         Dim dblPrevY As Double
         Dim dblEstimatedTravel As Double
 
-        Dim strSQL As String = "SELECT Z1X, Z1Y FROM Pins WHERE CompNetId IN (SELECT CompNetId FROM Components WHERE SeqId = " & ToSqlId(SeqId) & " ORDER BY OrderNumber)"
+        Dim strSQL As String = "SELECT Pins.Z1X, Pins.Z1Y FROM Pins INNER JOIN Components ON Pins.CompNetId = Components.CompNetId WHERE Components.SeqId = " & ToSqlId(SeqId) & " ORDER BY Components.OrderNumber"
 
         Dim dt As DataTable = New DataTable
 
@@ -319,12 +313,12 @@ Public Class ReportTotals
         dblPrevY = ConvertToDouble(dt.Rows(0)("Z1Y"))
         ' The first leg is measured from (0,0). For example, a first pin at (3,4) gives 5.
         dblEstimatedTravel = Math.Sqrt((dblPrevX * dblPrevX) + (dblPrevY * dblPrevY))
-        ' Each later leg uses the difference of the absolute coordinates of two consecutive rows.
+        ' Each later leg uses the difference of the coordinates of two consecutive rows.
         ' For example, going from (3,4) to (6,8) gives dx 3 and dy 4, so 5, for a total of 10.
         ' With a single row the loop does not run.
         For i As Integer = 1 To dt.Rows.Count - 1
-            dblPrevX = Math.Abs(Math.Abs(ConvertToDouble(dt.Rows(i - 1)("Z1X"))) - Math.Abs(ConvertToDouble(dt.Rows(i)("Z1X"))))
-            dblPrevY = Math.Abs(Math.Abs(ConvertToDouble(dt.Rows(i - 1)("Z1Y"))) - Math.Abs(ConvertToDouble(dt.Rows(i)("Z1Y"))))
+            dblPrevX = Math.Abs(ConvertToDouble(dt.Rows(i - 1)("Z1X")) - ConvertToDouble(dt.Rows(i)("Z1X")))
+            dblPrevY = Math.Abs(ConvertToDouble(dt.Rows(i - 1)("Z1Y")) - ConvertToDouble(dt.Rows(i)("Z1Y")))
             dblEstimatedTravel += Math.Sqrt(Math.Abs((dblPrevX * dblPrevX) + (dblPrevY * dblPrevY)))
         Next
 
