@@ -69,9 +69,14 @@ Public Class clsSOLRAZOExport
             ' The end marker is written as bare text, not wrapped in quotes like the other fields.
             WriteRecord("EOF")
 
-            gfSOLRAZO.Flush()
-            gfSOLRAZO.Close()
-            gfSOLRAZO.Dispose()
+            Try
+                gfSOLRAZO.Flush()
+            Finally
+                If gfSOLRAZO IsNot Nothing Then
+                    gfSOLRAZO.Close()
+                    gfSOLRAZO.Dispose()
+                End If
+            End Try
 
             Return 0
 
@@ -278,7 +283,7 @@ Public Class clsSOLRAZOExport
         End Try
 
         'Error routine
-        Return 0
+        Return 1
 
     End Function
 
