@@ -79,9 +79,9 @@ Public Class formEditComps
             ' The current component is the source of every value that ProcessComponents and
             ' ProcessPins copy; the text box only shows its name.
             txtCurrentComponent.Text = g_Component.GetName()
-            ' Only the items are cleared here, not the columns; the columns are added again below
+            ' Both the items and the columns are cleared here; the columns are added again below
             ' each time this method runs.
-            lvCompNets.Items.Clear()
+            lvCompNets.Clear()
             ' Load a list of this sequence's components and nets for the listview
             sqlCompNets = "SELECT Name, Type, NumberOfPins, PartNumber, CompNetId FROM Components WHERE SeqId = " & g_Sequence.GetId
             ' A new table replaces any earlier one on each call; the earlier table is not disposed
@@ -137,8 +137,8 @@ Public Class formEditComps
     Private Sub btnProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProcess.Click
         Try
             ' AndAlso means ProcessPins never runs when ProcessComponents returns False.
-            ' ProcessComponents only returns False after an exception, so a declined prompt still
-            ' lets the pin step run.
+            ' ProcessComponents only returns False after an exception or a failed UPDATE, so a
+            ' declined prompt still lets the pin step run.
             If (ProcessComponents() AndAlso ProcessPins()) Then
                 FillList()
                 MsgBox("Process completed successfully", MsgBoxStyle.OkOnly, "Component Group Edit")
@@ -160,7 +160,7 @@ Public Class formEditComps
     ''' pins to All and copies the current component's first instruction. The SET clause is built in
     ''' msg, and currentFieldMsg collects readable field names for the prompt. For example, with Z
     ''' Up and Pause checked, msg becomes "Z = 1.5, Pause = 0" when the current row holds 1.5 and 0.
-    ''' Returns True unless an exception is thrown.
+    ''' Returns True unless an exception is thrown or an UPDATE fails.
     ''' </summary>
     Private Function ProcessComponents() As Boolean
 
@@ -334,9 +334,9 @@ Public Class formEditComps
                             ' from the fifth list column changes.
                             sql = "UPDATE Components SET " & msg & " WHERE CompNetId = " & lvi.SubItems(4).Text
                             ' The loop stops at the first failed UPDATE, so the rows after it keep
-                            ' their old values, and the method still returns True.
+                            ' their old values, and the method returns False.
                             If Not (g_Component.ExecuteNonQuery(sql, False)) Then
-                                Exit For
+                                Return False
                             End If
                         Next
                     End If
@@ -387,6 +387,7 @@ Public Class formEditComps
                         ' ClsBase is built here for the ComponentInstructions table, keyed by
                         ' InstId, and is disposed at the end of this block.
                         Dim g_ComponentInstruction As New ClsBase(gDatabaseObject, "ComponentInstructions", "InstId")
+                        Try
                         ' The source instructions are read once, before the loop. If the current
                         ' component has none, no selected component is changed.
                         sql = "SELECT * FROM ComponentInstructions WHERE CompNetId = " & ConvertToString(drCurrentComponent.Item("CompNetId"))
@@ -445,9 +446,11 @@ Public Class formEditComps
                             dtComponentInstruction.Dispose()
                         End If
 
-                        ' The instruction table object is disposed only on this path; an exception
-                        ' thrown before this line skips it.
-                        g_ComponentInstruction.Dispose(True, False)
+                        Finally
+                            ' The instruction table object is disposed on every path, including
+                            ' after an exception.
+                            g_ComponentInstruction.Dispose(True, False)
+                        End Try
 
                     End If
                 End If
