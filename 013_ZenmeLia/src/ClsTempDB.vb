@@ -624,8 +624,9 @@ Public Class ClsTempDB
             'Get the Stimuli Data
             '------------------------------------------------------------------------
             clsSeqStimuli = New ClsBase(obj, "SequenceStimuli", "StimulusId")
-            ' Stimuli follow the simple pattern: each row's column 1 becomes iSeqId, and no
-            ' mapping is kept.
+            ' Stimuli follow the simple pattern: each row's column 1 becomes iSeqId. StimMap keeps
+            ' each source StimulusId's new key for the stimulus files and instructions.
+            Dim StimMap As New Dictionary(Of Integer, Integer)
             If sqlSeqStimuli <> "" Then
                 ModGlobal.g_Dorrovel.SetStatusMessage("Copying Sequence Stimuli...", False)
                 TempData = New ClsBase(ModGlobal.gDatabaseObject, "SequenceStimuli", "StimulusId")
@@ -638,6 +639,7 @@ Public Class ClsTempDB
                         For Each row In dtTempData.Rows
                             row(1) = iSeqId
                             clsSeqStimuli.AddDataRow(row.ItemArray, iRowId)
+                            StimMap(CInt(row(0))) = iRowId
                         Next
                         If blnShowInstructions Then
                             clsSeqStimuli.Dispose(True, False)
@@ -662,8 +664,8 @@ Public Class ClsTempDB
             '------------------------------------------------------------------------
             clsSeqStimulusFiles = New ClsBase(obj, "SequenceStimulusFiles", "FileId")
 
-            ' Stimulus files follow the simple pattern too, with column 1 set to iSeqId and no
-            ' mapping kept.
+            ' Stimulus files follow the simple pattern too, with column 1, the StimulusId, set to
+            ' its stimulus's new key.
             If sqlSeqStimulusFiles <> "" Then
                 ModGlobal.g_Dorrovel.SetStatusMessage("Copying Sequence Stimulus Files...", False)
                 TempData = New ClsBase(ModGlobal.gDatabaseObject, "SequenceStimulusFiles", "FileId")
@@ -673,7 +675,7 @@ Public Class ClsTempDB
 
                     If dtTempData IsNot Nothing Then
                         For Each row In dtTempData.Rows
-                            row(1) = iSeqId
+                            row(1) = StimMap(CInt(row(1)))
                             clsSeqStimulusFiles.AddDataRow(row.ItemArray, iRowId)
                         Next
 
@@ -718,9 +720,8 @@ Public Class ClsTempDB
                         For Each row In dt.Rows
                             dtTempData.BeginLoadData()
                             TempData2.ExecuteQuery(sqlSeqStimulusInstructions & " AND SequenceStimulusInstructions.InstId = " & row(0).ToString, dtTempData)
-                            ' Only column 1 is rewritten. It becomes iSeqId, so the instruction
-                            ' hangs off the copied sequence, whatever its source sequence was.
-                            dtTempData.Rows(0).Item(1) = iSeqId
+                            ' Only column 1, the StimulusId, is rewritten to its stimulus's new key.
+                            dtTempData.Rows(0).Item(1) = StimMap(CInt(dtTempData.Rows(0).Item(1)))
                             clsSeqStimulusInstructions.AddDataRow(dtTempData.Rows(0).ItemArray, iRowId)
                             dtTempData.Clear()
                             dtTempData.AcceptChanges()

@@ -243,6 +243,7 @@ Partial Public Class FormTree
 		Dim StimulusTable As DataTable
 
 		Dim SeqBase As ClsBase
+		Dim StimBase As ClsBase
 		Dim dblValue As Double
 
 		'ScanArray holds the Scan ID information used for pasting the component. The two fields are 
@@ -252,6 +253,7 @@ Partial Public Class FormTree
 		Dim ScanArray(,) As Integer = Nothing
 		Dim NewRowCount As Integer
 		Dim newStimulus As Integer
+		Dim oldStimulus As Integer
 
 		Dim touchStimulusTable As DataTable
 		Dim instStimulusTable As DataTable
@@ -616,6 +618,7 @@ Partial Public Class FormTree
 							' through their column 1.
 							SeqBase.AddDataRow(Param, newStimulus)
 
+							oldStimulus = ConvertToInteger(extRow.Item("StimulusId"))
 							extRow = Nothing
 							Param = Nothing
 
@@ -625,27 +628,26 @@ Partial Public Class FormTree
 
 							If touchStimulusTable IsNot Nothing Then
 								touchStimulusTable.BeginLoadData()
-								' SeqBase is replaced here, so the Dispose after the stimulus loop
-								' acts on the last child-table ClsBase created.
-								SeqBase = New ClsBase(gDatabaseObject, "SequenceStimulusFiles", "FileId")
+								' The stimulus child tables use their own ClsBase, so the Dispose
+								' after the stimulus loop acts on the stimuli ClsBase.
+								StimBase = New ClsBase(gDatabaseObject, "SequenceStimulusFiles", "FileId")
 
-								For Each oldFileRow In touchStimulusTable.Rows
+								For Each oldFileRow In touchStimulusTable.Select(touchStimulusTable.Columns(1).ColumnName & " = " & oldStimulus.ToString)
 									Param = oldFileRow.ItemArray
 
 									Param(1) = newStimulus
 
-									SeqBase.AddDataRow(Param, newExtId)
+									StimBase.AddDataRow(Param, newExtId)
 
 									oldFileRow = Nothing
 									Param = Nothing
 
 								Next
 
-								SeqBase.Dispose(True, False)
+								StimBase.Dispose(True, False)
 
 								touchStimulusTable.AcceptChanges()
 								touchStimulusTable.EndLoadData()
-								touchStimulusTable.Clear()
 								touchStimulusTable.Dispose()
 								touchStimulusTable = Nothing
 
@@ -656,25 +658,24 @@ Partial Public Class FormTree
 
 							If instStimulusTable IsNot Nothing Then
 								instStimulusTable.BeginLoadData()
-								SeqBase = New ClsBase(gDatabaseObject, "SequenceStimulusInstructions", "InstId")
+								StimBase = New ClsBase(gDatabaseObject, "SequenceStimulusInstructions", "InstId")
 
-								For Each oldFileRow In instStimulusTable.Rows
+								For Each oldFileRow In instStimulusTable.Select(instStimulusTable.Columns(1).ColumnName & " = " & oldStimulus.ToString)
 									Param = oldFileRow.ItemArray
 
 									Param(1) = newStimulus
 
-									SeqBase.AddDataRow(Param, newExtId)
+									StimBase.AddDataRow(Param, newExtId)
 
 									oldFileRow = Nothing
 									Param = Nothing
 
 								Next
 
-								SeqBase.Dispose(True, False)
+								StimBase.Dispose(True, False)
 
 								instStimulusTable.AcceptChanges()
 								instStimulusTable.EndLoadData()
-								instStimulusTable.Clear()
 								instStimulusTable.Dispose()
 								instStimulusTable = Nothing
 

@@ -307,4 +307,37 @@ Public Class TreeEditTests
             CloseMainWindow(main)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A pasted sequence with two stimuli gets both stimuli, each with its own file only.
+    ''' </summary>
+    <Fact>
+    Public Sub PastedSequenceKeepsEachStimulusWithItsFile()
+        Dim sTemplate As String = IO.Path.Combine(Application.StartupPath, "Template.HWDB")
+        If Not IO.File.Exists(sTemplate) Then
+            Dim sPart As String = sTemplate & "." & Process.GetCurrentProcess().Id
+            IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location), "Template.HWDB"), sPart, True)
+            Try
+                IO.File.Move(sPart, sTemplate)
+            Catch ex As IO.IOException
+                IO.File.Delete(sPart)
+            End Try
+        End If
+        Dim main As Form = StartOnBoardWithEmptySequence()
+        Try
+            Dim db As Object = GetGlobal("gDatabase")
+            For Each sName As String In {"S1", "S2"}
+                Dim iStimulus As Integer = AddRow(db, "SequenceStimuli", "StimulusId", {"SeqId", 1, "StimulusNumber", 1, "StimulusName", sName})
+                AddRow(db, "SequenceStimulusFiles", "FileId", {"StimulusId", iStimulus, "SourcePath", sName & ".stm", "Stored", False})
+            Next
+            CallByName(Tree(main), "CopyData", CallType.Method)
+            CallByName(Tree(main), "PasteData", CallType.Method)
+            Dim files As New DataTable
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT SequenceStimuli.StimulusName, SequenceStimulusFiles.SourcePath FROM SequenceStimuli INNER JOIN SequenceStimulusFiles ON SequenceStimuli.StimulusId = SequenceStimulusFiles.StimulusId", files)
+            Assert.Equal(4, files.Rows.Count)
+            Assert.All(files.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(CStr(r(0)) & ".stm", CStr(r(1))))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
 End Class
