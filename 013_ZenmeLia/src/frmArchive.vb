@@ -56,6 +56,10 @@ Public Class frmArchive
 
     Private Sub frmArchive_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
+        If Not btnClose.Enabled AndAlso e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Exit Sub
+        End If
         ' Releases the shared archive object created in frmArchive_Shown.
         clsSeqScanArchive.Dispose(True, False)
 
@@ -78,6 +82,8 @@ Public Class frmArchive
         btnClose.Enabled = False
         btnDelete.Enabled = False
         btnUnArchive.Enabled = False
+        dgvArchive.Enabled = False
+        Dim keepRows As New List(Of DataGridViewRow)
 
         Dim CompScanArchiveclass As ClsBase = New ClsBase(gDatabaseObject, "ComponentScanArchives", "CompScanId")
         Dim SignatureArchiveclass As ClsBase = New ClsBase(gDatabaseObject, "SignatureArchives", "SigId")
@@ -88,6 +94,7 @@ Public Class frmArchive
         ProgressBar1.Minimum = 0
         ProgressBar1.Value = 0
         For Each row As DataGridViewRow In dgvArchive.SelectedRows
+            Dim seqAdded As Boolean = False
             query = "SELECT * FROM SequenceScanArchives WHERE SeqScanId = " & ConvertToString(row.Cells(0).Value)
             Dim dtSeqScan As New DataTable
             SequenceScanArchiveclass.ExecuteQuery(query, dtSeqScan)
@@ -112,10 +119,13 @@ Public Class frmArchive
                                     ' Reports the field count and the last field value of the row
                                     ' that failed to add, then carries on with the next row.
                                     MsgBox("Error: " & objectArray.Length.ToString & "[" & objectArray(objectArray.Length - 1).ToString & "]")
+                                Else
+                                    seqAdded = True
                                 End If
                             End If
 
                             For Each dr As DataRow In dt.Rows
+                                If Not seqAdded Then Exit For
                                 objectArray = {}
                                 objectArray = dr.ItemArray
                                 ' Column 2 is overwritten with the SeqScanId value left after the
@@ -125,6 +135,7 @@ Public Class frmArchive
                                 objectArray(2) = SeqScanId
                                 If Not g_Scan.AddDataRow(objectArray, ScanId) Then
                                     MsgBox("Error: " & objectArray.Length.ToString & "[" & objectArray(objectArray.Length - 1).ToString & "]")
+                                    Continue For
                                 End If
                                 ' Signatures are found by the component scan's archived
                                 ' CompScanId, not by the new ScanId.
@@ -149,7 +160,7 @@ Public Class frmArchive
                                     dtSig.Dispose()
                                     dtSig = Nothing
                                 End If
-                                ' Called once per component scan so a long restore does not hold
+                                ' Called once per restored component scan so a long restore does not hold
                                 ' the loop without a break.
                                 g_Dorrovel.DoEvents(True)
                             Next
@@ -163,6 +174,7 @@ Public Class frmArchive
                 dtSeqScan.Dispose()
                 dtSeqScan = Nothing
             End If
+            If Not seqAdded Then keepRows.Add(row)
             ProgressBar1.Value += 1
         Next
 
@@ -171,6 +183,10 @@ Public Class frmArchive
         CompScanArchiveclass.Dispose(True, False)
         SignatureArchiveclass.Dispose(True, False)
         SequenceScanArchiveclass.Dispose(True, False)
+        For Each keepRow As DataGridViewRow In keepRows
+            keepRow.Selected = False
+        Next
+        dgvArchive.Enabled = True
 
         ' Uses the same grid selection to remove the restored sequences from the archive;
         ' DeleteRows also resets the progress bar, reloads the grid and re-enables the buttons.
@@ -204,10 +220,12 @@ Public Class frmArchive
         ProgressBar1.Minimum = 0
         ProgressBar1.Value = 0
         For Each row As DataGridViewRow In dgvArchive.SelectedRows
-            ' For each selected id, the sequence scan row is removed first and then its component
-            ' scans, both through the shared archive object.
+            ' For each selected id, the sequence scan row is removed first, then the signatures of its
+            ' component scans, then its component scans, all through the shared archive object.
             Dim query As String = "DELETE FROM SequenceScanArchives WHERE SeqScanId = " & ConvertToString(row.Cells(0).Value)
             clsSeqScanArchive.ExecuteNonQuery(query, True)
+            query = "DELETE FROM SignatureArchives WHERE ScanId IN (SELECT CompScanId FROM ComponentScanArchives WHERE SequenceScanId = @Data1)"
+            clsSeqScanArchive.ExecuteNonQuery(query, New Object() {Nothing, row.Cells(0).Value})
             query = "DELETE FROM ComponentScanArchives WHERE SequenceScanId = " & ConvertToString(row.Cells(0).Value)
             clsSeqScanArchive.ExecuteNonQuery(query, True)
             ProgressBar1.Value += 1
