@@ -93,9 +93,10 @@ Partial Public Class frmDorrovel
                                 ' archive key that its component scans will point to.
                                 If dtCScan.Rows.Count > 0 Then
                                     If tableArchSeq.AddDataRow(data, sequencescanArchId) = False Then
-                                        ' A failed insert only shows the column count and last
-                                        ' column value; the loop goes on with the next row.
+                                        ' A failed insert shows the column count and last column
+                                        ' value, then stops archiving before anything is deleted.
                                         MsgBox("Error: " & data.Length.ToString & "[" & data(data.Length - 1).ToString & "]")
+                                        Throw New Exception("Archiving stopped; no scans were deleted.")
                                     End If
                                 End If
                                 'Copy all Component Scans from Archive List to the Archive Table. 
@@ -114,6 +115,7 @@ Partial Public Class frmDorrovel
                                     ' signature rows copied just below take as their parent.
                                     If tableArchComp.AddDataRow(data, componentscanArchId) = False Then
                                         MsgBox("Error: " & data.Length.ToString & "[" & data(data.Length - 1).ToString & "]")
+                                        Throw New Exception("Archiving stopped; no scans were deleted.")
                                     End If
 
                                     'Archive Signature
@@ -139,6 +141,7 @@ Partial Public Class frmDorrovel
 
                                                 If tableArchSig.AddDataRow(data, signatureArchID) = False Then
                                                     MsgBox("Error: " & data.Length.ToString & "[" & data(data.Length - 1).ToString & "]")
+                                                    Throw New Exception("Archiving stopped; no scans were deleted.")
                                                 End If
                                             Next rowArchSig
                                             ' Each per-row table is cleared and disposed inside
@@ -201,6 +204,7 @@ Partial Public Class frmDorrovel
         Catch ex_ As Exception
             err = ex_
             DisplayException(err)
+            EnablePanes(True, True, True, True, True, True)
         End Try
     End Sub
 
