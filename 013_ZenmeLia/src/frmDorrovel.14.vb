@@ -376,6 +376,7 @@ Partial Public Class frmDorrovel
                 daReadings(iIndex) = ConvertToDouble(drSig("Reading"))
                 daReadings2(iIndex) = ConvertToDouble(drSig("Reading2"))
                 daReadings3(iIndex) = ConvertToDouble(drSig("Reading3"))
+                baWaveformData = Nothing
                 If drSig("Waveform") IsNot DBNull.Value Then baWaveformData = ConvertToByteArray(drSig("Waveform"))
                 ' The Waveform blob holds doubles, 8 bytes each. A 32-byte blob gives 4 samples.
                 ' The "/" produces a Double that ConvertToInteger turns back into a count.
@@ -391,7 +392,7 @@ Partial Public Class frmDorrovel
                 baWaveformOvertimes(iIndex) = ConvertToBoolean(drSig("WaveformOverTime"))
                 If Not baWaveformData Is Nothing Then
                     ReDim daTemp(iaWaveformSizeX - 1)
-                    Buffer.BlockCopy(baWaveformData, 0, daTemp, 0, Buffer.ByteLength(baWaveformData) - 1)
+                    Buffer.BlockCopy(baWaveformData, 0, daTemp, 0, Buffer.ByteLength(baWaveformData))
                     ' Append trace: starting at UBound 0, a 4-sample waveform raises UBound to 4
                     ' and fills 0..3. A following 3-sample waveform raises it to 7 and fills 4..6.
                     ' Callers must use the per-range sizes to split the concatenated array.
@@ -450,13 +451,20 @@ Partial Public Class frmDorrovel
             If dtRange Is Nothing Then Return False
             If dtRange.Rows Is Nothing Then Return False
             daWaveforms = Nothing
-            ' iRanges counts range rows. Only the readings, images and daWaveforms are
-            ' re-dimensioned here. The other arrays are used as the caller passed them.
+            ' iRanges counts range rows. Every output array is re-dimensioned here, as in
+            ' RemoteExternalPinSignatures.
             iRanges = dtRange.Rows.Count
             ReDim daReadings(iRanges)
             ReDim daReadings2(iRanges)
             ReDim daReadings3(iRanges)
             ReDim daWaveforms(0)
+            ReDim iaWaveformXSizes(iRanges)
+            ReDim iaWaveformYSizes(iRanges)
+            ReDim daWaveformXMins(iRanges)
+            ReDim daWaveformYMins(iRanges)
+            ReDim daWaveformXMaxs(iRanges)
+            ReDim daWaveformYMaxs(iRanges)
+            ReDim baWaveformOvertimes(iRanges)
             ReDim msaImages(iRanges)
             Dim sigTable As New ClsBase(gDatabaseObject, "Signatures", "SigId")
             For Each drRange In dtRange.Rows
@@ -472,6 +480,7 @@ Partial Public Class frmDorrovel
                     daReadings(iIndex) = ConvertToDouble(drCompare("Reading"))
                     daReadings2(iIndex) = ConvertToDouble(drCompare("Reading2"))
                     daReadings3(iIndex) = ConvertToDouble(drCompare("Reading3"))
+                    baWaveformData = Nothing
                     If drCompare("Waveform") IsNot DBNull.Value Then baWaveformData = ConvertToByteArray(drCompare("Waveform"))
                     If Not baWaveformData Is Nothing Then iaWaveformSizeX = ConvertToInteger(Buffer.ByteLength(baWaveformData) / 8)
                     iaWaveformXSizes(iIndex) = ConvertToInteger(drCompare("WaveformSizeX"))
@@ -484,7 +493,7 @@ Partial Public Class frmDorrovel
 
                     If Not baWaveformData Is Nothing Then
                         ReDim daTemp(iaWaveformSizeX - 1)
-                        Buffer.BlockCopy(baWaveformData, 0, daTemp, 0, Buffer.ByteLength(baWaveformData) - 1)
+                        Buffer.BlockCopy(baWaveformData, 0, daTemp, 0, Buffer.ByteLength(baWaveformData))
                         ' Same append scheme as RemoteExternalPinSignatures: samples go directly
                         ' below the enlarged upper bound, leaving one unused trailing element.
                         ReDim Preserve daWaveforms(UBound(daWaveforms) + iaWaveformSizeX)
@@ -493,7 +502,7 @@ Partial Public Class frmDorrovel
                         Next iIndex2
                     End If
 
-                    If drRange("Picture") IsNot DBNull.Value Then
+                    If drCompare("Picture") IsNot DBNull.Value Then
                         baImageData = ConvertToByteArray(drCompare("Picture"))
                         tmpStream = New MemoryStream
                         tmpStream.Write(baImageData, 0, baImageData.Length)
