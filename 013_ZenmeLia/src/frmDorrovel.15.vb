@@ -272,7 +272,7 @@ Partial Public Class frmDorrovel
                     Return False
                 End If
                 If Not g_Prober.SetAccuracy(ConvertToInteger(sHardwareDefaults(25)), ConvertToInteger(sHardwareDefaults(26))) Then
-                    DisplayMessage(g_Prober.ErrorMessage(MError), MsgBoxStyle.Information, "Remote Prober Init Home Set Accuracy()", True)
+                    DisplayMessage(g_Prober.ErrorMessage(TaltaRio.Prober.ProberError.Hardware), MsgBoxStyle.Information, "Remote Prober Init Home Set Accuracy()", True)
                     Return False
                 End If
             Else
@@ -305,7 +305,7 @@ Partial Public Class frmDorrovel
                     Return False
                 End If
                 If Not g_Prober.SetAccuracy(ConvertToInteger(sHardwareDefaults(25)), ConvertToInteger(sHardwareDefaults(26))) Then
-                    DisplayMessage(g_Prober.ErrorMessage(MError), MsgBoxStyle.Information, "Remote Prober Move Home SetAccuracy()", True)
+                    DisplayMessage(g_Prober.ErrorMessage(TaltaRio.Prober.ProberError.Hardware), MsgBoxStyle.Information, "Remote Prober Move Home SetAccuracy()", True)
                     Return False
                 End If
             Else
@@ -417,6 +417,9 @@ Partial Public Class frmDorrovel
                 'Save the Image
                 bmpImage.Save(Filepath, imgFormat)
             Catch
+                Return False
+            Finally
+                bmpImage.Dispose()
             End Try
             Return True
         Catch ex As Exception
@@ -467,8 +470,10 @@ Partial Public Class frmDorrovel
             Try
                 'Save the Image
                 bmpImage.Save(Filepath, imgFormat)
-                bmpImage.Dispose()
             Catch
+                Return False
+            Finally
+                bmpImage.Dispose()
             End Try
             Return True
         Catch ex As Exception
