@@ -94,8 +94,8 @@ Partial Public Class frmDorrovel
             If g_Minimize = True Then
                 Me.WindowState = FormWindowState.Minimized
                 Me.ShowInTaskbar = False
-                ' Minimizing's size change (SizeChanged ends the command loop) is taken here, before
-                ' the loop starts: under Mono it comes queued
+                ' Minimizing's size change is taken here, before the loop starts: under Mono it comes
+                ' queued
                 Application.DoEvents()
             End If
 
@@ -171,7 +171,7 @@ Partial Public Class frmDorrovel
                                         End If
                                     End If
                                     If bAllowAppEvents = True Then
-                                        If bResult = RemoteGetFailedComponents(sFailedNets, dFailedComponents, dFailed) Then
+                                        If RemoteGetFailedComponents(sFailedNets, dFailedComponents, dFailed) = True Then
                                             cRemoteRTCASS.AppGetTestResults(sFailedNets, dFailedComponents, dFailed)
                                             bResult = cRemoteRTCASS.AppCommandDone(0, 0)
                                         Else
@@ -185,8 +185,7 @@ Partial Public Class frmDorrovel
                                             bResult = cRemoteRTCASS.AppCommandDone(RTCASS_TEST_IN_PROGRESS, 0)
                                             bAllowAppEvents = False
                                         Else
-                                            bResult = cRemoteRTCASS.AppCommandDone(RTCASS_CONNECTION_FAILED, 0)
-                                            bAllowAppEvents = False
+                                            StartTestThread = Nothing
                                         End If
                                     End If
                                     If bAllowAppEvents = True Then
@@ -489,6 +488,21 @@ Partial Public Class frmDorrovel
             End If
         Catch ex As Exception
             DisplayException(ex)
+            Me.bRemoteActive = False
+            Try
+                If cRemoteRTCASS Is Nothing = False Then cRemoteRTCASS.AppInactive()
+                If cRemote Is Nothing = False Then cRemote.AppInactive()
+            Catch exInactive As Exception
+                DisplayException(exInactive)
+            End Try
+            If cRemoteRTCASS Is Nothing = False Then
+                cRemoteRTCASS.Disconnect()
+                cRemoteRTCASS = Nothing
+            End If
+            If cRemote Is Nothing = False Then
+                cRemote.Disconnect()
+                cRemote = Nothing
+            End If
         End Try
     End Sub
 
@@ -505,7 +519,6 @@ Partial Public Class frmDorrovel
             Handles Me.SizeChanged
         Dim FormSize As System.Drawing.Size
 
-        Me.bRemoteActive = False
         FormSize.Height = AxCommandBarsFrame1.Size.Height
         FormSize.Width = Me.ClientSize.Width
         AxCommandBarsFrame1.Size = FormSize
