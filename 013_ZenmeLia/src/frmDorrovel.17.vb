@@ -249,19 +249,19 @@ Partial Public Class frmDorrovel
                         m_ImageWnd.Close()
                         m_TesterForm.Show()
                         mnuTesterPane.Checked = True
-                        mnuSigPane.Checked = False
+                        mnuTreePane.Checked = False
                         mnuProbePane.Checked = False
 
                         DockingPanemanager.DockPane(m_TesterWnd, 640, 480, XtremeDockingPane.DockingDirection.xtpPaneDockLeft, Nothing)
                         'docking signature window
                         If bShowPane = False Then
                             m_SignatureWnd.Close()
-                            mnuTreePane.Checked = False
+                            mnuSigPane.Checked = False
                         Else
                             'show the current forms
                             m_SignatureForm.Show()
                             DockingPanemanager.DockPane(m_SignatureWnd, 640, 480, XtremeDockingPane.DockingDirection.xtpPaneDockBottom, m_TesterWnd)
-                            mnuTreePane.Checked = True
+                            mnuSigPane.Checked = True
                         End If
 
                         If bShowProbe = False Then
@@ -320,7 +320,7 @@ Partial Public Class frmDorrovel
 
                         m_TesterForm.Show()
                         mnuTesterPane.Checked = True
-                        mnuSigPane.Checked = False
+                        mnuTreePane.Checked = False
                         mnuProbePane.Checked = False
                         mnuImagePane.Checked = False
 
@@ -328,12 +328,12 @@ Partial Public Class frmDorrovel
                         'docking signature window
                         If bShowPane = False Then
                             m_SignatureWnd.Close()
-                            mnuTreePane.Checked = False
+                            mnuSigPane.Checked = False
                         Else
                             'show the current forms
                             m_SignatureForm.Show()
                             DockingPanemanager.DockPane(m_SignatureWnd, 640, 480, XtremeDockingPane.DockingDirection.xtpPaneDockBottom, m_TesterWnd)
-                            mnuTreePane.Checked = True
+                            mnuSigPane.Checked = True
                         End If
                     End If
 
@@ -520,11 +520,13 @@ Partial Public Class frmDorrovel
             If SaveFileDialog1.ShowDialog(AxCommandBarsFrame1) = DialogResult.OK Then
                 newFile = SaveFileDialog1.FileName
 
-                ' Copying onto the open file itself is refused; the check is an exact string
+                ' Copying onto the open file itself is refused; the check is a case-insensitive
                 ' comparison of the two paths.
-                If m_dbName = newFile Then
+                If String.Equals(m_dbName, newFile, StringComparison.OrdinalIgnoreCase) Then
                     msg = "Save Copy does not allow saving as the same name [" & newFile & "]. Save Copy again and select another name"
                     DisplayMessage(msg, MsgBoxStyle.OkOnly, "Save Board As", True)
+                    g_Dorrovel.DockWindows(False)
+                    EnableFileMenuItems(True)
                     Exit Sub
                 End If
 
@@ -535,10 +537,14 @@ Partial Public Class frmDorrovel
                 Me.Cursor = Cursors.WaitCursor
                 SetStatusMessage("Copying current file to " & newFile, False)
                 ' The database is closed before File.Copy and reloaded right after. If the copy
-                ' throws, the reload and the cursor reset are skipped and the exception is
-                ' displayed.
+                ' throws, the exception is displayed and the reload and the cursor reset still
+                ' run.
                 CloseDatabase(False)
-                File.Copy(m_dbName, newFile)
+                Try
+                    File.Copy(m_dbName, newFile)
+                Catch ex As Exception
+                    DisplayException(ex)
+                End Try
                 LoadFromDatabase(False, False)
                 g_Dorrovel.Focus()
                 SetStatusMessage("", False)
