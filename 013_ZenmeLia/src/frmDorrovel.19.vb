@@ -376,8 +376,8 @@ Partial Public Class frmDorrovel
     ''' <summary>
     ''' Applies one range's hardware setup for a pin. When the range names a tester, the tracker
     ''' routing is set for that tester's system, and then the 24 V and 5 V drive outputs are set for
-    ''' both Z heads. The return value is the prober error code from the last drive call only.
-    ''' Earlier non-zero codes are shown to the user but not returned, and an exception leaves the
+    ''' both Z heads. The return value is a non-zero prober error code when any drive call fails,
+    ''' else 0. Failed codes are also shown to the user, and an exception leaves the
     ''' result at 0.
     ''' </summary>
     Public Function SetTHPSettings(ByVal drPin As DataRow, ByVal drRange As DataRow) As Integer
@@ -436,24 +436,24 @@ Partial Public Class frmDorrovel
             eProberErr = g_Prober.DriveEnable24V(1, ConvertToBoolean(drRange("Z124VDrive1")), ConvertToBoolean(drRange("Z124VDrive2")), ConvertToBoolean(drRange("Z124VDrive3")), ConvertToBoolean(drRange("Z124VDrive4")))
             ' A failed drive call shows the prober's message for that code. The method then goes
             ' on to the next drive call instead of stopping.
-            If eProberErr <> 0 Then DisplayMessage(g_Prober.ErrorMessage(eProberErr), MsgBoxStyle.OkOnly, "Set Z1 24V Drive", True)
+            If eProberErr <> 0 Then DisplayMessage(g_Prober.ErrorMessage(eProberErr), MsgBoxStyle.OkOnly, "Set Z1 24V Drive", True) : SetTHPSettings = eProberErr
 
             '5V Drive
             eProberErr = g_Prober.DriveEnable5V(1, ConvertToBoolean(drRange("Z15VDrive1")), ConvertToBoolean(drRange("Z15VDrive2")), ConvertToBoolean(drRange("Z15VDrive3")), ConvertToBoolean(drRange("Z15VDrive4")))
-            If eProberErr <> 0 Then DisplayMessage(g_Prober.ErrorMessage(eProberErr), MsgBoxStyle.OkOnly, "Set Z1 5V Drive", True)
+            If eProberErr <> 0 Then DisplayMessage(g_Prober.ErrorMessage(eProberErr), MsgBoxStyle.OkOnly, "Set Z1 5V Drive", True) : SetTHPSettings = eProberErr
 
             ' Head 2 gets the same pair of calls, taking its four output flags from the Z224VDrive
             ' and Z25VDrive columns of the range.
             eProberErr = g_Prober.DriveEnable24V(2, ConvertToBoolean(drRange("Z224VDrive1")), ConvertToBoolean(drRange("Z224VDrive2")), ConvertToBoolean(drRange("Z224VDrive3")), ConvertToBoolean(drRange("Z224VDrive4")))
-            If eProberErr <> 0 Then DisplayMessage(g_Prober.ErrorMessage(eProberErr), MsgBoxStyle.OkOnly, "Set Z2 24V Drive", True)
+            If eProberErr <> 0 Then DisplayMessage(g_Prober.ErrorMessage(eProberErr), MsgBoxStyle.OkOnly, "Set Z2 24V Drive", True) : SetTHPSettings = eProberErr
 
             '5V Drive
             eProberErr = g_Prober.DriveEnable5V(2, ConvertToBoolean(drRange("Z25VDrive1")), ConvertToBoolean(drRange("Z25VDrive2")), ConvertToBoolean(drRange("Z25VDrive3")), ConvertToBoolean(drRange("Z25VDrive4")))
             If eProberErr <> 0 Then DisplayMessage(g_Prober.ErrorMessage(eProberErr), MsgBoxStyle.OkOnly, "Set Z2 5V Drive", True)
 
-            ' Only the Z2 5V result reaches the caller. A failure on an earlier head or voltage
-            ' followed by a successful last call returns 0.
-            SetTHPSettings = eProberErr
+            ' A failure on an earlier head or voltage still reaches the caller when the last
+            ' call succeeds.
+            If SetTHPSettings = 0 Then SetTHPSettings = eProberErr
 
         Catch ex As Exception
             DisplayException(ex)
@@ -604,10 +604,10 @@ Partial Public Class frmDorrovel
 
         Try
 
-            Dim sPath As String = "c:\Program Files (x86)\The Imaging Source Europe GmbH\IC Capture 2.4\IC Capture.exe"
+            Dim sPath As String = If(Environment.Is64BitOperatingSystem, "c:\Program Files (x86)\The Imaging Source Europe GmbH\IC Capture 2.4\IC Capture.exe", "c:\Program Files\The Imaging Source Europe GmbH\IC Capture 2.4\IC Capture.exe")
 
-            ' The install check uses the x86 Program Files path. The launch below picks that
-            ' folder or the plain Program Files folder depending on whether the operating system
+            ' The install check and the launch below pick the x86 Program Files folder or the
+            ' plain Program Files folder depending on whether the operating system
             ' is 64-bit.
             If System.IO.File.Exists(sPath) Then
                 If g_Camera Is Nothing Then   'Allows camera to be used by other applications
@@ -786,9 +786,9 @@ Partial Public Class frmDorrovel
                 End If
                 ' All InitProber arguments are taken by position from the hardware option array,
                 ' with flags and numbers converted from their string form. The caption switches to
-                ' Disconnect once the call returns, whatever value iOK holds.
+                ' Disconnect once the call returns, only when iOK is 0 (connected).
                 iOK = InitProber(sHardware(2), sHardware(5), sHardware(7), sHardware(22), ConvertToBoolean(sHardware(17)), ConvertToBoolean(sHardware(19)), ConvertToBoolean(sHardware(20)), ConvertToBoolean(sHardware(21)), sHardware(23), sHardware(24), sHardware(25), sHardware(26), sProberSerialNumber, sHardware(0), ConvertToBoolean(sHardware(29)), sHardware(3), ConvertToInteger(sHardware(32)), True, ConvertToBoolean(sHardware(31)), sCameraType, "")
-                mnuActionsProberDisable.Text = "&Prober Disconnect"
+                If iOK = 0 Then mnuActionsProberDisable.Text = "&Prober Disconnect"
 
                 SetStatusMessage("", False)
 
