@@ -120,11 +120,11 @@ Partial Public Class frmDorrovel
         Dim iCamera As Integer
 
         'get image from current camera
-        m_ProberForm.GetCameraImage(iImage, iCamera, iCameraNumber, False)
+        If m_ProberForm.GetCameraImage(iImage, iCamera, iCameraNumber, False) = False Then iError = 1
         'seems to work better if you acquire twice
         '4.2.6 seems the call after the camera has been zoomed in causes cameras problem if you only call it once
-        m_ProberForm.GetCameraImage(iImage, iCamera, iCameraNumber, False)
-        m_ProberForm.GetCameraImage(iImage, iCamera, iCameraNumber, False)
+        If m_ProberForm.GetCameraImage(iImage, iCamera, iCameraNumber, False) = False Then iError = 1
+        If m_ProberForm.GetCameraImage(iImage, iCamera, iCameraNumber, False) = False Then iError = 1
 
         Return iError
     End Function
