@@ -291,13 +291,13 @@ Partial Public Class frmDorrovel
 	''' argument, and the Save variants return the tree form's result.
 	''' </summary>
 	Public Function GetComponentInstructions(ByVal sCompId As String, ByRef sInstructions As String) As Boolean
-		m_TreeForm.GetComponentInstructions(sCompId, sInstructions)
+		Return m_TreeForm.GetComponentInstructions(sCompId, sInstructions)
 	End Function
 	Public Function SaveComponentInstructions(ByRef sInstructions As String) As Boolean
 		Return m_TreeForm.SaveComponentInstructions(sInstructions)
 	End Function
 	Public Function GetPinInstructions(ByVal sPinId As String, ByRef sInstructions As String) As Boolean
-		m_TreeForm.GetPinInstructions(sPinId, sInstructions)
+		Return m_TreeForm.GetPinInstructions(sPinId, sInstructions)
 	End Function
 	Public Function SavePinInstructions(ByRef sInstructions As String) As Boolean
 		Return m_TreeForm.SavePinInstructions(sInstructions)
@@ -320,6 +320,7 @@ Partial Public Class frmDorrovel
 			' extract do not mix with this one.
 			If Directory.Exists(sDirectory) Then
 				Directory.Delete(sDirectory, True)
+				Directory.CreateDirectory(sDirectory)
 			Else
 				Directory.CreateDirectory(sDirectory)
 			End If
@@ -426,7 +427,7 @@ Partial Public Class frmDorrovel
 				' 729.
 				p = 546
 				j = 0 : hp = 0
-				While p < hboardbytearray.Length
+				While p + 64 <= hboardbytearray.Length
 					bFound = False : hp = 0
 
 					bFolderNew(j) = System.Text.Encoding.ASCII.GetString(hboardbytearray, p, 4)
