@@ -814,11 +814,12 @@ Partial Public Class frmDorrovel
     Public Function RemoteLoadDatabase(ByVal MDBFilePath As String) As Boolean
         Try
 
-            ' The new path is stored before any check, so even when the function returns False,
-            ' m_dbName already holds the requested path.
+            ' The new path is stored before the read-only check, which puts the previous name back
+            ' when it refuses the file.
+            Dim sPrevDbName As String = m_dbName
             m_dbName = MDBFilePath
 
-            If IsReadonly() = True Then Return False
+            If IsReadonly() = True Then m_dbName = sPrevDbName : Return False
             ' An open board is closed first, passing False, so that the new load does not run on
             ' top of the previous database.
             If g_Board IsNot Nothing Then CloseDatabase(False)

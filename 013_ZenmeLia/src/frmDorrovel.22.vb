@@ -36,10 +36,14 @@ Partial Public Class frmDorrovel
 
             ' Owned by the command bars frame so the dialog stays modal over the main window.
             If OpenDBFileDialog.ShowDialog(AxCommandBarsFrame1) = Windows.Forms.DialogResult.OK Then
+                Dim sPrevDbName As String = m_dbName
                 m_dbName = OpenDBFileDialog.FileName
-                ' m_dbName is already replaced before this check, so a file rejected here still
-                ' stays the current name.
-                If IsReadonly() Then Exit Sub
+                ' m_dbName is replaced before this check; a file rejected here puts the previous
+                ' name back.
+                If IsReadonly() Then
+                    m_dbName = sPrevDbName
+                    Exit Sub
+                End If
 
                 ' The open board is closed before loading, so only one board is held in g_Board at
                 ' a time.
@@ -79,8 +83,12 @@ Partial Public Class frmDorrovel
             OpenDBFileDialog.InitialDirectory = sPath
 
             If OpenDBFileDialog.ShowDialog(AxCommandBarsFrame1) = Windows.Forms.DialogResult.OK Then
+                Dim sPrevDbName As String = m_dbName
                 m_dbName = OpenDBFileDialog.FileName
-                If IsReadonly() Then Exit Sub
+                If IsReadonly() Then
+                    m_dbName = sPrevDbName
+                    Exit Sub
+                End If
 
                 If g_Board IsNot Nothing Then
                     CloseDatabase(False)
@@ -138,6 +146,8 @@ Partial Public Class frmDorrovel
 
             sz = m_ImageWnd.MinTrackSize
             sz2 = m_ImageWnd.MinTrackSize
+            Dim iOldWidth As Integer = sz.Width
+            Dim iOldHeight As Integer = sz.Height
 
             ' The width is a Double that Option Strict Off converts on the call; an image form 400
             ' pixels wide gives a minimum width of 500.
@@ -148,8 +158,8 @@ Partial Public Class frmDorrovel
             DockingPanemanager.NormalizeSplitters()
             ' Puts back the size saved before the change, so the larger minimum only lasts for the
             ' one NormalizeSplitters call.
-            m_ImageWnd.MinTrackSize.SetSize(sz.Width, sz.Height)
-            m_ImageWnd.MinTrackSize.SetSize(sz2.Width, sz2.Height)
+            m_ImageWnd.MinTrackSize.SetSize(iOldWidth, iOldHeight)
+            m_ImageWnd.MinTrackSize.SetSize(iOldWidth, iOldHeight)
         End If
 
     End Sub
@@ -409,9 +419,12 @@ Partial Public Class frmDorrovel
             Update()
             CompactDatabase(m_dbName, True, True)
 
-            LoadFromDatabase(False, False)
+            If Not LoadFromDatabase(False, False) Then
+                CloseDatabase(False)
+            Else
+                EnableFileMenuItems(True)
+            End If
             g_Dorrovel.Focus()
-            EnableFileMenuItems(True)
             Activate()
 
         Catch ex As Exception
@@ -548,8 +561,8 @@ Partial Public Class frmDorrovel
 
     ''' <summary>
     ''' Docks the windows while the file dialog is up, asks for confirmation because compacting is
-    ''' slow, then compacts the chosen file. Choosing Cancel in the confirmation leaves via Exit Sub
-    ''' before DockWindows(False) is reached.
+    ''' slow, then compacts the chosen file. Choosing Cancel in the confirmation undocks the windows
+    ''' and leaves via Exit Sub.
     ''' </summary>
     Private Sub mnuCompact_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCompact.Click
         Dim sFilename As String
@@ -571,7 +584,10 @@ Partial Public Class frmDorrovel
                 Refresh()
                 ' The OK/Cancel answer decides whether CompactDatabase runs at all.
                 msg = DisplayMessage("Database Compact can take several minutes.", MsgBoxStyle.OkCancel, "Workstation Database Compact", False)
-                If msg = MsgBoxResult.Cancel Then Exit Sub
+                If msg = MsgBoxResult.Cancel Then
+                    g_Dorrovel.DockWindows(False)
+                    Exit Sub
+                End If
                 CompactDatabase(sFilename, False, True)
                 DisplayMessage(sFilename & " Database Compact Complete", MsgBoxStyle.OkOnly, "Workstation Database Compact", False)
 

@@ -248,11 +248,13 @@ Partial Public Class frmDorrovel
       If Not Directory.Exists(BoardsDirectory) Then BoardsDirectory = ""
       OpenDBFileDialog.InitialDirectory = BoardsDirectory
       If OpenDBFileDialog.ShowDialog(AxCommandBarsFrame1) = System.Windows.Forms.DialogResult.OK Then
+        Dim sPrevDbName As String = m_dbName
         m_dbName = OpenDBFileDialog.FileName
 
         ' The read-only check comes before anything is closed, so rejecting the chosen file leaves
-        ' the board that is already open untouched.
+        ' the board that is already open untouched, its name put back.
         If IsReadonly() Then 'Check for Read only
+          m_dbName = sPrevDbName
           Exit Sub
         End If
 
