@@ -270,11 +270,11 @@ Partial Public Class frmDorrovel
                 End If
             End If
 
-            ' And binds tighter than Or, so this reads g_ArgBoard <> "" Or (m_dbName IsNot Nothing
+            ' And binds tighter than Or, so this reads g_ArgBoard <> "" Or (m_dbName <> ""
             ' And bLoadFromMRU). Example: with no argument and LoadFromMRU False, m_dbName is ""
             ' but bLoadFromMRU is False, so the Else branch sets up the signature title and prober
             ' units here.
-            If g_ArgBoard <> "" Or m_dbName IsNot Nothing And bLoadFromMRU Then
+            If g_ArgBoard <> "" Or m_dbName <> "" And bLoadFromMRU Then
             Else
                 ShowLoadStatus("Loading Signature...")
                 SetSigantureTitle()
@@ -313,7 +313,7 @@ Partial Public Class frmDorrovel
 
             ' This test repeats the one above, so a database load is tried exactly when the Else
             ' branch there was skipped.
-            If g_ArgBoard <> "" Or m_dbName IsNot Nothing And bLoadFromMRU Then
+            If g_ArgBoard <> "" Or m_dbName <> "" And bLoadFromMRU Then
                 ' On failure, or when no database is chosen, the File menu items stay disabled and
                 ' the prober pane is refreshed the same way in both cases.
                 If LoadFromDatabase(False, False) Then
