@@ -30,6 +30,17 @@ Partial Public Class frmDorrovel
 
 #Region "Form Helper Routines"
 
+    Private Declare Function GdiDeleteObject Lib "gdi32" Alias "DeleteObject" (ByVal hObject As IntPtr) As Boolean
+
+    ' Frees a handle made by GetHbitmap. Mono maps gdi32 to libgdiplus, which has no DeleteObject;
+    ' there the handle is left as it was.
+    Private Sub DeleteGdiObject(ByVal hObject As IntPtr)
+        Try
+            GdiDeleteObject(hObject)
+        Catch ex As EntryPointNotFoundException
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Rebuilds the board buttons from g_ButtonBoard's table: clear, skip disabled rows, resolve an
     ''' icon, add a menu item, add a toolbar button for row indexes 0 to 5, then dock the bar.
@@ -102,6 +113,7 @@ Partial Public Class frmDorrovel
 
                 bm = New Drawing.Bitmap(oImage)
                 hBitmap = bm.GetHbitmap
+                bm.Dispose()
                 hIcon = hBitmap.ToInt32
 
                 ' Stored bytes take priority: when IconData is present, IconPath is ignored even
@@ -114,8 +126,11 @@ Partial Public Class frmDorrovel
                     ms = New MemoryStream(byteImageData)
                     oImage = Image.FromStream(ms)
                     ms = Nothing
+                    DeleteGdiObject(hBitmap)
                     bm = New Drawing.Bitmap(oImage)
+                    oImage.Dispose()
                     hBitmap = bm.GetHbitmap
+                    bm.Dispose()
                     hIcon = hBitmap.ToInt32
 
                 ElseIf ConvertToString(rowData("IconPath")) <> "" Then
@@ -123,14 +138,17 @@ Partial Public Class frmDorrovel
                     ' A missing or unreadable file throws here, which jumps to the Catch and
                     ' leaves every later row unloaded.
                     oImage = Image.FromFile(ConvertToString(rowData("IconPath")))
+                    DeleteGdiObject(hBitmap)
                     bm = New Drawing.Bitmap(oImage)
+                    oImage.Dispose()
                     hBitmap = bm.GetHbitmap
+                    bm.Dispose()
                     hIcon = hBitmap.ToInt32
 
                 End If
 
                 'create the new menu item
-                oMenuItem = New MenuItem(ConvertToString(rowData("Caption")))
+                oMenuItem = New MenuItem(strCaption)
                 AddHandler oMenuItem.Click, AddressOf DoMenuCommand
                 ' MergeOrder carries the ButtonId, so the menu item holds the row's key alongside
                 ' its Tag.
@@ -143,7 +161,7 @@ Partial Public Class frmDorrovel
                     Case 0
                         oMenuItem.Tag = TBC_BOARD1
 
-                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD1, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD1, ConvertToString(rowData("ToolTip")), False, strCaption)
                             ' The button's Parameter holds the ButtonId as whole-number text, so
                             ' an Id of 7 becomes "7".
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
@@ -156,7 +174,7 @@ Partial Public Class frmDorrovel
                     Case 1
                         oMenuItem.Tag = TBC_BOARD2
 
-                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD2, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD2, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -165,7 +183,7 @@ Partial Public Class frmDorrovel
                     Case 2
                         oMenuItem.Tag = TBC_BOARD3
 
-                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD3, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD3, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -174,7 +192,7 @@ Partial Public Class frmDorrovel
                     Case 3
                         oMenuItem.Tag = TBC_BOARD4
 
-                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD4, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD4, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -183,7 +201,7 @@ Partial Public Class frmDorrovel
                     Case 4
                         oMenuItem.Tag = TBC_BOARD5
 
-                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD5, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD5, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -192,7 +210,7 @@ Partial Public Class frmDorrovel
                     Case 5
                         oMenuItem.Tag = TBC_BOARD6
 
-                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD6, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_BrdButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_BOARD6, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -202,6 +220,7 @@ Partial Public Class frmDorrovel
                     Case Else
                         'in this case we don't add it to the toolbar because we don't have enough buttons in the toolbar
                 End Select
+                DeleteGdiObject(hBitmap)
 
 
                 ' After the Add, oMenuItem.Index is the item's position among all of
@@ -316,6 +335,7 @@ Partial Public Class frmDorrovel
 
                 bm = New Drawing.Bitmap(oImage)
                 hBitmap = bm.GetHbitmap
+                bm.Dispose()
                 hIcon = hBitmap.ToInt32
 
                 ' IconData wins over IconPath; with neither present, the pBButton fallback handle
@@ -327,19 +347,25 @@ Partial Public Class frmDorrovel
                     ms = New MemoryStream(byteImageData)
                     oImage = Image.FromStream(ms)
                     ms = Nothing
+                    DeleteGdiObject(hBitmap)
                     bm = New Drawing.Bitmap(oImage)
+                    oImage.Dispose()
                     hBitmap = bm.GetHbitmap
+                    bm.Dispose()
                     hIcon = hBitmap.ToInt32
                 ElseIf ConvertToString(rowData("IconPath")) <> "" Then
 
                     oImage = Image.FromFile(ConvertToString(rowData("IconPath")))
+                    DeleteGdiObject(hBitmap)
                     bm = New Drawing.Bitmap(oImage)
+                    oImage.Dispose()
                     hBitmap = bm.GetHbitmap
+                    bm.Dispose()
                     hIcon = hBitmap.ToInt32
                 End If
 
                 'create the new menu item
-                oMenuItem = New MenuItem(ConvertToString(rowData("Caption")))
+                oMenuItem = New MenuItem(strCaption)
                 AddHandler oMenuItem.Click, AddressOf DoMenuCommand
                 oMenuItem.MergeOrder = ConvertToLong(rowData("ButtonId"))
 
@@ -349,7 +375,7 @@ Partial Public Class frmDorrovel
                     Case 0
                         oMenuItem.Tag = TBC_SEQ1
 
-                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ1, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ1, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -360,7 +386,7 @@ Partial Public Class frmDorrovel
                     Case 1
                         oMenuItem.Tag = TBC_SEQ2
 
-                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ2, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ2, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -369,7 +395,7 @@ Partial Public Class frmDorrovel
                     Case 2
                         oMenuItem.Tag = TBC_SEQ3
 
-                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ3, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ3, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -378,7 +404,7 @@ Partial Public Class frmDorrovel
                     Case 3
                         oMenuItem.Tag = TBC_SEQ4
 
-                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ4, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ4, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -387,7 +413,7 @@ Partial Public Class frmDorrovel
                     Case 4
                         oMenuItem.Tag = TBC_SEQ5
 
-                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ5, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ5, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -396,7 +422,7 @@ Partial Public Class frmDorrovel
                     Case 5
                         oMenuItem.Tag = TBC_SEQ6
 
-                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ6, ConvertToString(rowData("ToolTip")), False, ConvertToString(rowData("Caption")))
+                        With AddButton(m_SeqButtonBar.Controls, XtremeCommandBars.XTPControlType.xtpControlButton, TBC_SEQ6, ConvertToString(rowData("ToolTip")), False, strCaption)
                             .Parameter = ConvertToString(ConvertToLong(rowData("ButtonId")))
                         End With
 
@@ -405,6 +431,7 @@ Partial Public Class frmDorrovel
                     Case Else
                         'in this case we don't add it to the toolbar because we don't have enough buttons in the toolbar
                 End Select
+                DeleteGdiObject(hBitmap)
 
                 ' Sequence rows past index 5 still get a menu item here, even though they have no
                 ' toolbar button.

@@ -309,6 +309,25 @@ Public Class TreeEditTests
     End Sub
 
     ''' <summary>
+    ''' A board button without a caption shows in the board's button menu under the default caption.
+    ''' </summary>
+    <Fact>
+    Public Sub BoardButtonWithoutCaptionGetsTheDefaultCaption()
+        Dim sBoard As String = MakeBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        AddRow(db, "BoardButtons", "ButtonId", {"BoardId", 1, "ButtonNumber", 1, "Enabled", True})
+        db.Dispose()
+        Dim main As Form = StartMainWindow(True, sBoard)
+        Try
+            CallByName(main, "OnButtonLoaded", CallType.Method, 1)
+            Assert.Equal({"BoardButton"}, CType(Field(main, "mnuBoardButtons"), MenuItem).MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A pasted sequence with two stimuli gets both stimuli, each with its own file only.
     ''' </summary>
     <Fact>
