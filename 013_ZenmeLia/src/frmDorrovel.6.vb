@@ -101,6 +101,7 @@ Partial Public Class frmDorrovel
                             b = New Bitmap(bm)
                             hBmp = New IntPtr()
                             hBmp = b.GetHbitmap()
+                            b.Dispose()
                             hIcon = hBmp.ToInt32
                             ' Stored icon bytes take priority over a file path; when both are
                             ' absent, the default handle from above is kept.
@@ -110,19 +111,24 @@ Partial Public Class frmDorrovel
                                 bm = Bitmap.FromStream(ms)
                                 ms = Nothing
                                 b = New Bitmap(bm)
+                                DeleteGdiObject(hBmp)
                                 hBmp = New IntPtr()
                                 hBmp = b.GetHbitmap()
+                                b.Dispose()
                                 hIcon = hBmp.ToInt32
                             ElseIf ConvertToString(CurrentButtonRow.Item("IconPath")) <> "" Then
                                 bm = System.Drawing.Image.FromFile(ConvertToString(CurrentButtonRow.Item("IconPath")))
                                 b = New Bitmap(bm)
+                                bm.Dispose()
+                                DeleteGdiObject(hBmp)
                                 hBmp = New IntPtr()
                                 hBmp = b.GetHbitmap()
+                                b.Dispose()
                                 hIcon = hBmp.ToInt32
                             End If
-                            ' The menu text comes straight from the Caption column, so a row with
-                            ' an empty caption gets an empty menu item.
-                            MenuItem = New MenuItem(ConvertToString(CurrentButtonRow.Item("Caption")))
+                            ' The menu text is sCaption, so a row with an empty caption gets the
+                            ' fallback label chosen above.
+                            MenuItem = New MenuItem(sCaption)
                             AddHandler MenuItem.Click, AddressOf DoMenuCommand
                             ' MergeOrder carries the ButtonId. Tag carries the TBC command id that
                             ' DoMenuCommand can use to tell the items apart.
@@ -132,37 +138,38 @@ Partial Public Class frmDorrovel
                                     MenuItem.Tag = TBC_COMP1
                                     ' The toolbar control's Parameter holds the ButtonId as text,
                                     ' for example ButtonId 42 gives "42".
-                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP1, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, ConvertToString(CurrentButtonRow.Item("Caption"))).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
+                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP1, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, sCaption).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
                                     ' Removing the old icon before adding the new one lets a
                                     ' reload replace the image stored under the same command id.
                                     AxImageManager1.Icons.RemoveIcon(TBC_COMP1)
                                     AxImageManager1.Icons.AddBitmap(hIcon, TBC_COMP1, XTPImageState.xtpImageNormal, False)
                                 Case 1
                                     MenuItem.Tag = TBC_COMP2
-                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP2, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, ConvertToString(CurrentButtonRow.Item("Caption"))).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
+                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP2, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, sCaption).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
                                     AxImageManager1.Icons.RemoveIcon(TBC_COMP2)
                                     AxImageManager1.Icons.AddBitmap(hIcon, TBC_COMP2, XTPImageState.xtpImageNormal, False)
                                 Case 2
                                     MenuItem.Tag = TBC_COMP3
-                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP3, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, ConvertToString(CurrentButtonRow.Item("Caption"))).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
+                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP3, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, sCaption).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
                                     AxImageManager1.Icons.RemoveIcon(TBC_COMP3)
                                     AxImageManager1.Icons.AddBitmap(hIcon, TBC_COMP3, XTPImageState.xtpImageNormal, False)
                                 Case 3
                                     MenuItem.Tag = TBC_COMP4
-                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP4, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, ConvertToString(CurrentButtonRow.Item("Caption"))).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
+                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP4, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, sCaption).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
                                     AxImageManager1.Icons.RemoveIcon(TBC_COMP4)
                                     AxImageManager1.Icons.AddBitmap(hIcon, TBC_COMP4, XTPImageState.xtpImageNormal, False)
                                 Case 4
                                     MenuItem.Tag = TBC_COMP5
-                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP5, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, ConvertToString(CurrentButtonRow.Item("Caption"))).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
+                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP5, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, sCaption).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
                                     AxImageManager1.Icons.RemoveIcon(TBC_COMP5)
                                     AxImageManager1.Icons.AddBitmap(hIcon, TBC_COMP5, XTPImageState.xtpImageNormal, False)
                                 Case 5
                                     MenuItem.Tag = TBC_COMP6
-                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP6, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, ConvertToString(CurrentButtonRow.Item("Caption"))).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
+                                    AddButton(m_CompButtonBar.Controls, XTPControlType.xtpControlButton, TBC_COMP6, ConvertToString(CurrentButtonRow.Item("ToolTip")), False, sCaption).Parameter = ConvertToString(ConvertToLong(CurrentButtonRow.Item("ButtonId")))
                                     AxImageManager1.Icons.RemoveIcon(TBC_COMP6)
                                     AxImageManager1.Icons.AddBitmap(hIcon, TBC_COMP6, XTPImageState.xtpImageNormal, False)
                             End Select
+                            DeleteGdiObject(hBmp)
                             mnuComponentNetButtons.MenuItems.Add(MenuItem)
 
                             ' Index is read after the Add, so it is the item's position in the
@@ -222,12 +229,12 @@ Partial Public Class frmDorrovel
                         If iReply = MsgBoxResult.Yes Then
                             Call SetUOMOptions()
                         Else
-                            ' On a True result, the stored and displayed unit are set to sBoardUOM
-                            ' as read before the call. On False, neither one changes.
+                            ' On a True result, the stored and displayed unit are set to sOptionUOM,
+                            ' the unit the board was converted to. On False, neither one changes.
                             bUpdateCoord = UpdateBoardUnitOfMeasure(sBoardUOM, sOptionUOM)
                             If bUpdateCoord Then
-                                m_UnitOfMeasure = sBoardUOM
-                                Me.PanelUnitOfMeasure.Text = sBoardUOM
+                                m_UnitOfMeasure = sOptionUOM
+                                Me.PanelUnitOfMeasure.Text = sOptionUOM
                             End If
                         End If
                     Else
