@@ -15,8 +15,8 @@ Partial Public Class frmDorrovel
         Dim objComponentPicture As ClsBase = Nothing
         Dim objPinPicture As ClsBase = Nothing
         Dim objSequencePicture As ClsBase = Nothing
-        ' Numeric copy of sConvert. Each reverse step replaces it with its reciprocal and turns it
-        ' back into text for the SQL.
+        ' Numeric copy of sConvert. It keeps the forward value, and each reverse step turns its
+        ' reciprocal into text for the SQL.
         Dim dConvertFactor As Double
         Dim sConvert As String
         Dim sNewRoundoffDigits As String
@@ -265,8 +265,7 @@ Partial Public Class frmDorrovel
                                                                     ' digits.
                                                                     sBadSql = sSql
 
-                                                                    dConvertFactor = 1 / dConvertFactor
-                                                                    sConvert = DoubleToString(dConvertFactor)
+                                                                    sConvert = DoubleToString(1 / dConvertFactor)
                                                                     sSql = "UPDATE PinPictures SET BackRightX = Round(BackRightX * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                                                     "BackRightY = Round(BacKRightY * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                                                     "LeftFrontX = Round(LeftFrontX * " & sConvert & ", " & sConvertPinPicture & "), " & _
@@ -296,11 +295,10 @@ Partial Public Class frmDorrovel
                                                         End If
 
                                                         ' Reached after any failure at or below Pins. The
-                                                        ' reciprocal of dConvertFactor, as it stands at this
-                                                        ' point, is taken again, and a reverse Pins
+                                                        ' reciprocal of the forward factor dConvertFactor
+                                                        ' is taken, and a reverse Pins
                                                         ' statement is issued at the old unit's digits.
-                                                        dConvertFactor = 1 / dConvertFactor
-                                                        sConvert = DoubleToString(dConvertFactor)
+                                                        sConvert = DoubleToString(1 / dConvertFactor)
                                                         sSql = "UPDATE Pins SET Z1X = Round(Z1X * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                         "Z1Y = Round(Z1Y * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                         "Z1Z = Round(Z1Z * " & sConvert & ", " & sConvertPinPicture & "), " & _
@@ -317,10 +315,9 @@ Partial Public Class frmDorrovel
                                                     End If
 
                                                     ' Reverse step for ComponentPictures, reached after
-                                                    ' any failure below it. It again inverts the current
+                                                    ' any failure below it. It inverts the forward
                                                     ' factor and rounds to sConvertPinPicture.
-                                                    dConvertFactor = 1 / dConvertFactor
-                                                    sConvert = DoubleToString(dConvertFactor)
+                                                    sConvert = DoubleToString(1 / dConvertFactor)
                                                     sSql = "UPDATE ComponentPictures SET BackRightX = Round(BackRightX * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                                     "BackRightY = Round(BacKRightY * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                                     "LeftFrontX = Round(LeftFrontX * " & sConvert & ", " & sConvertPinPicture & "), " & _
@@ -343,14 +340,13 @@ Partial Public Class frmDorrovel
 
                                             ' Reverse step for Components, reached after a failure
                                             ' anywhere below it. It builds a statement with the
-                                            ' reciprocal of the current factor.
-                                            dConvertFactor = 1 / dConvertFactor
-                                            sConvert = DoubleToString(dConvertFactor)
+                                            ' reciprocal of the forward factor.
+                                            sConvert = DoubleToString(1 / dConvertFactor)
                                             sSql = "UPDATE Components SET X = Round(X * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                                     "Y = Round(Y * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                                     "Z = Round(Z * " & sConvert & ", " & sConvertPinPicture & "), " & _
-                                                                    "OpenReCheckDepth = CAST(Round(CAST(OpenReCheckDepth AS FLOAT) * " & sConvert & ", " & sNewRoundoffDigits & ") AS NVARCHAR(255)), " & _
-                                                    "PinSpacing = Round(PinSpacing * " & sConvert & ", " & sConvertPinPicture & ")" & _
+                                                                    "OpenReCheckDepth = CAST(Round(CAST(OpenReCheckDepth AS FLOAT) * " & sConvert & ", " & sConvertPinPicture & ") AS NVARCHAR(255)), " & _
+                                                    "PinSpacing = Round(PinSpacing * " & sConvert & ", " & sConvertPinPicture & ")"
                                                     g_Component.ExecuteNonQuery(sSql, True)
 
 
@@ -362,8 +358,7 @@ Partial Public Class frmDorrovel
                                         End If
                                         ' Reverse step for SequencePictures, with the same eight
                                         ' columns and the old unit's rounding digits.
-                                        dConvertFactor = 1 / dConvertFactor
-                                        sConvert = DoubleToString(dConvertFactor)
+                                        sConvert = DoubleToString(1 / dConvertFactor)
                                         sSql = "UPDATE SequencePictures SET BackRightX = Round(BackRightX * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                             "BackRightY = Round(BacKRightY * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                                             "LeftFrontX = Round(LeftFrontX * " & sConvert & ", " & sConvertPinPicture & "), " & _
@@ -387,8 +382,7 @@ Partial Public Class frmDorrovel
 
                                 ' Reverse step for SequenceAlignments X and Y, reached after any
                                 ' failure further in.
-                                dConvertFactor = 1 / dConvertFactor
-                                sConvert = DoubleToString(dConvertFactor)
+                                sConvert = DoubleToString(1 / dConvertFactor)
                                 sSql = "UPDATE SequenceAlignments SET X = Round(X * " & sConvert & ", " & sConvertPinPicture & "), " & _
                                     "Y = Round(Y * " & sConvert & ", " & sConvertPinPicture & ")"
                                 objSequenceAlignment.ExecuteNonQuery(sSql, True)
@@ -406,8 +400,7 @@ Partial Public Class frmDorrovel
 
                         ' Reverse step for the four Sequences Z heights, rounded to the old unit's
                         ' digits.
-                        dConvertFactor = 1 / dConvertFactor
-                        sConvert = DoubleToString(dConvertFactor)
+                        sConvert = DoubleToString(1 / dConvertFactor)
                         sSql = "UPDATE Sequences SET TopZUp = Round(TopZUp * " & sConvert & ", " & sConvertPinPicture & "), " & _
                         "TopZDown = Round(TopZDown * " & sConvert & ", " & sConvertPinPicture & "), " & _
                         "BottomZUp = Round(BottomZUp * " & sConvert & ", " & sConvertPinPicture & "), " & _
@@ -420,8 +413,7 @@ Partial Public Class frmDorrovel
 
                     ' The Boards reverse statement writes sCurrentUOM back as the unit name. That
                     ' still holds the old unit, because it is assigned only on full success.
-                    dConvertFactor = 1 / dConvertFactor
-                    sConvert = DoubleToString(dConvertFactor)
+                    sConvert = DoubleToString(1 / dConvertFactor)
                     sSql = "UPDATE Boards SET UnitOfMeasure = '" & sCurrentUOM & "', " & _
                     "XYAccuracy = Round(XYAccuracy * " & sConvert & ", " & sConvertPinPicture & "), " & _
                     "ZAccuracy = Round(ZAccuracy * " & sConvert & ", " & sConvertPinPicture & ")"
