@@ -535,7 +535,7 @@ Partial Public Class frmDorrovel
     Private Sub mnuSecurity_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSecurity.Click
         Try
             Dim fSecurity As New FormSecurity
-            fSecurity.Show()
+            ShowModalDialog(fSecurity, False)
             fSecurity.Dispose()
         Catch excep As Exception
             ModGlobal.DisplayException(excep)
