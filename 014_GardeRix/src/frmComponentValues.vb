@@ -115,7 +115,7 @@ Friend Class frmComponentValues
             rtbComponentValues.LoadFile(My.Application.Info.DirectoryPath & "\documents\ComponentValues.rtf")
 
             'Set the board view
-            lResult = objCAMCAD.IssueCommand(1011)
+            lResult = objCAMCAD.IssueCommand(33256)
             If lResult <> 0 Then
                 sRoutineName = "Component Value Set Board View"
                 sErrorMessage = CCGetAPIReturnString(lResult)
