@@ -36,6 +36,8 @@ Friend Class frmPanelizeBoard
 
         vDataArray = Nothing
         sName = ""
+        ' Shown fires only once per instance, so each run starts from an empty Tag.
+        Me.Tag = ""
 
         Try
             ' Brings the host window forward before any command is sent. If no window has that
