@@ -432,10 +432,9 @@ Friend Class frmSetupAlignPoints
             Return sReturn
 
         Catch ex As Exception
-            ' An exception returns whatever name was built so far, even when tagging did not
-            ' complete.
+            ' An exception returns an empty name, because tagging did not complete.
             DisplayError("SOLRAZO Assist", "Set Alignment Point")
-            Return sReturn
+            Return ""
         End Try
 
     End Function
@@ -626,6 +625,7 @@ Friend Class frmSetupAlignPoints
 
             'set front view of unit
             objCAMCAD.TopView()
+            bTopView = True
 
             'load the instruction document
             rtbSetupAlignPoints.LoadFile(My.Application.Info.DirectoryPath & "\documents\SetupAlignPoints.rtf")

@@ -245,4 +245,19 @@ Public Class JobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AlignPointsFlipTurnsBoardOnSecondVisit()
+        StartWithBoard()
+        Dim f1 = Shown(New frmSetupAlignPoints)
+        f1.cmdFlipBoard.PerformClick()
+        f1.cmdClose.PerformClick()
+        Dim f2 = Shown(New frmSetupAlignPoints)
+        Using d As New Dialogs
+            f2.cmdFlipBoard.PerformClick()
+            Pick("FID3") : f2.cmdSetBottomAlign1.PerformClick()
+            Assert.Empty(d.Messages)
+        End Using
+        Assert.Equal("FID3", gsAlignBottom1)
+    End Sub
+
 End Class
