@@ -358,13 +358,13 @@ Friend Class frmSetupAlignPoints
                                                 ' Overwrites lX and lY with each pin's coordinates.
                                                 ' Those variables are no longer needed for naming at
                                                 ' this point.
-                                                objCAMCAD.GetCompPin(lActiveFile, iNetArray(iNet), iPinArray(iPin), sComp, sPinRef, lX, lY)
+                                                iCamCmdResult = objCAMCAD.GetCompPin(lActiveFile, iNetArray(iNet), iPinArray(iPin), sComp, sPinRef, lX, lY)
 
                                                 ' A pin is tagged only when both the component and
                                                 ' the pin reference match. Every matching entry
                                                 ' across all nets receives SOLRAZO_COMMENT set to
                                                 ' sAlignName.
-                                                If sComp = sComponent And sPinRef = sSubSelectName Then
+                                                If iCamCmdResult = 0 And sComp = sComponent And sPinRef = sSubSelectName Then
                                                     objCAMCAD.SetCompPinCurrentAttrib(lActiveFile, iNetArray(iNet), iPinArray(iPin))
                                                     objCAMCAD.SetAttribValue(lKeyword, sAlignName, 0)
                                                 End If

@@ -309,7 +309,7 @@ Friend Class frmSetupTestPoints
 													' A match must agree on both component and pin name.
 													' Every match across all nets receives the
 													' attribute, not just the first.
-													If CompName = vCompName And PinName = subnameVal Then
+													If iret = 0 And CompName = vCompName And PinName = subnameVal Then
 														iret = objCAMCAD.SetCompPinCurrentAttrib((iFileNum), NetArr(iNet), CompPinArr(iPin))
 														
 														If iret = 0 Then
@@ -319,6 +319,8 @@ Friend Class frmSetupTestPoints
 															iret = objCAMCAD.SetAttribValue((IAttribs), "", 0)
 															
 															If iret = 0 Then
+															Else
+																MessageBox.Show("Unable to set the test attribute on " & CompName & "." & PinName & "!", System.Windows.Forms.Application.ProductName)
 															End If
 															
 														End If
