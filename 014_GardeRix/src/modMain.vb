@@ -118,6 +118,7 @@ Module modMain
                 gsaRSIWebLinks(i) = ans
                 i += 1
             Loop
+            hFilePtr.Close()
 
             'call open dialog
             frmMain.ShowDialog()
