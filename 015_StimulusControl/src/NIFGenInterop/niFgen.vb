@@ -336,7 +336,7 @@ Public Class niFgen
         PInvoke.TestForError(_handle, errStatus)
         Return errStatus
     End Function
-    Public Function CreateWaveformComplexF64(ByVal Channel_Name As String, ByVal Number_of_Samples As Integer, ByVal Waveform_Data_Array As Integer, ByRef Waveform_Handle As Integer) As Integer
+    Public Function CreateWaveformComplexF64(ByVal Channel_Name As String, ByVal Number_of_Samples As Integer, ByVal Waveform_Data_Array() As nicomplexnumber, ByRef Waveform_Handle As Integer) As Integer
         Dim errStatus As Integer
         errStatus = PInvoke.CreateWaveformComplexF64(_handle, Channel_Name, Number_of_Samples, Waveform_Data_Array, Waveform_Handle)
         PInvoke.TestForError(_handle, errStatus)
@@ -490,7 +490,7 @@ Public Class niFgen
         PInvoke.TestForError(_handle, errStatus)
         Return errStatus
     End Function
-    Public Function WriteWaveformComplexF64(ByVal Channel_Name As String, ByVal Number_of_Samples As Integer, ByVal Data As Integer, ByVal Waveform_Handle As Integer) As Integer
+    Public Function WriteWaveformComplexF64(ByVal Channel_Name As String, ByVal Number_of_Samples As Integer, ByVal Data() As nicomplexnumber, ByVal Waveform_Handle As Integer) As Integer
         Dim errStatus As Integer
         errStatus = PInvoke.WriteWaveformComplexF64(_handle, Channel_Name, Number_of_Samples, Data, Waveform_Handle)
         PInvoke.TestForError(_handle, errStatus)
@@ -506,7 +506,7 @@ Public Class niFgen
         PInvoke.TestForError(_handle, errStatus)
         Return errStatus
     End Function
-    Public Function WriteComplexBinary16Waveform(ByVal Channel_Name As String, ByVal Waveform_Handle As Integer, ByVal Size As Integer, ByVal Data As nicomplexI16) As Integer
+    Public Function WriteComplexBinary16Waveform(ByVal Channel_Name As String, ByVal Waveform_Handle As Integer, ByVal Size As Integer, ByVal Data() As nicomplexI16) As Integer
         Dim errStatus As Integer
         errStatus = PInvoke.WriteComplexBinary16Waveform(_handle, Channel_Name, Waveform_Handle, Size, Data)
         PInvoke.TestForError(_handle, errStatus)
@@ -707,13 +707,13 @@ Public Class niFgen
         PInvoke.TestForError(_handle, errStatus)
         Return errStatus
     End Function
-    Public Function WriteNamedWaveformComplexF64(ByVal Channel_Name As String, ByVal Waveform_Name As String, ByVal Size As Integer, ByVal Data As nicomplexnumber) As Integer
+    Public Function WriteNamedWaveformComplexF64(ByVal Channel_Name As String, ByVal Waveform_Name As String, ByVal Size As Integer, ByVal Data() As nicomplexnumber) As Integer
         Dim errStatus As Integer
         errStatus = PInvoke.WriteNamedWaveformComplexF64(_handle, Channel_Name, Waveform_Name, Size, Data)
         PInvoke.TestForError(_handle, errStatus)
         Return errStatus
     End Function
-    Public Function WriteNamedWaveformComplexI16(ByVal Channel_Name As String, ByVal Waveform_Name As String, ByVal Size As Integer, ByVal Data As nicomplexI16) As Integer
+    Public Function WriteNamedWaveformComplexI16(ByVal Channel_Name As String, ByVal Waveform_Name As String, ByVal Size As Integer, ByVal Data() As nicomplexI16) As Integer
         Dim errStatus As Integer
         errStatus = PInvoke.WriteNamedWaveformComplexI16(_handle, Channel_Name, Waveform_Name, Size, Data)
         PInvoke.TestForError(_handle, errStatus)
@@ -1553,7 +1553,7 @@ Public Class niFgen
         Public Shared Function CreateWaveformI16(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Size As Integer, ByVal Waveform_Data_Array() As Short, ByRef Waveform_Handle As Integer) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_CreateWaveformComplexF64", CallingConvention:=CallingConvention.StdCall)>
-        Public Shared Function CreateWaveformComplexF64(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Number_of_Samples As Integer, ByVal Waveform_Data_Array As Integer, ByRef Waveform_Handle As Integer) As Integer
+        Public Shared Function CreateWaveformComplexF64(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Number_of_Samples As Integer, ByVal Waveform_Data_Array() As nicomplexnumber, ByRef Waveform_Handle As Integer) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_CreateWaveformFromFileI16", CallingConvention:=CallingConvention.StdCall)>
         Public Shared Function CreateWaveformFromFileI16(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal FileName As String, ByVal Byte_Order As Integer, ByRef Waveform_Handle As Integer) As Integer
@@ -1603,13 +1603,13 @@ Public Class niFgen
         Public Shared Function WriteWaveform(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Handle As Integer, ByVal Size As Integer, ByVal Data() As Double) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_WriteWaveformComplexF64", CallingConvention:=CallingConvention.StdCall)>
-        Public Shared Function WriteWaveformComplexF64(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Number_of_Samples As Integer, ByVal Data As Integer, ByVal Waveform_Handle As Integer) As Integer
+        Public Shared Function WriteWaveformComplexF64(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Number_of_Samples As Integer, ByVal Data() As nicomplexnumber, ByVal Waveform_Handle As Integer) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_WriteBinary16Waveform", CallingConvention:=CallingConvention.StdCall)>
         Public Shared Function WriteBinary16Waveform(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Handle As Integer, ByVal Size As Integer, ByVal Data() As Short) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_WriteComplexBinary16Waveform", CallingConvention:=CallingConvention.StdCall)>
-        Public Shared Function WriteComplexBinary16Waveform(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Handle As Integer, ByVal Size As Integer, ByVal Data As nicomplexI16) As Integer
+        Public Shared Function WriteComplexBinary16Waveform(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Handle As Integer, ByVal Size As Integer, ByVal Data() As nicomplexI16) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_ConfigureReferenceClock", CallingConvention:=CallingConvention.StdCall)>
         Public Shared Function ConfigureReferenceClock(ByVal vi As IntPtr, ByVal Reference_Clock_Source As String, ByVal Reference_Clock_Frequency As Double) As Integer
@@ -1672,10 +1672,10 @@ Public Class niFgen
         Public Shared Function WriteNamedWaveformI16(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Name As String, ByVal Size As Integer, ByVal Data() As Short) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_WriteNamedWaveformComplexF64", CallingConvention:=CallingConvention.StdCall)>
-        Public Shared Function WriteNamedWaveformComplexF64(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Name As String, ByVal Size As Integer, ByVal Data As nicomplexnumber) As Integer
+        Public Shared Function WriteNamedWaveformComplexF64(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Name As String, ByVal Size As Integer, ByVal Data() As nicomplexnumber) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_WriteNamedWaveformComplexI16", CallingConvention:=CallingConvention.StdCall)>
-        Public Shared Function WriteNamedWaveformComplexI16(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Name As String, ByVal Size As Integer, ByVal Data As nicomplexI16) As Integer
+        Public Shared Function WriteNamedWaveformComplexI16(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Name As String, ByVal Size As Integer, ByVal Data() As nicomplexI16) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_DeleteNamedWaveform", CallingConvention:=CallingConvention.StdCall)>
         Public Shared Function DeleteNamedWaveform(ByVal vi As IntPtr, ByVal Channel_Name As String, ByVal Waveform_Name As String) As Integer
@@ -1955,11 +1955,11 @@ Public Class niFgen
         Public imaginary As Short
     End Structure
     ''' <summary>
-    ''' Two 64-bit integer fields in sequential layout, real then imaginary, 16 bytes in all.
+    ''' Two 64-bit Double fields in sequential layout, real then imaginary, 16 bytes in all.
     ''' </summary>
     Public Structure nicomplexnumber
-        Public real As Int64
-        Public imaginary As Int64
+        Public real As Double
+        Public imaginary As Double
     End Structure
 End Class
 ''' <summary>
