@@ -65,7 +65,7 @@ Module niHWS
 	End Enum
 
 	''' <summary>
-	''' Read through niHWS_GetWfmI32Attribute into a Long. NumRows and NumSignals describe 2D and
+	''' Read through niHWS_GetWfmI32Attribute into an Integer. NumRows and NumSignals describe 2D and
 	''' DWDT shapes, and the library rejects counts that do not divide the waveform size evenly
 	''' (kNIHWSInvalidNumberOfRows, kNIHWSInvalidNumberOfSignals). For example, a size of 400 allows
 	''' 4 rows of 100, but 3 rows fails.
@@ -321,222 +321,222 @@ Module niHWS
     Public Const niHWS_Attr_DynamicChannelList As Integer = 6 ' Dynamic Channel List
 
 	'VI Function Declarations
-	Public Declare Function niHWS_OpenFile Lib "nihwsu.dll" Alias "#57" (ByVal filePath As String, ByVal permissions As tHWS_FilePermissions, ByRef fileHandle As Long) As Long
+	Public Declare Function niHWS_OpenFile Lib "nihwsu.dll" Alias "#57" (ByVal filePath As String, ByVal permissions As tHWS_FilePermissions, ByRef fileHandle As Integer) As Integer
 	''' <summary>
 	''' Each Alias "#n" binds by export ordinal rather than by name, so the number must match the
 	''' library's export for that function. This call releases a handle from niHWS_OpenFile.
 	''' Failures report kNIHWSErrorClosingFile or kNIHWSInvalidFileHandle.
 	''' </summary>
-	Public Declare Function niHWS_CloseFile Lib "nihwsu.dll" Alias "#6" (ByVal fileHandle As Long) As Long
+	Public Declare Function niHWS_CloseFile Lib "nihwsu.dll" Alias "#6" (ByVal fileHandle As Integer) As Integer
 	''' <summary>
 	''' Gives the upper bound for groupIndex in niHWS_GetGroupName. For example, a count of 3 means
 	''' indexes 1 to 3.
 	''' </summary>
-	Public Declare Function niHWS_GetNumberOfGroups Lib "nihwsu.dll" Alias "#15" (ByVal fileHandle As Long, ByRef numberOfGroups As Long) As Long
+	Public Declare Function niHWS_GetNumberOfGroups Lib "nihwsu.dll" Alias "#15" (ByVal fileHandle As Integer, ByRef numberOfGroups As Integer) As Integer
 	''' <summary>
 	''' Gives the upper bound for wfmIndex in niHWS_GetWfmName. The groupName follows the same rule
 	''' as elsewhere: it may be omitted only when the file has one group.
 	''' </summary>
-	Public Declare Function niHWS_GetNumberOfWaveforms Lib "nihwsu.dll" Alias "#16" (ByVal fileHandle As Long, ByVal groupName As String, ByRef numberOfWaveforms As Long) As Long
+	Public Declare Function niHWS_GetNumberOfWaveforms Lib "nihwsu.dll" Alias "#16" (ByVal fileHandle As Integer, ByVal groupName As String, ByRef numberOfWaveforms As Integer) As Integer
 	''' <summary>
 	''' The caller supplies groupName pre-sized to at least groupNameSize characters, and the
 	''' library writes the name into it. A name longer than groupNameSize returns
 	''' kNIHWSGroupNameStringIsTooSmall.
 	''' </summary>
-	Public Declare Function niHWS_GetGroupName Lib "nihwsu.dll" Alias "#11" (ByVal fileHandle As Long, ByVal groupIndex As Long, ByVal groupNameSize As Long, ByVal groupName As String) As Long
+	Public Declare Function niHWS_GetGroupName Lib "nihwsu.dll" Alias "#11" (ByVal fileHandle As Integer, ByVal groupIndex As Integer, ByVal groupNameSize As Integer, ByVal groupName As String) As Integer
 	''' <summary>
 	''' Same pattern as niHWS_GetGroupName, but one level down: wfmIndex counts from 1 within
 	''' groupName, and wfmName must be at least wfmNameSize long.
 	''' </summary>
-	Public Declare Function niHWS_GetWfmName Lib "nihwsu.dll" Alias "#22" (ByVal fileHandle As Long, ByVal groupName As String, ByVal wfmIndex As Long, ByVal wfmNameSize As Long, ByVal wfmName As String) As Long
+	Public Declare Function niHWS_GetWfmName Lib "nihwsu.dll" Alias "#22" (ByVal fileHandle As Integer, ByVal groupName As String, ByVal wfmIndex As Integer, ByVal wfmNameSize As Integer, ByVal wfmName As String) As Integer
 	''' <summary>
 	''' Creates a waveform under fileHandle and returns its reference. A file opened ReadOnly gives
 	''' kNIHWSFileIsReadOnly, and a name already present gives kNIHWSWaveformNameAlreadyExists.
 	''' compressionLevel outside 0 to 9 falls back to the default.
 	''' </summary>
-	Public Declare Function niHWS_NewWfmReference Lib "nihwsu.dll" Alias "#56" (ByVal fileHandle As Long, ByVal groupName As String, ByVal wfmName As String, ByVal compressionLevel As Long, ByRef wfmReference As Long) As Long
+	Public Declare Function niHWS_NewWfmReference Lib "nihwsu.dll" Alias "#56" (ByVal fileHandle As Integer, ByVal groupName As String, ByVal wfmName As String, ByVal compressionLevel As Integer, ByRef wfmReference As Integer) As Integer
 	''' <summary>
 	''' Opens an existing waveform for reading, seeking or appending. An unmatched name returns
 	''' kNIHWSWaveformNameWasNotFound.
 	''' </summary>
-	Public Declare Function niHWS_GetWfmReference Lib "nihwsu.dll" Alias "#23" (ByVal fileHandle As Long, ByVal groupName As String, ByVal wfmName As String, ByRef wfmReference As Long) As Long
+	Public Declare Function niHWS_GetWfmReference Lib "nihwsu.dll" Alias "#23" (ByVal fileHandle As Integer, ByVal groupName As String, ByVal wfmName As String, ByRef wfmReference As Integer) As Integer
 	''' <summary>
 	''' wfmBuffer takes one element by reference, so the native side receives the address of the
 	''' caller's first buffer element. numSamplesToRead must not exceed the room after that element.
 	''' actualSamplesRead reports how many were filled, and a negative request returns
 	''' kNIHWSSamplesToReadCannotBeNegative.
 	''' </summary>
-	Public Declare Function niHWS_ReadDigitalU8 Lib "nihwsu.dll" Alias "#67" (ByVal wfmReference As Long, ByVal numSamplesToRead As Long, ByRef wfmBuffer As Byte, ByRef actualSamplesRead As Long) As Long
+	Public Declare Function niHWS_ReadDigitalU8 Lib "nihwsu.dll" Alias "#67" (ByVal wfmReference As Integer, ByVal numSamplesToRead As Integer, ByRef wfmBuffer As Byte, ByRef actualSamplesRead As Integer) As Integer
 	''' <summary>
 	''' Counts here are per row. The buffer needs rows × numSamplesToReadPerRow elements, with the
 	''' row count from the NumRows attribute: 4 rows read 100 at a time need 400.
 	''' </summary>
-	Public Declare Function niHWS_ReadDigital2DU8 Lib "nihwsu.dll" Alias "#64" (ByVal wfmReference As Long, ByVal numSamplesToReadPerRow As Long, ByRef wfmBuffer As Byte, ByRef actualSamplesReadPerRow As Long) As Long
-	Public Declare Function niHWS_ReadDigitalU16 Lib "nihwsu.dll" Alias "#65" (ByVal wfmReference As Long, ByVal numSamplesToRead As Long, ByRef wfmBuffer As Integer, ByRef actualSamplesReadPerRow As Long) As Long
-	Public Declare Function niHWS_ReadDigital2DU16 Lib "nihwsu.dll" Alias "#62" (ByVal wfmReference As Long, ByVal numSamplesToReadPerRow As Long, ByRef wfmBuffer As Integer, ByRef actualSamplesReadPerRow As Long) As Long
-	Public Declare Function niHWS_ReadDigitalU32 Lib "nihwsu.dll" Alias "#66" (ByVal wfmReference As Long, ByVal numSamplesToRead As Long, ByRef wfmBuffer As Long, ByRef actualSamplesRead As Long) As Long
-	Public Declare Function niHWS_ReadDigital2DU32 Lib "nihwsu.dll" Alias "#63" (ByVal wfmReference As Long, ByVal numSamplesToReadPerRow As Long, ByRef wfmBuffer As Long, ByRef actualSamplesReadPerRow As Long) As Long
+	Public Declare Function niHWS_ReadDigital2DU8 Lib "nihwsu.dll" Alias "#64" (ByVal wfmReference As Integer, ByVal numSamplesToReadPerRow As Integer, ByRef wfmBuffer As Byte, ByRef actualSamplesReadPerRow As Integer) As Integer
+	Public Declare Function niHWS_ReadDigitalU16 Lib "nihwsu.dll" Alias "#65" (ByVal wfmReference As Integer, ByVal numSamplesToRead As Integer, ByRef wfmBuffer As Short, ByRef actualSamplesReadPerRow As Integer) As Integer
+	Public Declare Function niHWS_ReadDigital2DU16 Lib "nihwsu.dll" Alias "#62" (ByVal wfmReference As Integer, ByVal numSamplesToReadPerRow As Integer, ByRef wfmBuffer As Short, ByRef actualSamplesReadPerRow As Integer) As Integer
+	Public Declare Function niHWS_ReadDigitalU32 Lib "nihwsu.dll" Alias "#66" (ByVal wfmReference As Integer, ByVal numSamplesToRead As Integer, ByRef wfmBuffer As Integer, ByRef actualSamplesRead As Integer) As Integer
+	Public Declare Function niHWS_ReadDigital2DU32 Lib "nihwsu.dll" Alias "#63" (ByVal wfmReference As Integer, ByVal numSamplesToReadPerRow As Integer, ByRef wfmBuffer As Integer, ByRef actualSamplesReadPerRow As Integer) As Integer
 	''' <summary>
 	''' One byte per signal per sample, ordered by dataLayout. 2D digital data cannot be read here;
 	''' it returns kNIHWSCannotReadDigital2DDataWith1DRead.
 	''' </summary>
-	Public Declare Function niHWS_ReadDigitalWDT Lib "nihwsu.dll" Alias "#68" (ByVal wfmReference As Long, ByVal dataLayout As tHWS_DigitalWDTDataLayout, ByVal numSamplesToRead As Long, ByRef wfmBuffer As Byte, ByRef actualSamplesReadPerRow As Long) As Long
+	Public Declare Function niHWS_ReadDigitalWDT Lib "nihwsu.dll" Alias "#68" (ByVal wfmReference As Integer, ByVal dataLayout As tHWS_DigitalWDTDataLayout, ByVal numSamplesToRead As Integer, ByRef wfmBuffer As Byte, ByRef actualSamplesReadPerRow As Integer) As Integer
 	''' <summary>
 	''' The analog readers, from here through niHWS_ReadAnalogI32, all refuse digital waveforms with
 	''' kNIHWSWaveformIsDigitalCannotPerformAnalogRead. An integer reader used on F64 data returns
 	''' kNIHWSCannotPerformIntegerReadOnFloatData.
 	''' </summary>
-	Public Declare Function niHWS_ReadAnalogF64 Lib "nihwsu.dll" Alias "#58" (ByVal wfmReference As Long, ByVal numSamplesToRead As Long, ByRef wfmBuffer As Double, ByRef actualSamplesReadPerRow As Long) As Long
-	Public Declare Function niHWS_ReadAnalogI8 Lib "nihwsu.dll" Alias "#61" (ByVal wfmReference As Long, ByVal numSamplesToRead As Long, ByRef wfmBuffer As Byte, ByRef actualSamplesReadPerRow As Long) As Long
-	Public Declare Function niHWS_ReadAnalogI16 Lib "nihwsu.dll" Alias "#59" (ByVal wfmReference As Long, ByVal numSamplesToRead As Long, ByRef wfmBuffer As Integer, ByRef actualSamplesReadPerRow As Long) As Long
-	Public Declare Function niHWS_ReadAnalogI32 Lib "nihwsu.dll" Alias "#60" (ByVal wfmReference As Long, ByVal numSamplesToRead As Long, ByRef wfmBuffer As Long, ByRef actualSamplesReadPerRow As Long) As Long
+	Public Declare Function niHWS_ReadAnalogF64 Lib "nihwsu.dll" Alias "#58" (ByVal wfmReference As Integer, ByVal numSamplesToRead As Integer, ByRef wfmBuffer As Double, ByRef actualSamplesReadPerRow As Integer) As Integer
+	Public Declare Function niHWS_ReadAnalogI8 Lib "nihwsu.dll" Alias "#61" (ByVal wfmReference As Integer, ByVal numSamplesToRead As Integer, ByRef wfmBuffer As Byte, ByRef actualSamplesReadPerRow As Integer) As Integer
+	Public Declare Function niHWS_ReadAnalogI16 Lib "nihwsu.dll" Alias "#59" (ByVal wfmReference As Integer, ByVal numSamplesToRead As Integer, ByRef wfmBuffer As Short, ByRef actualSamplesReadPerRow As Integer) As Integer
+	Public Declare Function niHWS_ReadAnalogI32 Lib "nihwsu.dll" Alias "#60" (ByVal wfmReference As Integer, ByVal numSamplesToRead As Integer, ByRef wfmBuffer As Integer, ByRef actualSamplesReadPerRow As Integer) As Integer
 	''' <summary>
 	''' Moves the read/write position that niHWS_GetReadWritePosition reports. The offset is counted
 	''' from relativeTo and is bounded by kNIHWSSOffsetMakesPositionOutOfBounds.
 	''' </summary>
-	Public Declare Function niHWS_Seek Lib "nihwsu.dll" Alias "#80" (ByVal wfmReference As Long, ByVal relativeTo As tHWS_RelativeTo, ByVal offset As Long) As Long
-	Public Declare Function niHWS_GetReadWritePosition Lib "nihwsu.dll" Alias "#17" (ByVal wfmReference As Long, ByRef position As Long) As Long
+	Public Declare Function niHWS_Seek Lib "nihwsu.dll" Alias "#80" (ByVal wfmReference As Integer, ByVal relativeTo As tHWS_RelativeTo, ByVal offset As Integer) As Integer
+	Public Declare Function niHWS_GetReadWritePosition Lib "nihwsu.dll" Alias "#17" (ByVal wfmReference As Integer, ByRef position As Integer) As Integer
 	''' <summary>
 	''' Writes numSamples elements beginning at the caller's first element. A negative count returns
 	''' kNIHWSSamplesToWriteCannotBeNegative, and a buffer type that differs from the stored type
 	''' returns kNIHWSWriteDataTypeDoesNotMatchWfmDataType.
 	''' </summary>
-	Public Declare Function niHWS_WriteDigitalU8 Lib "nihwsu.dll" Alias "#108" (ByVal wfmReference As Long, ByVal numSamples As Long, ByRef wfmData As Byte) As Long
+	Public Declare Function niHWS_WriteDigitalU8 Lib "nihwsu.dll" Alias "#108" (ByVal wfmReference As Integer, ByVal numSamples As Integer, ByRef wfmData As Byte) As Integer
 	''' <summary>
 	''' wfmData holds numRows × numSamplesPerRow elements. When data already exists, numRows must
 	''' equal the stored row count or kNIHWSNumberOfRowsDoesNotMatch is returned.
 	''' </summary>
-	Public Declare Function niHWS_WriteDigital2DU8 Lib "nihwsu.dll" Alias "#105" (ByVal wfmReference As Long, ByVal numRows As Long, ByVal numSamplesPerRow As Long, ByRef wfmData As Byte) As Long
-	Public Declare Function niHWS_WriteDigitalU16 Lib "nihwsu.dll" Alias "#106" (ByVal wfmReference As Long, ByVal numSamples As Long, ByRef wfmData As Integer) As Long
-	Public Declare Function niHWS_WriteDigital2DU16 Lib "nihwsu.dll" Alias "#103" (ByVal wfmReference As Long, ByVal numRows As Long, ByVal numSamplesPerRow As Long, ByRef wfmData As Integer) As Long
-	Public Declare Function niHWS_WriteDigitalU32 Lib "nihwsu.dll" Alias "#107" (ByVal wfmReference As Long, ByVal numSamples As Long, ByRef wfmData As Long) As Long
-	Public Declare Function niHWS_WriteDigital2DU32 Lib "nihwsu.dll" Alias "#104" (ByVal wfmReference As Long, ByVal numRows As Long, ByVal numSamplesPerRow As Long, ByRef wfmData As Long) As Long
+	Public Declare Function niHWS_WriteDigital2DU8 Lib "nihwsu.dll" Alias "#105" (ByVal wfmReference As Integer, ByVal numRows As Integer, ByVal numSamplesPerRow As Integer, ByRef wfmData As Byte) As Integer
+	Public Declare Function niHWS_WriteDigitalU16 Lib "nihwsu.dll" Alias "#106" (ByVal wfmReference As Integer, ByVal numSamples As Integer, ByRef wfmData As Short) As Integer
+	Public Declare Function niHWS_WriteDigital2DU16 Lib "nihwsu.dll" Alias "#103" (ByVal wfmReference As Integer, ByVal numRows As Integer, ByVal numSamplesPerRow As Integer, ByRef wfmData As Short) As Integer
+	Public Declare Function niHWS_WriteDigitalU32 Lib "nihwsu.dll" Alias "#107" (ByVal wfmReference As Integer, ByVal numSamples As Integer, ByRef wfmData As Integer) As Integer
+	Public Declare Function niHWS_WriteDigital2DU32 Lib "nihwsu.dll" Alias "#104" (ByVal wfmReference As Integer, ByVal numRows As Integer, ByVal numSamplesPerRow As Integer, ByRef wfmData As Integer) As Integer
 	''' <summary>
 	''' wfmData holds numSignals × numSamples bytes in dataLayout order. numSignals must match a
 	''' waveform that already has data (kNIHWSNumberOfSignalsDoNotMatch), and the layout must match
 	''' as well (kNIHWSDataLayoutsDoNotMatch).
 	''' </summary>
-	Public Declare Function niHWS_WriteDigitalWDT Lib "nihwsu.dll" Alias "#109" (ByVal wfmReference As Long, ByVal dataLayout As tHWS_DigitalWDTDataLayout, ByVal numSignals As Long, ByVal numSamples As Long, ByRef wfmData As Byte) As Long
+	Public Declare Function niHWS_WriteDigitalWDT Lib "nihwsu.dll" Alias "#109" (ByVal wfmReference As Integer, ByVal dataLayout As tHWS_DigitalWDTDataLayout, ByVal numSignals As Integer, ByVal numSamples As Integer, ByRef wfmData As Byte) As Integer
 	''' <summary>
 	''' The analog writers, from here through niHWS_WriteAnalogI32, refuse digital waveforms with
 	''' kNIHWSWaveformIsDigitalCannotPerformAnalogWrite.
 	''' </summary>
-	Public Declare Function niHWS_WriteAnalogF64 Lib "nihwsu.dll" Alias "#99" (ByVal wfmReference As Long, ByVal numSamples As Long, ByRef wfmData As Double) As Long
-	Public Declare Function niHWS_WriteAnalogI8 Lib "nihwsu.dll" Alias "#102" (ByVal wfmReference As Long, ByVal numSamples As Long, ByRef wfmData As Byte) As Long
-	Public Declare Function niHWS_WriteAnalogI16 Lib "nihwsu.dll" Alias "#100" (ByVal wfmReference As Long, ByVal numSamples As Long, ByRef wfmData As Integer) As Long
-	Public Declare Function niHWS_WriteAnalogI32 Lib "nihwsu.dll" Alias "#101" (ByVal wfmReference As Long, ByVal numSamples As Long, ByRef wfmData As Long) As Long
+	Public Declare Function niHWS_WriteAnalogF64 Lib "nihwsu.dll" Alias "#99" (ByVal wfmReference As Integer, ByVal numSamples As Integer, ByRef wfmData As Double) As Integer
+	Public Declare Function niHWS_WriteAnalogI8 Lib "nihwsu.dll" Alias "#102" (ByVal wfmReference As Integer, ByVal numSamples As Integer, ByRef wfmData As Byte) As Integer
+	Public Declare Function niHWS_WriteAnalogI16 Lib "nihwsu.dll" Alias "#100" (ByVal wfmReference As Integer, ByVal numSamples As Integer, ByRef wfmData As Short) As Integer
+	Public Declare Function niHWS_WriteAnalogI32 Lib "nihwsu.dll" Alias "#101" (ByVal wfmReference As Integer, ByVal numSamples As Integer, ByRef wfmData As Integer) As Integer
 	''' <summary>
 	''' numCoeffs gives the capacity of coeffArray, and actualNumCoeffs returns how many
 	''' coefficients are stored. If numCoeffs is smaller than the stored count,
 	''' kNIHWSMoreThanNumCoeffsStoredForScaling is returned.
 	''' </summary>
-	Public Declare Function niHWS_GetScalingCoefficients Lib "nihwsu.dll" Alias "#18" (ByVal wfmReference As Long, ByVal numCoeffs As Long, ByRef coeffArray As Double, ByRef actualNumCoeffs As Long) As Long
+	Public Declare Function niHWS_GetScalingCoefficients Lib "nihwsu.dll" Alias "#18" (ByVal wfmReference As Integer, ByVal numCoeffs As Integer, ByRef coeffArray As Double, ByRef actualNumCoeffs As Integer) As Integer
 	''' <summary>
 	''' Stores numCoeffs coefficients read from coeffArray onward. A count the library considers
 	''' invalid returns kNIHWSInvalidNumberOfCoefficients.
 	''' </summary>
-	Public Declare Function niHWS_SetScalingCoefficients Lib "nihwsu.dll" Alias "#84" (ByVal wfmReference As Long, ByVal numCoeffs As Long, ByRef coeffArray As Double) As Long
+	Public Declare Function niHWS_SetScalingCoefficients Lib "nihwsu.dll" Alias "#84" (ByVal wfmReference As Integer, ByVal numCoeffs As Integer, ByRef coeffArray As Double) As Integer
 	''' <summary>
 	''' attributeVal must be pre-sized to at least stringSize characters. A stringSize of 0 or less
 	''' returns kNIHWSAllocStringSizeIsTooSmall.
 	''' </summary>
-	Public Declare Function niHWS_GetGroupStringAttribute Lib "nihwsu.dll" Alias "#12" (ByVal wfmReference As Long, ByVal groupName As String, ByVal attributeID As tHWS_GroupStringAttributes, ByVal stringSize As Long, ByVal attributeVal As String) As Long
+	Public Declare Function niHWS_GetGroupStringAttribute Lib "nihwsu.dll" Alias "#12" (ByVal wfmReference As Integer, ByVal groupName As String, ByVal attributeID As tHWS_GroupStringAttributes, ByVal stringSize As Integer, ByVal attributeVal As String) As Integer
 	''' <summary>
 	''' Takes the file handle, not a waveform reference. An omitted attributeVal returns
 	''' kNIHWSAttributeCannotBeNULL.
 	''' </summary>
-	Public Declare Function niHWS_SetGroupStringAttribute Lib "nihwsu.dll" Alias "#82" (ByVal fileHandle As Long, ByVal groupName As String, ByVal attributeID As tHWS_GroupStringAttributes, ByVal attributeVal As String) As Long
+	Public Declare Function niHWS_SetGroupStringAttribute Lib "nihwsu.dll" Alias "#82" (ByVal fileHandle As Integer, ByVal groupName As String, ByVal attributeID As tHWS_GroupStringAttributes, ByVal attributeVal As String) As Integer
 	''' <summary>
 	''' Follows the same stringSize contract as niHWS_GetGroupStringAttribute. An attribute never
 	''' set returns kNIHWSAttributeDoesNotExist.
 	''' </summary>
-	Public Declare Function niHWS_GetWfmStringAttribute Lib "nihwsu.dll" Alias "#24" (ByVal wfmReference As Long, ByVal attributeID As tHWS_WfmStringAttributes, ByVal stringSize As Long, ByVal attributeVal As String) As Long
+	Public Declare Function niHWS_GetWfmStringAttribute Lib "nihwsu.dll" Alias "#24" (ByVal wfmReference As Integer, ByVal attributeID As tHWS_WfmStringAttributes, ByVal stringSize As Integer, ByVal attributeVal As String) As Integer
 	''' <summary>
 	''' Setting ValidSignals on DWDT or analog data fails, and so does setting a read-only
 	''' attribute. This call is also how mapping is cleared before writing, as the message for
 	''' kNIHWSCannotPerformWriteOnMappedWaveforms describes.
 	''' </summary>
-	Public Declare Function niHWS_SetWfmStringAttribute Lib "nihwsu.dll" Alias "#86" (ByVal wfmReference As Long, ByVal attributeID As tHWS_WfmStringAttributes, ByVal attributeVal As String) As Long
+	Public Declare Function niHWS_SetWfmStringAttribute Lib "nihwsu.dll" Alias "#86" (ByVal wfmReference As Integer, ByVal attributeID As tHWS_WfmStringAttributes, ByVal attributeVal As String) As Integer
 	''' <summary>
 	''' signalIndex must fall within the waveform's signal count, and attributeVal must hold
 	''' stringSize characters.
 	''' </summary>
-	Public Declare Function niHWS_GetDigitalSignalStringAttribute Lib "nihwsu.dll" Alias "#9" (ByVal wfmReference As Long, ByVal signalIndex As Long, ByVal attributeID As tHWS_DigitalSignalStringAttributes, ByVal stringSize As Long, ByVal attributeVal As String) As Long
+	Public Declare Function niHWS_GetDigitalSignalStringAttribute Lib "nihwsu.dll" Alias "#9" (ByVal wfmReference As Integer, ByVal signalIndex As Integer, ByVal attributeID As tHWS_DigitalSignalStringAttributes, ByVal stringSize As Integer, ByVal attributeVal As String) As Integer
 	''' <summary>
 	''' Only digital waveforms with data accept this call. An empty DWDT waveform returns
 	''' KNIHWSCannotWriteSignalAttrToEmptyWfm.
 	''' </summary>
-	Public Declare Function niHWS_SetDigitalSignalStringAttribute Lib "nihwsu.dll" Alias "#81" (ByVal wfmReference As Long, ByVal signalIndex As Long, ByVal attributeID As tHWS_DigitalSignalStringAttributes, ByVal attributeVal As String) As Long
+	Public Declare Function niHWS_SetDigitalSignalStringAttribute Lib "nihwsu.dll" Alias "#81" (ByVal wfmReference As Integer, ByVal signalIndex As Integer, ByVal attributeID As tHWS_DigitalSignalStringAttributes, ByVal attributeVal As String) As Integer
 	''' <summary>
 	''' A type mismatch returns kNIHWSAttributeExistsButIsOfWrongType. Analog-only or digital-only
 	''' attributes on the wrong kind of waveform return -21553 or -21554.
 	''' </summary>
-	Public Declare Function niHWS_GetWfmI32Attribute Lib "nihwsu.dll" Alias "#20" (ByVal wfmReference As Long, ByVal attributeID As tHWS_WfmI32Attributes, ByRef attributeVal As Long) As Long
+	Public Declare Function niHWS_GetWfmI32Attribute Lib "nihwsu.dll" Alias "#20" (ByVal wfmReference As Integer, ByVal attributeID As tHWS_WfmI32Attributes, ByRef attributeVal As Integer) As Integer
 	''' <summary>
 	''' Reading WaveformSizeF64 here is the route named by
 	''' kNIHWSEntireWaveformCannotFitInProvidedBuffer for sizing a buffer before a full read.
 	''' </summary>
-	Public Declare Function niHWS_GetWfmF64Attribute Lib "nihwsu.dll" Alias "#19" (ByVal wfmReference As Long, ByVal attributeID As tHWS_WfmF64Attributes, ByRef attributeVal As Double) As Long
-	Public Declare Function niHWS_SetWfmF64Attribute Lib "nihwsu.dll" Alias "#85" (ByVal wfmReference As Long, ByVal attributeID As tHWS_WfmF64Attributes, ByVal attributeVal As Double) As Long
+	Public Declare Function niHWS_GetWfmF64Attribute Lib "nihwsu.dll" Alias "#19" (ByVal wfmReference As Integer, ByVal attributeID As tHWS_WfmF64Attributes, ByRef attributeVal As Double) As Integer
+	Public Declare Function niHWS_SetWfmF64Attribute Lib "nihwsu.dll" Alias "#85" (ByVal wfmReference As Integer, ByVal attributeID As tHWS_WfmF64Attributes, ByVal attributeVal As Double) As Integer
 	''' <summary>
 	''' Turns any return code into text in errorString, which must be pre-sized to stringSize
 	''' characters. Codes outside -21500 to -21583 return kNIHWSErrorCodeOutOfRange, and missing
 	''' message resources return kNIHWSUnableToLocateErrorResources.
 	''' </summary>
-	Public Declare Function niHWS_GetErrorString Lib "nihwsu.dll" Alias "#10" (ByVal errorCode As Long, ByVal stringSize As Long, ByVal errorString As String) As Long
+	Public Declare Function niHWS_GetErrorString Lib "nihwsu.dll" Alias "#10" (ByVal errorCode As Integer, ByVal stringSize As Integer, ByVal errorString As String) As Integer
 	''' <summary>
 	''' A single call that opens a file, writes one waveform with rate, gain, offset and
 	''' compression, and closes it, with no handle or reference left behind. overwriteExistingFile
-	''' is a numeric flag passed as Long.
+	''' is a numeric flag passed as Integer.
 	''' </summary>
-	Public Declare Function niHWS_StoreAnalogWfmF64 Lib "nihwsu.dll" Alias "#88" (ByVal filePath As String, ByVal rate As Double, ByVal gain As Double, ByVal offset As Double, ByVal compressionLevel As Long, ByVal numSamples As Long, ByRef wfmData As Double, ByVal overwriteExistingFile As Long) As Long
+	Public Declare Function niHWS_StoreAnalogWfmF64 Lib "nihwsu.dll" Alias "#88" (ByVal filePath As String, ByVal rate As Double, ByVal gain As Double, ByVal offset As Double, ByVal compressionLevel As Integer, ByVal numSamples As Integer, ByRef wfmData As Double, ByVal overwriteExistingFile As Integer) As Integer
 	''' <summary>
 	''' The counterpart of the matching Store call. It fills rate, gain and offset and copies up to
 	''' wfmBufferSize samples. numSamplesInWfm reports the stored count, so a short buffer shows how
 	''' much room the waveform needs.
 	''' </summary>
-	Public Declare Function niHWS_RetrieveAnalogWfmF64 Lib "nihwsu.dll" Alias "#69" (ByVal filePath As String, ByRef rate As Double, ByRef gain As Double, ByRef offset As Double, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Double, ByRef numSamplesInWfm As Long) As Long
-	Public Declare Function niHWS_StoreAnalogWfmI8 Lib "nihwsu.dll" Alias "#91" (ByVal filePath As String, ByVal rate As Double, ByVal gain As Double, ByVal offset As Double, ByVal compressionLevel As Long, ByVal numSamples As Long, ByRef wfmData As Byte, ByVal overwriteExistingFile As Long) As Long
-	Public Declare Function niHWS_RetrieveAnalogWfmI8 Lib "nihwsu.dll" Alias "#72" (ByVal filePath As String, ByRef rate As Double, ByRef gain As Double, ByRef offset As Double, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Byte, ByRef numSamplesInWfm As Long) As Long
-	Public Declare Function niHWS_StoreAnalogWfmI16 Lib "nihwsu.dll" Alias "#89" (ByVal filePath As String, ByVal rate As Double, ByVal gain As Double, ByVal offset As Double, ByVal compressionLevel As Long, ByVal numSamples As Long, ByRef wfmData As Integer, ByVal overwriteExistingFile As Long) As Long
-	Public Declare Function niHWS_RetrieveAnalogWfmI16 Lib "nihwsu.dll" Alias "#70" (ByVal filePath As String, ByRef rate As Double, ByRef gain As Double, ByRef offset As Double, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Integer, ByRef numSamplesInWfm As Long) As Long
-	Public Declare Function niHWS_StoreAnalogWfmI32 Lib "nihwsu.dll" Alias "#90" (ByVal filePath As String, ByVal rate As Double, ByVal gain As Double, ByVal offset As Double, ByVal compressionLevel As Long, ByVal numSamples As Long, ByRef wfmData As Long, ByVal overwriteExistingFile As Long) As Long
-	Public Declare Function niHWS_RetrieveAnalogWfmI32 Lib "nihwsu.dll" Alias "#71" (ByVal filePath As String, ByRef rate As Double, ByRef gain As Double, ByRef offset As Double, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Long, ByRef numSamplesInWfm As Long) As Long
+	Public Declare Function niHWS_RetrieveAnalogWfmF64 Lib "nihwsu.dll" Alias "#69" (ByVal filePath As String, ByRef rate As Double, ByRef gain As Double, ByRef offset As Double, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Double, ByRef numSamplesInWfm As Integer) As Integer
+	Public Declare Function niHWS_StoreAnalogWfmI8 Lib "nihwsu.dll" Alias "#91" (ByVal filePath As String, ByVal rate As Double, ByVal gain As Double, ByVal offset As Double, ByVal compressionLevel As Integer, ByVal numSamples As Integer, ByRef wfmData As Byte, ByVal overwriteExistingFile As Integer) As Integer
+	Public Declare Function niHWS_RetrieveAnalogWfmI8 Lib "nihwsu.dll" Alias "#72" (ByVal filePath As String, ByRef rate As Double, ByRef gain As Double, ByRef offset As Double, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Byte, ByRef numSamplesInWfm As Integer) As Integer
+	Public Declare Function niHWS_StoreAnalogWfmI16 Lib "nihwsu.dll" Alias "#89" (ByVal filePath As String, ByVal rate As Double, ByVal gain As Double, ByVal offset As Double, ByVal compressionLevel As Integer, ByVal numSamples As Integer, ByRef wfmData As Short, ByVal overwriteExistingFile As Integer) As Integer
+	Public Declare Function niHWS_RetrieveAnalogWfmI16 Lib "nihwsu.dll" Alias "#70" (ByVal filePath As String, ByRef rate As Double, ByRef gain As Double, ByRef offset As Double, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Short, ByRef numSamplesInWfm As Integer) As Integer
+	Public Declare Function niHWS_StoreAnalogWfmI32 Lib "nihwsu.dll" Alias "#90" (ByVal filePath As String, ByVal rate As Double, ByVal gain As Double, ByVal offset As Double, ByVal compressionLevel As Integer, ByVal numSamples As Integer, ByRef wfmData As Integer, ByVal overwriteExistingFile As Integer) As Integer
+	Public Declare Function niHWS_RetrieveAnalogWfmI32 Lib "nihwsu.dll" Alias "#71" (ByVal filePath As String, ByRef rate As Double, ByRef gain As Double, ByRef offset As Double, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Integer, ByRef numSamplesInWfm As Integer) As Integer
 	''' <summary>
 	''' The digital Store calls carry validSignals text in place of gain and offset, and return it
 	''' through the paired Retrieve.
 	''' </summary>
-	Public Declare Function niHWS_StoreDigitalWfmU8 Lib "nihwsu.dll" Alias "#97" (ByVal filePath As String, ByVal rate As Double, ByVal validSignals As String, ByVal compressionLevel As Long, ByVal numSamples As Long, ByRef wfmData As Byte, ByVal overwriteExistingFile As Long) As Long
+	Public Declare Function niHWS_StoreDigitalWfmU8 Lib "nihwsu.dll" Alias "#97" (ByVal filePath As String, ByVal rate As Double, ByVal validSignals As String, ByVal compressionLevel As Integer, ByVal numSamples As Integer, ByRef wfmData As Byte, ByVal overwriteExistingFile As Integer) As Integer
 	''' <summary>
 	''' validSignals must be pre-sized to validSignalsSize characters. wfmBufferSize limits the
 	''' samples copied, and numSamplesInWfm reports the stored count.
 	''' </summary>
-	Public Declare Function niHWS_RetrieveDigitalWfmU8 Lib "nihwsu.dll" Alias "#78" (ByVal filePath As String, ByRef rate As Double, ByVal validSignalsSize As Long, ByVal validSignals As String, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Byte, ByRef numSamplesInWfm As Long) As Long
+	Public Declare Function niHWS_RetrieveDigitalWfmU8 Lib "nihwsu.dll" Alias "#78" (ByVal filePath As String, ByRef rate As Double, ByVal validSignalsSize As Integer, ByVal validSignals As String, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Byte, ByRef numSamplesInWfm As Integer) As Integer
 	''' <summary>
 	''' wfmData holds numRows × numSamplesPerRow elements: for example, 8 rows × 50 samples is 400.
 	''' </summary>
-	Public Declare Function niHWS_StoreDigitalWfm2DU8 Lib "nihwsu.dll" Alias "#94" (ByVal filePath As String, ByVal rate As Double, ByVal compressionLevel As Long, ByVal numRows As Long, ByVal numSamplesPerRow As Long, ByRef wfmData As Byte, ByVal overwriteExistingFile As Long) As Long
+	Public Declare Function niHWS_StoreDigitalWfm2DU8 Lib "nihwsu.dll" Alias "#94" (ByVal filePath As String, ByVal rate As Double, ByVal compressionLevel As Integer, ByVal numRows As Integer, ByVal numSamplesPerRow As Integer, ByRef wfmData As Byte, ByVal overwriteExistingFile As Integer) As Integer
 	''' <summary>
 	''' The buffer must hold rows × samples per row. Both dimensions are returned separately, so
 	''' their product gives the element count needed.
 	''' </summary>
-	Public Declare Function niHWS_RetrieveDigitalWfm2DU8 Lib "nihwsu.dll" Alias "#75" (ByVal filePath As String, ByRef rate As Double, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Byte, ByRef numRowsInWfm As Long, ByRef numSamplesPerRowInWfm As Long) As Long
-	Public Declare Function niHWS_StoreDigitalWfmU16 Lib "nihwsu.dll" Alias "#95" (ByVal filePath As String, ByVal rate As Double, ByVal validSignals As String, ByVal compressionLevel As Long, ByVal numSamples As Long, ByRef wfmData As Integer, ByVal overwriteExistingFile As Long) As Long
-	Public Declare Function niHWS_RetrieveDigitalWfmU16 Lib "nihwsu.dll" Alias "#76" (ByVal filePath As String, ByRef rate As Double, ByVal validSignalsSize As Long, ByVal validSignals As String, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Integer, ByRef numSamplesInWfm As Long) As Long
-	Public Declare Function niHWS_StoreDigitalWfm2DU16 Lib "nihwsu.dll" Alias "#92" (ByVal filePath As String, ByVal rate As Double, ByVal compressionLevel As Long, ByVal numRows As Long, ByVal numSamplesPerRow As Long, ByRef wfmData As Integer, ByVal overwriteExistingFile As Long) As Long
-	Public Declare Function niHWS_RetrieveDigitalWfm2DU16 Lib "nihwsu.dll" Alias "#73" (ByVal filePath As String, ByRef rate As Double, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Integer, ByRef numRowsInWfm As Long, ByRef numSamplesPerRowInWfm As Long) As Long
-	Public Declare Function niHWS_StoreDigitalWfmU32 Lib "nihwsu.dll" Alias "#96" (ByVal filePath As String, ByVal rate As Double, ByVal validSignals As String, ByVal compressionLevel As Long, ByVal numSamples As Long, ByRef wfmData As Long, ByVal overwriteExistingFile As Long) As Long
-	Public Declare Function niHWS_RetrieveDigitalWfmU32 Lib "nihwsu.dll" Alias "#77" (ByVal filePath As String, ByRef rate As Double, ByVal validSignalsSize As Long, ByVal validSignals As String, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Long, ByRef numSamplesInWfm As Long) As Long
-	Public Declare Function niHWS_StoreDigitalWfm2DU32 Lib "nihwsu.dll" Alias "#93" (ByVal filePath As String, ByVal rate As Double, ByVal compressionLevel As Long, ByVal numRows As Long, ByVal numSamplesPerRow As Long, ByRef wfmData As Long, ByVal overwriteExistingFile As Long) As Long
-	Public Declare Function niHWS_RetrieveDigitalWfm2DU32 Lib "nihwsu.dll" Alias "#74" (ByVal filePath As String, ByRef rate As Double, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Long, ByRef numRowsInWfm As Long, ByRef numSamplesPerRowInWfm As Long) As Long
+	Public Declare Function niHWS_RetrieveDigitalWfm2DU8 Lib "nihwsu.dll" Alias "#75" (ByVal filePath As String, ByRef rate As Double, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Byte, ByRef numRowsInWfm As Integer, ByRef numSamplesPerRowInWfm As Integer) As Integer
+	Public Declare Function niHWS_StoreDigitalWfmU16 Lib "nihwsu.dll" Alias "#95" (ByVal filePath As String, ByVal rate As Double, ByVal validSignals As String, ByVal compressionLevel As Integer, ByVal numSamples As Integer, ByRef wfmData As Short, ByVal overwriteExistingFile As Integer) As Integer
+	Public Declare Function niHWS_RetrieveDigitalWfmU16 Lib "nihwsu.dll" Alias "#76" (ByVal filePath As String, ByRef rate As Double, ByVal validSignalsSize As Integer, ByVal validSignals As String, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Short, ByRef numSamplesInWfm As Integer) As Integer
+	Public Declare Function niHWS_StoreDigitalWfm2DU16 Lib "nihwsu.dll" Alias "#92" (ByVal filePath As String, ByVal rate As Double, ByVal compressionLevel As Integer, ByVal numRows As Integer, ByVal numSamplesPerRow As Integer, ByRef wfmData As Short, ByVal overwriteExistingFile As Integer) As Integer
+	Public Declare Function niHWS_RetrieveDigitalWfm2DU16 Lib "nihwsu.dll" Alias "#73" (ByVal filePath As String, ByRef rate As Double, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Short, ByRef numRowsInWfm As Integer, ByRef numSamplesPerRowInWfm As Integer) As Integer
+	Public Declare Function niHWS_StoreDigitalWfmU32 Lib "nihwsu.dll" Alias "#96" (ByVal filePath As String, ByVal rate As Double, ByVal validSignals As String, ByVal compressionLevel As Integer, ByVal numSamples As Integer, ByRef wfmData As Integer, ByVal overwriteExistingFile As Integer) As Integer
+	Public Declare Function niHWS_RetrieveDigitalWfmU32 Lib "nihwsu.dll" Alias "#77" (ByVal filePath As String, ByRef rate As Double, ByVal validSignalsSize As Integer, ByVal validSignals As String, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Integer, ByRef numSamplesInWfm As Integer) As Integer
+	Public Declare Function niHWS_StoreDigitalWfm2DU32 Lib "nihwsu.dll" Alias "#93" (ByVal filePath As String, ByVal rate As Double, ByVal compressionLevel As Integer, ByVal numRows As Integer, ByVal numSamplesPerRow As Integer, ByRef wfmData As Integer, ByVal overwriteExistingFile As Integer) As Integer
+	Public Declare Function niHWS_RetrieveDigitalWfm2DU32 Lib "nihwsu.dll" Alias "#74" (ByVal filePath As String, ByRef rate As Double, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Integer, ByRef numRowsInWfm As Integer, ByRef numSamplesPerRowInWfm As Integer) As Integer
 	''' <summary>
 	''' Stores numSignals × numSamples bytes in dataLayout order, in one call.
 	''' </summary>
-	Public Declare Function niHWS_StoreDigitalWfmWDT Lib "nihwsu.dll" Alias "#98" (ByVal filePath As String, ByVal rate As Double, ByVal compressionLevel As Long, ByVal dataLayout As tHWS_DigitalWDTDataLayout, ByVal numSignals As Long, ByVal numSamples As Long, ByRef wfmData As Byte, ByVal overwriteExistingFile As Long) As Long
+	Public Declare Function niHWS_StoreDigitalWfmWDT Lib "nihwsu.dll" Alias "#98" (ByVal filePath As String, ByVal rate As Double, ByVal compressionLevel As Integer, ByVal dataLayout As tHWS_DigitalWDTDataLayout, ByVal numSignals As Integer, ByVal numSamples As Integer, ByRef wfmData As Byte, ByVal overwriteExistingFile As Integer) As Integer
 	''' <summary>
 	''' The caller names the layout to read back. numSignalsInWfm × numSamplesInWfm gives the byte
 	''' count the buffer must cover.
 	''' </summary>
-	Public Declare Function niHWS_RetrieveDigitalWfmWDT Lib "nihwsu.dll" Alias "#79" (ByVal filePath As String, ByRef rate As Double, ByVal dataLayout As tHWS_DigitalWDTDataLayout, ByVal wfmBufferSize As Long, ByRef wfmBuffer As Byte, ByRef numSignalsInWfm As Long, ByRef numSamplesInWfm As Long) As Long
+	Public Declare Function niHWS_RetrieveDigitalWfmWDT Lib "nihwsu.dll" Alias "#79" (ByVal filePath As String, ByRef rate As Double, ByVal dataLayout As tHWS_DigitalWDTDataLayout, ByVal wfmBufferSize As Integer, ByRef wfmBuffer As Byte, ByRef numSignalsInWfm As Integer, ByRef numSamplesInWfm As Integer) As Integer
 
 End Module
