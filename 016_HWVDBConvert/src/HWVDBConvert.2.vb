@@ -179,6 +179,7 @@ Partial Public Class HWVDBConvert
             Else
                 ' When the Board data set cannot be built, the function returns ecNoBoards without
                 ' touching the sequences.
+                hwdVBDDatabase.Dispose()
                 Return enumErrorCode.ecNoBoards
             End If
 
@@ -263,6 +264,10 @@ Partial Public Class HWVDBConvert
                 ' Board scans are created before MAX(ScanId) is read below, so that query sees the
                 ' Scan table after this call.
                 enumErrorCode = CreateVDBBoardScans()
+                If Not (enumErrorCode = enumErrorCode.ecSuccess) Then
+                    hwdVBDDatabase.Dispose()
+                    Return enumErrorCode
+                End If
 
                 ' get the count of scans in the database 
                 ModGlobal.LogStatus("Get Board " & dRow.Item("Name").ToString & " Sequence Scan Count" & vbCrLf, rtfStatus, logFile, bLogOnlyErrors, False)
@@ -294,7 +299,7 @@ Partial Public Class HWVDBConvert
                         If tDataTable IsNot Nothing Then
                             ' The three arrays are sized from the row count, so each SeqId gets a
                             ' slot in the order the rows are read.
-                            ReDim iSequenceIds(tDataTable.Rows.Count)
+                            ReDim iSequenceIds(tDataTable.Rows.Count - 1)
                             ReDim bSeqTops(tDataTable.Rows.Count)
                             ReDim bSeqComps(tDataTable.Rows.Count)
                             iIndex = 0
@@ -864,6 +869,9 @@ Partial Public Class HWVDBConvert
                         End If
                         tDataSet = Nothing
                     End If
+                Else
+                    ' No sequence rows: the board alone is converted; only the handle is released.
+                    hwdVBDDatabase.Dispose()
                 End If
                 ' g_Board is closed and disposed once the board and everything under it has been
                 ' processed.
