@@ -168,6 +168,7 @@ Partial Public Class HWVDBConvert
                 ' FileMode.Open throws if the file is gone by now; that exception reaches the
                 ' outer handler and no record is inserted.
                 fs = New FileStream(StimulusPath, FileMode.Open, FileAccess.Read)
+                Try
                 If fs Is Nothing = False Then
                     If fs.Length > 0 Then
                         ReDim byStimulus(CInt(fs.Length) - 1)
@@ -186,6 +187,9 @@ Partial Public Class HWVDBConvert
                 Else
                     avParameters(4) = False
                 End If
+                Finally
+                    fs.Close()
+                End Try
             Else
                 avParameters(4) = False
             End If
@@ -282,6 +286,8 @@ Partial Public Class HWVDBConvert
                     Next
 
                     iTopPictureId = CInt(dTopPictureId)
+                Else
+                    Return ecError
                 End If
 
                 ' The bottom record is built the same way from the Bottom columns, so the two
@@ -331,7 +337,7 @@ Partial Public Class HWVDBConvert
                         iTopPictureId = CInt(dTopPictureId)
                     End If
 
-                    Return enumErrorCode.ecSuccess
+                    Return ecError
                 End If
             End If
 
