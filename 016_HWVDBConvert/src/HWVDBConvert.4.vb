@@ -50,7 +50,7 @@ Partial Public Class HWVDBConvert
 
             ' Wraps the old plain text in an RTF group so it is stored as rich text; e.g. "Press
             ' start" becomes "{\rtf1", a CRLF, then "Press start}".
-            Dim sRTFString = "{\rtf1" & vbCrLf & ConvertToString(drSeq.Item("StimulusInstructions" & iStimulusNumber.ToString)) & "}"
+            Dim sRTFString = "{\rtf1" & vbCrLf & ConvertToString(drSeq.Item("StimulusInstructions" & iStimulusNumber.ToString)).Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}"
 
             ' ReDim gives an upper bound of iNumberOfParameters, so the array has one more slot
             ' than there are parameters; index 0 stays unused and parameters are filled from index

@@ -270,10 +270,10 @@ Partial Public Class HWVDBConvert
                 ' Wraps the raw text in a minimal RTF group. For example, "Check R5" + CRLF +
                 ' "Then R6" becomes "{\rtf1" + CRLF + "Check R5" + CRLF + "Then R6}" and, after
                 ' the Replace below, "{\rtf1\parCheck R5\parThen R6}".
-                strInstruction = "{\rtf1" & vbCrLf & ConvertToString(drPin.Item("Instructions")) & "}"
+                strInstruction = "{\rtf1" & vbCrLf & ConvertToString(drPin.Item("Instructions")).Replace("\", "\\").Replace("{", "\{").Replace("}", "\}") & "}"
 
-                ' Only CR+LF pairs become \par. A lone CR or LF is left as it is, and RTF control
-                ' characters in the text, such as braces or backslashes, are not escaped.
+                ' Only CR+LF pairs become \par. A lone CR or LF is left as it is; braces and
+                ' backslashes in the text were escaped above.
                 strInstruction = strInstruction.Replace(vbCrLf, "\par")
 
                 ReDim saryParams(iNumParams)
@@ -422,9 +422,9 @@ Partial Public Class HWVDBConvert
                 saryParams(26) = drRange.Item("Z124VDrive2")
                 saryParams(27) = drRange.Item("Z124VDrive3")
                 saryParams(28) = drRange.Item("Air1")
-                saryParams(29) = drRange.Item("Z124VDrive1")
-                saryParams(30) = drRange.Item("Z124VDrive2")
-                saryParams(31) = drRange.Item("Z124VDrive3")
+                saryParams(29) = drRange.Item("Z224VDrive1")
+                saryParams(30) = drRange.Item("Z224VDrive2")
+                saryParams(31) = drRange.Item("Z224VDrive3")
                 saryParams(32) = drRange.Item("Air2")
                 saryParams(33) = drRange.Item("TrackerConnection1")
                 saryParams(34) = drRange.Item("TrackerConnection2")

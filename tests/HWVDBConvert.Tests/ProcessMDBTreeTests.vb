@@ -106,4 +106,17 @@ Public Class ProcessMDBTreeTests
         Assert.False(File.Exists(m_sBoardFile))
     End Sub
 
+    <Fact>
+    Public Sub ProcessMDBTree_KeepsZ2DriveSettings()
+        FillMdb("U1|100|0")
+        Dim cnn As New ADODB.Connection
+        cnn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & m_sMdb)
+        cnn.Execute("UPDATE Range SET Z124VDrive1 = FALSE, Z224VDrive1 = TRUE")
+        cnn.Close()
+        Dim conv As New Global.HWVDBConvert.HWVDBConvert
+        Assert.Equal(Global.HWVDBConvert.HWVDBConvert.enumErrorCode.Convert_Success, conv.ProcessMDBTree(m_sMdb, m_sBoardFile))
+        conv.CloseDatabase()
+        Assert.Equal("False|True", String.Join("|", BoardFileQuery("SELECT Z124VDrive1, Z224VDrive1 FROM Ranges").Rows(0).ItemArray.Select(Function(v) CBool(v))))
+    End Sub
+
 End Class
