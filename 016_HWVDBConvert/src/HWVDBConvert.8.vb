@@ -415,12 +415,12 @@ Partial Public Class HWVDBConvert
                     g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Text3;")
                     g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Text4;")
                     g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Text5;")
-                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean0 BIT;")
-                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean1 BIT;")
-                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean2 BIT;")
-                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean3 BIT;")
-                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean4 BIT;")
-                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean5 BIT;")
+                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean0;")
+                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean1;")
+                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean2;")
+                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean3;")
+                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean4;")
+                    g_Sequence.ExecSQLCommand("ALTER TABLE Sequence DROP External4Boolean5;")
                 End If
                 ' added in Version 7.7.8005
                 If g_Sequence.GetDataSet.Tables("Sequence").Columns("StimulusInstructions1") Is Nothing Then
