@@ -639,7 +639,7 @@ Partial Public Class HWVDBConvert
                 End If
             End If
 
-            Dim p As New Process()
+            Using p As New Process()
             With p.StartInfo
                 .FileName = "net"
                 .Arguments = String.Format("use {0}:", driveLetter)
@@ -652,6 +652,7 @@ Partial Public Class HWVDBConvert
             ' process filled the redirected pipe.
             Result = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
+            End Using
 
             ' Output is split on CRLF, and the match is case-sensitive, so only lines starting
             ' with exactly "Remote name" count.
