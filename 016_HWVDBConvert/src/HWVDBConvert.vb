@@ -10,7 +10,7 @@ Partial Public Class HWVDBConvert
     Private hwdVBDDatabase As HWVDBDatabase.HWDatabase
     ''' <summary>
     ''' The board handler opened on the file path. CreateMDBTables sets it up first and CloseMDB
-    ''' releases it last, and CloseMDB disposes the other handlers only while this one is set.
+    ''' releases it last.
     ''' </summary>
     Private g_Board As ClsBoard
     Private g_Sequence As ClsSequence
@@ -60,7 +60,7 @@ Partial Public Class HWVDBConvert
                     Return "The database is not valid"
                 Case enumErrorCode.ecHWDError
                     If hwdVBDDatabase Is Nothing Then
-                        Return ("HWVDBDatabase Error: " + hwdVBDDatabase.ErrorMessage(ecLastHWVDBDatabaseError))
+                        Return "HWVDBDatabase Error but no database information"
                     Else
                         Return ("HWVDBDatabase Error: " + hwdVBDDatabase.ErrorMessage(ecLastHWVDBDatabaseError))
                     End If
@@ -89,9 +89,12 @@ Partial Public Class HWVDBConvert
     Private Function CloseMDB() As enumErrorCode
         Try
 
-            ' The other handlers are created only after g_Board passes validation, so when no
-            ' board is set there is nothing to release.
-            If g_Board IsNot Nothing Then
+            ' The other handlers can remain from an earlier call after a board is rejected, so
+            ' the release runs while any handler is set.
+            If g_Board IsNot Nothing OrElse g_Button IsNot Nothing OrElse g_Signature IsNot Nothing OrElse _
+               g_Scan IsNot Nothing OrElse g_Range IsNot Nothing OrElse g_Pin IsNot Nothing OrElse _
+               g_PinExternal IsNot Nothing OrElse g_Component IsNot Nothing OrElse g_CompExternal IsNot Nothing OrElse _
+               g_Sequence IsNot Nothing OrElse g_SeqExternal IsNot Nothing Then
 
                 ' Handlers are released in the reverse of their creation order, buttons first, and
                 ' the board handler last.
@@ -203,8 +206,8 @@ Partial Public Class HWVDBConvert
                     bBoard = True
                 End If
 
-                ' On rejection the new board is closed, disposed and cleared, so no handler stays
-                ' open and a later CloseMDB finds nothing to do.
+                ' On rejection the new board is closed, disposed and cleared; handlers from an
+                ' earlier call stay assigned until CloseMDB runs.
                 If bBoard = False Then
                     dsTemp = Nothing
                     g_Board.Close()
@@ -271,6 +274,7 @@ Partial Public Class HWVDBConvert
 
                 'Table Button
                 If g_Button IsNot Nothing Then
+                    g_Button.Dispose()
                     g_Button = Nothing
                 End If
                 ' The button handler created here is the first one that CloseMDB disposes.
