@@ -347,7 +347,7 @@ Partial Public Class HWDatabase
             ' Reaching this line means every statement above executed without throwing.
             Command = Nothing
 
-            ' The connection is closed only on this success path, after the last statement.
+            ' On this success path the connection is closed after the last statement.
             Connection.Close()
             Connection = Nothing
 
@@ -361,6 +361,9 @@ Partial Public Class HWDatabase
             ' column, the Board, Sequence and first six Component defaults remain set, the rest
             ' are skipped, and False is returned.
             Command = Nothing
+            If Connection IsNot Nothing AndAlso (Connection.State And CInt(ADODB.ObjectStateEnum.adStateOpen)) <> 0 Then
+                Connection.Close()
+            End If
             Connection = Nothing
 
             ' The caller learns only that something failed. The exception's message and type are
