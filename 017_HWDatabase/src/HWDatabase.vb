@@ -28,27 +28,28 @@ Partial Public Class HWDatabase
         catDatabase = Nothing
         Return False
       Else
-        ' Each helper returns its own Boolean, but those results are never read here. A helper
-        ' that catches its own error and returns False does not stop the later tables, and the
-        ' method still returns True below.
-        CreateBoardTable(catDatabase)
-        CreateSequenceTable(catDatabase)
-        CreateSequenceExternalTable(catDatabase)
-        CreateComponentTable(catDatabase)
-        CreateComponentExternalTable(catDatabase)
-        CreateButtonTable(catDatabase)
-        CreatePinTable(catDatabase)
-        CreatePinExternalTable(catDatabase)
-        CreateRangeTable(catDatabase)
-        CreateScanTable(catDatabase)
-        CreateSignatureTable(catDatabase)
+        ' Each helper returns its own Boolean, and those results are combined here. A helper
+        ' that catches its own error and returns False does not stop the later tables, but the
+        ' method then returns False below.
+        Dim bOK As Boolean = CreateBoardTable(catDatabase)
+        bOK = CreateSequenceTable(catDatabase) And bOK
+        bOK = CreateSequenceExternalTable(catDatabase) And bOK
+        bOK = CreateComponentTable(catDatabase) And bOK
+        bOK = CreateComponentExternalTable(catDatabase) And bOK
+        bOK = CreateButtonTable(catDatabase) And bOK
+        bOK = CreatePinTable(catDatabase) And bOK
+        bOK = CreatePinExternalTable(catDatabase) And bOK
+        bOK = CreateRangeTable(catDatabase) And bOK
+        bOK = CreateScanTable(catDatabase) And bOK
+        bOK = CreateSignatureTable(catDatabase) And bOK
+        catDatabase.ActiveConnection.Close()
         catDatabase = Nothing
 
 
         ' Receives the path rather than the catalog. An exception thrown from it is caught below
         ' and turns the result into False even though every table already exists.
         SetColumnDefaults(sFilename)
-        Return True
+        Return bOK
       End If
     Catch Ex As Exception
       ' The exception is discarded, so the caller only ever sees False, whether Create, the cast
