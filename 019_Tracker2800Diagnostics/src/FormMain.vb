@@ -90,6 +90,7 @@ Public Class FormMain
             End If
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & ex.Source & vbNewLine & ex.StackTrace, vbOKOnly, "Hardware Error")
+            EnableButtons(True, False)
         End Try
     End Sub
 
@@ -100,6 +101,7 @@ Public Class FormMain
         Dim swLogFile As StreamWriter = New StreamWriter(sLogFilePath, True)
 
         EnableButtons(False, False)
+        Try
         ' An append-mode stream already starts at the end of the file, so this seek leaves the
         ' position where it was.
         swLogFile.BaseStream.Seek(0, SeekOrigin.End)
@@ -113,6 +115,7 @@ Public Class FormMain
         ' Re-read after the run so the box reflects whatever verification date the routine stored
         ' on the unit.
         txtDateVerification.Text = Tracker.QueryCalVerifyDate()
+        Finally
 
         ' Closing flushes the buffered lines, so the log on disk is complete before another
         ' handler opens the same file.
@@ -122,12 +125,14 @@ Public Class FormMain
             swLogFile = Nothing
         End If
         EnableButtons(True, False)
+        End Try
     End Sub
 
     Private Sub btnCalibrate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCalibrate.Click
         Dim swLogFile As StreamWriter = New StreamWriter(sLogFilePath, True)
 
         EnableButtons(False, False)
+        Try
         swLogFile.BaseStream.Seek(0, SeekOrigin.End)
         ' Same pattern as the verification handler: the library routine writes progress to both
         ' boxes and the log, then the alignment date is re-read from the unit.
@@ -136,6 +141,7 @@ Public Class FormMain
         txtResults.ScrollToCaret()
         txtResults.Focus()
         txtDateCalibration.Text = Tracker.QueryCalDate()
+        Finally
 
         If Not (swLogFile Is Nothing) Then
             swLogFile.Flush()
@@ -143,6 +149,7 @@ Public Class FormMain
             swLogFile = Nothing
         End If
         EnableButtons(True, False)
+        End Try
     End Sub
 
     ''' <summary>
@@ -583,6 +590,7 @@ Public Class FormMain
         Dim swLogFile As StreamWriter = New StreamWriter(sLogFilePath, True)
 
         EnableButtons(False, False)
+        Try
 
         ' For interface type 0 the connection is closed and rebuilt with a fresh oTracker before
         ' the scanner test; type 1 keeps the existing connection.
@@ -599,6 +607,7 @@ Public Class FormMain
         txtResults.AppendText(vbNewLine)
         txtResults.ScrollToCaret()
         txtResults.Focus()
+        Finally
 
         If Not (swLogFile Is Nothing) Then
             swLogFile.Flush()
@@ -606,6 +615,7 @@ Public Class FormMain
             swLogFile = Nothing
         End If
         EnableButtons(True, False)
+        End Try
     End Sub
 
     ''' <summary>
@@ -658,6 +668,11 @@ Public Class FormMain
             EnableButtons(True, False)
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & ex.Source & vbNewLine & ex.StackTrace, vbOKOnly, "Check Firmware Error")
+            If Not (swLogFile Is Nothing) Then
+                swLogFile.Close()
+                swLogFile = Nothing
+            End If
+            EnableButtons(True, False)
         End Try
 
     End Sub
@@ -854,6 +869,11 @@ Public Class FormMain
 
         Catch ex1 As Exception
             MsgBox(ex1.Message & vbNewLine & ex1.Source & vbNewLine & ex1.StackTrace, vbOKOnly, "Update Firmware Error")
+            If Not (swLogFile Is Nothing) Then
+                swLogFile.Close()
+                swLogFile = Nothing
+            End If
+            EnableButtons(True, False)
         End Try
 
     End Sub
@@ -1721,6 +1741,11 @@ Public Class FormMain
 
         Catch ex1 As Exception
             MsgBox(ex1.Message & vbNewLine & ex1.Source & vbNewLine & ex1.StackTrace, vbOKOnly, "Update 4.2 Firmware Error")
+            If Not (swLogFile Is Nothing) Then
+                swLogFile.Close()
+                swLogFile = Nothing
+            End If
+            EnableButtons(True, False)
         End Try
 
     End Sub
