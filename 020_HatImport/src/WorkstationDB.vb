@@ -210,8 +210,12 @@ Public Class WorkstationDB
             sCmd = "SELECT * FROM BoardCCFiles WHERE BoardId = " & (drRow("BoardId")).ToString
             ' Rows with ExtraBit False hold the CC file, as opposed to the XML file rows that
             ' SetXMLFile writes with ExtraBit True.
-            sCmd = sCmd & " AND (ExtraBit = False OR ExtraBit = Null)"
-            m_Database.ExecuteQuery(sCmd, dt)
+            sCmd = sCmd & " AND (ExtraBit = False OR ExtraBit IS NULL)"
+            success = m_Database.ExecuteQuery(sCmd, dt)
+            If success <> HWVDBDatabase.HWDatabase.enumErrorCode.ERROR_SUCCESS Then
+                m_LastDatabaseError = success
+                Return False
+            End If
             If dt IsNot Nothing Then
                 bFound = False
                 Dim vaTemp() As Object = Nothing
@@ -328,6 +332,9 @@ Public Class WorkstationDB
     Public Function AddSequence(ByVal v() As Object, ByRef iNewId As Integer) As Integer
         Try
             m_LastDatabaseError = m_Database.AddRecord("Sequences", "SeqId", v, iNewId)
+            If m_LastDatabaseError <> HWVDBDatabase.HWDatabase.enumErrorCode.ERROR_SUCCESS Then
+                Return m_LastDatabaseError
+            End If
 
             Dim sCmd As String = "select * from Sequences"
             m_SequenceDataTable = New DataTable("Sequences")
@@ -515,10 +522,11 @@ Public Class WorkstationDB
         ' This open sits outside the Try, so an exception it raises reaches the caller without a
         ' message box.
         hw_reg = reg.OpenSubKey("Software", True)
+        Dim hatsim_reg As Microsoft.Win32.RegistryKey = Nothing
         Try
             Dim sSubKey As String = "Dorrovel\Workstation 4.3\"
             sSubKey = sSubKey & sKey
-            Dim hatsim_reg As Microsoft.Win32.RegistryKey = hw_reg.OpenSubKey(sSubKey)
+            hatsim_reg = hw_reg.OpenSubKey(sSubKey)
 
             If hatsim_reg Is Nothing Then
                 Return ""
@@ -536,6 +544,9 @@ Public Class WorkstationDB
 
             MsgBox(exception_object.Message & vbCrLf & m_DatabaseName & vbCrLf & exception_object.StackTrace, _
                    MsgBoxStyle.Critical, m_TableName & " - Get Registry Settings")
+        Finally
+            If hatsim_reg IsNot Nothing Then hatsim_reg.Close()
+            If hw_reg IsNot Nothing Then hw_reg.Close()
         End Try
         Return ""
     End Function
@@ -624,6 +635,7 @@ Public Class WorkstationDB
                     m_ComponentDataView.AllowNew = True
                     m_ComponentDataView.AllowDelete = True
                     m_ComponentDataView.AllowEdit = True
+                    Return True
                 Else
                     MsgBox("Database Error:" & vbCrLf & m_Database.ErrorMessage(error_value), MsgBoxStyle.OkOnly, "Set Data Table")
                     MsgBox("SQL: " & sCmd)
@@ -658,7 +670,7 @@ Public Class WorkstationDB
                         vaInputValues(10) = iNumberOfPins
                         Dim iUpdatedId As Integer
                         m_LastDatabaseError = m_Database.UpdateRecord("Components", vaInputValues, vaInputValues(0).ToString, "CompNetId", iUpdatedId)
-                        Return True
+                        Return m_LastDatabaseError = HWVDBDatabase.HWDatabase.enumErrorCode.ERROR_SUCCESS
                     Else
                         MsgBox("Data Row Not Available", MsgBoxStyle.OkOnly, m_TableName & " - Set Number Of Pins")
                     End If
@@ -776,7 +788,10 @@ Public Class WorkstationDB
             dt = New DataTable("Pins")
             ' Val turns a non-numeric net id into 0.
             sCmd = "SELECT * FROM Pins WHERE CompNetId = " & Val(sNetId)
-            m_Database.ExecuteQuery(sCmd, dt)
+            m_LastDatabaseError = m_Database.ExecuteQuery(sCmd, dt)
+            If m_LastDatabaseError <> HWVDBDatabase.HWDatabase.enumErrorCode.ERROR_SUCCESS Then
+                Return False
+            End If
             If dt IsNot Nothing Then
 
                 ' Fill the array, getting the type and representation
