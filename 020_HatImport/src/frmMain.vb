@@ -75,6 +75,16 @@ Public Class frmMaiN
 
     Private Sub btnProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProcess.Click
         Try
+            'Slots must be picked from the list for each side that is checked
+            If chkComponentTopSequence.CheckState = CheckState.Checked And cbTopSideSlot.SelectedIndex < 0 Then
+                MsgBox("Select a top side slot from the list", MsgBoxStyle.OkOnly, "HAT Import")
+                Exit Sub
+            End If
+            If chkComponentBottomSequence.CheckState = CheckState.Checked And cbBottomSideSlot.SelectedIndex < 0 Then
+                MsgBox("Select a bottom side slot from the list", MsgBoxStyle.OkOnly, "HAT Import")
+                Exit Sub
+            End If
+
             'Set the Top and Bottom Slot Probers
             HatFileClass.SlotTop = cbTopSideSlot.SelectedIndex
             HatFileClass.SlotBottom = cbBottomSideSlot.SelectedIndex
