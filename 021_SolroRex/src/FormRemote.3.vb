@@ -655,6 +655,8 @@ Partial Public Class FormRemote
             End If
         End If
 
+        g.Dispose()
+
     End Sub
 
 
@@ -695,20 +697,20 @@ Partial Public Class FormRemote
         If bGotWaveforms Then
             Me.txtPinRanges.Text = iRanges
             ' Values are listed per range, X block first and then Y block. m carries the running
-            ' total of the sizes already passed, and the index also adds i - 1. A range with a
+            ' total of the sizes already passed. A range with a
             ' size of 0 or less adds nothing for that block.
             If daPinWaveforms IsNot Nothing Then
                 m = 0
                 For i = 1 To iRanges
                     If iaPinWaveformXSizes(i - 1) > 0 Then
-                        For a = 0 To iaPinWaveformXSizes(i - 1)
-                            cboPinData.Items.Add(CStr(daPinWaveforms(i - 1 + m + a)))
+                        For a = 0 To iaPinWaveformXSizes(i - 1) - 1
+                            cboPinData.Items.Add(CStr(daPinWaveforms(m + a)))
                         Next
                         m += iaPinWaveformXSizes(i - 1)
                     End If
                     If iaPinWaveformYSizes(i - 1) > 0 Then
-                        For a = 0 To iaPinWaveformYSizes(i - 1)
-                            cboPinData.Items.Add(CStr(daPinWaveforms(i - 1 + m + a)))
+                        For a = 0 To iaPinWaveformYSizes(i - 1) - 1
+                            cboPinData.Items.Add(CStr(daPinWaveforms(m + a)))
                         Next
                         m += iaPinWaveformYSizes(i - 1)
                     End If
@@ -761,14 +763,14 @@ Partial Public Class FormRemote
                 m = 0
                 For i = 1 To iRanges
                     If iaPinRefWaveformXSizes(i - 1) > 0 Then
-                        For a = 0 To iaPinRefWaveformXSizes(i - 1)
-                            cboRefPinData.Items.Add(CStr(daPinRefWaveforms(i - 1 + m + a)))
+                        For a = 0 To iaPinRefWaveformXSizes(i - 1) - 1
+                            cboRefPinData.Items.Add(CStr(daPinRefWaveforms(m + a)))
                         Next
                         m += iaPinRefWaveformXSizes(i - 1)
                     End If
                     If iaPinRefWaveformYSizes(i - 1) > 0 Then
-                        For a = 0 To iaPinRefWaveformYSizes(i - 1)
-                            cboRefPinData.Items.Add(CStr(daPinRefWaveforms(i - 1 + m + a)))
+                        For a = 0 To iaPinRefWaveformYSizes(i - 1) - 1
+                            cboRefPinData.Items.Add(CStr(daPinRefWaveforms(m + a)))
                         Next
                         m += iaPinRefWaveformYSizes(i - 1)
                     End If

@@ -124,6 +124,7 @@ Partial Public Class FormRemote
             ptDrawPoint.Y = iLastY + iStartY + 2 + sFmt2.Height + 2
             g.DrawString(sLbl, sFmt2, bBrush, ptDrawPoint)
         End If
+        g.Dispose()
     End Sub
 
 #End Region

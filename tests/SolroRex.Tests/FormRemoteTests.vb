@@ -181,4 +181,18 @@ Public Class FormRemoteTests
         Assert.False(client.ProberInitHome())
         Assert.False(client.IsWorkstationActive())
     End Sub
+
+    <Fact>
+    Public Sub GetNFSASignatures_ListsTheValuesOfEveryRange()
+        Using ws As New Workstation
+            Using frm = Connected(ws)
+                Click(frm, "btnGetNFSASignatures_Click")
+                Assert.Equal("2", Ctl(Of TextBox)(frm, "txtPinRanges").Text)
+                Dim cbo = Ctl(Of ComboBox)(frm, "cboPinData")
+                Assert.Equal(8, cbo.Items.Count)
+                Assert.Equal("5", cbo.Items(4))
+                Assert.Equal("8", cbo.Items(7))
+            End Using
+        End Using
+    End Sub
 End Class

@@ -61,6 +61,9 @@ Public Class Workstation
                             cRemote.AppScan(1)
                             cRemote.AppPinSignatures(ba, 2)
                             cRemote.AppReferencePinSignatures(ba, 2)
+                        Case "GetExternalPinSignatures"
+                            Dim da As Double() = {1, 2, 3, 4, 5, 6, 7, 8, 0}, ia As Integer() = {2, 2, 0}, dv As Double() = {10, 10, 0}
+                            cRemote.AppExternalPinSignatures(da, ia, ia, dv, dv, dv, dv, New Boolean() {True, True, False}, dv, dv, dv, Nothing, 2)
                         Case "GetFailedComponents"
                             cRemote.AppFailedComponentNets("R1" & vbTab & "C2", New Double() {1.5, 2.5}, New Double() {0.1, 0.2})
                         Case "GetStoredAlignPoint"
