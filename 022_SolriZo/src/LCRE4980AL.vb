@@ -94,8 +94,8 @@ Module LCRE4980AL
     ''' With bCheckStatus False, stReadStatus keeps "+0," and the sub returns without talking to the
     ''' meter. Callers pass False right after sending a query, so no error query is sent while that
     ''' query's response is still unread. With True, it sends SYST:ERR?, reads the reply and throws
-    ''' when the reply does not start with "+0,". If sending or reading the error query fails, it
-    ''' sends *RST, shows a message box and returns without throwing.
+    ''' when the reply does not start with "+0," or sSentStatus is a VISA error. If sending or
+    ''' reading the error query fails, it sends *RST, shows a message box and throws.
     ''' </summary>
     Private Sub CheckStatus(ByVal vi As Integer, ByVal sSentCommand As String, ByVal sSentStatus As Integer, Optional ByVal bCheckStatus As Boolean = True)
 
@@ -120,9 +120,10 @@ Module LCRE4980AL
                     vSentStatus = visa32.viPrintf(m_DMMvi, visaCommand)
                     MillisecondDelay(5000)
                     MsgBox(sbMessage)
+                    Dim sFailMessage As String = sbMessage.ToString
                     sbMessage.Clear()
                     sbMessage = Nothing
-                    Exit Sub
+                    Throw New ApplicationException(sFailMessage)
                 End If
 
                 ' iRead goes in as the buffer size and comes back from viScanf as the number of
@@ -135,9 +136,10 @@ Module LCRE4980AL
                     visaCommand = "*RST" & vbLf
                     vSentStatus = visa32.viPrintf(m_DMMvi, visaCommand)
                     MsgBox(sbMessage)
+                    Dim sFailMessage As String = sbMessage.ToString
                     sbMessage.Clear()
                     sbMessage = Nothing
-                    Exit Sub
+                    Throw New ApplicationException(sFailMessage)
                 End If
 
                 ' The whole buffer is decoded, then cut to iRead-1 characters, which drops the
@@ -149,15 +151,15 @@ Module LCRE4980AL
 
             End If
 
-        Catch ex As Exception
+        Catch ex As Exception When Not (TypeOf ex Is ApplicationException)
             ' The exception is kept for ErrorString, and the check below still runs on whatever
             ' stReadStatus holds at this point.
             m_Exception = ex
         End Try
 
-        ' Any other prefix, for example a negative error number, resets the meter, waits 5 seconds
-        ' and throws with the collected status and reply text.
-        If (stReadStatus.Substring(0, 3) <> "+0,") Then
+        ' Any other prefix, for example a negative error number, or a failed status for a checked
+        ' command, resets the meter, waits 5 seconds and throws with the collected status and reply text.
+        If (stReadStatus.Substring(0, 3) <> "+0,") OrElse (bCheckStatus AndAlso sSentStatus < 0) Then
             Dim visaCommand As String = "*RST" & vbLf
             vSentStatus = visa32.viPrintf(m_DMMvi, visaCommand)
             MillisecondDelay(5000)
@@ -229,7 +231,7 @@ Module LCRE4980AL
             CheckStatus(m_DMMvi, visaCommand, status, False)
             status = visa32.viScanf(m_DMMvi, "%#y", 100, sRead)
             CheckStatus(m_DMMvi, visaCommand, status, True)
-            sIDN = System.Text.Encoding.Default.GetString(sRead)
+            sIDN = System.Text.Encoding.Default.GetString(sRead).TrimEnd(ControlChars.NullChar, ControlChars.Lf, ControlChars.Cr)
             If (sIDN Is Nothing) Then
                 Return ErrorCode.Instrument
             End If
@@ -423,6 +425,11 @@ Module LCRE4980AL
                     Dim status As Integer = visa32.viPrintf(m_DMMvi, sVisaCommand)
                     CheckStatus(m_DMMvi, sVisaCommand, status)
                 End If
+                sVisaCommand = ":BIAS:STAT ON" & vbLf
+                If (sVisaCommand <> "") Then
+                    Dim status As Integer = visa32.viPrintf(m_DMMvi, sVisaCommand)
+                    CheckStatus(m_DMMvi, sVisaCommand, status)
+                End If
             End If
 
             ' bLevelV decides whether sLevel is sent as a voltage level or as a current level.
@@ -540,10 +547,10 @@ Module LCRE4980AL
             Call Array.Clear(sRead, 0, kMaxSize)
             iStatus = visa32.viScanf(m_DMMvi, "%#y", kMaxSize, sRead)
             CheckStatus(m_DMMvi, sVisaCommand, iStatus, True)
-            sData = System.Text.Encoding.Default.GetString(sRead)
+            sData = System.Text.Encoding.Default.GetString(sRead).TrimEnd(ControlChars.NullChar, ControlChars.Lf, ControlChars.Cr)
             If (sData <> "") Then
-                ' Keeps the first 1999 characters of the decoded buffer.
-                sData = sData.Substring(0, kMaxSize - 1)
+                ' Keeps at most the first 1999 characters of the decoded reply.
+                sData = sData.Substring(0, Math.Min(sData.Length, kMaxSize - 1))
 
                 ' Val returns 0 for non-numeric text, so such a sample count takes the
                 ' single-reading branch.
@@ -551,12 +558,12 @@ Module LCRE4980AL
                     sArray = sData.Split(CChar(","))
                     m = 0.0
                     k = 0
-                    ' Field 0 is left out of the average. For "1,2,3,4" the average is (2+3+4)/3 =
-                    ' 3. If every later field is empty, k stays 0 and 0/0 gives NaN. dMeasurement2
-                    ' is not changed in this branch.
-                    For i = 1 To sArray.Length - 1
+                    ' The buffer holds one reading, so only its primary field 0 is used. If that
+                    ' field is empty, k stays 0 and 0/0 gives NaN. dMeasurement2 is not changed
+                    ' in this branch.
+                    For i = 0 To 0
                         If (sArray(i) <> "") Then
-                            m = m + Double.Parse(sArray(i))
+                            m = m + Double.Parse(sArray(i), System.Globalization.CultureInfo.InvariantCulture)
                             k = k + 1
                         End If
                     Next
@@ -565,8 +572,8 @@ Module LCRE4980AL
                     ' A single reading returns the first two comma-separated fields as the primary
                     ' and secondary values.
                     sArray = sData.Split(CChar(","))
-                    dMeasurement = Double.Parse(sArray(0))
-                    dMeasurement2 = Double.Parse(sArray(1))
+                    dMeasurement = Double.Parse(sArray(0), System.Globalization.CultureInfo.InvariantCulture)
+                    dMeasurement2 = Double.Parse(sArray(1), System.Globalization.CultureInfo.InvariantCulture)
                 End If
             Else
                 Return ErrorCode.Overload
