@@ -146,8 +146,8 @@ Friend Class HatFile
     ''' <summary>
     ''' Per-side running order numbers written into each new component row. They start at 0, so the
     ''' first component on a side gets 1. They are never reset here, so a second CreateComponents
-    ''' run on the same instance keeps counting up. CreateComponentPins also advances the top
-    ''' counter when it splits a large component.
+    ''' run on the same instance keeps counting up. CreateComponentPins also advances the counter
+    ''' of the component's side when it splits a large component.
     ''' </summary>
     Private m_TopComponentOrderNumber As Integer = 0
     Private m_BottomComponentOrderNumber As Integer = 0
@@ -407,6 +407,10 @@ Friend Class HatFile
             ' An exception, for example a file read error, shows a message box and leaves the
             ' result False. Rows accepted before the failure stay in ComponentLines.
             MsgBox(ex.Message & vbCrLf & vbCrLf & ex.StackTrace, MsgBoxStyle.Critical, "HAT Import")
+        Finally
+            If tsSOLRAZO IsNot Nothing Then
+                tsSOLRAZO.Close()
+            End If
         End Try
 
         Return bReturn
@@ -580,11 +584,18 @@ Friend Class HatFile
                 tsBottomLog.Close()
             End If
 
+            CreateComponents = bCreatedAllComponents
 
         Catch ex As Exception
             ' An exception anywhere, for example a missing folder in BoardCurrentPath, ends up
             ' here.
             MsgBox(ex.Message & vbCrLf & vbCrLf & ex.StackTrace, MsgBoxStyle.Critical, "HAT Import")
+            If Not tsTopLog Is Nothing Then
+                tsTopLog.Close()
+            End If
+            If Not tsBottomLog Is Nothing Then
+                tsBottomLog.Close()
+            End If
         End Try
 
     End Function
@@ -1665,7 +1676,7 @@ Friend Class HatFile
             iTempCounter = 0
 
             'loops as many times as there are groups of pins
-            For iPin = 0 To CInt(Fix(iPinsLeft / 2048))
+            For iPin = 0 To CInt(Fix((iPinsLeft - 1) / 2048))
 
                 'if the amount of pins counter is greater than 2048
                 If (iPinsLeft > 2048) Then
@@ -1696,11 +1707,18 @@ Friend Class HatFile
 
 
                     'update component counter by one
-                    m_TopComponentOrderNumber += 1
+                    Dim iSideOrderNumber As Integer
+                    If stComponentLine.Side.ToUpper = "TOP" Then
+                        m_TopComponentOrderNumber += 1
+                        iSideOrderNumber = m_TopComponentOrderNumber
+                    Else
+                        m_BottomComponentOrderNumber += 1
+                        iSideOrderNumber = m_BottomComponentOrderNumber
+                    End If
                     'create a component with only the pin counter added to the component name 
-                    'and specify the name, top component ordernumber(+1), component ID 
+                    'and specify the name, side component ordernumber(+1), component ID 
 
-                    If m_WorkstationDB.RepeatComponent(sComponentId, stComponentLine.ComponentName & "~" & (iPin + 1).ToString, m_TopComponentOrderNumber, CInt(sComponentId)) <> 0 Then
+                    If m_WorkstationDB.RepeatComponent(sComponentId, stComponentLine.ComponentName & "~" & (iPin + 1).ToString, iSideOrderNumber, CInt(sComponentId)) <> 0 Then
                         ' A nonzero result from RepeatComponent stops at once and returns False.
                         ' Pins already created stay in the database.
                         Return False

@@ -103,4 +103,16 @@ Public Class HatImportTests
         Assert.Contains("Import Complete", DirectCast(Control("lbResults"), ListBox).Items.Cast(Of Object).Select(Function(o) o.ToString()))
     End Sub
 
+    <Fact>
+    Public Sub Import_ComponentOf2048Pins_IsOnePartOf2048Pins()
+        Dim sFile As String = WriteHatFile()
+        File.AppendAllText(sFile, String.Join(vbTab, {"J1", "2048", "4", "CONN", "", "DIP", "100", "J", "CONN", "", "", "", "", "", "0", "TOP", "5"}) & vbCrLf)
+        Control("txtHATFile").Text = sFile
+        Control("btnPreProcess_Click", EventArgs.Empty)
+        Control("chkComponentTopSequence").Checked = True
+        Control("btnProcess_Click", EventArgs.Empty)
+        Assert.Equal(0, Rows("SELECT * FROM Components WHERE Name LIKE 'J1~%'").Rows.Count)
+        Assert.Equal(2048, Rows("SELECT Pins.PinId FROM Pins INNER JOIN Components ON Pins.CompNetId = Components.CompNetId WHERE Components.Name = 'J1'").Rows.Count)
+    End Sub
+
 End Class
