@@ -626,10 +626,8 @@ Partial Public Class FormTree
                         DataTableObj.Dispose()
                     End If
                 End If
-                ClassObj.Dispose(True, False)
-            Else
-                ClassObj.Dispose(True, False)
             End If
+            ClassObj.Dispose(True, False)
             ClassObj = Nothing
         End If
 

@@ -142,10 +142,8 @@ Partial Public Class frmDorrovel
         If bEvrenia Then
             'this code will make image pane slightly larger to accommodate the Evrenia signature graphic
             Dim sz As DockingPaneTrackSize
-            Dim sz2 As DockingPaneTrackSize
 
             sz = m_ImageWnd.MinTrackSize
-            sz2 = m_ImageWnd.MinTrackSize
             Dim iOldWidth As Integer = sz.Width
             Dim iOldHeight As Integer = sz.Height
 
