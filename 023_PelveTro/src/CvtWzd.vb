@@ -365,8 +365,12 @@ Module CvtWzd
                         boardRev = sPRevision & New String(" "c, 30 - sPRevision.Length)
                         formStatus.BringToFront()
                         formStatus.ShowDialog()
-                        cnnDatabase.Cancel()
-                        cnnDatabase.Close()
+                        If Not (cnnDatabase Is Nothing) AndAlso cnnDatabase.State = ADODB.ObjectStateEnum.adStateOpen Then
+                            cnnDatabase.Cancel()
+                            cnnDatabase.Close()
+                        Else
+                            DoAbort = True
+                        End If
                         System.Windows.Forms.Application.DoEvents()
                     Else
                         DisplayMessage("System: " & sPSystemName & " not Found", MsgBoxStyle.Critical, "Dorrovel Workstation Convert")
@@ -382,8 +386,10 @@ Module CvtWzd
                     If formBoard.Tag = "CANCEL" Then
                         bAbort = True
                     Else
-                        cnnDatabase.Cancel()
-                        cnnDatabase.Close()
+                        If Not (cnnDatabase Is Nothing) AndAlso cnnDatabase.State = ADODB.ObjectStateEnum.adStateOpen Then
+                            cnnDatabase.Cancel()
+                            cnnDatabase.Close()
+                        End If
                         System.Windows.Forms.Application.DoEvents()
                     End If
                 End If
@@ -555,6 +561,7 @@ Module CvtWzd
         Catch ex As Exception
             sMessage = ex.Message
             DisplayMessage(sMessage, MsgBoxStyle.Information, "Board")
+            DoAbort = True
             If Not (cnnDatabase Is Nothing) Then
                 cnnDatabase.Close()
                 cnnDatabase = Nothing
@@ -592,6 +599,7 @@ Module CvtWzd
         Catch ex As Exception
             sMessage = ex.Message
             DisplayMessage(sMessage, MsgBoxStyle.Information, "Board")
+            DoAbort = True
             If Not (cnnDatabase Is Nothing) Then
                 cnnDatabase.Close()
                 cnnDatabase = Nothing
@@ -805,8 +813,8 @@ Module CvtWzd
 
     End Sub
     ''' <summary>
-    ''' Returns SelectedPath whichever button closed the dialog, so a cancel yields StartDir. Only a
-    ''' caught exception returns "".
+    ''' Returns SelectedPath when the dialog is closed with OK; a cancel or a caught exception
+    ''' returns "".
     ''' </summary>
     Public Function BrowseForFolder(ByRef owner As frmBoard, ByRef Title As String, ByRef StartDir As String) As String
         Dim result As String = ""
@@ -817,8 +825,9 @@ Module CvtWzd
             board_dialog.SelectedPath = StartDir
             board_dialog.ShowNewFolderButton = True
             board_dialog.Description = Title
-            board_dialog.ShowDialog(owner)
-            result = board_dialog.SelectedPath
+            If board_dialog.ShowDialog(owner) = DialogResult.OK Then
+                result = board_dialog.SelectedPath
+            End If
             board_dialog.Dispose()
 
         Catch ex As Exception
@@ -1220,7 +1229,8 @@ Module CvtWzd
             If bHBKMode = False Then
                 If (db <> -1) Then CloseCodebase(db)
                 db = CBOpenSystem(fPath)
-                If db = -1 Then
+                If db = -1 Or db = 0 Then
+                    db = -1
                     Return 0
                 End If
 
@@ -1242,7 +1252,7 @@ Module CvtWzd
                     ' A fresh 2048-space buffer is made for each record so a shorter memo cannot
                     ' inherit the previous record's text; saInstrLen keeps the real memo length.
                     instrBuffer = New String(" "c, 2048)
-                    CodeBase.f4memoNcpy(nInstr, instrBuffer, CShort(CodeBase.f4memoLen(nInstr)))
+                    CodeBase.f4memoNcpy(nInstr, instrBuffer, CShort(Math.Min(CodeBase.f4memoLen(nInstr), instrBuffer.Length)))
 
                     formBoard.lstSystem.Items.Add(system.TrimEnd())
                     idx = formBoard.lstSystem.Items.Count - 1
@@ -1284,7 +1294,7 @@ Module CvtWzd
     ''' <summary>
     ''' Asks for an output folder, then queues each board selected in lstBoard under the file name
     ''' name-revision.MDB. Invalid or existing names are resolved with the user, and the status form
-    ''' then runs the conversion. Exceptions are swallowed without a message.
+    ''' then runs the conversion. Exceptions are reported through DisplayMessage.
     ''' </summary>
     Public Sub ConvertBoards()
         Dim sMessage As String
@@ -1312,8 +1322,8 @@ Module CvtWzd
                     fn = Dir(boardsPath & "\" & DbFileName, FileAttribute.Normal)
 
                     If fn <> "" Then    ' File exists
+                        sMessage1 = "File " & boardsPath & "\" & DbFileName & " already exists. Overwrite?"
                         If Not bAutomated Then
-                            sMessage1 = "File " & boardsPath & "\" & DbFileName & " already exists. Overwrite?"
                             action = MessageBox.Show(sMessage1, "Dorrovel Workstation Convert", MessageBoxButtons.YesNoCancel)
                             ' Yes keeps the name and the existing file is overwritten later. No
                             ' sets checkFile while formDefaultName asks for another name. Cancel
@@ -1343,7 +1353,8 @@ Module CvtWzd
             Next
             formStatus.ShowDialog()
         Catch ex As Exception
-
+            sMessage = ex.Message
+            DisplayMessage(sMessage, MsgBoxStyle.Information, "Convert Boards")
         End Try
 
     End Sub
@@ -1522,7 +1533,7 @@ Module CvtWzd
                 folder = sPMDBFilePath
                 If Not IO.Directory.Exists(folder) Then
                     DisplayMessage("The Workstation Default Board folder is an invalid path. Please check Workstation General Options and set Board Path to a valid path.", MsgBoxStyle.Information, "PelveTro")
-                    Return (False)
+                    Return ("")
                 End If
             Else
                 ' retrieves the user's SpecialFolder.MyDocuments. 
@@ -1540,12 +1551,12 @@ Module CvtWzd
 
                 If folder = "" Then
                     DisplayMessage("My Documents folder is not available. Please right click on My Documents, select Properties and set a valid path.", MsgBoxStyle.Information, "PelveTro")
-                    Return False
+                    Return ""
                 End If
 
                 If Not IO.Directory.Exists(folder) Then
                     DisplayMessage("My Documents folder an invalid path. Please right click on My Documents, select Properties and set a valid path.", MsgBoxStyle.Information, "PelveTro")
-                    Return False
+                    Return ""
                 End If
 
                 ' Takes the last character, with Max keeping the start index at 0 or above.
@@ -1556,7 +1567,7 @@ Module CvtWzd
 
                 If Not IO.Directory.Exists(folder) Then
                     DisplayMessage("My Documents Dorrovel\Boards folder is an invalid path. Please make sure this path exists.", MsgBoxStyle.Information, "PelveTro")
-                    Return False
+                    Return ""
                 End If
 
 
@@ -1638,7 +1649,8 @@ Module CvtWzd
             result = ""
             If (db <> -1) Then CloseCodebase(db)
             db = CBOpenSystem(fPath)
-            If db = -1 Then
+            If db = -1 Or db = 0 Then
+                db = -1
                 Return result
             End If
 
@@ -1695,11 +1707,12 @@ Module CvtWzd
 
     End Sub
     ''' <summary>
-    ''' Opens sPLogPath in append mode for every entry and closes it again, so each line is on disk
+    ''' Opens sPLogPath, when given, in append mode for every entry and closes it again, so each line is on disk
     ''' before the next step even if the run ends abruptly.
     ''' </summary>
     Public Sub LogMessage(ByVal sMessage As String)
 
+        If sPLogPath = "" Then Exit Sub
         tsStream = New System.IO.StreamWriter(sPLogPath, True)
         WriteString(sMessage)
         tsStream.Flush()
