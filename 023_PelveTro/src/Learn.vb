@@ -78,7 +78,8 @@ Module Learn
                 DoAbort = True
             End If
         Catch e As Exception
-            ' An error here does not set DoAbort, so the run can still be reported as complete.
+            ' An error here sets DoAbort, so the run is not reported as complete.
+            DoAbort = True
             DisplayMessage(e.Message, MsgBoxStyle.Information, "Learn")
             CloseCodebase(lc)
         End Try
