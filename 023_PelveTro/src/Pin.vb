@@ -112,7 +112,7 @@ Module Pin
 
             sCompID = CodeBase.f4str(iCompIDField).TrimEnd()
             sPin = CodeBase.f4str(iPinField)
-            sPinState = CodeBase.f4memoStr(iPinState).TrimEnd()
+            sPinState = CodeBase.f4memoStr(iPinState)
 
             ' Byte 133 packs flags: bit 16 marks a scan pin, bit 64 a unique pin, and bit 32 picks
             ' the channel through GetChannel; its low nibble is read again later as the range
@@ -434,7 +434,8 @@ Module Pin
 ' The handler runs for any error raised in the loop, so the table is closed here as well as on the
 ' normal exit path.
 EH:
-        Call DisplayMessage(sUpperLevels & ": Pin " & sPin & ": " & Err.Description, MsgBoxStyle.Information, "Pin")
+        Call DisplayMessage(sUpperLevels & ": Pin " & sPin & ": " & If(Err.Number = 0, strADO, Err.Description), MsgBoxStyle.Information, "Pin")
+        If Err.Number <> 0 Then DoAbort = True
         cmdGetPin = Nothing
         CloseCodebase(iReturnCode)
     End Sub

@@ -130,4 +130,17 @@ Public Class ConversionTests
         database.Dispose()
     End Sub
 
+    ''' <summary>A pin state of 135 bytes whose last byte, 134, is 12 (a form feed): the pin is still converted.</summary>
+    <Fact>
+    Public Sub CommandLineConversion_PinStateEndingInWhitespace_ConvertsThePin()
+        Dim abState As Byte() = LegacySystem.PinState("1", "VCC").Take(135).ToArray()
+        abState(134) = 12
+        LegacySystem.WriteDbf(Path.Combine(m_sRoot, "BRD1", "SECT1", "HPIN.DBF"), {New LegacySystem.DbfField("COMPID", "C"c, 10), New LegacySystem.DbfField("PIN", "N"c, 3), New LegacySystem.DbfField("PINST", "M"c, 10)},
+                              {New Dictionary(Of String, Object) From {{"COMPID", "C1"}, {"PIN", 1}, {"PINST", abState}}})
+        Dim sMdb As String = Path.Combine(m_sRoot, "PSU-A.MDB")
+
+        Assert.Equal(1, RunConverter(m_sSystem, "SYS1", "PSU", "A", sMdb, "Y", Path.Combine(m_sRoot, "convert.log")))
+        Assert.Equal("VCC", Query(sMdb, "SELECT NetName FROM Pin").Single()(0))
+    End Sub
+
 End Class
