@@ -116,6 +116,7 @@ Module Signature
                     fSigStruct = f4str(SigStField)
 
                     ParseSigBlock(iRangeNumber)
+                    If DoAbort Then Exit Do
                     ' Rows are written only when the parsed hardware byte is nonzero.
                     If hw Then
                         CalcSigValues(ho, ve, iVoltageSetting, lResistanceSetting, iFrequencySetting, dPower, dResistance, dCapacitance, dVbdplus, dVbdminus, iHorPeakValue, iVerPeakValue)
@@ -217,7 +218,7 @@ Module Signature
     Public Sub LoadSignatures(ByRef iVoltage As Integer, ByRef lResistance As Integer, ByRef iFrequency As Integer, ByRef iRangeNumber As Integer, ByVal sUpperLevels As String)
 
         Dim SQLstring As String = ""
-        Dim scnRs As ADODB.Recordset
+        Dim scnRs As ADODB.Recordset = Nothing
 
         ' This routine loads the signature information from each of the
         ' scans for the current component.  It calls ParseSigBlock
@@ -260,6 +261,8 @@ Module Signature
 
         Catch ex As Exception
             DisplayMessage(sUpperLevels & ": " & ex.Message, MsgBoxStyle.Information, "Scan-Signature")
+            If scnRs IsNot Nothing AndAlso (scnRs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then scnRs.Close()
+            scnRs = Nothing
         End Try
 
     End Sub
