@@ -51,7 +51,7 @@ Friend Class frmStatus
 	End Sub
 	
 	''' <summary>
-	''' Errors are shown and swallowed, so LoadJetDatabase still runs after a failed create.
+	''' Errors are shown and set DoAbort, so LoadJetDatabase is skipped after a failed create.
 	''' </summary>
 	Private Sub CreateDatabase()
         Dim newDB As New HWDatabase.HWDatabase
@@ -61,6 +61,7 @@ Friend Class frmStatus
 			
             newDB.CreateDatabase(DbFileName)
         Catch exp As Exception
+            DoAbort = True
 			
             DisplayMessage(exp.Message, MsgBoxStyle.Information, "Create Access Database")
             Exit Sub
@@ -75,6 +76,7 @@ Friend Class frmStatus
 	
     Private Sub LoadJetDatabase()
         Dim filterString As String : filterString = systemPath & "\HBOARD.DBF"
+        If DoAbort = True Then Exit Sub
         Try
             ' Automated runs take boards from LoadBoardAuto; manual runs read them from HBOARD.DBF
             ' under systemPath.
@@ -84,6 +86,7 @@ Friend Class frmStatus
                 LoadBoard(filterString)
             End If
         Catch exp As Exception
+            DoAbort = True
 
             DisplayMessage(exp.Message, MsgBoxStyle.Information, "Dorrovel Workstation Convert")
             Exit Sub
@@ -117,6 +120,7 @@ Friend Class frmStatus
                 ' The bound stops one short of the array's upper bound, so with elements 0 to 4
                 ' only 0 to 3 are visited.
                 For iCount = 0 To boardsSelected.GetUpperBound(0) - 1
+                    If DoAbort = True Then Exit For
                     If boardsSelected(iCount).boardName <> "" Then
                         ' CreateDatabase and the load routines read these shared fields, so they
                         ' must be set before both calls.

@@ -143,4 +143,14 @@ Public Class ConversionTests
         Assert.Equal("VCC", Query(sMdb, "SELECT NetName FROM Pin").Single()(0))
     End Sub
 
+    ''' <summary>An output folder that does not exist: the board file can't be made, so the run is not reported complete.</summary>
+    <Fact>
+    Public Sub CommandLineConversion_OutputFolderMissing_IsNotReportedComplete()
+        Dim sMdb As String = Path.Combine(m_sRoot, "NoFolder", "PSU-A.MDB")
+        Dim sLog As String = Path.Combine(m_sRoot, "convert.log")
+
+        Assert.Equal(0, RunConverter(m_sSystem, "SYS1", "PSU", "A", sMdb, "Y", sLog))
+        Assert.Contains("Conversion Canceled!!!", File.ReadAllText(sLog))
+    End Sub
+
 End Class
