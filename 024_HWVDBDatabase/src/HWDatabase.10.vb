@@ -17,13 +17,14 @@ Partial Public Class HWDatabase
         ' Every statement below runs inside this Try. Anything VistaDB raises at any step ends in
         ' the Catch and is returned as ecException, which callers can tell apart from a nonzero
         ' result count (exVDB4Command) and a missing connection (exVDB4Connection).
+        Dim vdbCommand As VistaDB.Provider.VistaDBCommand = Nothing
         Try
             'Make sure we have an open database
             If vdbConnection Is Nothing = False Then
                 ' *******************************************************************************
                 ' Create a command object to be executed to create a table from a structure
                 ' *******************************************************************************
-                Dim vdbCommand As New VistaDB.Provider.VistaDBCommand
+                vdbCommand = New VistaDB.Provider.VistaDBCommand
                 ' Holds the count returned by each ExecuteNonQuery. Every statement is held to the
                 ' same rule: only 0 counts as success, so a single nonzero value ends the build at
                 ' once with exVDB4Command.
@@ -417,6 +418,8 @@ Partial Public Class HWDatabase
             ' result, it still holds an earlier failure, or Nothing if none has been caught yet.
             exLastException = Ex
             Return enumErrorCode.ecException
+        Finally
+            If vdbCommand IsNot Nothing Then vdbCommand.Dispose()
         End Try
     End Function
 
@@ -431,6 +434,7 @@ Partial Public Class HWDatabase
         ' Follows the same steps as CreateSignatureTable: one command reused for every statement,
         ' a zero result required from each, the first failure returned at once, and exceptions
         ' stored in exLastException.
+        Dim vdbCommand As VistaDB.Provider.VistaDBCommand = Nothing
         Try
             Dim lReturn As Integer
 
@@ -439,7 +443,7 @@ Partial Public Class HWDatabase
                 ' *******************************************************************************
                 ' Create a command object to be executed to create a table from a structure
                 ' *******************************************************************************
-                Dim vdbCommand As New VistaDB.Provider.VistaDBCommand
+                vdbCommand = New VistaDB.Provider.VistaDBCommand
 
                 ' Does the command object exist? (just checking)
                 If vdbCommand Is Nothing = True Then
@@ -652,6 +656,8 @@ Partial Public Class HWDatabase
             ' returns with exVDB4Command leave this field unchanged.
             exLastException = Ex
             Return enumErrorCode.ecException
+        Finally
+            If vdbCommand IsNot Nothing Then vdbCommand.Dispose()
         End Try
     End Function
 
