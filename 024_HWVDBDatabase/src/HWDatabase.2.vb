@@ -148,7 +148,8 @@ Partial Public Class HWDatabase
                 Dim vdbColumn As VistaDB.DDA.IVistaDBColumn
                 ' A table whose schema has no columns leaves sColumnNames exactly as passed,
                 ' including Nothing, and the method still returns ecSuccess.
-                For Each vdbColumn In vdbConnection.GetTableSchema(sTable)
+                Using dbSchema As VistaDB.DDA.IVistaDBTableSchema = vdbConnection.GetTableSchema(sTable)
+                For Each vdbColumn In dbSchema
                     If Not (vdbColumn Is Nothing) Then
                         ' The first append creates a one-element array. Each later append grows it
                         ' by one: with two columns, the length goes from 1 to 2, and the names
@@ -163,6 +164,7 @@ Partial Public Class HWDatabase
                         sColumnNames(sColumnNames.Length - 1) = vdbColumn.Name
                     End If
                 Next
+                End Using
                 ' If an exception stops the loop partway, the names added so far stay in
                 ' sColumnNames, and the method returns ecException instead.
                 GetColumnNames = enumErrorCode.ecSuccess
@@ -192,7 +194,7 @@ Partial Public Class HWDatabase
                     Exit Function
                 End If
                 ' get count
-                iColumnCount = vdbConnection.GetTableSchema(sTable).ColumnCount
+                iColumnCount = dbSchema.ColumnCount
                 ' dispose it
                 dbSchema.Dispose()
                 ' The schema has been disposed by now, and the local reference is dropped so it
@@ -248,7 +250,7 @@ Partial Public Class HWDatabase
     ''' fixes the column positions that GetColumnName and GetColumnIndex rely on.
     ''' </summary>
     Private Function CreateBoardTable() As enumErrorCode
-        Dim vdbCommand As VistaDBCommand
+        Dim vdbCommand As VistaDBCommand = Nothing
         Dim iErrorCode As Integer
         Try
             If Not (vdbConnection Is Nothing) Then
@@ -419,8 +421,8 @@ Partial Public Class HWDatabase
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
-                ' The command is disposed only on this success path. The early exits above return
-                ' without reaching it.
+                ' The command is disposed here on the success path. The early exits above return
+                ' without reaching it, and the Finally block releases it then.
                 vdbCommand.Dispose()
                 vdbCommand = Nothing
                 CreateBoardTable = enumErrorCode.ecSuccess
@@ -434,6 +436,8 @@ Partial Public Class HWDatabase
             ' for the caller, and the table is left as far as it got.
             exLastException = ex
             CreateBoardTable = enumErrorCode.ecException
+        Finally
+            If (vdbCommand IsNot Nothing) Then vdbCommand.Dispose()
         End Try
     End Function
 
@@ -443,7 +447,7 @@ Partial Public Class HWDatabase
     ''' existing, because of the foreign key added third.
     ''' </summary>
     Private Function CreateSequenceTable() As enumErrorCode
-        Dim vdbCommand As VistaDBCommand
+        Dim vdbCommand As VistaDBCommand = Nothing
         Dim iErrorCode As Integer
         Try
             If Not (vdbConnection Is Nothing) Then
@@ -651,8 +655,8 @@ Partial Public Class HWDatabase
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
-                ' The command is released only once every column has been added; a failure above
-                ' returns before this line.
+                ' The command is released here once every column has been added; a failure above
+                ' returns before this line and the Finally block releases it.
                 vdbCommand.Dispose()
                 vdbCommand = Nothing
                 CreateSequenceTable = enumErrorCode.ecSuccess
@@ -664,6 +668,8 @@ Partial Public Class HWDatabase
             ' whatever statements had already succeeded.
             exLastException = ex
             CreateSequenceTable = enumErrorCode.ecException
+        Finally
+            If (vdbCommand IsNot Nothing) Then vdbCommand.Dispose()
         End Try
     End Function
 #End Region
