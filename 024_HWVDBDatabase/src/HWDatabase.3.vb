@@ -13,6 +13,7 @@ Partial Public Class HWDatabase
     ''' statement, because nothing here drops or undoes statements that already ran.
     ''' </summary>
     Private Function CreateComponentTable() As enumErrorCode
+        Dim commandVDB As VistaDBCommand = Nothing
         Try
             ' Checked before the command is built, so an unset connection returns exVDB4Connection
             ' without running anything. Only whether the connection object is set is tested here;
@@ -21,7 +22,7 @@ Partial Public Class HWDatabase
             Dim commandInt As Integer
             ' One command object is reused for every statement below, and only its CommandText
             ' changes between executions.
-            Dim commandVDB As VistaDBCommand = New VistaDBCommand
+            commandVDB = New VistaDBCommand
             If commandVDB Is Nothing Then Return enumErrorCode.exVDB4Command
             commandVDB.Connection = vdbConnection
             ' IDENTITY(1,1) numbers new rows 1, 2, 3 and so on. The table begins with only this
@@ -162,8 +163,8 @@ Partial Public Class HWDatabase
             commandVDB.CommandText = "ALTER TABLE Components ADD ExtraString NVARCHAR(255);"
             commandInt = commandVDB.ExecuteNonQuery()
             If commandInt <> 0 Then Return enumErrorCode.exVDB4Command
-            ' Dispose is reached only when every statement succeeded; the early returns and the
-            ' catch leave without calling it on the command.
+            ' On success the command is disposed here; the early returns and the catch leave it
+            ' to the Finally block below.
             commandVDB.Dispose()
             commandVDB = Nothing
             Return enumErrorCode.ecSuccess
@@ -173,6 +174,8 @@ Partial Public Class HWDatabase
             ' kept in exLastException, replacing any earlier one.
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If commandVDB IsNot Nothing Then commandVDB.Dispose()
         End Try
     End Function
     ''' <summary>
@@ -181,10 +184,11 @@ Partial Public Class HWDatabase
     ''' with only the columns added so far.
     ''' </summary>
     Private Function CreatePinTable() As enumErrorCode
+        Dim commandVDB As VistaDBCommand = Nothing
         Try
             If vdbConnection Is Nothing Then Return enumErrorCode.exVDB4Connection
             Dim commandInt As Integer
-            Dim commandVDB As VistaDBCommand = New VistaDBCommand
+            commandVDB = New VistaDBCommand
             If commandVDB Is Nothing Then Return enumErrorCode.exVDB4Command
             commandVDB.Connection = vdbConnection
             ' PinId numbers pins 1, 2, 3 and so on, independently of the CompNetId numbering in
@@ -378,7 +382,7 @@ Partial Public Class HWDatabase
             commandInt = commandVDB.ExecuteNonQuery()
             If commandInt <> 0 Then Return enumErrorCode.exVDB4Command
 
-            ' As in CreateComponentTable, Dispose is reached only when every statement succeeded.
+            ' As in CreateComponentTable, other exits leave disposal to the Finally block.
             commandVDB.Dispose()
             commandVDB = Nothing
             Return enumErrorCode.ecSuccess
@@ -387,6 +391,8 @@ Partial Public Class HWDatabase
             ' shared exLastException and overwrites any earlier one.
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If commandVDB IsNot Nothing Then commandVDB.Dispose()
         End Try
     End Function
 #End Region
