@@ -18,7 +18,7 @@ Partial Public Class HWDatabase
     ''' </summary>
     Private Function CreateRangeTable() As enumErrorCode
 
-        Dim oCommand As VistaDBCommand
+        Dim oCommand As VistaDBCommand = Nothing
         ' Receives each ExecuteNonQuery result. With Option Strict Off, the If tests below convert
         ' this Integer to Boolean, so only zero reads as False.
         Dim m_retVal As Integer
@@ -565,6 +565,11 @@ Partial Public Class HWDatabase
             ' Statements that completed before the throw are not undone here.
             exLastException = ex
             CreateRangeTable = enumErrorCode.ecException
+        Finally
+            If Not (oCommand Is Nothing) Then
+                oCommand.Dispose()
+                oCommand = Nothing
+            End If
         End Try
 
     End Function
@@ -579,7 +584,7 @@ Partial Public Class HWDatabase
     ''' </summary>
     Private Function CreateSequencePictureTable() As enumErrorCode
 
-        Dim oCommand As VistaDBCommand
+        Dim oCommand As VistaDBCommand = Nothing
         ' Same role as in CreateRangeTable: a nonzero value here ends the method at the following
         ' If.
         Dim m_retVal As Integer
@@ -900,6 +905,11 @@ Partial Public Class HWDatabase
             ' applied.
             exLastException = ex
             CreateSequencePictureTable = enumErrorCode.ecException
+        Finally
+            If Not (oCommand Is Nothing) Then
+                oCommand.Dispose()
+                oCommand = Nothing
+            End If
         End Try
 
     End Function
