@@ -44,6 +44,7 @@ Partial Public Class HWDatabase
         ' missing connection, a statement that returns a nonzero count, and anything thrown inside
         ' the block. Callers must test the returned code, and on ecException they can read
         ' exLastException for the cause.
+        Dim cmdCreate As VistaDBCommand = Nothing
         Try
             ' Only a missing connection object is tested here, and the connection is never opened
             ' in this method, so it must already be open on the target database. The Components
@@ -54,7 +55,7 @@ Partial Public Class HWDatabase
                 Dim iRetVal As Integer
                 ' One command object serves every statement below. Only CommandText changes
                 ' between runs, so the connection assigned once stays in force for all of them.
-                Dim cmdCreate As New VistaDBCommand
+                cmdCreate = New VistaDBCommand
                 If cmdCreate Is Nothing Then
                     Return enumErrorCode.exVDB4Command
                 End If
@@ -297,6 +298,10 @@ Partial Public Class HWDatabase
             ' Any exception thrown anywhere in the block ends up here, so the caller sees only
             ' ecException and must look at exLastException for details.
             Return enumErrorCode.ecException
+        Finally
+            If cmdCreate IsNot Nothing Then
+                cmdCreate.Dispose()
+            End If
         End Try
     End Function
 
@@ -330,12 +335,13 @@ Partial Public Class HWDatabase
         ' Builds a table that matches the component picture table column for column, but each row
         ' is owned by a Pins row. Pins must therefore exist before this runs, and deleting a pin
         ' deletes its pictures.
+        Dim cmdCreate As VistaDBCommand = Nothing
         Try
             ' The precondition is the same as in the other table methods: the connection must
             ' exist and already be open, since only Nothing is tested.
             If vdbConnection IsNot Nothing Then
                 Dim iRetVal As Integer
-                Dim cmdCreate As New VistaDBCommand
+                cmdCreate = New VistaDBCommand
                 If cmdCreate Is Nothing Then
                     Return enumErrorCode.exVDB4Command
                 End If
@@ -556,6 +562,10 @@ Partial Public Class HWDatabase
             ' the other table methods.
             exLastException = exc
             Return enumErrorCode.ecException
+        Finally
+            If cmdCreate IsNot Nothing Then
+                cmdCreate.Dispose()
+            End If
         End Try
     End Function
 
@@ -583,12 +593,13 @@ Partial Public Class HWDatabase
         ' Creates the board button table, in which each row is one button owned by a Boards row.
         ' Boards must exist before this runs, because the foreign key step references
         ' Boards(BoardId).
+        Dim cmdCreate As VistaDBCommand = Nothing
         Try
             ' Only the presence of a connection object is tested here, and the connection must
             ' already be open.
             If vdbConnection IsNot Nothing Then
                 Dim iRetVal As Integer
-                Dim cmdCreate As New VistaDBCommand
+                cmdCreate = New VistaDBCommand
                 If cmdCreate Is Nothing Then
                     Return enumErrorCode.exVDB4Command
                 End If
@@ -754,6 +765,10 @@ Partial Public Class HWDatabase
             ' return value.
             exLastException = exc
             Return enumErrorCode.ecException
+        Finally
+            If cmdCreate IsNot Nothing Then
+                cmdCreate.Dispose()
+            End If
         End Try
     End Function
 
@@ -781,12 +796,13 @@ Partial Public Class HWDatabase
         ' Builds SequenceButtons with the same 17-column layout as BoardButtons, with two
         ' differences: the owner is a Sequences row reached through SeqId, and IconData is
         ' VARBINARY(MAX). Sequences must exist first.
+        Dim cmdCreate As VistaDBCommand = Nothing
         Try
             ' The precondition is the same here: the connection must be open, and it is tested
             ' only for Nothing.
             If vdbConnection IsNot Nothing Then
                 Dim iRetVal As Integer
-                Dim cmdCreate As New VistaDBCommand
+                cmdCreate = New VistaDBCommand
                 If cmdCreate Is Nothing Then
                     Return enumErrorCode.exVDB4Command
                 End If
@@ -941,6 +957,10 @@ Partial Public Class HWDatabase
             ' write to.
             exLastException = exc
             Return enumErrorCode.ecException
+        Finally
+            If cmdCreate IsNot Nothing Then
+                cmdCreate.Dispose()
+            End If
         End Try
     End Function
 #End Region 'Support methods used in database validation
