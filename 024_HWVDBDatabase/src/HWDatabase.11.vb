@@ -45,10 +45,11 @@ Partial Public Class HWDatabase
     ''' holding only the columns added so far.
     ''' </summary>
     Private Function CreateSignatureArchiveTable() As enumErrorCode
+        Dim vdbTmpCommand As VistaDBCommand = Nothing
         Try
             ' With no open connection, no statement runs and exVDB4Connection is returned.
             If vdbConnection IsNot Nothing Then
-                Dim vdbTmpCommand As New VistaDBCommand()
+                vdbTmpCommand = New VistaDBCommand()
                 If vdbTmpCommand Is Nothing Then
                     Return enumErrorCode.exVDB4Command
                 End If
@@ -348,6 +349,8 @@ Partial Public Class HWDatabase
             ' exist with only some of its columns.
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If vdbTmpCommand IsNot Nothing Then vdbTmpCommand.Dispose()
         End Try
     End Function
 

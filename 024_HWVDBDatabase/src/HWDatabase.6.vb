@@ -22,7 +22,7 @@ Partial Public Class HWDatabase
     ''' return.
     ''' </summary>
     Private Function CreateComponentButtonTable() As enumErrorCode
-        Dim vdbCmd As VistaDBCommand
+        Dim vdbCmd As VistaDBCommand = Nothing
         Dim iResult As Integer
 
         Try
@@ -129,8 +129,8 @@ Partial Public Class HWDatabase
                 iResult = vdbCmd.ExecuteNonQuery()
                 If iResult <> 0 Then Return enumErrorCode.exVDB4Command
 
-                ' Reached only when every statement above succeeded; each early return skips this
-                ' disposal.
+                ' Reached only when every statement above succeeded; early returns leave the
+                ' disposal to the Finally block.
                 vdbCmd.Dispose()
                 vdbCmd = Nothing
 
@@ -144,6 +144,8 @@ Partial Public Class HWDatabase
             ' should read it right away, before another builder call replaces it.
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If Not vdbCmd Is Nothing Then vdbCmd.Dispose()
         End Try
     End Function
 
@@ -154,7 +156,7 @@ Partial Public Class HWDatabase
     ''' return are the same as in CreateComponentButtonTable.
     ''' </summary>
     Private Function CreateSequenceStimuliTable() As enumErrorCode
-        Dim vdbCmd As VistaDBCommand
+        Dim vdbCmd As VistaDBCommand = Nothing
         Dim iResult As Integer
 
         Try
@@ -216,6 +218,8 @@ Partial Public Class HWDatabase
         Catch ex As Exception
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If Not vdbCmd Is Nothing Then vdbCmd.Dispose()
         End Try
     End Function
 
@@ -226,7 +230,7 @@ Partial Public Class HWDatabase
     ''' the same order, so a change made here but not there leaves the two tables different.
     ''' </summary>
     Private Function CreateBoardScanTable() As enumErrorCode
-        Dim vdbCmd As VistaDBCommand
+        Dim vdbCmd As VistaDBCommand = Nothing
         Dim iResult As Integer
 
         Try
@@ -302,7 +306,8 @@ Partial Public Class HWDatabase
                 iResult = vdbCmd.ExecuteNonQuery()
                 If iResult <> 0 Then Return enumErrorCode.exVDB4Command
 
-                ' As in the other builders, this disposal only runs on the success path.
+                ' As in the other builders, this disposal runs on the success path; the Finally
+                ' block covers the early returns.
                 vdbCmd.Dispose()
                 vdbCmd = Nothing
 
@@ -314,6 +319,8 @@ Partial Public Class HWDatabase
         Catch ex As Exception
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If Not vdbCmd Is Nothing Then vdbCmd.Dispose()
         End Try
     End Function
 
@@ -323,7 +330,7 @@ Partial Public Class HWDatabase
     ''' whatever ids BoardScans already holds.
     ''' </summary>
     Private Function CreateBoardScanArchiveTable() As enumErrorCode
-        Dim vdbCmd As VistaDBCommand
+        Dim vdbCmd As VistaDBCommand = Nothing
         Dim iResult As Integer
 
         Try
@@ -408,6 +415,8 @@ Partial Public Class HWDatabase
             ' Same error capture as in the other builders.
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If Not vdbCmd Is Nothing Then vdbCmd.Dispose()
         End Try
     End Function
 
@@ -418,7 +427,7 @@ Partial Public Class HWDatabase
     ''' repeats this list column for column.
     ''' </summary>
     Private Function CreateSequenceScanTable() As enumErrorCode
-        Dim vdbCmd As VistaDBCommand
+        Dim vdbCmd As VistaDBCommand = Nothing
         Dim iResult As Integer
 
         Try
@@ -517,6 +526,8 @@ Partial Public Class HWDatabase
             ' The caught error is kept for the caller before ecException is returned.
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If Not vdbCmd Is Nothing Then vdbCmd.Dispose()
         End Try
     End Function
 
@@ -526,7 +537,7 @@ Partial Public Class HWDatabase
     ''' rollback.
     ''' </summary>
     Private Function CreateSequenceScanArchiveTable() As enumErrorCode
-        Dim vdbCmd As VistaDBCommand
+        Dim vdbCmd As VistaDBCommand = Nothing
         Dim iResult As Integer
 
         Try
@@ -624,6 +635,8 @@ Partial Public Class HWDatabase
             ' The last exception is kept so the caller can inspect it after getting ecException.
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If Not vdbCmd Is Nothing Then vdbCmd.Dispose()
         End Try
     End Function
 

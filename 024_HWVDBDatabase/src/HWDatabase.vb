@@ -115,6 +115,7 @@ Partial Public Class HWDatabase
         ' Builds a fresh file in two phases. A connection with no data source runs CREATE
         ' DATABASE, then a second connection opened on the new file runs each table creator in
         ' turn.
+        Dim vdbCommand As VistaDBCommand = Nothing
         Try
             ' Any existing file at the path is deleted first, so Create always replaces it. A
             ' failed delete lands in the Catch and returns ecException.
@@ -129,7 +130,7 @@ Partial Public Class HWDatabase
             End If
             Dim eErrorCode As enumErrorCode
             Dim iResult As Integer
-            Dim vdbCommand As New VistaDBCommand()
+            vdbCommand = New VistaDBCommand()
             If vdbCommand Is Nothing Then
                 Return enumErrorCode.exVDB4Command
             End If
@@ -240,6 +241,8 @@ Partial Public Class HWDatabase
         Catch ex As Exception
             exLastException = ex
             Return enumErrorCode.ecException
+        Finally
+            If vdbCommand IsNot Nothing Then vdbCommand.Dispose()
         End Try
     End Function
 
