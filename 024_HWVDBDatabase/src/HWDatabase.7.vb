@@ -19,6 +19,7 @@ Partial Public Class HWDatabase
         ' Count returned by the latest ExecuteNonQuery. It is overwritten before each check, so
         ' only the current statement's result decides whether the build goes on.
         Dim iNumRec As Integer
+        Dim vdbetCommand As VistaDBCommand = Nothing
 
         ' The connection test and every statement sit inside this Try, so an exception from any
         ' step becomes the ecException return instead of reaching the caller.
@@ -29,7 +30,7 @@ Partial Public Class HWDatabase
                 ' One command object serves every statement in this function. Only CommandText
                 ' changes between executions, and the Connection set below stays in place for all
                 ' of them.
-                Dim vdbetCommand As New VistaDBCommand
+                vdbetCommand = New VistaDBCommand
                 If vdbetCommand Is Nothing Then
                     CreateComponentScanArchiveTable = enumErrorCode.exVDB4Command
                     Exit Function
@@ -303,7 +304,7 @@ Partial Public Class HWDatabase
                 ' Dispoe command
                 vdbetCommand.Dispose()
                 ' This disposal and reset run only after every statement returned zero. Each early
-                ' Exit Function above returns before this point.
+                ' Exit Function above leaves the disposal to the Finally block.
                 vdbetCommand = Nothing
 
                 ' ecSuccess is set only here, after all 23 statements succeeded in order.
@@ -322,6 +323,8 @@ Partial Public Class HWDatabase
             ' A failure partway through returns this code, and the table is left as far as the
             ' last successful statement built it.
             CreateComponentScanArchiveTable = enumErrorCode.ecException
+        Finally
+            If vdbetCommand IsNot Nothing Then vdbetCommand.Dispose()
         End Try
 
     End Function
@@ -340,12 +343,13 @@ Partial Public Class HWDatabase
     Private Function CreateComponentScanTable() As enumErrorCode
         ' Holds only the count from the latest statement, as in the archive function.
         Dim iNumRec As Integer
+        Dim vdbetCommand As VistaDBCommand = Nothing
 
         Try
             ' No connection means no SQL runs and exVDB4Connection is returned from the Else
             ' branch.
             If vdbConnection IsNot Nothing Then
-                Dim vdbetCommand As New VistaDBCommand
+                vdbetCommand = New VistaDBCommand
                 If vdbetCommand Is Nothing Then
                     CreateComponentScanTable = enumErrorCode.exVDB4Command
                     Exit Function
@@ -634,6 +638,8 @@ Partial Public Class HWDatabase
             ' Stores the exception so the caller can inspect it after seeing ecException.
             exLastException = ex
             CreateComponentScanTable = enumErrorCode.ecException
+        Finally
+            If vdbetCommand IsNot Nothing Then vdbetCommand.Dispose()
         End Try
 
     End Function
@@ -651,11 +657,12 @@ Partial Public Class HWDatabase
     ''' </summary>
     Private Function CreateBoardCCFileTable() As enumErrorCode
         Dim iNumRec As Integer
+        Dim vdbetCommand As VistaDBCommand = Nothing
 
         Try
             If vdbConnection IsNot Nothing Then
                 ' One command is reused for all eight statements.
-                Dim vdbetCommand As New VistaDBCommand
+                vdbetCommand = New VistaDBCommand
                 If vdbetCommand Is Nothing Then
                     CreateBoardCCFileTable = enumErrorCode.exVDB4Command
                     Exit Function
@@ -760,6 +767,8 @@ Partial Public Class HWDatabase
             ' Overwrites any exception kept by an earlier call.
             exLastException = ex
             CreateBoardCCFileTable = enumErrorCode.ecException
+        Finally
+            If vdbetCommand IsNot Nothing Then vdbetCommand.Dispose()
         End Try
 
     End Function
@@ -775,10 +784,11 @@ Partial Public Class HWDatabase
     ''' </summary>
     Private Function CreatePDFFileTable() As enumErrorCode
         Dim iNumRec As Integer
+        Dim vdbetCommand As VistaDBCommand = Nothing
 
         Try
             If vdbConnection IsNot Nothing Then
-                Dim vdbetCommand As New VistaDBCommand
+                vdbetCommand = New VistaDBCommand
                 If vdbetCommand Is Nothing Then
                     CreatePDFFileTable = enumErrorCode.exVDB4Command
                     Exit Function
@@ -903,6 +913,8 @@ Partial Public Class HWDatabase
             ' Stored for the caller; the return value alone is only ecException.
             exLastException = ex
             CreatePDFFileTable = enumErrorCode.ecException
+        Finally
+            If vdbetCommand IsNot Nothing Then vdbetCommand.Dispose()
         End Try
 
     End Function
@@ -919,10 +931,11 @@ Partial Public Class HWDatabase
     ''' </summary>
     Private Function CreateSequenceFileTable() As enumErrorCode
         Dim iNumRec As Integer
+        Dim vdbetCommand As VistaDBCommand = Nothing
 
         Try
             If vdbConnection IsNot Nothing Then
-                Dim vdbetCommand As New VistaDBCommand
+                vdbetCommand = New VistaDBCommand
                 If vdbetCommand Is Nothing Then
                     CreateSequenceFileTable = enumErrorCode.exVDB4Command
                     Exit Function
@@ -1047,6 +1060,8 @@ Partial Public Class HWDatabase
             ' Replaces any exception kept from an earlier call.
             exLastException = ex
             CreateSequenceFileTable = enumErrorCode.ecException
+        Finally
+            If vdbetCommand IsNot Nothing Then vdbetCommand.Dispose()
         End Try
 
     End Function
@@ -1063,10 +1078,11 @@ Partial Public Class HWDatabase
     ''' </summary>
     Private Function CreateSequenceScanListTable() As enumErrorCode
         Dim iNumRec As Integer
+        Dim vdbetCommand As VistaDBCommand = Nothing
 
         Try
             If vdbConnection IsNot Nothing Then
-                Dim vdbetCommand As New VistaDBCommand
+                vdbetCommand = New VistaDBCommand
                 If vdbetCommand Is Nothing Then
                     CreateSequenceScanListTable = enumErrorCode.exVDB4Command
                     Exit Function
@@ -1201,6 +1217,8 @@ Partial Public Class HWDatabase
             ' Keeps this exception until the next failing call overwrites it.
             exLastException = ex
             CreateSequenceScanListTable = enumErrorCode.ecException
+        Finally
+            If vdbetCommand IsNot Nothing Then vdbetCommand.Dispose()
         End Try
 
     End Function
