@@ -16,12 +16,12 @@ Partial Public Class HWDatabase
     ''' statement throws.
     ''' </summary>
     Private Function CreateSequenceStimulusFileTable() As enumErrorCode
+        Dim xVDBCommand As VistaDBCommand = Nothing
         Try
             ' Only a missing connection object is checked here, not whether the connection is
             ' open. Without a connection, no command is built and the database is not touched.
             If vdbConnection IsNot Nothing Then
                 Dim xNumRows As Integer
-                Dim xVDBCommand As VistaDBCommand
                 xVDBCommand = New VistaDBCommand()
                 If xVDBCommand Is Nothing Then
                     Return enumErrorCode.exVDB4Command
@@ -119,7 +119,7 @@ Partial Public Class HWDatabase
             exLastException = e
             Return enumErrorCode.ecException
         Finally
-
+            If xVDBCommand IsNot Nothing Then xVDBCommand.Dispose()
         End Try
 
     End Function
@@ -130,10 +130,10 @@ Partial Public Class HWDatabase
     ''' CreateSequenceStimulusFileTable, so Boards must exist before it runs.
     ''' </summary>
     Private Function CreateBoardInstructionsTable() As enumErrorCode
+        Dim xVDBCommand As VistaDBCommand = Nothing
         Try
             If vdbConnection IsNot Nothing Then
                 Dim xNumRows As Integer
-                Dim xVDBCommand As VistaDBCommand
                 xVDBCommand = New VistaDBCommand()
                 If xVDBCommand Is Nothing Then
                     Return enumErrorCode.exVDB4Command
@@ -199,7 +199,7 @@ Partial Public Class HWDatabase
             exLastException = e
             Return enumErrorCode.ecException
         Finally
-
+            If xVDBCommand IsNot Nothing Then xVDBCommand.Dispose()
         End Try
 
     End Function
@@ -209,10 +209,10 @@ Partial Public Class HWDatabase
     ''' cascades into both tables.
     ''' </summary>
     Private Function CreateSequenceInstructionsTable() As enumErrorCode
+        Dim xVDBCommand As VistaDBCommand = Nothing
         Try
             If vdbConnection IsNot Nothing Then
                 Dim xNumRows As Integer
-                Dim xVDBCommand As VistaDBCommand
                 xVDBCommand = New VistaDBCommand()
                 If xVDBCommand Is Nothing Then
                     Return enumErrorCode.exVDB4Command
@@ -272,7 +272,7 @@ Partial Public Class HWDatabase
             exLastException = e
             Return enumErrorCode.ecException
         Finally
-
+            If xVDBCommand IsNot Nothing Then xVDBCommand.Dispose()
         End Try
 
     End Function
@@ -281,10 +281,10 @@ Partial Public Class HWDatabase
     ''' name is used on both sides of the foreign key.
     ''' </summary>
     Private Function CreateComponentInstructionsTable() As enumErrorCode
+        Dim xVDBCommand As VistaDBCommand = Nothing
         Try
             If vdbConnection IsNot Nothing Then
                 Dim xNumRows As Integer
-                Dim xVDBCommand As VistaDBCommand
                 xVDBCommand = New VistaDBCommand()
                 If xVDBCommand Is Nothing Then
                     Return enumErrorCode.exVDB4Command
@@ -347,7 +347,7 @@ Partial Public Class HWDatabase
             exLastException = e
             Return enumErrorCode.ecException
         Finally
-
+            If xVDBCommand IsNot Nothing Then xVDBCommand.Dispose()
         End Try
 
     End Function
@@ -356,10 +356,10 @@ Partial Public Class HWDatabase
     ''' codes as the other instruction tables.
     ''' </summary>
     Private Function CreatePinInstructionsTable() As enumErrorCode
+        Dim xVDBCommand As VistaDBCommand = Nothing
         Try
             If vdbConnection IsNot Nothing Then
                 Dim xNumRows As Integer
-                Dim xVDBCommand As VistaDBCommand
                 xVDBCommand = New VistaDBCommand()
                 If xVDBCommand Is Nothing Then
                     Return enumErrorCode.exVDB4Command
@@ -419,7 +419,7 @@ Partial Public Class HWDatabase
             exLastException = e
             Return enumErrorCode.ecException
         Finally
-
+            If xVDBCommand IsNot Nothing Then xVDBCommand.Dispose()
         End Try
 
     End Function
@@ -428,10 +428,10 @@ Partial Public Class HWDatabase
     ''' SequenceStimulusFiles, so deleting one stimulus clears its rows from both tables.
     ''' </summary>
     Private Function CreateSequenceStimulusInstructionsTable() As enumErrorCode
+        Dim xVDBCommand As VistaDBCommand = Nothing
         Try
             If vdbConnection IsNot Nothing Then
                 Dim xNumRows As Integer
-                Dim xVDBCommand As VistaDBCommand
                 xVDBCommand = New VistaDBCommand()
                 If xVDBCommand Is Nothing Then
                     Return enumErrorCode.exVDB4Command
@@ -492,7 +492,7 @@ Partial Public Class HWDatabase
             exLastException = e
             Return enumErrorCode.ecException
         Finally
-
+            If xVDBCommand IsNot Nothing Then xVDBCommand.Dispose()
         End Try
 
     End Function
@@ -503,10 +503,10 @@ Partial Public Class HWDatabase
     ''' ecSuccess.
     ''' </summary>
     Private Function CreateSequenceAlignmentsTable() As enumErrorCode
+        Dim xVDBCommand As VistaDBCommand = Nothing
         Try
             If vdbConnection IsNot Nothing Then
                 Dim xNumRows As Integer
-                Dim xVDBCommand As VistaDBCommand
                 xVDBCommand = New VistaDBCommand()
                 If xVDBCommand Is Nothing Then
                     Return enumErrorCode.exVDB4Command
@@ -646,7 +646,7 @@ Partial Public Class HWDatabase
             exLastException = e
             Return enumErrorCode.ecException
         Finally
-
+            If xVDBCommand IsNot Nothing Then xVDBCommand.Dispose()
         End Try
 
     End Function
