@@ -20,13 +20,14 @@ Partial Public Class HWDatabase
     ''' the CREATE runs.
     ''' </summary>
     Private Function CreateSequenceExternalTable() As enumErrorCode
+        Dim vdbCommand As VistaDBCommand = Nothing
         Try
 
             ' A missing connection skips all work and falls through to the exVDB4Connection return
             ' below. Only the reference is tested, not whether the connection is open.
             If (vdbConnection Is Nothing = False) Then
                 Dim hwReturnCode As Integer
-                Dim vdbCommand As New VistaDBCommand
+                vdbCommand = New VistaDBCommand
 
                 If (vdbCommand Is Nothing = True) Then
                     Return enumErrorCode.exVDB4Command
@@ -239,6 +240,10 @@ Partial Public Class HWDatabase
             exLastException = ex
             Return enumErrorCode.ecException
 
+        Finally
+            If (vdbCommand Is Nothing = False) Then
+                vdbCommand.Dispose()
+            End If
         End Try
     End Function
 
@@ -249,13 +254,14 @@ Partial Public Class HWDatabase
     ''' two.
     ''' </summary>
     Private Function CreateComponentExternalTable() As enumErrorCode
+        Dim vdbCommand As VistaDBCommand = Nothing
         Try
 
             ' Without a connection nothing is attempted, and exVDB4Connection is returned after
             ' the If block.
             If (vdbConnection Is Nothing = False) Then
                 Dim hwReturnCode As Integer
-                Dim vdbCommand As New VistaDBCommand
+                vdbCommand = New VistaDBCommand
 
                 If (vdbCommand Is Nothing = True) Then
                     Return enumErrorCode.exVDB4Command
@@ -456,6 +462,10 @@ Partial Public Class HWDatabase
             exLastException = ex
             Return enumErrorCode.ecException
 
+        Finally
+            If (vdbCommand Is Nothing = False) Then
+                vdbCommand.Dispose()
+            End If
         End Try
     End Function
 
@@ -464,12 +474,13 @@ Partial Public Class HWDatabase
     ''' the constraint ExtPinFK. Its steps, checks and return codes match the other two functions.
     ''' </summary>
     Private Function CreatePinExternalTable() As enumErrorCode
+        Dim vdbCommand As VistaDBCommand = Nothing
         Try
 
             ' A Nothing connection leads straight to exVDB4Connection.
             If (vdbConnection Is Nothing = False) Then
                 Dim hwReturnCode As Integer
-                Dim vdbCommand As New VistaDBCommand
+                vdbCommand = New VistaDBCommand
 
                 If (vdbCommand Is Nothing = True) Then
                     Return enumErrorCode.exVDB4Command
@@ -664,6 +675,10 @@ Partial Public Class HWDatabase
             exLastException = ex
             Return enumErrorCode.ecException
 
+        Finally
+            If (vdbCommand Is Nothing = False) Then
+                vdbCommand.Dispose()
+            End If
         End Try
     End Function
 
