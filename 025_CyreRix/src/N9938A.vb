@@ -84,6 +84,7 @@ Module N9938A
         Dim sResponse As String = ""
         Dim iStatus As Integer
         Dim iStatusObject As ErrorCode
+        Dim bInitialised As Boolean = False
 
         Try
             'open communication
@@ -108,8 +109,8 @@ Module N9938A
             ' Identity is checked before anything is configured, so a different instrument at the
             ' address gets ErrorCode.Instrument and is never preset.
             If iStatusObject <> 0 Then
-                ' Each step returns on its first failure; sessions opened above stay open and are
-                ' released only by Close.
+                ' Each step returns on its first failure, and the Finally below then closes the
+                ' sessions opened above.
                 Return iStatusObject
             End If
 
@@ -185,6 +186,7 @@ Module N9938A
             End If
 
             ' Reached only when every step above returned None.
+            bInitialised = True
             Return 0
 
         Catch Exception As System.Exception
@@ -192,6 +194,13 @@ Module N9938A
             ' the VISA status description.
             m_Exception = Exception
             Return ErrorCode.Exception
+        Finally
+            If Not bInitialised Then
+                If m_N9938Avi <> 0 Then viClose(m_N9938Avi)
+                m_N9938Avi = 0
+                If m_N9938Adefrm <> 0 Then viClose(m_N9938Adefrm)
+                m_N9938Adefrm = 0
+            End If
         End Try
     End Function
 
@@ -277,12 +286,18 @@ Module N9938A
 
             'deselect spectrum analyzer mode
             iStatusObject = SendCommand("INSTrument", "", "GTL", "", "", "", "", "")
-            ' A failure in either command returns before the sessions are closed, leaving both
-            ' handles set.
+            ' A failure in either command is still returned, and the sessions are closed in
+            ' either case.
             If iStatusObject <> 0 Then
                 Return iStatusObject
             End If
 
+            Return 0
+
+        Catch Exception As System.Exception
+            m_Exception = Exception
+            Return ErrorCode.Exception
+        Finally
             'close communication channel
             viClose(m_N9938Avi)
             m_N9938Avi = 0
@@ -290,12 +305,6 @@ Module N9938A
             ' neither viClose status is examined.
             viClose(m_N9938Adefrm)
             m_N9938Adefrm = 0
-
-            Return 0
-
-        Catch Exception As System.Exception
-            m_Exception = Exception
-            Return ErrorCode.Exception
         End Try
     End Function
 
@@ -362,7 +371,7 @@ Module N9938A
                 Return ErrorCode.Instrument
             Else
                 m_SerialNumber = strRet.Substring(29, 10)
-                m_Version = strRet.Substring(39)
+                m_Version = strRet.Substring(39).TrimEnd(ControlChars.Lf, ControlChars.NullChar)
             End If
             Return 0
         Catch Exception As System.Exception
@@ -890,12 +899,14 @@ Module N9938A
             End If
 
             ' "%200t" reads text up to the terminator into the 200-character builder, and the
-            ' reply (for example "1" for *OPC?) comes back through sResponse. Neither status on
-            ' this path reaches CheckStatus, so a timed-out read still returns None.
+            ' reply (for example "1" for *OPC?) comes back through sResponse. Both statuses on
+            ' this path go through CheckStatus, so a timed-out read returns ErrorCode.Exception.
             If bResponse Then
                 iStatus = viPrintf(m_N9938Avi, sQueryCommand)
+                CheckStatus(m_N9938Avi, iStatus)
                 strb = New System.Text.StringBuilder(200)
                 iStatus = viScanf(m_N9938Avi, "%200t", strb)
+                CheckStatus(m_N9938Avi, iStatus)
                 sResponse = strb.ToString()
             Else
                 iStatus = viPrintf(m_N9938Avi, sSendCommand)
