@@ -73,6 +73,7 @@ Module RSFSH4
         Dim szCommand As String
         Dim iStatus As Integer
         Dim ex As Exception
+        Dim bInitialised As Boolean = False
 
         szCommand = ""
 
@@ -87,8 +88,7 @@ Module RSFSH4
             CheckStatus(m_RSFSH4defrm, iStatus)
 
             ' Sets attribute &H3FFF001A to 25000 on the instrument session. The GetData overloads
-            ' change the same attribute when the average count is above 5, and only the next Init
-            ' sets 25000 again.
+            ' set the same attribute after their read when the average count is above 5.
             iStatus = visa32.viSetAttribute(m_RSFSH4vi, &H3FFF001A, 25000)
             CheckStatus(m_RSFSH4vi, iStatus)
 
@@ -167,12 +167,20 @@ Module RSFSH4
                 Return iReturnCode
             End If
 
+            bInitialised = True
             Return ErrorCode.None
 
         Catch exp As Exception
             ex = exp
             m_Exception = ex
             Return ErrorCode.Exception
+        Finally
+            If Not bInitialised Then
+                If m_RSFSH4vi <> 0 Then visa32.viClose(m_RSFSH4vi)
+                m_RSFSH4vi = 0
+                If m_RSFSH4defrm <> 0 Then visa32.viClose(m_RSFSH4defrm)
+                m_RSFSH4defrm = 0
+            End If
         End Try
 
     End Function
@@ -263,7 +271,7 @@ Module RSFSH4
 
     ''' <summary>
     ''' Sends *CLS, then closes the instrument session and the resource manager session and zeroes
-    ''' both handles. A failing *CLS returns its code before either session is closed.
+    ''' both handles. A failing *CLS still closes both sessions and then returns its code.
     ''' </summary>
     Public Function Close() As ErrorCode
         Dim iReturnCode As ErrorCode
@@ -271,9 +279,6 @@ Module RSFSH4
 
         Try
             iReturnCode = SendCommand("*CLS", "", "", "", "", "", "", "")
-            If (iReturnCode <> ErrorCode.None) Then
-                Return iReturnCode
-            End If
 
             ' The instrument session is closed before the resource manager that opened it.
             visa32.viClose(m_RSFSH4vi)
@@ -281,6 +286,10 @@ Module RSFSH4
 
             visa32.viClose(m_RSFSH4defrm)
             m_RSFSH4defrm = 0
+
+            If (iReturnCode <> ErrorCode.None) Then
+                Return iReturnCode
+            End If
 
             Return ErrorCode.None
 
@@ -364,7 +373,7 @@ Module RSFSH4
             'Get the serial number
             m_SerialNumber = szTemp.Substring(19, 19)
             'Get version
-            m_Version = szTemp.Substring(39) 'Return Rest
+            m_Version = szTemp.Substring(39).TrimEnd(ControlChars.Lf, ControlChars.NullChar) 'Return Rest
             Return ErrorCode.None
 
         Catch exp As Exception
@@ -588,9 +597,9 @@ Module RSFSH4
 
             'Set Channel Power measurement span to Sweep's span
             '*CALCULATE:MARKER:FUNCTION:CPOWER:BANDWIDTH ( 300e3 to 3e9 )
-            iReturnCode = SendCommand("CALCulate", "", "MARKer", "", "FUNCtion:CPOWer", "", "BANDwidth", ((Val(sStopFrequency) - Val(sStartFrequency)) / 2 + Val(sStartFrequency)).ToString())
-            ' The value sent above is the midpoint of start and stop as parsed by Val. Start 2.4e9
-            ' and stop 2.5e9 give (2.5e9 - 2.4e9) / 2 + 2.4e9 = 2.45e9, sent as 2450000000. Val
+            iReturnCode = SendCommand("CALCulate", "", "MARKer", "", "FUNCtion:CPOWer", "", "BANDwidth", (Val(sStopFrequency) - Val(sStartFrequency)).ToString())
+            ' The value sent above is the span from start to stop as parsed by Val. Start 2.4e9
+            ' and stop 2.5e9 give 2.5e9 - 2.4e9 = 1e8, sent as 100000000. Val
             ' always reads a period as the decimal point and stops at the first character it
             ' cannot parse.
             If (iReturnCode <> ErrorCode.None) Then
@@ -718,8 +727,13 @@ Module RSFSH4
             'Set Power measurement type to AVERAGE POWER
             '*CALCULATE:MARKER:FUNCTION:POWER:SELECT ( NDBDMODE | CPOWER | OBANDWIDTH | ALLTOGGLE | OBWPOWER )
             iReturnCode = SendCommand("CALCulate", "", "MARKer", "", "FUNCtion:POWer", "", "SELect", "CPOWer")
-            ' The command above turns on the channel power measurement. The *OPC? query that
-            ' follows blocks until pending operations complete.
+            ' The command above turns on the channel power measurement. The *OPC? query after the
+            ' sweep started below blocks until pending operations complete.
+            If (iReturnCode <> ErrorCode.None) Then
+                Return iReturnCode
+            End If
+
+            iReturnCode = SendCommand("INITiate", "", "IMMediate", "", "", "", "", "")
             If (iReturnCode <> ErrorCode.None) Then
                 Return iReturnCode
             End If
@@ -756,9 +770,9 @@ Module RSFSH4
                 Return iReturnCode
             End If
 
-            ' Val takes only the leading number in the reply and yields 0 when the text does not
-            ' begin with one.
-            dMeasurement = Val(szBuffer)
+            ' Val reads the RMS value after the first comma of the reply and yields 0 when the text
+            ' does not begin with a number.
+            dMeasurement = Val(Mid(szBuffer, InStr(szBuffer, ",") + 1))
             '*** Y-axis conversions using dB scale on FSH4
             Select Case Math.Abs(dMeasurement)
                 Case Is <= 0.000000000001
@@ -974,10 +988,13 @@ Module RSFSH4
 
             If bResponse Then
                 iStatus = visa32.viPrintf(m_RSFSH4vi, szQuery)
+                CheckStatus(m_RSFSH4vi, iStatus, False)
 
                 oStringBuffer = New System.Text.StringBuilder(200)
-                ' %200t reads text up to the terminator or 200 characters, whichever comes first.
+                ' %200t reads text up to the terminator or 200 characters, whichever comes first. A
+                ' failed write or read, such as a timed-out *OPC?, throws from CheckStatus.
                 iStatus = visa32.viScanf(m_RSFSH4vi, "%200t", oStringBuffer)
+                CheckStatus(m_RSFSH4vi, iStatus, False)
                 sResponse = oStringBuffer.ToString()
 
             Else
@@ -1026,10 +1043,10 @@ Module RSFSH4
                 Return ErrorCode.VisaError
             End If
 
-            ' The attribute is changed after the read, so the value 10000 applies to later
+            ' The attribute is changed after the read, so the value 25000 applies to later
             ' operations on the session, not to the read above.
             If iAverageCount > 5 Then
-                iStatus = visa32.viSetAttribute(m_RSFSH4vi, &H3FFF001A, 10000)
+                iStatus = visa32.viSetAttribute(m_RSFSH4vi, &H3FFF001A, 25000)
                 CheckStatus(m_RSFSH4vi, iStatus)
             End If
 
@@ -1057,14 +1074,14 @@ Module RSFSH4
     End Function
 
     ''' <summary>
-    ''' Reads at most 12 bytes into a 13-byte buffer and returns all 13 bytes as ASCII text in
+    ''' Reads at most 100 bytes into a 101-byte buffer and returns all 101 bytes as ASCII text in
     ''' sValue. Positions the read did not fill therefore appear as zero characters after the reply.
     ''' </summary>
     Private Function GetData(ByRef sValue As String, ByVal iAverageCount As Integer, ByVal bTrigger As Boolean) As ErrorCode
         Dim iStatus As Integer
         Dim iTotlaCharsToRead As Integer
         Dim iTopAppendedBytes As Integer
-        Dim baBuffer As Byte() = New Byte(12) {}
+        Dim baBuffer As Byte() = New Byte(100) {}
         Dim daWaveform As Double() = New Double(1) {}
         Dim baWaveForm As Byte()
         Dim ex As Exception
@@ -1072,7 +1089,7 @@ Module RSFSH4
         Try
             '                      It returns #41000, top giving "4" as top appended bytes, counted as 4, "1000" as the number of data bytes
             '#2444812345678901234567 ->
-            iStatus = visa32.viRead(m_RSFSH4vi, baBuffer, 12, iTotlaCharsToRead)
+            iStatus = visa32.viRead(m_RSFSH4vi, baBuffer, 100, iTotlaCharsToRead)
             CheckStatus(m_RSFSH4vi, iStatus)
 
             If iStatus < 0 Then
@@ -1081,7 +1098,7 @@ Module RSFSH4
             End If
 
             If iAverageCount > 5 Then
-                iStatus = visa32.viSetAttribute(m_RSFSH4vi, &H3FFF001A, 5000)
+                iStatus = visa32.viSetAttribute(m_RSFSH4vi, &H3FFF001A, 25000)
                 CheckStatus(m_RSFSH4vi, iStatus)
             End If
 
@@ -1180,7 +1197,7 @@ Module RSFSH4
             CheckStatus(m_RSFSH4vi, iStatus)
 
             If iAverageCount > 5 Then
-                ' Here the later attribute value is 20000, against 10000 and 5000 in the other
+                ' Here the later attribute value is 20000, against 25000 and 5000 in the other
                 ' overloads.
                 iStatus = visa32.viSetAttribute(m_RSFSH4vi, &H3FFF001A, 20000)
                 CheckStatus(m_RSFSH4vi, iStatus)

@@ -115,6 +115,13 @@ Public Class ExternalTests
         Dim img As Drawing.Image = Nothing
         Assert.Equal(6, ext.QueryImage(1, img))
     End Sub
+
+    <Fact>
+    Public Sub FSH4_VersionEndsWithItsIdentityReply()
+        Dim ext = Connected(1, "LAN", "FSH4", "localhost")
+        Assert.EndsWith("30", ext.GetVersion(1))
+        Assert.Equal(0, ext.Close(1))
+    End Sub
 End Class
 
 ' The plug-ins' own rules, without an instrument
