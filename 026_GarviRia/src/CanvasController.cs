@@ -182,12 +182,12 @@ namespace GarviRia
                 }
                 if (flipped && !flippedVertical)
                 {
-                    if (cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_WIDTH] > cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_HEIGHT])
+                    if (currentWidthROI > currentHeightROI)
                     {
                         exportXShift = -(Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2);
                         exportYShift = Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2;
                     }
-                    else if (cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_WIDTH] <= cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_HEIGHT])
+                    else if (currentWidthROI <= currentHeightROI)
                     {
                         exportXShift = Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2;
                         exportYShift = -(Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2);
@@ -195,12 +195,12 @@ namespace GarviRia
                 }
                 if (!flipped && flippedVertical)
                 {
-                    if (cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_WIDTH] > cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_HEIGHT])
+                    if (currentWidthROI > currentHeightROI)
                     {
                         exportXShift = -(Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2);
                         exportYShift = Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2;
                     }
-                    else if (cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_WIDTH] <= cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_HEIGHT])
+                    else if (currentWidthROI <= currentHeightROI)
                     {
                         exportXShift = Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2;
                         exportYShift = -(Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2);
@@ -208,12 +208,12 @@ namespace GarviRia
                 }
                 if (flipped && flippedVertical)
                 {
-                    if (cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_WIDTH] > cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_HEIGHT])
+                    if (currentWidthROI > currentHeightROI)
                     {
                         exportXShift = -(Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2);
                         exportYShift = Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2;
                     }
-                    else if (cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_WIDTH] <= cam.preview.CurrentRoiRect[Constants.FEATURE_ROI_PARAM_HEIGHT])
+                    else if (currentWidthROI <= currentHeightROI)
                     {
                         exportXShift = Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2;
                         exportYShift = -(Math.Abs(exportCanvas[0].ActualHeight - exportCanvas[0].ActualWidth) / 2);
