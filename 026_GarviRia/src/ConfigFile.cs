@@ -144,7 +144,7 @@ namespace GarviRia
                 cd.controllerPairings.Add(sin);
             }
 
-            using (Stream fs = File.Open(fn, FileMode.OpenOrCreate))
+            using (Stream fs = File.Open(fn, FileMode.Create))
             {
                 BinaryFormatter bf = new BinaryFormatter();
                 bf.Serialize(fs, cd);
