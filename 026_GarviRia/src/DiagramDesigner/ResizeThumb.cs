@@ -56,7 +56,7 @@ namespace DiagramDesigner
                         {
                             // When growing downward, the step returns early without publishing
                             // once the new bottom value reaches the bounding box's bottom edge.
-                            top = Canvas.GetBottom(designerItem) + deltaVertical;
+                            top = Canvas.GetTop(designerItem) + designerItem.Height + deltaVertical;
                             if (top >= designerItem.boundingBox.BottomRight.Y)
                                 return;
                             Canvas.SetBottom(designerItem, top);
