@@ -61,12 +61,13 @@ namespace GarviRia
 
                 NumberOfCamerasTextBox.Content = "" + numCamerasWithNonEmptyIp;
 
+                string previousMac = MACdropdown.SelectedValue as string;
                 MACdropdown.ItemsSource = macList;
                 if (macList.Count > 0)
                 {
                     // Setting the index raises SelectionChanged, which fills in the fields for
-                    // this first camera.
-                    MACdropdown.SelectedIndex = 0;
+                    // the previously selected camera, or the first camera if it is gone.
+                    MACdropdown.SelectedIndex = Math.Max(0, macList.IndexOf(previousMac));
                     IPconfigBox.IsEnabled = true;
                 }
                 else
@@ -84,9 +85,9 @@ namespace GarviRia
         private void Repopulate()
         {
             UpdateCameraList();
-            // Assumes the dropdown still has a selection after the list rebuild. SelectedValue
-            // being null would throw here.
-            if (cameraIdInformationArray.Any(c => c.MacAddress.String == MACdropdown.SelectedValue.ToString()))
+            // The dropdown may have no selection after the list rebuild, in which case nothing
+            // is filled in.
+            if (MACdropdown.SelectedValue != null && cameraIdInformationArray.Any(c => c.MacAddress.String == MACdropdown.SelectedValue.ToString()))
             {
                 var cam = cameraIdInformationArray.FirstOrDefault(c => c.MacAddress.String == MACdropdown.SelectedValue.ToString());
                 SerialTextbox.Content = cam.SerialNumber.ToString();
@@ -198,7 +199,7 @@ namespace GarviRia
         /// <param name="e"></param>
         private void MACdropdown_SelectionChanged(object sender, SelectionChangedEventArgs e)
         {
-            if (cameraIdInformationArray.Any(c => c.MacAddress.String == (sender as ComboBox).SelectedValue.ToString()))
+            if ((sender as ComboBox).SelectedValue != null && cameraIdInformationArray.Any(c => c.MacAddress.String == (sender as ComboBox).SelectedValue.ToString()))
             {
                 CameraIdInformation cam = cameraIdInformationArray.FirstOrDefault(c => c.MacAddress.String == (sender as ComboBox).SelectedValue.ToString());
                 SerialTextbox.Content = cam.SerialNumber.ToString();
@@ -347,9 +348,9 @@ namespace GarviRia
         private void Textbox_PreviewTextInput(object sender, TextCompositionEventArgs e)
         {
             // Checks the length before the new text is inserted, so a box holds at most 3 digits.
-            // Replacing selected text in a full box is blocked too. Pasted text does not go
+            // Selected text is not counted, since typing replaces it. Pasted text does not go
             // through this handler.
-            if (e.Text == null || !e.Text.All(char.IsDigit) || (sender as TextBox).Text.Length >= 3) e.Handled = true;
+            if (e.Text == null || !e.Text.All(char.IsDigit) || (sender as TextBox).Text.Length - (sender as TextBox).SelectionLength >= 3) e.Handled = true;
             else
             {
                 UpdateButton.IsEnabled = true;
