@@ -24,7 +24,7 @@ namespace Logging
         public LogFile()
         {
             string appfoder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData);
-            fileName = appfoder + "/LanleVan/LanleVan Capture Log - " + DateTime.Now.ToString("yyyy-MM-dd_hh-mm-ss") + ".txt" ;
+            fileName = appfoder + "/LanleVan/LanleVan Capture Log - " + DateTime.Now.ToString("yyyy-MM-dd_HH-mm-ss") + ".txt" ;
 
             FileInfo file = new FileInfo(fileName);
             file.Directory.Create(); // If the directory already exists, this method does nothing.
@@ -50,6 +50,7 @@ namespace Logging
             }
 
             var logsetting = rk.GetValue("Loglevel");
+            rk.Close();
             if (logsetting == null)
             {
                 return;
