@@ -92,13 +92,14 @@ namespace GarviRia.Models
         public string CurrentPolarity
         {
             get { return _currentPolarity; }
-            // Skips equal values, and also raises no change notification.
+            // Skips equal values.
             set
             {
                 if (_currentPolarity == value)
                     return;
 
                 _currentPolarity = value;
+                RaisePropertyChangedEvent("CurrentPolarity");
             }
         }
 
