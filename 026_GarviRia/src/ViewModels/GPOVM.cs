@@ -172,7 +172,7 @@ namespace GarviRia.ViewModels
                 Array.Copy(p, currentVals, NumParams);
 
                 //Stop the stream if needed. Pulse and other modes cannot be set while streaming
-                if (cam.bIsStream && !cam.FeatureSupportsFlag((int)Constants.FEATURE_TRIGGER, (uint)FeatureFlags.SETTABLE_WHILE_STREAMING))
+                if (cam.bIsStream && !cam.FeatureSupportsFlag((int)Constants.FEATURE_GPIO, (uint)FeatureFlags.SETTABLE_WHILE_STREAMING))
                 {
                     // The stream is restarted at the end only when this method stopped it, so a
                     // stream that was already stopped stays stopped.
@@ -513,6 +513,8 @@ namespace GarviRia.ViewModels
             {
                 if (inputStatusThread != null)
                 {
+                    if (!runStatusUpdate)
+                        inputStatusThread.Join();
                     if (!inputStatusThread.IsAlive)
                     {
                         inputStatusThread = new Thread(InputStatusUpdate);
@@ -556,9 +558,10 @@ namespace GarviRia.ViewModels
         {
             FeatureFlags fFlags = 0;
             float[] p1 = new float[6];
-            p1[Constants.FEATURE_GPIO_PARAM_GPIO_INDEX] = float.Parse(CurrentGPO.Id);
+            GPO gpo = CurrentGPO;
+            p1[Constants.FEATURE_GPIO_PARAM_GPIO_INDEX] = float.Parse(gpo.Id);
             p1[Constants.FEATURE_GPIO_PARAM_MODE] = Constants.GPIO_MODE_INPUT;
-            if (CurrentGPO.CurrentPolarity == "Negative")
+            if (gpo.CurrentPolarity == "Negative")
             {
                 p1[Constants.FEATURE_GPIO_PARAM_POLARITY] = Constants.POLARITY_NEGATIVE;
             }
@@ -577,7 +580,7 @@ namespace GarviRia.ViewModels
                     {
                         if (Api.IsSuccess(Api.GetFeature(cam.hCamera, Constants.FEATURE_GPIO, ref fFlags, ref numParams, p1)))
                         {
-                            CurrentGPO.Status = (int)(p1[Constants.FEATURE_GPIO_PARAM_PARAM_1]);
+                            gpo.Status = (int)(p1[Constants.FEATURE_GPIO_PARAM_PARAM_1]);
                         }
                     }
                     Thread.Sleep(250);
