@@ -205,7 +205,7 @@ namespace GarviRia.Views
 			}
 
 			// Update the bit rate slider to match the current frame rate
-			if (this.AutoBitRate.IsChecked == true || !this.loadedOnce)
+			if (this.AutoBitRate.IsChecked == true || (!this.loadedOnce && !File.Exists(this.xmlFileName)))
 			{
 				UpdateBitrateSlider(true);
 			}
@@ -222,12 +222,14 @@ namespace GarviRia.Views
 		private void Browse_Click(object sender, RoutedEventArgs e)
 		{
 			Window window = Window.GetWindow(this);
-			System.Windows.Forms.FolderBrowserDialog folderDialog = new System.Windows.Forms.FolderBrowserDialog();
-			folderDialog.Description = "Please select a folder.";
-
-			if (folderDialog.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+			using (System.Windows.Forms.FolderBrowserDialog folderDialog = new System.Windows.Forms.FolderBrowserDialog())
 			{
-				this.capLocVideo.Text = folderDialog.SelectedPath;
+				folderDialog.Description = "Please select a folder.";
+
+				if (folderDialog.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+				{
+					this.capLocVideo.Text = folderDialog.SelectedPath;
+				}
 			}
 		}
 
@@ -236,7 +238,7 @@ namespace GarviRia.Views
 		private void MatchCaptureCheckbox_Click(object sender, RoutedEventArgs e)
 		{
 			// When this is checked, we don't let users change the FPS
-			this.FramesPerSecond.IsEnabled = !this.FramesPerSecond.IsEnabled;
+			this.FramesPerSecond.IsEnabled = this.MatchCaptureCheckbox.IsChecked != true;
 
 			if (!this.FramesPerSecond.IsEnabled)
 			{

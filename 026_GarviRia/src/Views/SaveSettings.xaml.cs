@@ -94,12 +94,14 @@ namespace GarviRia.Views
         {
             Window win = Window.GetWindow(this);
 
-            System.Windows.Forms.FolderBrowserDialog open = new System.Windows.Forms.FolderBrowserDialog();
-            open.Description = "Please select a folder.";
-
-            if(open.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+            using (System.Windows.Forms.FolderBrowserDialog open = new System.Windows.Forms.FolderBrowserDialog())
             {
-                SettingsLoc.Text = open.SelectedPath;
+                open.Description = "Please select a folder.";
+
+                if(open.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+                {
+                    SettingsLoc.Text = open.SelectedPath;
+                }
             }
         }
         /// <summary>
