@@ -757,10 +757,11 @@ namespace GarviRia.Views
                 wO.Top = temp2.Y + 50;
                 wO.Left = temp2.X + 55;
                 wO.ShowDialog();
+                cam.GetFeatureFromCamera(Feature.FrameRate, ref flags, ref parms);
             }
             else
             {
-                cam.GetFeatureFromCamera(Feature.Exposure, ref flags, ref parms);
+                cam.GetFeatureFromCamera(Feature.FrameRate, ref flags, ref parms);
             }
             // Both branches read into the shared parms field, and element 0 is then used as the
             // frame rate.
@@ -781,6 +782,7 @@ namespace GarviRia.Views
                 CameraFeature feature = new CameraFeature();
                 if (!Api.IsSuccess(Api.GetCameraFeatures(cam.hCamera, Feature.FrameRate, ref feature)))
                 {
+                    FrameRateSlider.ValueChanged += FrameRateSlider_ValueChanged;
                     return;
                 }
                 FrameRateSlider.Minimum = (double)feature.parameters[0].MinimumValue;
@@ -794,6 +796,7 @@ namespace GarviRia.Views
                     float[] parms = new float[1];
                     if (!Api.IsSuccess(cam.GetFeatureFromCamera(Feature.FrameRate, ref flags, ref parms)))
                     {
+                        FrameRateSlider.ValueChanged += FrameRateSlider_ValueChanged;
                         return;
                     }
                     FrameRateSlider.Value = parms[0];
@@ -816,6 +819,7 @@ namespace GarviRia.Views
                 CameraFeature feature = new CameraFeature();
                 if (!Api.IsSuccess(Api.GetCameraFeatures(cam.hCamera, Feature.Exposure, ref feature)))
                 {
+                    ExposureSlider.ValueChanged += ExposureSlider_ValueChanged;
                     return;
                 }
 
@@ -868,9 +872,10 @@ namespace GarviRia.Views
                     float[] floats = new float[1];
                     if (!Api.IsSuccess(cam.GetFeatureFromCamera(Feature.Exposure, ref featureFlags, ref floats)))
                     {
+                        ExposureSlider.ValueChanged += ExposureSlider_ValueChanged;
                         return;
                     }
-                    ExposureSlider.Value = floats[0];
+                    ExposureSlider.Value = container.MillisecondsToSliderScale(floats[0] * 1000.0f);
                 }
                 ExposureSlider.ValueChanged += ExposureSlider_ValueChanged;
             }
