@@ -117,7 +117,7 @@ namespace GarviRia.Views
             {
                 cam.preview.ShowAutoRoiBox(false);
             }
-            else if (cam.preview.AutoRadioButton.IsChecked == true)
+            else if (cam.preview.FocusRadioButton.IsChecked == true)
             {
                 cam.preview.FocusClick();
             }
