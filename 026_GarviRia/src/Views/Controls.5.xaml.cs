@@ -473,6 +473,8 @@ namespace GarviRia.Views
                 parameters[0] = 2;
             else
                 parameters[0] = 1;
+
+            Api.SetFeature(cam.hCamera, feature, flag, noParameters, parameters);
         }
 
         //PTP slave only	
