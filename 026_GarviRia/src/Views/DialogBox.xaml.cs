@@ -24,7 +24,7 @@ public partial class DialogBox
     public DialogBox(string messageText, DialogBoxButton button, DialogBoxImage image, string title)
     {
         this.Title = title;
-        this.CreateDialogBox(messageText, null, button, image);
+        this.CreateDialogBox(messageText, title, button, image);
     }
 
     public DialogBox(string messageText, string caption, DialogBoxButton button, DialogBoxImage image)
