@@ -207,9 +207,8 @@ namespace GarviRia.Views
             if (LoadfromMemory.IsChecked == true) //Load from user memory
             {
 
-                // This always loads user channel 1, whatever entry is picked in the memory channel
-                // combo box.
-                var ret = PixeLINK.Api.LoadSettings(cam.hCamera, MemoryChannel.USER_MEMORY_CHANNEL_1);
+                // This loads the user channel picked in the memory channel combo box.
+                var ret = PixeLINK.Api.LoadSettings(cam.hCamera, (MemoryChannel)(int)UserSettings.SelectedValue);
                 if (bStream)
                 {
                     cam.StartStream();
