@@ -29,6 +29,7 @@ namespace GarviRia.Views
             // Setting IsChecked here raises the Checked handlers, so UpdateXml can run and save
             // before the dialog is shown. The tool tips box is set last, so the last save matches
             // its stored value. Radio buttons raise no Click here, so changesMade stays false.
+            bool storedToolTips = ((App)Application.Current).EnableToolTips;
             this.DemoCheckBox.IsChecked = main.DemonstrationMode;
             if (((App)Application.Current).displaySetting == DisplaySetting.Measurement)
                 Measurement.IsChecked = true;
@@ -40,7 +41,7 @@ namespace GarviRia.Views
             else
                 Dark.IsChecked = true;
 
-            ToolTipsCheckBox.IsChecked = ((App)Application.Current).EnableToolTips;
+            ToolTipsCheckBox.IsChecked = storedToolTips;
              
 
         }
