@@ -75,13 +75,17 @@ namespace GarviRia.Views
                             + roiBox.Height
                             - CurrentRoiRect[1])/roiScaleY*MeasurementCanvases[0].Height*1)
                 };
-                // These lists are replaced on each redraw. The four corner lists are not replaced,
-                // so they keep growing, and the code below reads only indexes 0 to 3 from them.
+                // These lists are replaced on each redraw. The four corner lists are emptied
+                // instead, and the code below reads only indexes 0 to 3 from them.
                 grabRectangles = new List<Rectangle>();
                 topGrabLines = new List<Line>();
                 rightGrabLines = new List<Line>();
                 bottomGrabLines = new List<Line>();
                 leftGrabLines = new List<Line>();
+                cornerRectangleZeros.Clear();
+                cornerRectangleOnes.Clear();
+                cornerRectangleTwos.Clear();
+                cornerRectangleThrees.Clear();
                 // Creates one set of hit targets for each canvas. The placement below indexes 0
                 // through 3 directly, which means numberOfCanvases must be at least 4, and at
                 // least as many MeasurementCanvases must exist.
