@@ -632,8 +632,8 @@ namespace GarviRia.Views
             // Update the camera
             int paramCount;
 
-            // If the camera rejects the ROI, the method stops here. The box and its controls are
-            // already hidden, and none of the state below is updated.
+            // If the camera rejects the ROI, the previous ROI and controls are restored and the
+            // method stops here. None of the state below is updated.
             if (Api.IsSuccess(cam.SetFeature(Feature.ROI, roi, true, FeatureFlags.MANUAL)))
             {
                 FeatureFlags readFlags = new FeatureFlags();
@@ -644,6 +644,10 @@ namespace GarviRia.Views
             }
             else
             {
+                CancelRoiBox();
+                cam.ResetBufferSize();
+                (controlsContainer.metrology.Content as Metrology).MetrologyStuff.IsEnabled = true;
+                cam.preview.RedrawMeasurements();
                 return;
             }
 
