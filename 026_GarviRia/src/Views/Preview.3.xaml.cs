@@ -462,9 +462,11 @@ namespace GarviRia.Views
                 MeasurementCanvases[index].Cursor = Cursors.Arrow;
                 float[] roi = new float[4];
                 FeatureFlags flags = 0;
-                // The ROI is read again from the camera here, so the final point is scaled with
-                // the camera's current ROI size, not the stored roiX and roiY.
+                // The ROI is read again from the camera here (or CurrentRoiRect with no camera),
+                // so the final point is scaled with the current ROI size, not the stored roiX and roiY.
                 cam.GetFeatureFromCamera(Feature.Roi, ref flags, ref roi);
+                if (!cam.IsCamera)
+                    roi = CurrentRoiRect;
                 polylineCreateInProgress = false;
                 Point min = new Point((e.GetPosition(MeasurementCanvases[index])).X * roi[2] / MeasurementCanvases[index].Width, (e.GetPosition(MeasurementCanvases[index])).Y * roi[3] / MeasurementCanvases[index].Height);
                 min = new Point(Math.Round(min.X + CurrentRoiRect[0], MidpointRounding.ToEven), Math.Round(min.Y + CurrentRoiRect[1], MidpointRounding.ToEven));
@@ -485,6 +487,8 @@ namespace GarviRia.Views
                 float[] roi = new float[4];
                 FeatureFlags flags = 0;
                 cam.GetFeatureFromCamera(Feature.Roi, ref flags, ref roi);
+                if (!cam.IsCamera)
+                    roi = CurrentRoiRect;
                 polygonCreateInProgress = false;
                 Point min = new Point((e.GetPosition(MeasurementCanvases[index])).X * roi[2] / MeasurementCanvases[index].Width, (e.GetPosition(MeasurementCanvases[index])).Y * roi[3] / MeasurementCanvases[index].Height);
                 min = new Point(Math.Round(min.X + CurrentRoiRect[0], MidpointRounding.ToEven), Math.Round(min.Y + CurrentRoiRect[1], MidpointRounding.ToEven));
