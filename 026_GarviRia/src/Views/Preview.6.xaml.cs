@@ -74,7 +74,7 @@ namespace GarviRia.Views
                             // branches, which compare it as a whole.
                             if (draggedMeasurement.LabelUid.Any(s => s == element.Uid))
                             {
-                                ((element as Label)).Content = "(" + Metrology.RoundToSignifigantFigures((draggedMeasurement.StartPosition.X / draggedMeasurement.ActiveCalibration.PixelsPerUnit).ToString(), activeCalibration.SignifigantFigures) + draggedMeasurement.ActiveCalibration.Units + "," + Math.Round(draggedMeasurement.StartPosition.Y / draggedMeasurement.ActiveCalibration.PixelsPerUnit, activeCalibration.SignifigantFigures) + draggedMeasurement.ActiveCalibration.Units + ")";
+                                ((element as Label)).Content = "(" + Metrology.RoundToSignifigantFigures((draggedMeasurement.StartPosition.X / draggedMeasurement.ActiveCalibration.PixelsPerUnit).ToString(), activeCalibration.SignifigantFigures) + draggedMeasurement.ActiveCalibration.Units + "," + Metrology.RoundToSignifigantFigures((draggedMeasurement.StartPosition.Y / draggedMeasurement.ActiveCalibration.PixelsPerUnit).ToString(), activeCalibration.SignifigantFigures) + draggedMeasurement.ActiveCalibration.Units + ")";
                                 // Image to canvas is the inverse: subtract the region origin,
                                 // divide by the region size, multiply by the canvas size. Example:
                                 // (500 - 100) / 1600 * 800 = 200. Adding half the ellipse width
@@ -541,15 +541,15 @@ namespace GarviRia.Views
                                 {
                                     (element as Label).Foreground = handleBrush;
                                     double pixPerUnit = activeCalibration.PixelsPerUnit;
-                                    // Adds the first point again at the end so that the last edge
+                                    // Adds the first point again at the end of a local copy so that the last edge
                                     // closes back to the start. Take(Count - 1) then pairs each
                                     // point with the next one, including this added one.
-                                    draggedMeasurement.Points.Add(draggedMeasurement.Points[0]);
+                                    List<Point> closedPoints = draggedMeasurement.Points.Concat(new[] { draggedMeasurement.Points[0] }).ToList();
                                     // Example: a unit square (0,0), (1,0), (1,1), (0,1) gives
                                     // terms 0, 1, 0, -2, whose sum is -2, and abs(-2) / 2 = 1.
                                     // Taking Abs makes the result the same whether the points run
                                     // clockwise or anticlockwise.
-                                    double area = Math.Abs(draggedMeasurement.Points.Take(draggedMeasurement.Points.Count - 1).Select((p, j) => (draggedMeasurement.Points[j + 1].X / pixPerUnit - p.X / pixPerUnit) * (draggedMeasurement.Points[j + 1].Y / pixPerUnit + p.Y / pixPerUnit)).Sum() / 2);
+                                    double area = Math.Abs(closedPoints.Take(closedPoints.Count - 1).Select((p, j) => (closedPoints[j + 1].X / pixPerUnit - p.X / pixPerUnit) * (closedPoints[j + 1].Y / pixPerUnit + p.Y / pixPerUnit)).Sum() / 2);
                                     (element as Label).Content = Math.Round(area, 3) + activeCalibration.Units + "²";
 
                                     Point maxPoint = new Point(0, 0);
