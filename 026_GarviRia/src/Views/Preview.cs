@@ -4,6 +4,7 @@ using System.Collections.ObjectModel;
 using System.ComponentModel;
 using System.IO;
 using System.Linq;
+using System.Runtime.InteropServices;
 using System.Threading;
 using System.Windows;
 using System.Windows.Controls;
@@ -286,7 +287,7 @@ namespace GarviRia.Views
                     // the height is the text after the last 'x', so "640x480" gives 640 and 480.
                     // An entry with no 'x' makes Substring throw.
                     if (int.Parse(size.Substring(0, size.IndexOf('x'))) > CurrentRoiRect[(int)Constants.FEATURE_ROI_PARAM_WIDTH]
-                        || int.Parse(size.Substring(size.LastIndexOf('x') + 1)) < CurrentRoiRect[(int)Constants.FEATURE_ROI_PARAM_HEIGHT])
+                        || int.Parse(size.Substring(size.LastIndexOf('x') + 1)) > CurrentRoiRect[(int)Constants.FEATURE_ROI_PARAM_HEIGHT])
                     {
                         StringSizes.Remove(size);
                     }
@@ -353,11 +354,19 @@ namespace GarviRia.Views
                 // First throws if "100%" is absent, so that entry has to stay in ZoomSizes.
                 selectedZoom = ZoomSizes.First(s => s == "100%");
                 dim = CalculateNewDimensionsForImage(cam.virtualCamera.DisplayBitmap);
-                bitmap = new WriteableBitmap(System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(
-                    cam.virtualCamera.DisplayBitmap.GetHbitmap(),
-                    IntPtr.Zero,
-                    Int32Rect.Empty,
-                    BitmapSizeOptions.FromEmptyOptions()));
+                IntPtr hBitmap = cam.virtualCamera.DisplayBitmap.GetHbitmap();
+                try
+                {
+                    bitmap = new WriteableBitmap(System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(
+                        hBitmap,
+                        IntPtr.Zero,
+                        Int32Rect.Empty,
+                        BitmapSizeOptions.FromEmptyOptions()));
+                }
+                finally
+                {
+                    DeleteObject(hBitmap);
+                }
 
                 // Nudge the main window so the layout is recalculated
                 Application.Current.MainWindow.Height = Application.Current.MainWindow.Height + 1d;
@@ -368,8 +377,8 @@ namespace GarviRia.Views
                 // This clears any application-wide cursor override, for example a wait cursor set
                 // while loading.
                 Mouse.OverrideCursor = null;
-                scroller.ScrollToVerticalOffset(bitmap.Width / 2d);
-                scroller.ScrollToHorizontalOffset(bitmap.Height / 2d);
+                scroller.ScrollToVerticalOffset(bitmap.Height / 2d);
+                scroller.ScrollToHorizontalOffset(bitmap.Width / 2d);
                 statusBar.Visibility = Visibility.Collapsed;
                 // The status bar is collapsed and its row is set to zero height, so it takes up no
                 // space in the grid.
@@ -381,6 +390,9 @@ namespace GarviRia.Views
             RedrawMeasurements();
             SetMagnificationText("");
         }
+
+        [DllImport("gdi32.dll")]
+        private static extern bool DeleteObject(IntPtr hObject);
 
         public BitmapImage Convertb(System.Drawing.Bitmap img)
         {
