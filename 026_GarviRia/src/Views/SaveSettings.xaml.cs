@@ -162,9 +162,8 @@ namespace GarviRia.Views
                 // save succeeded, so video resumes even on failure. The result is checked only
                 // once streaming is back.
                 cam.StopStream(false);
-                // The user memory channel is fixed here. The Memory combo box selection is not
-                // read by this handler.
-                ReturnCode ret = Api.SaveSettings(cam.hCamera, MemoryChannel.USER_1);
+                // The user memory channel is taken from the Memory combo box selection.
+                ReturnCode ret = Api.SaveSettings(cam.hCamera, (MemoryChannel)(int)Memory.SelectedValue);
                 cam.StartStream();
                 if (Api.IsSuccess(ret))
                 {
