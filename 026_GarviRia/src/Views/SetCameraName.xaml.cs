@@ -32,7 +32,8 @@ namespace GarviRia.Views
             {
                 DialogBox dlg = new DialogBox("No Cameras Found", DialogBoxButton.OK, DialogBoxImage.Error);
                 dlg.ShowDialog();
-                this.Close();
+                this.Loaded += (s, args) => this.Close();
+                return;
             }
 
             this.CameraComboBox.ItemsSource = cameraSerials;
