@@ -124,7 +124,7 @@ namespace GarviRia.Views
       else
       {
         // The type index comes from a camera float; an index outside triggerTypeNames throws here
-        // and sets configLoad to false, which also skips the GPIO load below.
+        // and sets configLoad to false, which skips updating the trigger details below.
         try
         {
           vmTrigger.CurrentTrigger.CurrentType = Constants.triggerTypeNames[(int)parms[1]];
@@ -143,15 +143,18 @@ namespace GarviRia.Views
           vmTrigger.UpdateTrigger(new object());
           vmTrigger.Enabled = true;
         }
-        catch
+        catch (Exception ex)
         {
+          ((App)System.Windows.Application.Current).logger.MyLogFile("LoadSettings ", ex.Message);
           configLoad = false;
         }
       }
 
       if (configLoad)
-      {
         triggerDetails.IsEnabled = vmTrigger.Enabled;
+
+      // The GPIO settings are loaded whether or not the trigger settings were.
+      {
         parms = new[] { 0f, 0f, 0f, 0f, 0f, 0f };
         numParmas = 6;
         flags = 0;
@@ -365,7 +368,11 @@ namespace GarviRia.Views
       if (!vmTrigger.Enabled)
       {
 
-        Api.IsSuccess(vmTrigger.UpdateTrigger(new object()));
+        if (!Api.IsSuccess(vmTrigger.UpdateTrigger(new object())))
+        {
+          triggerDetails.IsEnabled = vmTrigger.Enabled;
+          return;
+        }
         vmTrigger.Enabled = true;
         if (vmTrigger.CurrentTrigger.CurrentType == Constants.triggerTypeNames[1])
         {
