@@ -29,6 +29,8 @@ namespace GarviRia.Views
     /// </summary>
     public partial class Preview : UserControl
     {
+        private bool roiEventsSubscribed;
+
         private void LoadPreview(object sender, RoutedEventArgs e)
         {
             Stopwatch sw = new Stopwatch();
@@ -107,7 +109,7 @@ namespace GarviRia.Views
             }
 
             // bLoading is cleared before the message-hub subscription below is added. The
-            // subscription is added each time this handler runs.
+            // subscription is added only the first time this handler runs.
             bLoading = false;
             e.Handled = true;
 
@@ -116,6 +118,9 @@ namespace GarviRia.Views
             // unsupported, 1 is used so maxSharpness is never zero.
             maxSharpness = sharpnessCamFeature.IsSupported ? (float)sharpnessCamFeature.parameters[4].MaximumValue : 1;
 
+            if (!roiEventsSubscribed)
+            {
+            roiEventsSubscribed = true;
             ((App)Application.Current).messageHub.Subscribe<RoiEvents>((m) =>
             {
                 // RoiEvents arrive through the application-wide message hub, so every preview
@@ -226,6 +231,7 @@ namespace GarviRia.Views
                 width.Text = changedRoi[(int)Constants.FEATURE_ROI_PARAM_WIDTH].ToString("F0");
                 height.Text = changedRoi[(int)Constants.FEATURE_ROI_PARAM_HEIGHT].ToString("F0");
             });
+            }
             ZoomSizeSettings.MaskType = MaskType.RegEx;
             // The zoom box accepts either a number or the literal "Fill".
             ZoomSizeSettings.Mask = @"\d+(\R.\d{0,2})|\Fill";
