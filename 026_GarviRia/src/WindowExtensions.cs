@@ -28,9 +28,9 @@ namespace GarviRia
             IntPtr hwnd = new WindowInteropHelper(window).Handle;
             var currentStyle = GetWindowLong(hwnd, GWL_STYLE);
 
-            // Only the maximize bit is cleared, so all other style bits, including the minimize
-            // box, stay as they were.
-            SetWindowLong(hwnd, GWL_STYLE, (currentStyle & ~WS_MAXIMIZEBOX));
+            // Only the maximize and minimize bits are cleared, so all other style bits
+            // stay as they were.
+            SetWindowLong(hwnd, GWL_STYLE, (currentStyle & ~WS_MAXIMIZEBOX & ~WS_MINIMIZEBOX));
         }
     }
 }
