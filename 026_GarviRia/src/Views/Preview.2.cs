@@ -644,10 +644,7 @@ namespace GarviRia.Views
             }
             else
             {
-                CancelRoiBox();
-                cam.ResetBufferSize();
-                (controlsContainer.metrology.Content as Metrology).MetrologyStuff.IsEnabled = true;
-                cam.preview.RedrawMeasurements();
+                Cancel_Click(sender, e);
                 return;
             }
 
