@@ -757,14 +757,10 @@ namespace GarviRia.Views
                 wO.Top = temp2.Y + 50;
                 wO.Left = temp2.X + 55;
                 wO.ShowDialog();
-                cam.GetFeatureFromCamera(Feature.FrameRate, ref flags, ref parms);
             }
-            else
-            {
-                cam.GetFeatureFromCamera(Feature.FrameRate, ref flags, ref parms);
-            }
-            // Both branches read into the shared parms field, and element 0 is then used as the
-            // frame rate.
+            cam.GetFeatureFromCamera(Feature.FrameRate, ref flags, ref parms);
+            // The frame rate is read into the shared parms field, and element 0 is then used as
+            // the frame rate.
             FrameRateSlider.Value = parms[0];
             FrameRateTextbox.Text = Math.Round(parms[0], 4).ToString();
         }
