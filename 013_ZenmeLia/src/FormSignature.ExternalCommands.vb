@@ -86,7 +86,7 @@ Partial Public Class FormSignature
                 Buffer.BlockCopy(mSig.HardwareWaveform, 0, bWaveform, 0, Buffer.ByteLength(mSig.HardwareWaveform))
 
                 ReDim varArray(1)
-                varArray(1) = CType(bWaveform, Object)
+                varArray(1) = bWaveform
             End If
 
             If mSig.HardwareImage Is Nothing = False Then
@@ -101,12 +101,12 @@ Partial Public Class FormSignature
                     strQuery += "Picture = @Data2, "
 
                     ReDim Preserve varArray(2)
-                    varArray(2) = CType(bPicture, Object)
+                    varArray(2) = bPicture
                 Else
                     strQuery += "Picture = @Data1, "
 
                     ReDim varArray(1)
-                    varArray(1) = CType(bPicture, Object)
+                    varArray(1) = bPicture
                 End If
                 ms.Dispose()
             End If
@@ -133,10 +133,10 @@ Partial Public Class FormSignature
                         ' Waveform and Picture are only replaced when the capture had them, so a
                         ' capture without an image keeps the stored picture, while the three
                         ' readings are always overwritten.
-                        mSig.dtSigData.Rows(0).Item("Waveform") = CType(bWaveform, Object)
+                        mSig.dtSigData.Rows(0).Item("Waveform") = bWaveform
                     End If
                     If mSig.HardwareImage Is Nothing = False Then
-                        mSig.dtSigData.Rows(0).Item("Picture") = CType(bPicture, Object)
+                        mSig.dtSigData.Rows(0).Item("Picture") = bPicture
                     End If
                     mSig.dtSigData.Rows(0).Item("Reading") = mSig.HardwareReading
                     mSig.dtSigData.Rows(0).Item("Reading2") = mSig.HardwareReading2
@@ -166,10 +166,10 @@ Partial Public Class FormSignature
                     m_SigsTS(ConvertToInteger(mSig.sig.Tag)).HardwareSet = False
                     m_SigsTS(ConvertToInteger(mSig.sig.Tag)).sig.Invalidate()
                     If mSig.HardwareWaveform Is Nothing = False Then
-                        mSig.dtSigData.Rows(0).Item("Waveform") = CType(bWaveform, Object)
+                        mSig.dtSigData.Rows(0).Item("Waveform") = bWaveform
                     End If
                     If mSig.HardwareImage Is Nothing = False Then
-                        mSig.dtSigData.Rows(0).Item("Picture") = CType(bPicture, Object)
+                        mSig.dtSigData.Rows(0).Item("Picture") = bPicture
                     End If
                     mSig.dtSigData.Rows(0).Item("Reading") = mSig.HardwareReading
                     mSig.dtSigData.Rows(0).Item("Reading2") = mSig.HardwareReading2
@@ -314,7 +314,7 @@ Partial Public Class FormSignature
                                 Buffer.BlockCopy(mSig.HardwareWaveform, 0, bWaveform, 0, Buffer.ByteLength(mSig.HardwareWaveform))
 
                                 ReDim varArray(1)
-                                varArray(1) = CType(bWaveform, Object)
+                                varArray(1) = bWaveform
                             End If
 
                             If mSig.HardwareImage Is Nothing = False Then
@@ -325,12 +325,12 @@ Partial Public Class FormSignature
                                     strQuery += "Picture = @Data2, "
 
                                     ReDim Preserve varArray(2)
-                                    varArray(2) = CType(bPicture, Object)
+                                    varArray(2) = bPicture
                                 Else
                                     strQuery += "Picture = @Data1, "
 
                                     ReDim varArray(1)
-                                    varArray(1) = CType(bPicture, Object)
+                                    varArray(1) = bPicture
                                 End If
                                 ms.Dispose()
                             End If
@@ -351,10 +351,10 @@ Partial Public Class FormSignature
                                     m_Signatures(ConvertToInteger(mSig.sig.Tag)).HardwareSet = False
                                     m_Signatures(ConvertToInteger(mSig.sig.Tag)).sig.Invalidate()
                                     If mSig.HardwareWaveform Is Nothing = False Then
-                                        mSig.dtSigData.Rows(0).Item("Waveform") = CType(bWaveform, Object)
+                                        mSig.dtSigData.Rows(0).Item("Waveform") = bWaveform
                                     End If
                                     If mSig.HardwareImage Is Nothing = False Then
-                                        mSig.dtSigData.Rows(0).Item("Picture") = CType(bPicture, Object)
+                                        mSig.dtSigData.Rows(0).Item("Picture") = bPicture
                                     End If
                                     mSig.dtSigData.Rows(0).Item("Reading") = mSig.HardwareReading
                                     mSig.dtSigData.Rows(0).Item("Reading2") = mSig.HardwareReading2
@@ -383,10 +383,10 @@ Partial Public Class FormSignature
                                     m_SigsTS(ConvertToInteger(mSig.sig.Tag)).HardwareSet = False
                                     m_SigsTS(ConvertToInteger(mSig.sig.Tag)).sig.Invalidate()
                                     If mSig.HardwareWaveform Is Nothing = False Then
-                                        mSig.dtSigData.Rows(0).Item("Waveform") = CType(bWaveform, Object)
+                                        mSig.dtSigData.Rows(0).Item("Waveform") = bWaveform
                                     End If
                                     If mSig.HardwareImage Is Nothing = False Then
-                                        mSig.dtSigData.Rows(0).Item("Picture") = CType(bPicture, Object)
+                                        mSig.dtSigData.Rows(0).Item("Picture") = bPicture
                                     End If
                                     mSig.dtSigData.Rows(0).Item("Reading") = mSig.HardwareReading
                                     mSig.dtSigData.Rows(0).Item("Reading2") = mSig.HardwareReading2

@@ -314,7 +314,7 @@ Partial Public Class FormSignature
                         ' example a Delay of "0.05" becomes 50.
                         eError = g_Tracker.SetSignatureSettings( _
                             CType(0, Short), CType(1, Short), CType(0, Short), CType(0, Short), _
-                            ConvertToShort((ConvertToDouble(ConvertToString(drRange("Delay"))) * CDbl(1000))), _
+                            ConvertToShort((ConvertToDouble(ConvertToString(drRange("Delay"))) * 1000)), _
                             ConvertToShort(drRange("MaxSamples")))
                         If eError <> TrackerClass.DorrovelTracker.TrackerError.NoError Then
                             DisplayMessage("Cannot set signature settings on Tracker.", MsgBoxStyle.Critical, "Set Signature Settings", True)
@@ -526,7 +526,7 @@ Partial Public Class FormSignature
                     ' False without a message.
                     eError = g_Tracker.SetSignatureSettings( _
                         0, 1, 0, 0, _
-                        ConvertToShort((ConvertToDouble(ConvertToString(drRange("Delay"))) * CDbl(1000))), _
+                        ConvertToShort((ConvertToDouble(ConvertToString(drRange("Delay"))) * 1000)), _
                         ConvertToShort(drRange("MaxSamples")))
                     If eError <> TrackerClass.DorrovelTracker.TrackerError.NoError Then
                         QueryPreviewGridSignature = False
