@@ -28,7 +28,6 @@ Partial Public Class FormSignature
         Dim dBest2 As Double
         Dim dBest As Double
         Dim dReading As Double
-        Dim dResult As Double
         Dim dPinMax2 As Double
         Dim dPinMax As Double
         Dim drRange As DataRow
@@ -465,8 +464,7 @@ Partial Public Class FormSignature
                 End If
                 ' Runs only after every pin's signatures have been written. Its value is the
                 ' method's result.
-                dResult = UpdateScanFromSignatures(lScanId, lCompNetId)
-                Return dResult
+                Return UpdateScanFromSignatures(lScanId, lCompNetId)
             End If
         Catch ex As Exception
             ' Any failure is shown to the user and ends with 99999900000.0. That is the same value
