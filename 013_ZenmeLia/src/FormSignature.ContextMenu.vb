@@ -110,7 +110,7 @@ Partial Public Class FormSignature
             nIndex = 0
 
             'Add a menu item for the ID strip
-            If TabControl.SelectedIndex = 3 Or TabControl.SelectedIndex = 4 Or TabControl.SelectedIndex = 5 Then
+            If TabControl.SelectedIndex = peTabIndex.TabTracker Or TabControl.SelectedIndex = peTabIndex.TabScanner Or TabControl.SelectedIndex = peTabIndex.TabPreview Then
                 'Show a restrict menu item options
                 m_CurrentSig = CType(SigContextMenu.SourceControl, PictureBox)
                 ' Tabs 3 to 5 get only Copy, Data and SigAssist for the box the menu opened on,
@@ -197,7 +197,7 @@ Partial Public Class FormSignature
                         End If
 
                         'Check if multiple signature range are selected
-                        If TabControl.SelectedIndex = 0 And lstScans.SelectedItems.Count > 1 Then
+                        If TabControl.SelectedIndex = peTabIndex.TabSignature And lstScans.SelectedItems.Count > 1 Then
                             ' Tab 0 with more than one selected scan disables the same offsets as
                             ' the software-mode check.
                             If m_RangeMode = True Then
@@ -295,7 +295,7 @@ Partial Public Class FormSignature
                     End If
 
                     'Check if multiple signature range are selected
-                    If TabControl.SelectedIndex = 0 And lstScans.SelectedItems.Count > 1 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabSignature And lstScans.SelectedItems.Count > 1 Then
                         ' In range mode this disables the same three items as above. In pin mode
                         ' nIndex is 3, so nIndex - 2 is index 1, Get Signature.
                         If m_RangeMode = True Then
@@ -351,7 +351,7 @@ Partial Public Class FormSignature
             End If
 
             ' Update Component is offered only on the troubleshooting tab.
-            If TabControl.SelectedIndex = 2 Then
+            If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
 
                 'Add a option for updating the component
                 SigContextMenu.MenuItems.Add("Update Component", New EventHandler(AddressOf TSUpdateComponent))

@@ -219,7 +219,7 @@ Partial Public Class FormSignature
             '   with multiple testers ("external" testers) on a 
             '   single signature 
 
-            If TabControl.SelectedIndex = 0 Or TabControl.SelectedIndex = 2 Then
+            If TabControl.SelectedIndex = peTabIndex.TabSignature Or TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
 
                 ' The slot array chosen below has one element per signature panel. Each element
                 ' carries the current rows (dtSigData), optional compare rows (dtCompareSigData),
@@ -404,7 +404,7 @@ Partial Public Class FormSignature
                     'Since no image is defined, then render the
                     '   multiple external reading and waveforms
 
-                    If g_OptSignature(1) = OnTop(0) And TabControl.SelectedIndex = 2 Then
+                    If g_OptSignature(1) = OnTop(0) And TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                         'Begin new code to handle multiple testers on single
                         '   Troubleshooter signature
                         'Render the compare signature (if available)
@@ -554,7 +554,7 @@ Partial Public Class FormSignature
                         ' In troubleshooter mode every current row uses the current pen. Traces
                         ' from several testers on one panel therefore share one colour, and the
                         ' stored pen is left for compare rows.
-                        If TabControl.SelectedIndex = 2 Then
+                        If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
 
                             p_penSignature = m_PenCurrentSig
 
@@ -720,7 +720,7 @@ Partial Public Class FormSignature
 
                     ' The second compare pass mirrors the first but runs after the current rows,
                     ' so with the OnTop(1) option the stored traces paint over the current ones.
-                    If g_OptSignature(1) = OnTop(1) And TabControl.SelectedIndex = 2 Then
+                    If g_OptSignature(1) = OnTop(1) And TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                         'Begin new code to handle multiple testers on single
                         '   Troubleshooter signature
                         'Render the compare signature (if available)
@@ -839,7 +839,7 @@ Partial Public Class FormSignature
                     ' is dark orange, any other positive value is red, and zero or negative is
                     ' green. For example, 5 gives red, -3 gives green and 1.2E12 gives dark
                     ' orange.
-                    If TabControl.SelectedIndex = 0 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                         p_sbrushText.Color = Color.Green
                     ElseIf ConvertToDouble(p_ssSignature(p_intSigLoop).dtSigData.Rows(0).Item("PinArea")) >= 999999000000.0# Or _
                     ConvertToDouble(p_ssSignature(p_intSigLoop).dtSigData.Rows(0).Item("PinArea")) <= -999999000000.0# Then
@@ -877,7 +877,7 @@ Partial Public Class FormSignature
                     ' Deviation uses the same colour order, but its threshold is plus or minus
                     ' 99999900000, one tenth of the pin-area threshold. A deviation of 1.5E11 is
                     ' dark orange, while a pin area of 1.5E11 would be red.
-                    If TabControl.SelectedIndex = 0 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                         p_sbrushText.Color = Color.Green
                     ElseIf ConvertToDouble(p_ssSignature(p_intSigLoop).dtSigData.Rows(0).Item("Deviation")) >= 99999900000.0# Or _
                     ConvertToDouble(p_ssSignature(p_intSigLoop).dtSigData.Rows(0).Item("Deviation")) <= -99999900000.0# Then
@@ -919,7 +919,7 @@ Partial Public Class FormSignature
                     ' In store-measure mode the reading takes the stored pen colour, and in
                     ' troubleshooter mode the current pen colour. This matches the trace colour of
                     ' a single-row signature.
-                    If TabControl.SelectedIndex = 0 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                         p_sbrushText.Color = m_PenStoredSig.Color
                     Else
                         p_sbrushText.Color = m_PenCurrentSig.Color
@@ -950,7 +950,7 @@ Partial Public Class FormSignature
                         ' images, the reading itself becomes the main content. It is coloured by
                         ' deviation with the same thresholds as the range label and drawn large in
                         ' the middle.
-                        If TabControl.SelectedIndex = 0 Then
+                        If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                             p_sbrushText.Color = Color.Green
                         ElseIf ConvertToDouble(p_ssSignature(p_intSigLoop).dtSigData.Rows(0).Item("Deviation")) >= 99999900000.0# Or _
                         ConvertToDouble(p_ssSignature(p_intSigLoop).dtSigData.Rows(0).Item("Deviation")) <= -99999900000.0# Then
@@ -982,7 +982,7 @@ Partial Public Class FormSignature
                         p_fontTextReading.Dispose()
 
 
-                        If TabControl.SelectedIndex = 0 Then
+                        If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                             p_sbrushText.Color = m_PenStoredSig.Color
                         Else
                             p_sbrushText.Color = m_PenCurrentSig.Color
@@ -991,7 +991,7 @@ Partial Public Class FormSignature
                     End If
 
                     'Display the reading in the lower left corner of the panel
-                    If TabControl.SelectedIndex = 2 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                         ' The compare reading follows the primary reading on the bottom line. It
                         ' starts one pixel past the measured width of the reading text still held
                         ' in p_strText. It appears only when a compare table exists and shows the
@@ -1030,7 +1030,7 @@ Partial Public Class FormSignature
 
                     ' The deviation colour depends only on the first row's Passed flag. It is
                     ' green in store-measure mode or when the row passed, and red otherwise.
-                    If TabControl.SelectedIndex = 0 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                         p_sbrushText.Color = Color.Green
                     ElseIf ConvertToBoolean(p_ssSignature(p_intSigLoop).dtSigData.Rows(0).Item("Passed")) Then
                         p_sbrushText.Color = Color.Green
@@ -1039,7 +1039,7 @@ Partial Public Class FormSignature
                     End If
 
                     'Display the deviation in the lower left corner of the panel
-                    If TabControl.SelectedIndex = 2 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                         ' The deviation is appended last on the bottom line, and only in
                         ' troubleshooter mode. The text is the same whether or not the row passed,
                         ' so pass or fail shows only through the colour chosen above.
@@ -1168,7 +1168,7 @@ Partial Public Class FormSignature
                     End If
                 End If
 
-            ElseIf TabControl.SelectedIndex = 5 Then
+            ElseIf TabControl.SelectedIndex = peTabIndex.TabPreview Then
 
 
                 'End of code to handle displaying data associated 
@@ -1471,7 +1471,7 @@ Partial Public Class FormSignature
 
                 ' Tab 3 overlays live tracker data on the stored tracker signature when one
                 ' exists, and otherwise draws the live trace alone.
-                If TabControl.SelectedIndex = 3 Then
+                If TabControl.SelectedIndex = peTabIndex.TabTracker Then
 
                     If m_StoredTrackerSigData IsNot Nothing Then
                         ' If the option is "Current", the stored signature is drawn first with the
@@ -1526,7 +1526,7 @@ Partial Public Class FormSignature
                         g.DrawString(p_strText, _
                                      p_fontText, p_sbrushText, p_ptfText)
                     End If
-                ElseIf TabControl.SelectedIndex = 4 Then
+                ElseIf TabControl.SelectedIndex = peTabIndex.TabScanner Then
                     ' Tab 4 overlays live tracker data on the saved signature for the relay chosen
                     ' in cboTestRelay; relay "3" reads list entry 2. The list must exist, store
                     ' mode must be off and the relay must not be "0". VB's And evaluates all three
@@ -1581,7 +1581,7 @@ Partial Public Class FormSignature
                         End If
                     End If
 
-                ElseIf TabControl.SelectedIndex = 1 Then
+                ElseIf TabControl.SelectedIndex = peTabIndex.TabScanning Then
                     ' Tab 1 draws the live external reading with the current pen rather than the
                     ' hardware pen used in tab 5.
                     If Not g_Pin Is Nothing Then

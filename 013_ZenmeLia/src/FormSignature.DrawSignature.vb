@@ -251,7 +251,7 @@ Partial Public Class FormSignature
 
             ' Tabs 0 and 2 draw from a signature array. Each slot holds dtSigData rows, optional
             ' dtCompareSigData rows and a hardware trace.
-            If TabControl.SelectedIndex = 0 Or TabControl.SelectedIndex = 2 Then
+            If TabControl.SelectedIndex = peTabIndex.TabSignature Or TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                 TempSignature = Nothing
                 Select Case TabControl.SelectedIndex
                     Case 0
@@ -294,7 +294,7 @@ Partial Public Class FormSignature
                 ' rows, so the pin's traces paint over them. The matching block after the row loop
                 ' handles OnTop(1) and puts compare traces on top instead.
                 If g_OptSignature(1) = OnTop(0) Then
-                    If TabControl.SelectedIndex = 2 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                         If TempSignature(SigChannel).dtCompareSigData Is Nothing = False Then
                             ' Each compare row gives one stored-pen trace from
                             ' Horizontal/Vertical. When SigId_1 is above zero, it gives a second
@@ -333,7 +333,7 @@ Partial Public Class FormSignature
                 ' single row uses the stored pen. Several rows get a color by row index: three
                 ' rows are red, orange and yellow, and a seventh or later row is gray.
                 For TempChan = 0 To TempSignature(SigChannel).dtSigData.Rows.Count - 1
-                    If TabControl.SelectedIndex = 2 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                         p2 = m_PenCurrentSig
                     ElseIf TempSignature(SigChannel).dtSigData.Rows.Count < 2 Then
                         p2 = m_PenStoredSig
@@ -378,7 +378,7 @@ Partial Public Class FormSignature
                 ' This is the same compare pass as before the row loop, drawn last so compare
                 ' traces lie over the pin's own traces.
                 If g_OptSignature(1) = OnTop(1) Then
-                    If TabControl.SelectedIndex = 2 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                         If TempSignature(SigChannel).dtCompareSigData Is Nothing = False Then
                             For TempStartChannel = 0 To TempSignature(SigChannel).dtCompareSigData.Rows.Count - 1
                                 p2 = m_PenStoredSig
@@ -429,7 +429,7 @@ Partial Public Class FormSignature
                 ' is positive and Deviation is 3000 or more. It is red for a positive PinArea with
                 ' lower Deviation, and magenta when there is no PinArea column. For example,
                 ' PinArea 12 with Deviation 1500 gives red.
-                If TabControl.SelectedIndex = 0 Then
+                If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                     b1.Color = Color.Green
                 Else
                     If TempSignature(SigChannel).dtSigData.Rows(0).Table.Columns.Contains("PinArea") = True Then
@@ -505,7 +505,7 @@ Partial Public Class FormSignature
                 ' The bottom range label is colored by Deviation. It is green on the summary tab
                 ' or at zero and below, and dark orange from 3000 up. In between it is red, or
                 ' gray when Resistance is "High". It is magenta when there is no Deviation column.
-                If TabControl.SelectedIndex = 0 Then
+                If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                     b1.Color = Color.Green
                 Else
                     If TempSignature(SigChannel).dtSigData.Rows(0).Table.Columns.Contains("Deviation") = True Then
@@ -541,7 +541,7 @@ Partial Public Class FormSignature
                 ' percent of the width, which is 160 pixels in a 400-pixel box. These columns are
                 ' read without a Contains check, so a table lacking one throws into the outer
                 ' Catch.
-                If TabControl.SelectedIndex = 2 Then
+                If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                     MyText = ""
                     MyText = "Dev: " & ConvertToString(TempSignature(SigChannel).dtSigData.Rows(0)("Deviation")) & " Area: " & ConvertToString(TempSignature(SigChannel).dtSigData.Rows(0)("Area")) & " Tol: " & ConvertToString(TempSignature(SigChannel).dtSigData.Rows(0)("Tolerance"))
                     sf1.X = ConvertToInteger(p.Width / 2.5)
@@ -553,7 +553,7 @@ Partial Public Class FormSignature
             ' Every tab reaches this second trace phase. Tabs other than 5 draw live tracker data
             ' when it exists. On tabs 0 and 2 none of the inner branches match, so nothing more is
             ' drawn.
-            If TabControl.SelectedIndex = 5 Then
+            If TabControl.SelectedIndex = peTabIndex.TabPreview Then
                 If m_PreviewSigData Is Nothing = True Then Exit Sub
                 ReDim PreviewSignatureData(199)
                 PreviewSignatureData = m_PreviewSigData
@@ -574,7 +574,7 @@ Partial Public Class FormSignature
                 ' "Current", the stored trace is drawn first and the live trace second with the
                 ' hardware pen, so the live trace lies on top. Otherwise the stored trace ends on
                 ' top. TempChartH and TempChartV hold two whole traces here, not two axes.
-                If TabControl.SelectedIndex = 3 Then
+                If TabControl.SelectedIndex = peTabIndex.TabTracker Then
                     If m_StoredTrackerSigData Is Nothing = False Then
                         If g_OptSignature(1) = "Current" Then
                             TempChartH = m_TrackerSigData
@@ -692,7 +692,7 @@ Partial Public Class FormSignature
                     sf1.X = 0
                     sf1.Y = p.Height - f1.Height - 2
                     g.DrawString(MyText, f1, b1, sf1)
-                ElseIf TabControl.SelectedIndex = 4 Then
+                ElseIf TabControl.SelectedIndex = peTabIndex.TabScanner Then
                     ' The audit tab compares against the stored signature picked by relay: relay
                     ' "3" gives index 2 in m_lstSignatures. A missing list, store mode, relay "0"
                     ' or alternating channels skip the comparison and draw only the live trace.
@@ -822,7 +822,7 @@ Partial Public Class FormSignature
                     sf1.X = 0
                     sf1.Y = p.Height - f1.Height - 2
                     g.DrawString(MyText, f1, b1, sf1)
-                ElseIf TabControl.SelectedIndex = 1 Then
+                ElseIf TabControl.SelectedIndex = peTabIndex.TabScanning Then
 
                     If m_TrackerSigData Is Nothing = True Then Exit Sub
                     ' Final review draws only the live tracker trace, with the current pen and no

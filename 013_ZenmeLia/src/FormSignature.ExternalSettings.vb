@@ -90,7 +90,7 @@ Partial Class FormSignature
 
 
             ' Only tabs 0 and 2 get the per-pin header and footer text drawn after the images.
-            If Me.TabControl.SelectedIndex = 0 Or Me.TabControl.SelectedIndex = 2 Then
+            If Me.TabControl.SelectedIndex = peTabIndex.TabSignature Or Me.TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
 
 
                 Dim sigArray() As StructSig = Nothing
@@ -269,7 +269,7 @@ Partial Class FormSignature
 
                 ' The header colour is always green on tab 0. On tab 2 it is red when PinArea is
                 ' above zero, green otherwise, and magenta when the row has no PinArea column.
-                If Me.TabControl.SelectedIndex = 0 Then
+                If Me.TabControl.SelectedIndex = peTabIndex.TabSignature Then
                     b.Color = Color.Green
                 Else
                     If drSig.Table.Columns.Contains("PinArea") Then
@@ -308,7 +308,7 @@ Partial Class FormSignature
 
                 ' The footer colour follows the Passed column on tab 2 (green true, red false,
                 ' magenta if the column is missing) and is always green on tab 0.
-                If Me.TabControl.SelectedIndex = 0 Then
+                If Me.TabControl.SelectedIndex = peTabIndex.TabSignature Then
                     b.Color = Color.Green
                 Else
                     If drSig.Table.Columns.Contains("Passed") Then
@@ -337,7 +337,7 @@ Partial Class FormSignature
 
                 g.DrawString(sText, f, b, p0)
 
-                If Me.TabControl.SelectedIndex = 2 Then
+                If Me.TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                     sText = ""
 
                     ' The column names include a table prefix, so these values appear only when
@@ -359,9 +359,9 @@ Partial Class FormSignature
             Else
                 ' Tabs 1 and 5 draw the main image centred with no labels. They reach this branch
                 ' only because the outer test excluded tabs 0 and 2.
-                If Me.TabControl.SelectedIndex = 5 Then
+                If Me.TabControl.SelectedIndex = peTabIndex.TabPreview Then
                     g.DrawImage(iImage, rCenter, r, GraphicsUnit.Pixel)
-                ElseIf Me.TabControl.SelectedIndex = 1 Then
+                ElseIf Me.TabControl.SelectedIndex = peTabIndex.TabScanning Then
                     g.DrawImage(iImage, rCenter, r, GraphicsUnit.Pixel)
                 End If
             End If

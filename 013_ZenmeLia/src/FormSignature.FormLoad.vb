@@ -462,7 +462,7 @@ Partial Public Class FormSignature
             m_SigBackColor = Color.FromArgb(ConvertToInteger(g_OptColor(4)))
 
             ' Resets the remembered previous tab to index 0 on every initialisation.
-            m_PreviousTab = 0
+            m_PreviousTab = peTabIndex.TabSignature
 
             m_RangeMode = False
             ' An empty registry value leaves range mode off. Otherwise it turns on only when the

@@ -120,9 +120,9 @@ Partial Public Class FormSignature
             Dim rangedr As DataRow
             ' Tabs 3, 4 and 5 use live, stored or preview data; every other tab uses the signature
             ' box the user selected.
-            If (TabControl.SelectedIndex = 3 Or TabControl.SelectedIndex = 4 Or TabControl.SelectedIndex = 5) Then
+            If (TabControl.SelectedIndex = peTabIndex.TabTracker Or TabControl.SelectedIndex = peTabIndex.TabScanner Or TabControl.SelectedIndex = peTabIndex.TabPreview) Then
                 'RangeMode / multi-sig assist --- start
-                If TabControl.SelectedIndex = 5 Then
+                If TabControl.SelectedIndex = peTabIndex.TabPreview Then
                     ' Tab 5 reads the selected pin and its range number 1 from the database
                     ' instead of the combo boxes.
                     Dim Pin As DataTable

@@ -232,7 +232,7 @@ Partial Public Class FormSignature
 
       'Check for interfering functions
       If g_ScanInProcess = True Then
-        TabControl.SelectedIndex = 1
+        TabControl.SelectedIndex = peTabIndex.TabScanning
         Exit Sub
       End If
 
@@ -250,7 +250,7 @@ Partial Public Class FormSignature
       chkExternal1WaveRT.Checked = False
 
       'Select the proper tab
-      If TabControl.SelectedIndex = 1 Then
+      If TabControl.SelectedIndex = peTabIndex.TabScanning Then
         ' The tab indexes match the cases in UpdatePages: 0 signatures, 1 scan, 2 components, 3
         ' tracker, 4 scanner, 5 preview, 6 to 9 external. On the scan tab, GoldDisk and
         ' GoldDiskUser put focus on the serial number only when it is empty, otherwise on the
@@ -263,24 +263,24 @@ Partial Public Class FormSignature
         End If
       End If
 
-      If TabControl.SelectedIndex = 5 Then
+      If TabControl.SelectedIndex = peTabIndex.TabPreview Then
         UpdatePages(False, False)
       End If
 
-      If TabControl.SelectedIndex = 3 Then
+      If TabControl.SelectedIndex = peTabIndex.TabTracker Then
         UpdatePages(False, False)
         ' Moving between tracker and scanner skips reinitialization. For example, 0 then 3
         ' initializes, 3 then 4 does not, and 4 then 0 then 4 initializes again. UpdatePages runs
         ' before the init calls, so the foot switch timer is already enabled when they run.
-        If m_PreviousTab <> 3 And m_PreviousTab <> 4 Then
+        If m_PreviousTab <> peTabIndex.TabTracker And m_PreviousTab <> peTabIndex.TabScanner Then
           Call InitTracker()
           Call InitScanner()
         End If
       End If
 
-      If TabControl.SelectedIndex = 4 Then
+      If TabControl.SelectedIndex = peTabIndex.TabScanner Then
         UpdatePages(False, False)
-        If m_PreviousTab <> 3 And m_PreviousTab <> 4 Then
+        If m_PreviousTab <> peTabIndex.TabTracker And m_PreviousTab <> peTabIndex.TabScanner Then
           Call InitTracker()
           Call InitScanner()
         End If

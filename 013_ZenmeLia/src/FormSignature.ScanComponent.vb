@@ -909,7 +909,7 @@ PinChange_ConnectDone:
                                                     ' index 1 is selected. They are stored against the
                                                     ' current scan id unless scan default 10 suppresses
                                                     ' records.
-                                                    If (TabControl.SelectedIndex = 1) Then
+                                                    If (TabControl.SelectedIndex = peTabIndex.TabScanning) Then
                                                         Using gSig As System.Drawing.Graphics = picScanningSignature.CreateGraphics()
                                                             DrawGraticuleAndSignature(picScanningSignature, gSig, drRange)
                                                         End Using

@@ -659,7 +659,7 @@ RetryRange:
                             'Save the signature into DB, if needed
                             If m_Tester = "Tracker" Or m_Tester = "" Then
                                 If g_Tracker IsNot Nothing Then
-                                    If TabControl.SelectedIndex = 1 Then
+                                    If TabControl.SelectedIndex = peTabIndex.TabScanning Then
                                         DrawGraticuleAndSignature(picScanningSignature, picScanningSignature.CreateGraphics, drPinRange)
                                         picScanningSignature.Refresh()
                                     End If
@@ -668,7 +668,7 @@ RetryRange:
                                     End If
                                 End If
                             Else
-                                If TabControl.SelectedIndex = 1 Then
+                                If TabControl.SelectedIndex = peTabIndex.TabScanning Then
                                     ExternalSetPinCompSeqSettings(drPinRange, ConvertToLong(drCompNet("CompNetId")))
                                 End If
                                 If ConvertToBoolean(arrScanDefault(10)) = False Then

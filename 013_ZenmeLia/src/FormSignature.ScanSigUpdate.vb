@@ -81,7 +81,7 @@ Partial Public Class FormSignature
         If m_Tester = "Tracker" Or m_Tester = "" Then
             If g_Tracker IsNot Nothing Then
                 ' The signature is drawn only while the second tab (index 1) is selected.
-                If TabControl.SelectedIndex = 1 Then
+                If TabControl.SelectedIndex = peTabIndex.TabScanning Then
                     Using gSig As System.Drawing.Graphics = Me.picScanningSignature.CreateGraphics()
                         DrawGraticuleAndSignature(Me.picScanningSignature, gSig, drRange)
                     End Using

@@ -654,7 +654,7 @@ Partial Public Class FormSignature
             If bPressed = True Then
                 Select Case cboSwitchTracker.Text
                     Case "Volt"
-                        If TabControl.SelectedIndex = 3 Then
+                        If TabControl.SelectedIndex = peTabIndex.TabTracker Then
                             ' Stepping wraps around. With 4 items and index 3, 3 + 1 = 4 is not
                             ' less than 4, so it returns to 0. With nothing selected, -1 + 1 = 0
                             ' selects the first item.
@@ -663,7 +663,7 @@ Partial Public Class FormSignature
                             Else
                                 cboVoltage.SelectedIndex = 0
                             End If
-                        ElseIf TabControl.SelectedIndex = 4 And cboTestRelay.Enabled Then
+                        ElseIf TabControl.SelectedIndex = peTabIndex.TabScanner And cboTestRelay.Enabled Then
                             If (cboTestRelay.SelectedIndex + 1 < cboTestRelay.Items.Count) Then
                                 cboTestRelay.SelectedIndex += 1
                             Else
@@ -672,13 +672,13 @@ Partial Public Class FormSignature
                         End If
 
                     Case "Res"
-                        If TabControl.SelectedIndex = 3 Then
+                        If TabControl.SelectedIndex = peTabIndex.TabTracker Then
                             If (cboResistance.SelectedIndex + 1 < cboResistance.Items.Count) Then
                                 cboResistance.SelectedIndex += 1
                             Else
                                 cboResistance.SelectedIndex = 0
                             End If
-                        ElseIf TabControl.SelectedIndex = 4 And cboTestRelay.Enabled Then
+                        ElseIf TabControl.SelectedIndex = peTabIndex.TabScanner And cboTestRelay.Enabled Then
                             If (cboTestRelay.SelectedIndex + 1 < cboTestRelay.Items.Count) Then
                                 cboTestRelay.SelectedIndex += 1
                             Else
@@ -688,13 +688,13 @@ Partial Public Class FormSignature
 
 
                     Case "Freq"
-                        If TabControl.SelectedIndex = 3 Then
+                        If TabControl.SelectedIndex = peTabIndex.TabTracker Then
                             If (cboFrequency.SelectedIndex + 1 < cboFrequency.Items.Count) Then
                                 cboFrequency.SelectedIndex += 1
                             Else
                                 cboFrequency.SelectedIndex = 0
                             End If
-                        ElseIf TabControl.SelectedIndex = 4 And cboTestRelay.Enabled Then
+                        ElseIf TabControl.SelectedIndex = peTabIndex.TabScanner And cboTestRelay.Enabled Then
                             If (cboTestRelay.SelectedIndex + 1 < cboTestRelay.Items.Count) Then
                                 cboTestRelay.SelectedIndex += 1
                             Else
@@ -703,11 +703,11 @@ Partial Public Class FormSignature
                         End If
 
                     Case "Hold"
-                        If TabControl.SelectedIndex = 3 Then
+                        If TabControl.SelectedIndex = peTabIndex.TabTracker Then
                             ' Runs the store button's click code directly, with Nothing for the
                             ' sender and the event arguments.
                             btnStoreTracker_Click(Nothing, Nothing)
-                        ElseIf TabControl.SelectedIndex = 4 And cboTestRelay.Enabled Then
+                        ElseIf TabControl.SelectedIndex = peTabIndex.TabScanner And cboTestRelay.Enabled Then
                             If (cboTestRelay.SelectedIndex + 1 < cboTestRelay.Items.Count) Then
                                 cboTestRelay.SelectedIndex += 1
                             Else

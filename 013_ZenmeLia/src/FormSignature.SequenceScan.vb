@@ -194,7 +194,7 @@ Partial Public Class FormSignature
 
         Try
 
-            Me.TabControl.SelectedIndex = 2
+            Me.TabControl.SelectedIndex = peTabIndex.TabTroublesheet
             ' Raised after the tab change so that handlers see the troubleshooting tab already
             ' selected.
             RaiseEvent SelectedScanChange(m_SeqScanId, m_CompScanId)

@@ -173,7 +173,7 @@ Partial Public Class FormSignature
                     ' gives 12, and longer names are ignored.
                     If ctlSig.Name.Length > 5 Then Exit Try
 
-                    If TabControl.SelectedIndex = 0 Then
+                    If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                         ssig = m_Signatures
                     Else
                         ssig = m_SigsTS
@@ -431,7 +431,7 @@ Partial Public Class FormSignature
 
             ' Tabs 0 and 2 keep wider right and bottom margins (30 and 50 pixels) than the other
             ' tabs (10 and 30).
-            If TabControl.SelectedIndex = 0 Or TabControl.SelectedIndex = 2 Then
+            If TabControl.SelectedIndex = peTabIndex.TabSignature Or TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then
                 avWidth = Me.Width - p.Left - 30
                 avHeight = Me.Height - p.Top - 50
             Else

@@ -27,7 +27,7 @@ Partial Public Class FormSignature
             Dim BufferHorizontal() As Byte
             Dim BufferVertical() As Byte
 
-            If TabControl.SelectedIndex = 3 Or TabControl.SelectedIndex = 4 Or TabControl.SelectedIndex = 5 Then
+            If TabControl.SelectedIndex = peTabIndex.TabTracker Or TabControl.SelectedIndex = peTabIndex.TabScanner Or TabControl.SelectedIndex = peTabIndex.TabPreview Then
                 'Scanner, Stored and Hardware Signatures.
                 Dim objSig As Object() = New Object(11) {}
                 Dim clmColumn As DataColumn
@@ -103,7 +103,7 @@ Partial Public Class FormSignature
 
                 ' Tab 3 compares the live curve with m_StoredTrackerSigData. A missing or short
                 ' stored curve leaves HasSigData False.
-                If TabControl.SelectedIndex = 3 Then
+                If TabControl.SelectedIndex = peTabIndex.TabTracker Then
                     If m_StoredTrackerSigData IsNot Nothing Then
                         If UBound(m_StoredTrackerSigData) >= 199 Then
                             For i = 0 To 99
@@ -118,7 +118,7 @@ Partial Public Class FormSignature
                 ' Tab 4 takes the stored curve from the m_lstSignatures entry chosen by the relay
                 ' number. The relay number must be between 1 and Count, so with 4 entries a relay
                 ' text of "5" or "0" adds no stored row.
-                If TabControl.SelectedIndex = 4 Then
+                If TabControl.SelectedIndex = peTabIndex.TabScanner Then
                     If m_lstSignatures IsNot Nothing Then
                         If m_lstSignatures.Count >= ConvertToInteger(cboTestRelay.Text) And m_lstSignatures.Count > 0 And ConvertToInteger(cboTestRelay.Text) > 0 Then
                             If UBound(m_lstSignatures(ConvertToInteger(cboTestRelay.Text) - 1)) >= 199 Then
@@ -541,14 +541,14 @@ Partial Public Class FormSignature
 
             m_RangeMode = True
 
-            If TabControl.SelectedIndex = 0 Then
+            If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                 If radio1.Checked = True Then SetSignatureScale(1)
                 If radio2.Checked = True Then SetSignatureScale(2)
                 If radio3.Checked = True Then SetSignatureScale(3)
                 If radio4.Checked = True Then SetSignatureScale(4)
                 If radio5.Checked = True Then SetSignatureScale(5)
             End If
-            If TabControl.SelectedIndex = 2 Then TSChangeComponent(m_TSCompNetId, m_TSScanId)
+            If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then TSChangeComponent(m_TSCompNetId, m_TSScanId)
 
         Catch ex As Exception
             DisplayException(ex)
@@ -564,14 +564,14 @@ Partial Public Class FormSignature
 
             m_RangeMode = False
 
-            If TabControl.SelectedIndex = 0 Then
+            If TabControl.SelectedIndex = peTabIndex.TabSignature Then
                 If radio1.Checked = True Then SetSignatureScale(1)
                 If radio2.Checked = True Then SetSignatureScale(2)
                 If radio3.Checked = True Then SetSignatureScale(3)
                 If radio4.Checked = True Then SetSignatureScale(4)
                 If radio5.Checked = True Then SetSignatureScale(5)
             End If
-            If TabControl.SelectedIndex = 2 Then TSChangeComponent(m_TSCompNetId, m_TSScanId)
+            If TabControl.SelectedIndex = peTabIndex.TabTroublesheet Then TSChangeComponent(m_TSCompNetId, m_TSScanId)
 
         Catch ex As Exception
             DisplayException(ex)

@@ -254,7 +254,7 @@ Partial Public Class FormSignature
 				If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
 					' The page switch and the date assignment both come before RaiseEvent, so
 					' handlers run with the page selected and m_ScanDateTime already set.
-					TabControl.SelectedIndex = 2
+					TabControl.SelectedIndex = peTabIndex.TabTroublesheet
 					m_ScanDateTime = ConvertToDate(dt.Rows(0).Item("ScanDateTime"))
 					RaiseEvent SelectedScanChange(ConvertToString(dt.Rows(0).Item("SequenceScanId")), ConvertToString(dt.Rows(0).Item("CompScanId")))
 				End If
