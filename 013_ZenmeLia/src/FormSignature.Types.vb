@@ -163,7 +163,7 @@ Partial Public Class FormSignature
     ''' Handles cbWaveform. The repaint and the clearing of stored signatures happen only when
     ''' QuerySignature returns True; if it fails, the old picture and stored signatures stay.
     ''' </summary>
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbWaveform.SelectedIndexChanged
+    Private Sub cbWaveform_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbWaveform.SelectedIndexChanged
         If QuerySignature() Then
             picTrackerSignature.Invalidate()
 
