@@ -341,7 +341,7 @@ Partial Public Class FormProber
 
             End If
 
-            'Only move the prober around if the above found the Z tester. BUG#6308
+            'Only move the prober around if the above found the Z tester.
             If Ret = True Then
 
                 'Go Z home
@@ -469,7 +469,7 @@ Partial Public Class FormProber
 
                 End If
 
-            Else 'This is to erase Current to prevent side effect, refer to VBW#6005
+            Else 'This is to erase Current to prevent side effect
 
                 ' This branch resets the flags and the panes without calling ClearAlignment, then
                 ' falls through to the final False.
