@@ -176,7 +176,7 @@ Partial Public Class FormProber
         'get alignment numbers
         'find match
         'move to match
-        Dim navigator As Integer
+        Dim iCameraStatus As Integer
         Dim bTopSide As Boolean
         Dim dXPosition As Double
         Dim dYPosition As Double
@@ -217,7 +217,7 @@ Partial Public Class FormProber
                     End If
                     ' Refreshes the axis position before the camera image is drawn.
                     GetXYZPosition()
-                    DisplayCameraImage(Tabs.Align, navigator, 0)
+                    DisplayCameraImage(Tabs.Align, iCameraStatus, 0)
 
                 Case "Z2 Camera"
                     dXPosition = m_AlignHeadsXY.Align2X
@@ -228,7 +228,7 @@ Partial Public Class FormProber
                         Exit Sub
                     End If
                     GetXYZPosition()
-                    DisplayCameraImage(Tabs.Align, navigator, 1)
+                    DisplayCameraImage(Tabs.Align, iCameraStatus, 1)
 
                 Case "Alignment 1"
                     dXPosition = m_AlignmentXY.Align1X
@@ -239,7 +239,7 @@ Partial Public Class FormProber
                         Exit Sub
                     End If
                     GetXYZPosition()
-                    DisplayCameraImage(Tabs.Align, navigator, 0)
+                    DisplayCameraImage(Tabs.Align, iCameraStatus, 0)
 
                 ' Unlike the other entries, this one neither homes a camera nor refreshes the
                 ' position; it only redraws the image.
@@ -247,7 +247,7 @@ Partial Public Class FormProber
                     dXPosition = m_AlignmentXY.Align2X
                     dYPosition = m_AlignmentXY.Align2Y
 
-                    DisplayCameraImage(Tabs.Align, navigator, 0)
+                    DisplayCameraImage(Tabs.Align, iCameraStatus, 0)
                 Case Else
                     Exit Sub
             End Select
@@ -385,7 +385,7 @@ Partial Public Class FormProber
         'get re-alignment numbers
         'find match
         'move to match
-        Dim navigator As Integer
+        Dim iCameraStatus As Integer
         Dim dAlign1X As Double
         Dim dAlign1Y As Double
         Dim dXPosition As Double
@@ -441,7 +441,7 @@ Partial Public Class FormProber
                         Exit Sub
                     End If
                     GetXYZPosition()
-                    DisplayCameraImage(Tabs.Realign, navigator, 1)
+                    DisplayCameraImage(Tabs.Realign, iCameraStatus, 1)
 
                 Case "Alignment 1"
                     dAlign1X = m_AlignmentXY.Align1X

@@ -32,7 +32,7 @@ Partial Public Class FormProber
         Dim Y As Double
         Dim XStored As Double
         Dim YStored As Double
-        Dim newVar As String = ""
+        Dim sMessage As String = ""
         Dim ProberType As String
         Dim perr As TaltaRio.Prober.ProberError
 
@@ -113,9 +113,9 @@ Partial Public Class FormProber
             ' Cancelling the prompt leaves the alignment and the GUI untouched; only the scan flag
             ' is reset.
             If bMessage = True Then
-                newVar = "Insert the board into the " & ConvertToString(Current.Item("Slot")) & " prober slot with the " & SideName & " side up."
+                sMessage = "Insert the board into the " & ConvertToString(Current.Item("Slot")) & " prober slot with the " & SideName & " side up."
 
-                If DisplayMessage(newVar, MsgBoxStyle.OkCancel, "Auto Align") = vbCancel Then
+                If DisplayMessage(sMessage, MsgBoxStyle.OkCancel, "Auto Align") = vbCancel Then
                     g_ScanInProcess = False
                     DoAutoAlign = False
                     Exit Function

@@ -411,7 +411,7 @@ Partial Public Class FormProber
         Dim bLoop As Boolean = True
         Dim bCameraError As Boolean = False
         Dim EdgeScore As Boolean
-        Dim loop_count_Java As Integer = 0
+        Dim iCount As Integer = 0
 
         iX = ConvertToInteger(x)
         iY = ConvertToInteger(y)
@@ -478,7 +478,7 @@ Partial Public Class FormProber
                     dXPixelError = 0
                     dYPixelError = 0
 
-                    DisplayAAStatus(NewX, NewY, dReturnScore, ConvertToString(loop_count_Java) + "P", MatchCount, False)
+                    DisplayAAStatus(NewX, NewY, dReturnScore, ConvertToString(iCount) + "P", MatchCount, False)
                     Exit While
 
                 End If
@@ -496,7 +496,7 @@ Partial Public Class FormProber
                 End If
 
 
-                loop_count_Java = loop_count_Java + 1
+                iCount = iCount + 1
 
 
                 ' The error is measured from the image center and scaled, with the Y sign
@@ -509,14 +509,14 @@ Partial Public Class FormProber
                 DisplayAAStatus(NewX, _
                                 NewY, _
                                 dReturnScore, _
-                                ConvertToString(loop_count_Java) + "P XPos:" + _
+                                ConvertToString(iCount) + "P XPos:" + _
                                 PixelErrorX.ToString + " XTol:" + _
                                 XPixelTol.ToString + " YPos:" + PixelErrorY.ToString + _
                                 " YTol:" + YPixelTol.ToString, _
                                 MatchCount, bReturn)
 
                 ' The loop continues while not converged and fewer than 20 moves have been made.
-                bLoop = Not bReturn And loop_count_Java < 20
+                bLoop = Not bReturn And iCount < 20
             End While
 
             ' The reported errors are raw pixels without m_XFactor or m_YFactor applied, with the

@@ -276,7 +276,7 @@ Partial Public Class FormProber
             Dim CurrPosYOffset As Double
             Dim CurrPosXOffset2 As Double
             Dim CurrPosYOffset2 As Double
-            Dim Pmino As ProberError
+            Dim proberErr As ProberError
             Dim bmpPosition As Image
             Dim ProberSlot As ProberSlot
             Dim ZAtStart As Double
@@ -353,8 +353,8 @@ Partial Public Class FormProber
             Dim y2 As Double
 
             ' Reads the XY of both heads. Any nonzero ProberError stops the move.
-            Pmino = g_Prober.QueryXYXY(x1, y1, x2, y2, False, -1, False)
-            If Pmino <> 0 Then Return
+            proberErr = g_Prober.QueryXYXY(x1, y1, x2, y2, False, -1, False)
+            If proberErr <> 0 Then Return
 
             Select Case cboMode.Text
                 Case "Camera"
@@ -400,8 +400,8 @@ Partial Public Class FormProber
                 Case Else
                     ' Z is homed before the XY move. A failure is reported, but the switch
                     ' continues.
-                    Pmino = g_Prober.InitZHome()
-                    If Pmino <> 0 Then DisplayMessage(g_Prober.ErrorMessage(Pmino), MsgBoxStyle.OkOnly, "Change Mode Init Z Home", True)
+                    proberErr = g_Prober.InitZHome()
+                    If proberErr <> 0 Then DisplayMessage(g_Prober.ErrorMessage(proberErr), MsgBoxStyle.OkOnly, "Change Mode Init Z Home", True)
                     ' This is the inverse of the camera path: the offset is subtracted. Example:
                     ' the camera at 10500 with XOffset 500 brings the probe back to 10000.
                     If rbOffsetProbeLeft.Checked = False Then
@@ -503,9 +503,9 @@ Partial Public Class FormProber
                     Dim y1 As Double
                     Dim x2 As Double
                     Dim y2 As Double
-                    Dim PminoError As ProberError
-                    PminoError = g_Prober.QueryXYXY(x1, y1, x2, y2, True, -1, False)
-                    If PminoError <> 0 Then Return
+                    Dim proberErr As ProberError
+                    proberErr = g_Prober.QueryXYXY(x1, y1, x2, y2, True, -1, False)
+                    If proberErr <> 0 Then Return
                     If rbOffsetProbeLeft.Checked = False Then
                         CurrPosX1 = x1
                         CurrPosY1 = y1
@@ -518,9 +518,9 @@ Partial Public Class FormProber
                     Dim y1 As Double
                     Dim x2 As Double
                     Dim y2 As Double
-                    Dim PminoError As ProberError
-                    PminoError = g_Prober.QueryXYXY(x1, y1, x2, y2, False, -1, False)
-                    If PminoError <> 0 Then Return
+                    Dim proberErr As ProberError
+                    proberErr = g_Prober.QueryXYXY(x1, y1, x2, y2, False, -1, False)
+                    If proberErr <> 0 Then Return
                     CurrPosX1 = x1
                     CurrPosY1 = y1
                 Else
