@@ -42,7 +42,7 @@ Partial Public Class FormOptions
 	End Sub
 	
 	Private Sub btnFindProber_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles btnFindProber.Click
-		Dim MyObj As Boolean
+		Dim bCreatedProber As Boolean
 		Try
 			Dim Port As Integer
             Dim MyBaud As Integer
@@ -52,13 +52,13 @@ Partial Public Class FormOptions
             ' entry acts as "no prober".
             If cboProber.SelectedIndex <= 0 Then Exit Sub
 			
-			' A Prober is created only when g_Prober is Nothing, and MyObj records that this
+			' A Prober is created only when g_Prober is Nothing, and bCreatedProber records that this
 			' method owns it so it can be released after the search.
 			If g_Prober Is Nothing Then
                 g_Prober = New TaltaRio.Prober
-                MyObj = True
+                bCreatedProber = True
             Else
-                MyObj = False
+                bCreatedProber = False
             End If
 
 			
@@ -76,7 +76,7 @@ Partial Public Class FormOptions
 				cboSerialPort.SelectedIndex = - 1
 			End If
 			
-			If MyObj Then
+			If bCreatedProber Then
                 g_Prober = Nothing
 			End If
 			
@@ -84,7 +84,7 @@ Partial Public Class FormOptions
 		Catch excep As System.Exception
             ' Exceptions from the search are passed to DisplayException instead of leaving the
             ' click handler.
-            If MyObj Then
+            If bCreatedProber Then
                 g_Prober = Nothing
             End If
             DisplayException(excep)
