@@ -174,11 +174,11 @@ Partial Public Class FormProber
             ' Ellipse size is twice the minimum spacing converted to image pixels, rounded, then
             ' scaled and rounded again. Example: spacing 50 µm at 2 µm/px gives 50 image pixels,
             ' and a scale of 0.5 makes that 25 control pixels.
-            ProbePixelX = CInt(CType((dMinimumSize * 2) / dCameraMicronXPP, Double))
-            ProbePixelY = CInt(CType((dMinimumSize * 2) / dCameraMicronYPP, Double))
+            ProbePixelX = CInt((dMinimumSize * 2) / dCameraMicronXPP)
+            ProbePixelY = CInt((dMinimumSize * 2) / dCameraMicronYPP)
 
-            ProbePixelY = CInt(CType(ProbePixelY * imageScale, Double))
-            ProbePixelX = CInt(CType(ProbePixelX * imageScale, Double))
+            ProbePixelY = CInt(ProbePixelY * imageScale)
+            ProbePixelX = CInt(ProbePixelX * imageScale)
 
             ' Top-left corner is the scaled image centre minus half the ellipse size, so the
             ' ellipse is centred on the image centre.

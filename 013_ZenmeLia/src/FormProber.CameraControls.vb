@@ -201,7 +201,7 @@ Partial Public Class FormProber
                 If Not g_Camera Is Nothing Then
                     ' In VB the "/" operator always divides as floating point, so slider value 250
                     ' becomes exposure 2.5 rather than 2.
-                    err = g_Camera.SetExposure(CDbl(tbExposure.Value / 100))
+                    err = g_Camera.SetExposure(tbExposure.Value / 100)
                     If err Then
                         DisplayMessage(g_Camera.ErrorMessage(err), MsgBoxStyle.Critical, "Scroll Exposure", True)
                         Exit Sub
@@ -211,7 +211,7 @@ Partial Public Class FormProber
                 End If
             Else
                 If Not g_Camera2 Is Nothing Then
-                    err = g_Camera2.SetExposure(CDbl(tbExposure.Value / 100))
+                    err = g_Camera2.SetExposure(tbExposure.Value / 100)
                     If err Then
                         DisplayMessage(g_Camera2.ErrorMessage(err), MsgBoxStyle.Critical, "Scroll Exposure", True)
                         Exit Sub

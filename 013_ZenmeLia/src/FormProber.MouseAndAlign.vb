@@ -61,17 +61,17 @@ Partial Public Class FormProber
                     ' Camera 0 measures X as centre minus pointer, and other cameras measure
                     ' pointer minus centre. Example: box width 640, e.X 400, ratio 2 gives -160
                     ' for camera 0 and +160 otherwise.
-                    m_MouseX = CDbl((objpicturebox.ClientSize.Width / 2) - e.X) * CDbl(ibmpdatacnvrt)
+                    m_MouseX = ((objpicturebox.ClientSize.Width / 2) - e.X) * ibmpdatacnvrt
                     ' The readout value is the pixel offset times the camera's factor, passed
                     ' through ConvertUOM between the user's unit and microns.
                     MouseXPos = ConvertToDouble(g_Dorrovel.ConvertUOM((m_MouseX * m_XFactor), g_Dorrovel.m_UnitOfMeasure, "Microns"))
                 Else
-                    m_MouseX = CDbl(e.X - (objpicturebox.ClientSize.Width / 2)) * CDbl(ibmpdatacnvrt)
+                    m_MouseX = (e.X - (objpicturebox.ClientSize.Width / 2)) * ibmpdatacnvrt
                     MouseXPos = ConvertToDouble(g_Dorrovel.ConvertUOM((m_MouseX * m_XFactor2), g_Dorrovel.m_UnitOfMeasure, "Microns"))
                 End If
 
                 'Find the Y center
-                m_MouseY = CDbl(e.Y - (objpicturebox.ClientSize.Height / 2)) * CDbl(ibmpdatacnvrt)
+                m_MouseY = (e.Y - (objpicturebox.ClientSize.Height / 2)) * ibmpdatacnvrt
                 If iCamera = 0 Then
                     MouseYPos = ConvertToDouble(g_Dorrovel.ConvertUOM((m_MouseY * m_YFactor), g_Dorrovel.m_UnitOfMeasure, "Microns"))
                 Else
@@ -571,7 +571,7 @@ Partial Public Class FormProber
             If Math.Abs(dSeparation) < 12700 Then
                 ' The message shows the 12700 minimum through ConvertUOM, while the test above
                 ' compares the raw distance.
-                DisplayMessage("Alignment point(s) must be at least " & CStr(g_Dorrovel.ConvertUOM(12700, g_Dorrovel.m_UnitOfMeasure, "Microns")) & " apart." & ControlChars.NewLine & _
+                DisplayMessage("Alignment point(s) must be at least " & g_Dorrovel.ConvertUOM(12700, g_Dorrovel.m_UnitOfMeasure, "Microns") & " apart." & ControlChars.NewLine & _
                                "There further apart the more accurate the alignment." & ControlChars.NewLine & _
                                "The alignment points have been reset. Please selected new Alignment Points", MsgBoxStyle.Critical, "Save Alignment Points", False)
 

@@ -89,10 +89,10 @@ Partial Public Class FormProber
                 ' On other tabs the typed positions are parsed without any unit conversion, so
                 ' they enter the micron arithmetic exactly as typed. A missing box leaves that
                 ' coordinate unchanged.
-                If Not CType(m_TextBoxes(m_TabSel).TextBoxXPos, TextBox) Is Nothing Then
+                If Not m_TextBoxes(m_TabSel).TextBoxXPos Is Nothing Then
                     dX = StringToDouble(m_TextBoxes(m_TabSel).TextBoxXPos.Text)
                 End If
-                If Not CType(m_TextBoxes(m_TabSel).TextBoxYPos, TextBox) Is Nothing Then
+                If Not m_TextBoxes(m_TabSel).TextBoxYPos Is Nothing Then
                     dY = StringToDouble(m_TextBoxes(m_TabSel).TextBoxYPos.Text)
                 End If
                 ' In camera mode the configured offset is added to the typed point. A two-head
@@ -115,32 +115,32 @@ Partial Public Class FormProber
             ' as passed in. Travel is parsed as typed, with no unit conversion.
             If m_TabSel = 2 Then
                 If rbTravelTeach2.Checked Then
-                    If (Not CType(m_TextBoxes(m_TabSel).TextBoxTravel2, TextBox) Is Nothing) And _
-                        (CType(m_TextBoxes(m_TabSel).TextBoxTravel2, TextBox).Text <> "") Then
-                        dTravel = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxTravel2, TextBox).Text)
+                    If (Not m_TextBoxes(m_TabSel).TextBoxTravel2 Is Nothing) And _
+                        (m_TextBoxes(m_TabSel).TextBoxTravel2.Text <> "") Then
+                        dTravel = StringToDouble(m_TextBoxes(m_TabSel).TextBoxTravel2.Text)
                     End If
                 Else
-                    If (Not CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox) Is Nothing) And _
-                        (CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text <> "") Then
-                        dTravel = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text)
+                    If (Not m_TextBoxes(m_TabSel).TextBoxTravel Is Nothing) And _
+                        (m_TextBoxes(m_TabSel).TextBoxTravel.Text <> "") Then
+                        dTravel = StringToDouble(m_TextBoxes(m_TabSel).TextBoxTravel.Text)
                     End If
                 End If
             ElseIf m_TabSel = 4 Then
                 If rbAcquireXYTravel2.Checked Then
-                    If (Not CType(m_TextBoxes(m_TabSel).TextBoxTravel2, TextBox) Is Nothing) And _
-                        (CType(m_TextBoxes(m_TabSel).TextBoxTravel2, TextBox).Text <> "") Then
-                        dTravel = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxTravel2, TextBox).Text)
+                    If (Not m_TextBoxes(m_TabSel).TextBoxTravel2 Is Nothing) And _
+                        (m_TextBoxes(m_TabSel).TextBoxTravel2.Text <> "") Then
+                        dTravel = StringToDouble(m_TextBoxes(m_TabSel).TextBoxTravel2.Text)
                     End If
                 Else
-                    If (Not CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox) Is Nothing) And _
-                        (CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text <> "") Then
-                        dTravel = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text)
+                    If (Not m_TextBoxes(m_TabSel).TextBoxTravel Is Nothing) And _
+                        (m_TextBoxes(m_TabSel).TextBoxTravel.Text <> "") Then
+                        dTravel = StringToDouble(m_TextBoxes(m_TabSel).TextBoxTravel.Text)
                     End If
                 End If
             Else
-                If (Not CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox) Is Nothing) And _
-                     (CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text <> "") Then
-                    dTravel = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text)
+                If (Not m_TextBoxes(m_TabSel).TextBoxTravel Is Nothing) And _
+                     (m_TextBoxes(m_TabSel).TextBoxTravel.Text <> "") Then
+                    dTravel = StringToDouble(m_TextBoxes(m_TabSel).TextBoxTravel.Text)
                 End If
             End If
 
@@ -187,37 +187,37 @@ Partial Public Class FormProber
                 ' On tab 3 the height buttons decide the outputs: left fills only dZ2, both fills
                 ' dZ and dZ2, and any other choice fills only dZ.
                 If rbTeachHeightLeft.Checked Then
-                    If Not CType(m_TextBoxes(m_TabSel).TextBoxZ2Pos, TextBox) Is Nothing Then
-                        dZ2 = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxZ2Pos, TextBox).Text)
+                    If Not m_TextBoxes(m_TabSel).TextBoxZ2Pos Is Nothing Then
+                        dZ2 = StringToDouble(m_TextBoxes(m_TabSel).TextBoxZ2Pos.Text)
                     End If
                 ElseIf rbTeachHeightBoth.Checked Then
-                    If Not CType(m_TextBoxes(m_TabSel).TextBoxZPos, TextBox) Is Nothing Then
-                        dZ = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxZPos, TextBox).Text)
+                    If Not m_TextBoxes(m_TabSel).TextBoxZPos Is Nothing Then
+                        dZ = StringToDouble(m_TextBoxes(m_TabSel).TextBoxZPos.Text)
                     End If
-                    If Not CType(m_TextBoxes(m_TabSel).TextBoxZ2Pos, TextBox) Is Nothing Then
-                        dZ2 = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxZ2Pos, TextBox).Text)
+                    If Not m_TextBoxes(m_TabSel).TextBoxZ2Pos Is Nothing Then
+                        dZ2 = StringToDouble(m_TextBoxes(m_TabSel).TextBoxZ2Pos.Text)
                     End If
                 Else
-                    If Not CType(m_TextBoxes(m_TabSel).TextBoxZPos, TextBox) Is Nothing Then
-                        dZ = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxZPos, TextBox).Text)
+                    If Not m_TextBoxes(m_TabSel).TextBoxZPos Is Nothing Then
+                        dZ = StringToDouble(m_TextBoxes(m_TabSel).TextBoxZPos.Text)
                     End If
                 End If
             Else
                 ' Other tabs have a single Z box. Its value goes to dZ when camera 0 is active and
                 ' to dZ2 otherwise.
-                If Not CType(m_TextBoxes(m_TabSel).TextBoxZPos, TextBox) Is Nothing Then
+                If Not m_TextBoxes(m_TabSel).TextBoxZPos Is Nothing Then
                     If (GetCamera() = 0) Then
-                        dZ = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxZPos, TextBox).Text)
+                        dZ = StringToDouble(m_TextBoxes(m_TabSel).TextBoxZPos.Text)
                     Else
-                        dZ2 = StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxZPos, TextBox).Text)
+                        dZ2 = StringToDouble(m_TextBoxes(m_TabSel).TextBoxZPos.Text)
                     End If
                 End If
 
             End If
 
             ' The Z step comes from the tab's combo box, whatever branch ran above.
-            If Not CType(m_TextBoxes(m_TabSel).ComboBoxZTravel, ComboBox) Is Nothing Then
-                dTravel = StringToDouble(CType(m_TextBoxes(m_TabSel).ComboBoxZTravel, ComboBox).Text)
+            If Not m_TextBoxes(m_TabSel).ComboBoxZTravel Is Nothing Then
+                dTravel = StringToDouble(m_TextBoxes(m_TabSel).ComboBoxZTravel.Text)
             End If
 
         Catch ex As Exception
@@ -466,40 +466,40 @@ Partial Public Class FormProber
                 ' not checked, where TextBoxTravel2 is used. Empty text stops the jog. A step
                 ' below accuracy is raised to the accuracy before the position is read.
                 If m_TabSel <> 2 Then
-                    If (CType(m_TextBoxes(m_TabSel).TextBoxTravel.Text Is Nothing, System.Boolean) = False) And _
-                        (CType(m_TextBoxes(m_TabSel).TextBoxTravel.Text = "", System.Boolean) = True) Then
+                    If ((m_TextBoxes(m_TabSel).TextBoxTravel.Text Is Nothing) = False) And _
+                        ((m_TextBoxes(m_TabSel).TextBoxTravel.Text = "") = True) Then
                         DisplayMessage("Please enter a valid XY travel distance value.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Move XY Position", False)
                         Exit Sub
                     Else
-                        If StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text) < dAcc Then
+                        If StringToDouble(m_TextBoxes(m_TabSel).TextBoxTravel.Text) < dAcc Then
                             DisplayMessage("Travel distance must be greater than or equal to the Accuracy setting. " & _
                                            "The travel distance will be updated to the Accuracy setting.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Move XY Position", False)
-                            CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text = dAcc.ToString
+                            m_TextBoxes(m_TabSel).TextBoxTravel.Text = dAcc.ToString
                         End If
                     End If
                 ElseIf rbTravelTeach1.Checked = True Then
-                    If (CType(m_TextBoxes(m_TabSel).TextBoxTravel.Text Is Nothing, System.Boolean) = False) And _
-                        (CType(m_TextBoxes(m_TabSel).TextBoxTravel.Text = "", System.Boolean) = True) Then
+                    If ((m_TextBoxes(m_TabSel).TextBoxTravel.Text Is Nothing) = False) And _
+                        ((m_TextBoxes(m_TabSel).TextBoxTravel.Text = "") = True) Then
                         DisplayMessage("Please enter a valid XY travel distance value.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Move XY Position", False)
                         Exit Sub
                     Else
-                        If StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text) < dAcc Then
+                        If StringToDouble(m_TextBoxes(m_TabSel).TextBoxTravel.Text) < dAcc Then
                             DisplayMessage("Travel distance must be greater than or equal to the Accuracy setting. " & _
                                            "The travel distance will be updated to the Accuracy setting.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Move XY Position", False)
-                            CType(m_TextBoxes(m_TabSel).TextBoxTravel, TextBox).Text = dAcc.ToString
+                            m_TextBoxes(m_TabSel).TextBoxTravel.Text = dAcc.ToString
                         End If
                     End If
 
                 Else
-                    If (CType(m_TextBoxes(m_TabSel).TextBoxTravel2.Text Is Nothing, System.Boolean) = False) And _
-                        (CType(m_TextBoxes(m_TabSel).TextBoxTravel2.Text = "", System.Boolean) = True) Then
+                    If ((m_TextBoxes(m_TabSel).TextBoxTravel2.Text Is Nothing) = False) And _
+                        ((m_TextBoxes(m_TabSel).TextBoxTravel2.Text = "") = True) Then
                         DisplayMessage("Please enter a valid XY travel distance value.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Move XY Position", False)
                         Exit Sub
                     Else
-                        If StringToDouble(CType(m_TextBoxes(m_TabSel).TextBoxTravel2, TextBox).Text) < dAcc Then
+                        If StringToDouble(m_TextBoxes(m_TabSel).TextBoxTravel2.Text) < dAcc Then
                             DisplayMessage("Travel distance must be greater than or equal to the Accuracy setting. " & _
                                            "The travel distance will be updated to the Accuracy setting.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Move XY Position", False)
-                            CType(m_TextBoxes(m_TabSel).TextBoxTravel2, TextBox).Text = dAcc.ToString
+                            m_TextBoxes(m_TabSel).TextBoxTravel2.Text = dAcc.ToString
                         End If
                     End If
                 End If

@@ -121,7 +121,7 @@ Partial Public Class FormProber
                     Case Else
                         Call DisplayCameraImage(Tabs.Align, iStatus, 0)
                 End Select
-                txtCameraStatus.Text = CStr(Hex(iStatus))
+                txtCameraStatus.Text = Hex(iStatus)
                 LblStored.Visible = False
             End If
         Catch ex As Exception
@@ -239,7 +239,7 @@ Partial Public Class FormProber
                     Case Else
                         Call DisplayCameraImage(Tabs.Realign, iStatus, 0)
                 End Select
-                txtCameraStatus.Text = CStr(Hex(iStatus))
+                txtCameraStatus.Text = Hex(iStatus)
                 lblRealignStored.Visible = False
             End If
         Catch ex As Exception
