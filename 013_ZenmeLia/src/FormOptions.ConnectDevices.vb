@@ -375,7 +375,7 @@ Partial Public Class FormOptions
         Try
             ' Passing the Cancel button as owner makes the folder dialog modal to this form; the
             ' path changes only when the user confirms with OK.
-            If FolderBrowserDialog.ShowDialog(CType(btnCancel, System.Windows.Forms.IWin32Window)) _
+            If FolderBrowserDialog.ShowDialog(btnCancel) _
             = DialogResult.OK Then
                 txtBoardPath.Text = FolderBrowserDialog.SelectedPath
             End If
