@@ -71,7 +71,7 @@ Partial Public Class FormProber
 
             ' A failure here only shows a message. Painting still goes on with the measurement
             ' strings read below.
-            blAcquirePosition = g_Prober.GetImagePixelSizes(prb, CBool(g_OptHardware(29)), (ModGlobal.ConvertToInteger(g_OptHardware(3)) > 1), strX, strY, g_OptHardware(34))
+            blAcquirePosition = g_Prober.GetImagePixelSizes(prb, CBool(g_OptHardware(29)), (ModGlobal.ConvertToInteger(g_OptHardware(opt.camera)) > 1), strX, strY, g_OptHardware(34))
             If blAcquirePosition = False Then
                 ModGlobal.DisplayMessage(g_Prober.ErrorMessage(eError), MsgBoxStyle.Critical, "Get Pixel Size", True)
             End If

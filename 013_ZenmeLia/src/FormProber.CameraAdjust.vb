@@ -122,16 +122,16 @@ Partial Public Class FormProber
                         Dim strPixelSizeX As String = ""
                         Dim strPixelSizeY As String = ""
                         Dim bFlip As Boolean = g_OptHardware(29)
-                        Dim bZoomLens As Boolean = IIf(ConvertToInteger(g_OptHardware(3)) > 1, True, False)
+                        Dim bZoomLens As Boolean = IIf(ConvertToInteger(g_OptHardware(opt.camera)) > 1, True, False)
                         Dim strCameraDriver As String = g_OptHardware(34)
                         ' A camera name in option 3 that starts with "Pixelink" forces the driver
                         ' string to "Pixelink"; shorter names skip the Substring test because of
                         ' AndAlso.
-                        If g_OptHardware(3).Length >= 8 AndAlso g_OptHardware(3).Substring(0, 8) = "Pixelink" Then
+                        If g_OptHardware(opt.camera).Length >= 8 AndAlso g_OptHardware(opt.camera).Substring(0, 8) = "Pixelink" Then
                             strCameraDriver = "Pixelink"
                         End If
                         g_Prober.GetImagePixelSizes(eProber, g_OptHardware(29), _
-                                                IIf(ConvertToInteger(g_OptHardware(3)) > 1, True, False), _
+                                                IIf(ConvertToInteger(g_OptHardware(opt.camera)) > 1, True, False), _
                                                 strPixelSizeX, strPixelSizeY, _
                                                 strCameraDriver)
 
@@ -239,7 +239,7 @@ Partial Public Class FormProber
                         ' A failed lookup only shows a message; the pixel sizes actually used come
                         ' from the measurement string below.
                         Dim bRet As Boolean = g_Prober.GetImagePixelSizes(eProber, g_OptHardware(29), _
-                                                                          IIf(ConvertToInteger(g_OptHardware(3)) > 1, True, False), _
+                                                                          IIf(ConvertToInteger(g_OptHardware(opt.camera)) > 1, True, False), _
                                                                           strPixelSizeX, strPixelSizeY, _
                                                                           g_OptHardware(34))
                         If bRet = False Then

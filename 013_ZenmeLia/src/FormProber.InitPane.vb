@@ -179,7 +179,7 @@ Partial Public Class FormProber
                     ' first. If g_OptHardware(20) is False and g_OptHardware(21) is True, only the
                     ' left head can be chosen. If both are False, the right button is checked last
                     ' and both heads end up disabled.
-                    If g_OptHardware(20) = False Then
+                    If g_OptHardware(opt.twoprobes_left) = False Then
                         rbCameraProbeRight.Enabled = False
                         rbCameraProbeLeft.Checked = True
                         rbProbeProbeRight.Enabled = False
@@ -189,7 +189,7 @@ Partial Public Class FormProber
                         rbProbeProbeRight.Enabled = True
                     End If
 
-                    If g_OptHardware(21) = False Then
+                    If g_OptHardware(opt.twoprobes_right) = False Then
                         rbCameraProbeRight.Checked = True
                         rbCameraProbeLeft.Enabled = False
                         rbProbeProbeRight.Checked = True
@@ -273,7 +273,7 @@ Partial Public Class FormProber
             chkChannelA.Checked = True
             ' The box is checked when g_OptHardware(0) matches either Tracker(4) or Tracker(8);
             ' the VB Or compares both values.
-            chkInternalTracker.Checked = (g_OptHardware(0) = Tracker(4) Or g_OptHardware(0) = Tracker(8))
+            chkInternalTracker.Checked = (g_OptHardware(opt.tracker_none) = Tracker(4) Or g_OptHardware(opt.tracker_none) = Tracker(8))
             chkZ1Signal.Checked = True
 
             ' Set up Event handlers for main form controls after setting their initial states

@@ -330,7 +330,7 @@ Partial Public Class FormProber
                         ' Two-head probers reconnect tracking after homing. The first argument is
                         ' True only when the first optional hardware entry matches Tracker(4) or
                         ' Tracker(8).
-                        If g_OptHardware(0) = Tracker(4) Or g_OptHardware(0) = Tracker(8) Then
+                        If g_OptHardware(opt.tracker_none) = Tracker(4) Or g_OptHardware(opt.tracker_none) = Tracker(8) Then
                             ProberError = g_Prober.TrackerConnection(True, True, True)
                             If ProberError <> TaltaRio.Prober.ProberError.perrSUCCESS Then
                                 DisplayMessage(g_Prober.ErrorMessage(ProberError), MsgBoxStyle.Critical, "Init Home")

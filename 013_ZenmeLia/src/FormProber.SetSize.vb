@@ -517,7 +517,7 @@ Partial Public Class FormProber
 
                 bIs6x = g_OptHardware(29)
                 ' Counts greater than 1 in field 3 set bHasNU.
-                bHasNU = ConvertToInteger(g_OptHardware(3)) > 1
+                bHasNU = ConvertToInteger(g_OptHardware(opt.camera)) > 1
                 sImageDiameter = g_OptHardware(34)
 
                 ' After this call, sAuto and sMen are read as tab-separated per-pixel factory

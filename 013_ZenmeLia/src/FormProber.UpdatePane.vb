@@ -401,7 +401,7 @@ Partial Public Class FormProber
                     ' camera and probe tabs and the left probe is checked.
                     If g_OptHardware IsNot Nothing AndAlso _
                         g_OptHardware.Length > 20 AndAlso _
-                        CBool(g_OptHardware(20)) = False Then
+                        CBool(g_OptHardware(opt.twoprobes_left)) = False Then
                         rbCameraProbeRight.Enabled = False
                         rbCameraProbeLeft.Checked = True
                         rbProbeProbeRight.Enabled = False
@@ -413,7 +413,7 @@ Partial Public Class FormProber
                     ' ends up checked and neither radio stays enabled.
                     If g_OptHardware IsNot Nothing AndAlso _
                         g_OptHardware.Length > 21 AndAlso _
-                        CBool(g_OptHardware(21)) = False Then
+                        CBool(g_OptHardware(opt.twoprobes_right)) = False Then
                         rbCameraProbeRight.Checked = True
                         rbCameraProbeLeft.Enabled = False
                         rbProbeProbeRight.Checked = True
