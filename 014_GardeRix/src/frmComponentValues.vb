@@ -61,7 +61,7 @@ Friend Class frmComponentValues
 
         Try
             'Set the board view
-            lResult = objCAMCAD.IssueCommand(33256)
+            lResult = objCAMCAD.IssueCommand(CC_ID_VIEWS_BOARDVIEW)
             ' A failed command is only reported; the editor command below is still issued.
             If lResult <> 0 Then
                 sRoutineName = "Component Value Set Board View"
@@ -70,7 +70,7 @@ Friend Class frmComponentValues
             End If
 
             'Show the key value map editor
-            lResult = objCAMCAD.IssueCommand(1011)
+            lResult = objCAMCAD.IssueCommand(CC_ID_KEYWORD_MAP_EDITOR)
             If lResult <> 0 Then
                 sRoutineName = "Component Value Key Map Editor"
                 sErrorMessage = CCGetAPIReturnString(lResult)
@@ -115,7 +115,7 @@ Friend Class frmComponentValues
             rtbComponentValues.LoadFile(My.Application.Info.DirectoryPath & "\documents\ComponentValues.rtf")
 
             'Set the board view
-            lResult = objCAMCAD.IssueCommand(33256)
+            lResult = objCAMCAD.IssueCommand(CC_ID_VIEWS_BOARDVIEW)
             If lResult <> 0 Then
                 sRoutineName = "Component Value Set Board View"
                 sErrorMessage = CCGetAPIReturnString(lResult)
@@ -150,7 +150,7 @@ Friend Class frmComponentValues
             List1.Items.Clear()
 
             'Set the board view
-            lResult = objCAMCAD.IssueCommand(33256)
+            lResult = objCAMCAD.IssueCommand(CC_ID_VIEWS_BOARDVIEW)
             If lResult <> 0 Then
                 sRoutineName = "Set Board View"
                 sErrorMessage = CCGetAPIReturnString(lResult)

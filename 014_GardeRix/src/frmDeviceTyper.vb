@@ -49,7 +49,7 @@ Friend Class frmDeviceTyper
             AppActivate("CAMCAD")
             ' AppActivate throws when no CAMCAD window is found, which also skips the command. Any
             ' nonzero status is reported as text from CCGetAPIReturnString.
-            iStatus = objCAMCAD.IssueCommand(674)
+            iStatus = objCAMCAD.IssueCommand(CC_ID_DEVICE_TYPER)
             If iStatus <> 0 Then DisplayError("Device Typer", CCGetAPIReturnString(iStatus))
 
         Catch

@@ -92,7 +92,7 @@ Friend Class frmImportCADFile
 		Try
 
             If gbDeveloper Then
-                iRetVal = objCAMCAD.IssueCommand(32771)
+                iRetVal = objCAMCAD.IssueCommand(CC_ID_FILE_IMPORT)
                 If iRetVal <> 0 Then
                     sMsgTitle = "Import CAD File"
                     sMsg = CAMCADAPI.CCGetAPIReturnString(iRetVal)
@@ -101,7 +101,7 @@ Friend Class frmImportCADFile
                     If CheckForFileType(1) Then Me.Tag = "OK"
                 End If
             Else
-                iRetVal = objCAMCAD.IssueCommand(32773)
+                iRetVal = objCAMCAD.IssueCommand(CC_ID_LOAD_DATAFILE)
                 If iRetVal <> 0 Then
                     sMsgTitle = "Load CC File"
                     sMsg = CAMCADAPI.CCGetAPIReturnString(iRetVal)

@@ -37,7 +37,7 @@ ErrHandler:
         Const cPROC As String = "Import Schematic File"
 
 
-        iReturnCode = objCAMCAD.IssueCommand(32771)
+        iReturnCode = objCAMCAD.IssueCommand(CC_ID_FILE_IMPORT)
         ' A non-zero code is an API failure: CCGetAPIReturnString turns it into text for the
         ' error, and the file-type check is skipped.
         If iReturnCode <> 0 Then

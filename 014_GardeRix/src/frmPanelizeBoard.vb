@@ -45,13 +45,13 @@ Friend Class frmPanelizeBoard
             AppActivate("CAMCAD")
             ' Any nonzero status stops the method here, so the second command runs only after the
             ' first succeeds.
-            lCCStatus = objCAMCAD.IssueCommand(33325)
+            lCCStatus = objCAMCAD.IssueCommand(CC_ID_AUTO_BOARD_ORIGIN_BL)
             If lCCStatus <> 0 Then
                 DisplayError("Panelize Board Origin", CAMCADAPI.CCGetAPIReturnString(lCCStatus))
                 Exit Sub
             End If
 
-            lCCStatus = objCAMCAD.IssueCommand(33197)
+            lCCStatus = objCAMCAD.IssueCommand(CC_ID_PANEL)
 
             If lCCStatus <> 0 Then
                 DisplayError("Panelize Board", CAMCADAPI.CCGetAPIReturnString(lCCStatus))

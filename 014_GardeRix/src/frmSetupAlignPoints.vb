@@ -572,7 +572,7 @@ Friend Class frmSetupAlignPoints
 
         Try
             'zoom to the board level
-            objCAMCAD.IssueCommand(32800)
+            objCAMCAD.IssueCommand(CAMCADAPI.CAMCADCommands.cmdViewBoard)
         Catch ex As Exception
             DisplayError("SOLRAZO Assist", "Board View Click")
         End Try
@@ -583,7 +583,7 @@ Friend Class frmSetupAlignPoints
 
         Try
             'zoom in
-            objCAMCAD.IssueCommand(33416)
+            objCAMCAD.IssueCommand(CAMCADAPI.CAMCADCommands.cmdViewZoomIn)
         Catch ex As Exception
             DisplayError("SOLRAZO Assist", "Zoom In Click")
         End Try
@@ -594,7 +594,7 @@ Friend Class frmSetupAlignPoints
 
         Try
             'zoom out
-            objCAMCAD.IssueCommand(32776)
+            objCAMCAD.IssueCommand(CAMCADAPI.CAMCADCommands.cmdViewZoomOut)
         Catch ex As Exception
             DisplayError("SOLRAZO Assist", "Zoom Out Click")
         End Try
@@ -605,7 +605,7 @@ Friend Class frmSetupAlignPoints
 
         Try
             'zoom to the window level
-            objCAMCAD.IssueCommand(32799)
+            objCAMCAD.IssueCommand(CAMCADAPI.CAMCADCommands.cmdViewZoomWindow)
         Catch ex As Exception
             DisplayError("SOLRAZO Assist", "Zoom Window Click")
         End Try
@@ -657,7 +657,7 @@ Friend Class frmSetupAlignPoints
             End If
 
             'setup the screen view
-            objCAMCAD.IssueCommand(33256)
+            objCAMCAD.IssueCommand(CC_ID_VIEWS_BOARDVIEW)
 
         Catch ex As Exception
             DisplayError("SOLRAZO Assist", "Setup Alignment Points Form Activate")

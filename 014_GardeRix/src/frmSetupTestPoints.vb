@@ -386,7 +386,7 @@ Friend Class frmSetupTestPoints
 		Try
 			' Each zoom button only forwards a fixed CAMCAD command number; CAMCAD itself performs
 			' the view change.
-			objCAMCAD.IssueCommand(32800)
+			objCAMCAD.IssueCommand(CAMCADAPI.CAMCADCommands.cmdViewBoard)
 		Catch ex As Exception
 			DisplayError("SOLRAZO Assist", (ThisComponent))
 		End Try
@@ -397,7 +397,7 @@ Friend Class frmSetupTestPoints
 		Const ThisComponent As String = "Zoom In Click"
 		
 		Try
-			objCAMCAD.IssueCommand(33416)
+			objCAMCAD.IssueCommand(CAMCADAPI.CAMCADCommands.cmdViewZoomIn)
 		Catch ex As Exception
 			DisplayError("SOLRAZO Assist", (ThisComponent))
 		End Try
@@ -408,7 +408,7 @@ Friend Class frmSetupTestPoints
 		Const ThisComponent As String = "Zoom Out Click"
 		
 		Try
-			objCAMCAD.IssueCommand(32776)
+			objCAMCAD.IssueCommand(CAMCADAPI.CAMCADCommands.cmdViewZoomOut)
 		Catch ex As Exception
 			DisplayError("SOLRAZO Assist", (ThisComponent))
 		End Try
@@ -419,7 +419,7 @@ Friend Class frmSetupTestPoints
 		Const ThisComponent As String = "Zoom Window Click"
 		
 		Try
-			objCAMCAD.IssueCommand(32799)
+			objCAMCAD.IssueCommand(CAMCADAPI.CAMCADCommands.cmdViewZoomWindow)
 		Catch ex As Exception
 			DisplayError("SOLRAZO Assist", (ThisComponent))
 		End Try
