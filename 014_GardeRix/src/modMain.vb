@@ -50,7 +50,7 @@ Module modMain
     Public Const gcSAVE_CC_FILE As Integer = 13 'save CC file wizard page number
     Public Const gcSOLRAZO_FILE_FORMAT As Integer = 14 'SOLRAZO file format wizard page number
 
-    '#88 Launch HTML Help file through SOLRAZO Assist
+    'Launch HTML Help file through SOLRAZO Assist
     Public Const HH_DISPLAY_TOPIC As Integer = &H0
     Public Const HH_SET_WIN_TYPE As Integer = &H4
     Public Const HH_GET_WIN_TYPE As Integer = &H5
