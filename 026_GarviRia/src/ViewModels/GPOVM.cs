@@ -422,7 +422,7 @@ namespace GarviRia.ViewModels
             {
                //set on for GPIO
                 CurrentGPO.bOn = true;
-                if ((int)p[Constants.FEATURE_GPIO_PARAM_MODE] == (int)Constants.GPIO_MODE_INPUT)
+                if ((int)p[Constants.FEATURE_GPIO_PARAM_MODE] == Constants.GPIO_MODE_INPUT)
                 {
                     StartInputStatusThread();
                 }
