@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 13's jobs through 013's own code: a slot connected as the Options window's External tab
+''' The external-system jobs through 013's own code: a slot connected as the Options window's External tab
 ''' connects it (ModGlobal.InitExternal), and a waveform and a reading taken and held on the
 ''' Signature pane's External tab, compared with the reference and with a merged reference, on
 ''' the plug-ins behind the visa32 stand-in (slots from DorrovelExternal.ini: 1 N9938A,
