@@ -110,11 +110,11 @@ Namespace CAMCAD
         Public Sub Load(ByVal sPath As String)
             Dim xDoc = XDocument.Load(sPath)
             For Each xFile In xDoc.Root.Elements("File")
-                Dim b = NewBlock(CStr(xFile.@name))
+                Dim b = NewBlock(xFile.@name)
                 Dim file As New CamFile With {.Number = NextFileNumber(), .Name = b.Name, .Block = b.Number,
                     .BlockType = Integer.Parse(If(xFile.@type, "1"), CultureInfo.InvariantCulture),
                     .SourceFormat = Integer.Parse(If(xFile.@source, "0"), CultureInfo.InvariantCulture)}
-                file.Layers.AddRange(xFile.Elements("Layer").Select(Function(l) CStr(l.@name)))
+                file.Layers.AddRange(xFile.Elements("Layer").Select(Function(l) l.@name))
                 For Each xItem In xFile.Elements("Insert")
                     Dim e = ReadEntity(xItem)
                     If xItem.Elements("Pin").Any() Then
@@ -143,15 +143,15 @@ Namespace CAMCAD
         End Sub
 
         Private Shared Function ReadEntity(ByVal x As XElement) As Entity
-            Dim e As New Entity With {.Name = If(CStr(x.@name), ""),
+            Dim e As New Entity With {.Name = If(x.@name, ""),
                 .InsertType = Integer.Parse(If(x.@type, "0"), CultureInfo.InvariantCulture),
                 .X = Single.Parse(If(x.@x, "0"), CultureInfo.InvariantCulture),
                 .Y = Single.Parse(If(x.@y, "0"), CultureInfo.InvariantCulture),
                 .Rotation = Single.Parse(If(x.@rotation, "0"), CultureInfo.InvariantCulture),
                 .Surface = Integer.Parse(If(x.@surface, "0"), CultureInfo.InvariantCulture),
-                .Net = If(CStr(x.@net), "")}
+                .Net = If(x.@net, "")}
             For Each a In x.Elements("Attrib")
-                e.Attribs(CStr(a.@name)) = CStr(a.@value)
+                e.Attribs(a.@name) = a.@value
             Next
             Return e
         End Function
