@@ -24,31 +24,31 @@ Partial Public Class frmMain
                 Case ProberType.ptDH2
                     'Set Motor Speeds
                     Select Case gProberController.MotorRate(0, -1, 150000, -1, -1, -1)
-                        ' Code 10 and gcErrOK are both accepted here, as in every MotorRate,
+                        ' CommandOk and gcErrOK are both accepted here, as in every MotorRate,
                         ' TravelMove and EncoderClear check of this branch; MotorSteps checks
                         ' accept only gcErrOK.
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
                     End Select
 
                     Select Case gProberController.MotorRate(1, -1, 150000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
                     End Select
 
                     Select Case gProberController.MotorRate(2, -1, 150000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
                     End Select
 
                     Select Case gProberController.MotorRate(3, -1, 150000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -57,7 +57,7 @@ Partial Public Class frmMain
                     ' TravelMove takes a leading flag followed by motor/distance pairs; here all
                     ' four pairs name motors 0 to 3, each with -500000.
                     Select Case gProberController.TravelMove(False, 0, -500000, 1, -500000, 2, -500000, 3, -500000) 'Move all motors away from limit
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -69,7 +69,7 @@ Partial Public Class frmMain
                     ' A second, much shorter travel of -5000 on each motor, one hundredth of the
                     ' previous -500000.
                     Select Case gProberController.TravelMove(False, 0, -5000, 1, -5000, 2, -5000, 3, -5000) 'Clear Limit
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -78,28 +78,28 @@ Partial Public Class frmMain
                     ' After the short travel, each motor's rate goes from 150000 to 400000,
                     ' followed by the 2 s pause.
                     Select Case gProberController.MotorRate(0, -1, 400000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
                     End Select
 
                     Select Case gProberController.MotorRate(1, -1, 400000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
                     End Select
 
                     Select Case gProberController.MotorRate(2, -1, 400000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
                     End Select
 
                     Select Case gProberController.MotorRate(3, -1, 400000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -111,7 +111,7 @@ Partial Public Class frmMain
                     ' alone, in the order 0, 1, 2, 3. An encoder is always cleared before its
                     ' motor's MotorSteps call.
                     Select Case gProberController.EncoderClear(0)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -127,7 +127,7 @@ Partial Public Class frmMain
                     End Select
 
                     Select Case gProberController.EncoderClear(1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -141,7 +141,7 @@ Partial Public Class frmMain
                     End Select
 
                     Select Case gProberController.EncoderClear(2)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -155,7 +155,7 @@ Partial Public Class frmMain
                     End Select
 
                     Select Case gProberController.EncoderClear(3)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -173,14 +173,14 @@ Partial Public Class frmMain
                 ' MotorResolution sequence on motors 3 and 2.
                 Case ProberType.ptHF
                     Select Case gProberController.MotorRate(0, -1, 25000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
                     End Select
 
                     Select Case gProberController.MotorRate(1, -1, 25000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -189,7 +189,7 @@ Partial Public Class frmMain
                     ' Only the first two pairs name motors; the last two pass motor -1 with
                     ' distance 0.
                     Select Case gProberController.TravelMove(False, 0, -500000, 1, -500000, -1, 0, -1, 0)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -198,7 +198,7 @@ Partial Public Class frmMain
                     Threading.Thread.Sleep(3000)
 
                     Select Case gProberController.TravelMove(False, 0, -5000, 1, -5000, -1, 0, -1, 0)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -206,14 +206,14 @@ Partial Public Class frmMain
 
                     ' Rate goes from 25000 to 200000 on motors 0 and 1 before the 2 s pause.
                     Select Case gProberController.MotorRate(0, -1, 200000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
                     End Select
 
                     Select Case gProberController.MotorRate(1, -1, 200000, -1, -1, -1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -223,7 +223,7 @@ Partial Public Class frmMain
                     ' Motors 0, 1 and 2 are cleared and stepped in turn. Motor 3 gets no
                     ' clear/step pair here, only the MotorResolution calls below.
                     Select Case gProberController.EncoderClear(0)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -237,7 +237,7 @@ Partial Public Class frmMain
                     End Select
 
                     Select Case gProberController.EncoderClear(1)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -251,7 +251,7 @@ Partial Public Class frmMain
                     End Select
 
                     Select Case gProberController.EncoderClear(2)
-                        Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                        Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                             'no action required
                         Case Else
                             Return False
@@ -383,7 +383,7 @@ Partial Public Class frmMain
 
             ' Encoder indices 0 to 3 are paired with lZ1L, lZ1R, lZ2L and lZ2R in that order.
             Select Case gProberController.EncoderQuery(0, lZ1L, 1, lZ1R, 2, lZ2L, 3, lZ2R)
-                Case CType(10, clsProberController.ErrorCode), clsProberController.ErrorCode.gcErrOK
+                Case clsProberController.ErrorCode.CommandOk, clsProberController.ErrorCode.gcErrOK
                     'no action required
                 Case Else
                     Return False
