@@ -59,9 +59,9 @@ Partial Public Class frmMain
                 ' With r = giCalGridSpacing / giGridSpacing, the low calibration row is trunc(iRow
                 ' / r); e.g. cal spacing 2000 and grid spacing 500 give r = 4, so row 6 falls in
                 ' calibration row 1.
-                iLowRow = Truncate(iRow / (CDbl(giCalGridSpacing) / CDbl(giGridSpacing)))
+                iLowRow = Truncate(iRow / (giCalGridSpacing / giGridSpacing))
 
-                iLowColumn = Truncate(iColumn / (CDbl(giCalGridSpacing) / CDbl(giGridSpacing)))
+                iLowColumn = Truncate(iColumn / (giCalGridSpacing / giGridSpacing))
 
                 ' A low cell outside the arrays skips all interpolation and leaves iXLoc and iYLoc
                 ' as the caller passed them.
@@ -78,8 +78,8 @@ Partial Public Class frmMain
 
                     ' The fraction of the way across the calibration cell, from 0 up to but not
                     ' including 1; with r = 4, row 6 gives (6 - 1*4) / 4 = 0.5.
-                    dXOff = (iRow - iLowRow * (CDbl(giCalGridSpacing) / CDbl(giGridSpacing))) / (CDbl(giCalGridSpacing) / CDbl(giGridSpacing))
-                    dYOff = (iColumn - iLowColumn * (CDbl(giCalGridSpacing) / CDbl(giGridSpacing))) / (CDbl(giCalGridSpacing) / CDbl(giGridSpacing))
+                    dXOff = (iRow - iLowRow * (giCalGridSpacing / giGridSpacing)) / (giCalGridSpacing / giGridSpacing)
+                    dYOff = (iColumn - iLowColumn * (giCalGridSpacing / giGridSpacing)) / (giCalGridSpacing / giGridSpacing)
 
                     'First handle the corner
                     If iLowRow = 0 And iLowColumn = 0 Then

@@ -527,7 +527,7 @@ Partial Public Class frmMain
 
             ' 250000 is a travel distance meant to run the axis onto the enabled limit; the unused
             ' trailing axis slots are passed as -1 with a distance of 0.
-            err = gProberController.TravelDistance(4, CInt(250000), -1, 0, -1, 0, -1, 0)
+            err = gProberController.TravelDistance(4, 250000, -1, 0, -1, 0, -1, 0)
             If err <> ProberController.clsProberController.ErrorCode.Success Then
                 MsgBox("Error: " & gProberController.ErrorMessage(err) & vbCrLf & "Travel Distance", , "Prober Squaring Error")
                 Return False
