@@ -804,9 +804,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function CreateFilePath(ByVal sFilename As String) As String
         Try
-            Dim sFilePath As String = gsProberCalibartionPath + sFilename
-
-            Return sFilePath
+            Return gsProberCalibartionPath + sFilename
         Catch ex As Exception
             DisplayException(ex)
         End Try

@@ -596,9 +596,7 @@ Public Class CymeNo
 
             ' On an exception, the message text is returned as the result and m_Exception is left
             ' as it was.
-            Dim sError As String = ex.Message
-
-            Return sError
+            Return ex.Message
 
         End Try
 

@@ -620,8 +620,7 @@ Partial Public Class clsProberController
             End Select
             ' Returns whatever status ProcessCommand reports. ResponseList and OpResult are not
             ' examined.
-            Dim RetCode As ErrorCode = Me.ProcessCommand(strCode, "T", "A", Motor1, Motor2, Motor3, Motor4, gWriteTimeout, gReadTimeout, ResponseList, OpResult)
-            Return RetCode
+            Return Me.ProcessCommand(strCode, "T", "A", Motor1, Motor2, Motor3, Motor4, gWriteTimeout, gReadTimeout, ResponseList, OpResult)
         Catch ex As Exception
             ' As in MotorSteps, the exception is stored for later and reported as
             ' ErrorCode.Exception.
@@ -682,8 +681,7 @@ Partial Public Class clsProberController
 
             End Select
             ' The status comes straight from ProcessCommand; nothing from the reply is parsed.
-            Dim RetCode As ErrorCode = Me.ProcessCommand(strCode, "T", "AI", Motor1, Motor2, Motor3, Motor4, gWriteTimeout, gReadTimeout, ResponseList, OpResult)
-            Return RetCode
+            Return Me.ProcessCommand(strCode, "T", "AI", Motor1, Motor2, Motor3, Motor4, gWriteTimeout, gReadTimeout, ResponseList, OpResult)
         Catch ex As Exception
             ' Same handling as the other methods: the exception is stored and ErrorCode.Exception
             ' is returned.
