@@ -397,7 +397,7 @@ Partial Public Class clsProberController
                             ' the 5 are read as a hex count M, iCount moves only past the 5, and M
                             ' bytes from that point (beginning with those digits) are appended
                             ' before the regular record is parsed.
-                            If baReturn(iCount) = 5 AndAlso iCount + 3 <= baReturn.Length Then    'Start of a command
+                            If baReturn(iCount) = eControlBytes.EchoPrefix AndAlso iCount + 3 <= baReturn.Length Then    'Start of a command
                                 sHex = "&HXYZ"
                                 sHex = sHex.Replace("X", Convert.ToChar(baReturn(iCount + 1)))
                                 sHex = sHex.Replace("Y", Convert.ToChar(baReturn(iCount + 2)))
@@ -510,21 +510,21 @@ Partial Public Class clsProberController
             iCount += 1
             baCommand(iCount) = Convert.ToByte(Convert.ToChar(sCommand))
             iCount += 1
-            baCommand(iCount) = 6
+            baCommand(iCount) = eControlBytes.SubCommandPrefix
             iCount += 1
             For iLoop = 0 To sSubCommand.Length - 1
                 baCommand(iCount) = Convert.ToByte(sSubCommand(iLoop))
                 iCount += 1
             Next
             If baParameters.Length > 0 Then
-                baCommand(iCount) = 7
+                baCommand(iCount) = eControlBytes.ParameterPrefix
                 iCount += 1
                 For iLoop = 0 To baParameters.Length - 1
                     baCommand(iCount) = baParameters(iLoop)
                     iCount += 1
                 Next
             End If
-            baCommand(iCount) = 8
+            baCommand(iCount) = eControlBytes.CommandTerminator
             iCount += 1
             Return ErrorCode.CommandOk
         Catch ex As Exception
@@ -580,14 +580,14 @@ Partial Public Class clsProberController
             iCount += 1
             baCommand(iCount) = Convert.ToByte(Convert.ToChar(sCommand))
             iCount += 1
-            baCommand(iCount) = 6
+            baCommand(iCount) = eControlBytes.SubCommandPrefix
             iCount += 1
             For iLoop = 0 To sSubCommand.Length - 1
                 baCommand(iCount) = Convert.ToByte(sSubCommand(iLoop))
                 iCount += 1
             Next
             If sParameter1.Length > 0 Then
-                baCommand(iCount) = 7
+                baCommand(iCount) = eControlBytes.ParameterPrefix
                 iCount += 1
                 For iLoop = 0 To sParameter1.Length - 1
                     ' Convert.ToByte on a Char throws for characters above 255, so parameter text
@@ -597,7 +597,7 @@ Partial Public Class clsProberController
                 Next
             End If
             If sParameter2.Length > 0 Then
-                baCommand(iCount) = 7
+                baCommand(iCount) = eControlBytes.ParameterPrefix
                 iCount += 1
                 For iLoop = 0 To sParameter2.Length - 1
                     baCommand(iCount) = Convert.ToByte(sParameter2(iLoop))
@@ -605,7 +605,7 @@ Partial Public Class clsProberController
                 Next
             End If
             If sParameter3.Length > 0 Then
-                baCommand(iCount) = 7
+                baCommand(iCount) = eControlBytes.ParameterPrefix
                 iCount += 1
                 For iLoop = 0 To sParameter3.Length - 1
                     baCommand(iCount) = Convert.ToByte(sParameter3(iLoop))
@@ -613,14 +613,14 @@ Partial Public Class clsProberController
                 Next
             End If
             If sParameter4.Length > 0 Then
-                baCommand(iCount) = 7
+                baCommand(iCount) = eControlBytes.ParameterPrefix
                 iCount += 1
                 For iLoop = 0 To sParameter4.Length - 1
                     baCommand(iCount) = Convert.ToByte(sParameter4(iLoop))
                     iCount += 1
                 Next
             End If
-            baCommand(iCount) = 8
+            baCommand(iCount) = eControlBytes.CommandTerminator
             iCount += 1
             Return ErrorCode.CommandOk
         Catch ex As Exception
@@ -762,7 +762,7 @@ Partial Public Class clsProberController
             ReDim ecaErrorCodes(-1)
             If baParams IsNot Nothing Then
                 If baParams.Length > 0 Then
-                    If baParams(0) <> 7 Then
+                    If baParams(0) <> eControlBytes.ParameterPrefix Then
                         ' The single field is a copy, so later changes to baParams do not reach
                         ' the list.
                         ReDim baTemp(baParams.Length - 1)
@@ -771,7 +771,7 @@ Partial Public Class clsProberController
                     Else
                         For i = 0 To baParams.Length - 1
                             If Char.IsControl(Convert.ToChar(baParams(i))) Then
-                                If baParams(i) = 7 Then
+                                If baParams(i) = eControlBytes.ParameterPrefix Then
                                     ' The leading 7 opens the first field without adding anything,
                                     ' since baTemp has no content yet.
                                     If i > 0 Then
