@@ -1354,7 +1354,7 @@ Public Class frmMain
     Private Sub btnQueryEncoder_Click(sender As System.Object, e As System.EventArgs) Handles btnQueryEncoder.Click
         Dim baReturn As Byte() = Nothing
         Dim einitial As Integer
-        Dim eCommand As String
+        Dim sHex As String
         Dim eetime As DateTime
         Dim eError As clsProberController.ErrorCode
         Dim eaErrors As clsProberController.ErrorCode() = Nothing
@@ -1370,21 +1370,21 @@ Public Class frmMain
         '"1EQ?"
         einitial = 0
         ReDim gbaMessage(10)
-        eCommand = Hex(gbaMessage.Length - 1)
-        If eCommand.Length = 3 Then
-            gbaMessage(0) = Asc(eCommand(0))
-            gbaMessage(1) = Asc(eCommand(1))
-            gbaMessage(2) = Asc(eCommand(2))
+        sHex = Hex(gbaMessage.Length - 1)
+        If sHex.Length = 3 Then
+            gbaMessage(0) = Asc(sHex(0))
+            gbaMessage(1) = Asc(sHex(1))
+            gbaMessage(2) = Asc(sHex(2))
         End If
-        If eCommand.Length = 2 Then
+        If sHex.Length = 2 Then
             gbaMessage(0) = Asc("0")
-            gbaMessage(1) = Asc(eCommand(0))
-            gbaMessage(2) = Asc(eCommand(1))
+            gbaMessage(1) = Asc(sHex(0))
+            gbaMessage(2) = Asc(sHex(1))
         End If
-        If eCommand.Length = 1 Then
+        If sHex.Length = 1 Then
             gbaMessage(0) = Asc("0")
             gbaMessage(1) = Asc("0")
-            gbaMessage(2) = Asc(eCommand(0))
+            gbaMessage(2) = Asc(sHex(0))
         End If
 
 
@@ -1413,7 +1413,7 @@ Public Class frmMain
     Private Sub btnQueryEncoder2_Click(sender As System.Object, e As System.EventArgs) Handles btnQueryEncoder2.Click
         Dim baReturn As Byte() = Nothing
         Dim einitial As Integer
-        Dim eCommand As String
+        Dim sHex As String
         Dim eetime As DateTime
         Dim eError As clsProberController.ErrorCode
         Dim eaErrors As clsProberController.ErrorCode() = Nothing
@@ -1428,21 +1428,21 @@ Public Class frmMain
 
         einitial = 0
         ReDim gbaMessage(10)
-        eCommand = Hex(gbaMessage.Length - 1)
-        If eCommand.Length = 3 Then
-            gbaMessage(0) = Asc(eCommand(0))
-            gbaMessage(1) = Asc(eCommand(1))
-            gbaMessage(2) = Asc(eCommand(2))
+        sHex = Hex(gbaMessage.Length - 1)
+        If sHex.Length = 3 Then
+            gbaMessage(0) = Asc(sHex(0))
+            gbaMessage(1) = Asc(sHex(1))
+            gbaMessage(2) = Asc(sHex(2))
         End If
-        If eCommand.Length = 2 Then
+        If sHex.Length = 2 Then
             gbaMessage(0) = Asc("0")
-            gbaMessage(1) = Asc(eCommand(0))
-            gbaMessage(2) = Asc(eCommand(1))
+            gbaMessage(1) = Asc(sHex(0))
+            gbaMessage(2) = Asc(sHex(1))
         End If
-        If eCommand.Length = 1 Then
+        If sHex.Length = 1 Then
             gbaMessage(0) = Asc("0")
             gbaMessage(1) = Asc("0")
-            gbaMessage(2) = Asc(eCommand(0))
+            gbaMessage(2) = Asc(sHex(0))
         End If
         gbaMessage(3) = Asc("2")
         gbaMessage(4) = Asc("E")
