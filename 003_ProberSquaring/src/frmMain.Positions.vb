@@ -39,13 +39,13 @@ Partial Public Class frmMain
                             Exit Try
                         End If
                     Case ProberType.ptHF
-                        Dim bRetunr As Boolean
+                        Dim bReturn As Boolean
                         ' The HF head gets the same products, rounded to Integer by CInt, and goes
                         ' through the closed-loop approach in MoveHFDistance instead of one move.
-                        bRetunr = MoveHFDistance( _
+                        bReturn = MoveHFDistance( _
                             CInt(Val(lblMouseX.Text) * Val(txtSizeX.Text)), _
                             CInt(Val(lblMouseY.Text) * Val(txtSizeY.Text)))
-                        If bRetunr = False Then
+                        If bReturn = False Then
                             DisplayMessage("Move Error", MsgBoxStyle.OkOnly, "Click Image")
                             Exit Try
                         End If
