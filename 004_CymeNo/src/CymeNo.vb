@@ -1327,7 +1327,7 @@ Public Class CymeNo
     ''' are changed in place and must hold as many points as the loops read.
     ''' </summary>
     Public Function MergeWaveforms(ByRef baRefMinWaveform() As Double, ByRef baRefMaxWaveform() As Double, ByVal baTestWaveform() As Double) As Integer
-        Dim iPlointedPoints As Integer
+        Dim iPlottedPoints As Integer
 
         Try
 
@@ -1336,43 +1336,43 @@ Public Class CymeNo
             ' is offset by the X count. With X at 0, both paths cover indexes 0 to Y-1.
             If m_bWaveformOverTime = False Then
 
-                For iPlointedPoints = 0 To m_iWaveformValuesX - 1
+                For iPlottedPoints = 0 To m_iWaveformValuesX - 1
 
-                    If baTestWaveform(iPlointedPoints) < baRefMinWaveform(iPlointedPoints) Then
-                        baRefMinWaveform(iPlointedPoints) = baTestWaveform(iPlointedPoints)
+                    If baTestWaveform(iPlottedPoints) < baRefMinWaveform(iPlottedPoints) Then
+                        baRefMinWaveform(iPlottedPoints) = baTestWaveform(iPlottedPoints)
                     End If
 
-                    If baTestWaveform(iPlointedPoints) > baRefMaxWaveform(iPlointedPoints) Then
-                        baRefMaxWaveform(iPlointedPoints) = baTestWaveform(iPlointedPoints)
+                    If baTestWaveform(iPlottedPoints) > baRefMaxWaveform(iPlottedPoints) Then
+                        baRefMaxWaveform(iPlottedPoints) = baTestWaveform(iPlottedPoints)
                     End If
-                Next iPlointedPoints
+                Next iPlottedPoints
 
-                For iPlointedPoints = 0 To m_iWaveformValuesY - 1
+                For iPlottedPoints = 0 To m_iWaveformValuesY - 1
 
-                    If baTestWaveform(m_iWaveformValuesX + iPlointedPoints) < baRefMinWaveform(m_iWaveformValuesX + iPlointedPoints) Then
-                        baRefMinWaveform(m_iWaveformValuesX + iPlointedPoints) = baTestWaveform(m_iWaveformValuesX + iPlointedPoints)
+                    If baTestWaveform(m_iWaveformValuesX + iPlottedPoints) < baRefMinWaveform(m_iWaveformValuesX + iPlottedPoints) Then
+                        baRefMinWaveform(m_iWaveformValuesX + iPlottedPoints) = baTestWaveform(m_iWaveformValuesX + iPlottedPoints)
                     End If
 
-                    If baTestWaveform(m_iWaveformValuesX + iPlointedPoints) > baRefMaxWaveform(m_iWaveformValuesX + iPlointedPoints) Then
-                        baRefMaxWaveform(m_iWaveformValuesX + iPlointedPoints) = baTestWaveform(m_iWaveformValuesX + iPlointedPoints)
+                    If baTestWaveform(m_iWaveformValuesX + iPlottedPoints) > baRefMaxWaveform(m_iWaveformValuesX + iPlottedPoints) Then
+                        baRefMaxWaveform(m_iWaveformValuesX + iPlottedPoints) = baTestWaveform(m_iWaveformValuesX + iPlottedPoints)
                     End If
-                Next iPlointedPoints
+                Next iPlottedPoints
 
             Else
 
                 ' Single-series path, which merges indexes 0 to m_iWaveformValuesY - 1, that is 0
                 ' to 599 after GetWaveformLimits.
-                For iPlointedPoints = 0 To m_iWaveformValuesY - 1
+                For iPlottedPoints = 0 To m_iWaveformValuesY - 1
 
-                    If baTestWaveform(iPlointedPoints) < baRefMinWaveform(iPlointedPoints) Then
-                        baRefMinWaveform(iPlointedPoints) = baTestWaveform(iPlointedPoints)
+                    If baTestWaveform(iPlottedPoints) < baRefMinWaveform(iPlottedPoints) Then
+                        baRefMinWaveform(iPlottedPoints) = baTestWaveform(iPlottedPoints)
                     End If
 
-                    If baTestWaveform(iPlointedPoints) > baRefMaxWaveform(iPlointedPoints) Then
-                        baRefMaxWaveform(iPlointedPoints) = baTestWaveform(iPlointedPoints)
+                    If baTestWaveform(iPlottedPoints) > baRefMaxWaveform(iPlottedPoints) Then
+                        baRefMaxWaveform(iPlottedPoints) = baTestWaveform(iPlottedPoints)
                     End If
 
-                Next iPlointedPoints
+                Next iPlottedPoints
 
             End If
 
