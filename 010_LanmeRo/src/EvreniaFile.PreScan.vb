@@ -48,7 +48,7 @@ Partial Friend Class EvreniaFile
             modGlobal.glblTitle.Text = xrXML.Name
             modGlobal.glblTitle.Update()
             Dim sComponent, sRefDes, sLayer, sPin, sPin1, sNet, sX, sY, sCADNomenclature, sSetup, sTraceType As String
-            Dim irrelevant, sTribuDummy02, sDir, sTemp As String
+            Dim irrelevant, sTestpoint, sDir, sTemp As String
             Select Case xrXML.NodeType
                 Case XmlNodeType.Element
                     Select Case xrXML.Name
@@ -247,7 +247,7 @@ Partial Friend Class EvreniaFile
                             sPin1 = ""
                             sSetup = ""
                             sTraceType = ""
-                            sTribuDummy02 = ""
+                            sTestpoint = ""
                             sCADNomenclature = ""
                             If xrXML.HasAttributes Then
                                 Do While xrXML.MoveToNextAttribute
@@ -269,7 +269,7 @@ Partial Friend Class EvreniaFile
                                         Case "viatype"
                                             sCADNomenclature = xrXML.Value
                                         Case "testpoint"
-                                            sTribuDummy02 = xrXML.Value
+                                            sTestpoint = xrXML.Value
                                     End Select
                                 Loop
                             End If
@@ -285,7 +285,7 @@ Partial Friend Class EvreniaFile
                                     ' A testpoint attribute of "true" also adds a test point on
                                     ' the same side. Its key is "VIA" followed by the unpadded via
                                     ' name.
-                                    If sTribuDummy02 = "true" Then
+                                    If sTestpoint = "true" Then
                                         TestPointRecordCount += 1
                                         BoardTypes(1).TestPoints.Add(sPin, "", "", "BOTH", sPin, "", sNet, "", "", "", sX, sY, "", "", "", "", "", "", "VIA" & sPin, "")
                                     End If
@@ -293,7 +293,7 @@ Partial Friend Class EvreniaFile
                                 If sCADNomenclature = "blind-accessible-top" Or sCADNomenclature = "blind-accessible_top" Then
                                     ViaRecordCount += 1
                                     BoardTypes(1).Vias.Add(sPin, "", "", "TOP", sPin, "", sNet, "", "", "", sX, sY, "", "", "", "", "", "", sPin, "")
-                                    If sTribuDummy02 = "true" Then
+                                    If sTestpoint = "true" Then
                                         TestPointRecordCount += 1
                                         BoardTypes(1).TestPoints.Add(sPin, "", "", "TOP", sPin, "", sNet, "", "", "", sX, sY, "", "", "", "", "", "", "VIA" & sPin, "")
                                     End If
@@ -301,7 +301,7 @@ Partial Friend Class EvreniaFile
                                 If sCADNomenclature = "blind-accessible-bottom" Then
                                     ViaRecordCount += 1
                                     BoardTypes(1).Vias.Add(sPin, "", "", "BOTTOM", sPin, "", sNet, "", "", "", sX, sY, "", "", "", "", "", "", sPin, "")
-                                    If sTribuDummy02 = "true" Then
+                                    If sTestpoint = "true" Then
                                         TestPointRecordCount += 1
                                         BoardTypes(1).TestPoints.Add(sPin, "", "", "BOTTOM", sPin, "", sNet, "", "", "", sX, sY, "", "", "", "", "", "", "VIA" & sPin, "")
                                     End If
@@ -314,7 +314,7 @@ Partial Friend Class EvreniaFile
                                 While sTemp.Length < 5
                                     sTemp = "0" & sTemp
                                 End While
-                                If sTribuDummy02 = "true" Then
+                                If sTestpoint = "true" Then
                                     scNodes.Add(sNet & "|" & "VIA" & sTemp & ">TP", "VIA" & sTemp & ">TP")
                                 Else
                                     scNodes.Add(sNet & "|" & "VIA" & sTemp, "VIA" & sTemp)
@@ -335,7 +335,7 @@ Partial Friend Class EvreniaFile
                                     Else
                                         MyComponent.Pins.Add("", "", "", "", sPin, "", sNet, "", "", "", sX, sY, "", "", "", "", "", "", sRefDes, "")
 
-                                        If sTribuDummy02 = "true" Then
+                                        If sTestpoint = "true" Then
                                             TestPointRecordCount += 1
                                             ' A pin test point gets an empty side, and its name
                                             ' and key are "RefDes.Pin", for example "U3.14".
