@@ -567,7 +567,7 @@ Partial Friend Class EvreniaFile
         Dim sDefaultOptionsArray() As String
         Dim fNailSize As Double
         Dim sTempNailSize As String
-        Dim comNetObject As Integer
+        Dim iNewComponentId As Integer
         Dim tsLog As Scripting.TextStream
 
         Try
@@ -795,9 +795,9 @@ Partial Friend Class EvreniaFile
 
             ' A return of 0 from AddComponent is taken as success. Any other return skips this
             ' block and the function returns False without writing a log line.
-            If m_WorkstationDB.AddComponent(comPadObject, comNetObject) = 0 Then
-                sNetId = comNetObject.ToString
-                ' The id returned in comNetObject is turned into text for the caller. An id of -1
+            If m_WorkstationDB.AddComponent(comPadObject, iNewComponentId) = 0 Then
+                sNetId = iNewComponentId.ToString
+                ' The id returned in iNewComponentId is turned into text for the caller. An id of -1
                 ' is treated as a failed add: it is logged with the same name form used above and
                 ' the function returns False.
                 If sNetId = -1 Then
