@@ -344,7 +344,6 @@ E:
 
         Dim dXs, dYs As Double
         Dim dXsq, dYsq As Double
-        Dim d03, d04 As Double
 
         dXs = dPinX - dStartPinX
         dYs = dPinY - dStartPinY
@@ -352,9 +351,7 @@ E:
         dXsq = dXs ^ 2
         dYsq = dYs ^ 2
 
-        d04 = dXsq + dYsq
-
-        Return Math.Sqrt(d04)
+        Return Math.Sqrt(dXsq + dYsq)
 
 E:
         DisplayError("LanmeRo", "Evrenia File Distance Point To Point")
