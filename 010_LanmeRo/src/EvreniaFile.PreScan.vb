@@ -48,7 +48,7 @@ Partial Friend Class EvreniaFile
             modGlobal.glblTitle.Text = xrXML.Name
             modGlobal.glblTitle.Update()
             Dim sComponent, sRefDes, sLayer, sPin, sPin1, sNet, sX, sY, sCADNomenclature, sSetup, sTraceType As String
-            Dim irrelevant, sTestpoint, sDir, sTemp As String
+            Dim sTestpoint, sTemp As String
             Select Case xrXML.NodeType
                 Case XmlNodeType.Element
                     Select Case xrXML.Name
