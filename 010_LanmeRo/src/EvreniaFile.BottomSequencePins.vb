@@ -267,7 +267,7 @@ Partial Friend Class EvreniaFile
                 ' A nonzero code from this add is logged and the method returns False.
                 iResult = m_WorkstationDB.AddSequenceInstructions(values, dSequenceId)
                 If iResult <> 0 Then
-                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    tsBottomLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iResult) & " Create Bottom Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -288,7 +288,7 @@ Partial Friend Class EvreniaFile
                 values(4) = ConvertYPosition(ExportBottomAlign1Y, UnitOfMeasure, PanelSizeY, Boards.Item(iBoardNumber).XLocation, Boards.Item(iBoardNumber).YLocation, Boards.Item(iBoardNumber).Rotation)
                 iResult = m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
                 If iResult <> 0 Then
-                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    tsBottomLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iResult) & " Create Bottom Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -299,7 +299,7 @@ Partial Friend Class EvreniaFile
 
                 iResult = m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
                 If iResult <> 0 Then
-                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    tsBottomLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iResult) & " Create Bottom Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -312,7 +312,7 @@ Partial Friend Class EvreniaFile
 
                 iResult = m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
                 If iResult <> 0 Then
-                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    tsBottomLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iResult) & " Create Bottom Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -323,7 +323,7 @@ Partial Friend Class EvreniaFile
 
                 iResult = m_WorkstationDB.AddSequenceAlignment(values, dSequenceId)
                 If iResult <> 0 Then
-                    tsBottomLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iResult)) & " Create Bottom Side Sequence Record FAILED***")
+                    tsBottomLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iResult) & " Create Bottom Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -350,7 +350,7 @@ Partial Friend Class EvreniaFile
 
             ' This is reached only when AddSequence returned a nonzero code. The code is turned
             ' into text for the log, and control falls through to Return False.
-            sError = CStr(m_WorkstationDB.ErrorMessage(iResult))
+            sError = m_WorkstationDB.ErrorMessage(iResult)
 
             tsBottomLog.WriteLine("Error: " & sError & " Create Bottom Side Sequence Record FAILED***")
 

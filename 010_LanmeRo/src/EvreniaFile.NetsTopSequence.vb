@@ -524,7 +524,7 @@ Partial Class EvreniaFile
 
                 iErrorNumber = m_WorkstationDB.AddSequenceInstructions(oSequenceData, lSequenceID)
                 If iErrorNumber <> 0 Then
-                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    tsTopLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iErrorNumber) & " Create Top Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -554,7 +554,7 @@ Partial Class EvreniaFile
 
                 iErrorNumber = m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
                 If iErrorNumber <> 0 Then
-                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    tsTopLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iErrorNumber) & " Create Top Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -571,7 +571,7 @@ Partial Class EvreniaFile
 
                 iErrorNumber = m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
                 If iErrorNumber <> 0 Then
-                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    tsTopLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iErrorNumber) & " Create Top Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -590,7 +590,7 @@ Partial Class EvreniaFile
 
                 iErrorNumber = m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
                 If iErrorNumber <> 0 Then
-                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    tsTopLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iErrorNumber) & " Create Top Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -607,7 +607,7 @@ Partial Class EvreniaFile
 
                 iErrorNumber = m_WorkstationDB.AddSequenceAlignment(oSequenceData, lSequenceID)
                 If iErrorNumber <> 0 Then
-                    tsTopLog.WriteLine("Error: " & CStr(m_WorkstationDB.ErrorMessage(iErrorNumber)) & " Create Top Side Sequence Record FAILED***")
+                    tsTopLog.WriteLine("Error: " & m_WorkstationDB.ErrorMessage(iErrorNumber) & " Create Top Side Sequence Record FAILED***")
                     Return False
                 End If
 
@@ -629,8 +629,8 @@ Partial Class EvreniaFile
             Else
                 ' The error code is turned into its message. The failure is logged, and control
                 ' falls through to the final Return.
-                sError = CStr(m_WorkstationDB.ErrorMessage(
-                    iErrorNumber))
+                sError = m_WorkstationDB.ErrorMessage(
+                    iErrorNumber)
 
                 tsTopLog.WriteLine("Error: " & sError & " Create Top Side " & _
                     "Sequence Record FAILED***")

@@ -801,9 +801,9 @@ Public Class WorkstationDB
                 For Each dr In dt.Rows
                     count = count + 1
                     ReDim Preserve saPinList(saPinList.GetUpperBound(0), count - 1)
-                    saPinList(0, (count - 1)) = CStr(dr("PinId").ToString)
-                    saPinList(1, (count - 1)) = CStr(dr("PinNumber").ToString)
-                    saPinList(2, (count - 1)) = CStr(dr("Name").ToString)
+                    saPinList(0, (count - 1)) = dr("PinId").ToString
+                    saPinList(1, (count - 1)) = dr("PinNumber").ToString
+                    saPinList(2, (count - 1)) = dr("Name").ToString
 
                     ' Set the sort order: the index of the matching reference designator
                     ' prefix times the number of pins, plus the position of the pin
