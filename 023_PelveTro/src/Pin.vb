@@ -503,7 +503,7 @@ EH:
             sReturnMessage = CStr(dCurrentValue)
             ConvertUOM = sReturnMessage
         Else
-            ConvertUOM = CStr(CDbl(dCurrentValue * dblFactor))
+            ConvertUOM = CStr(dCurrentValue * dblFactor)
         End If
 
     End Function
