@@ -73,7 +73,7 @@ Partial Public Class HWVDBConvert
             ' ExecuteNewScalarQuery runs the INSERT together with its trailing SELECT
             ' @@IDENTITY and returns the new key in dNewID. Any nonzero database code counts
             ' as failure.
-            If enErrorCode <> 0 Then
+            If enErrorCode <> HWVDBDatabase.HWDatabase.enumErrorCode.ecSuccess Then
                 ecLastHWVDBDatabaseError = enErrorCode
                 Return enumErrorCode.ecHWDError
             End If
@@ -109,7 +109,7 @@ Partial Public Class HWVDBConvert
             'Obtém o nr de colunas da tabela dada "Boards" por exemplo
 
             enErrorCode = hwdVBDDatabase.GetColumnCount(sTableName, iColumnCount)
-            If enErrorCode <> 0 Then
+            If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                 ecLastHWVDBDatabaseError = enErrorCode
                 Return enumErrorCode.ecHWDError
             End If
@@ -145,7 +145,7 @@ Partial Public Class HWVDBConvert
 
                 enErrorCode = hwdVBDDatabase.GetColumnName(sTableName, idx, sColumnName)
 
-                If enErrorCode <> 0 Then
+                If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                     ecLastHWVDBDatabaseError = enErrorCode
                     Return enumErrorCode.ecHWDError
                 End If
@@ -215,7 +215,7 @@ Partial Public Class HWVDBConvert
 
             enErrorCode = hwdVBDDatabase.GetColumnCount(sTableName, iColumnCount)
 
-            If enErrorCode <> 0 Then
+            If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                 ecLastHWVDBDatabaseError = enErrorCode
                 Return enumErrorCode.ecHWDError
             End If
@@ -233,7 +233,7 @@ Partial Public Class HWVDBConvert
 
                 enErrorCode = hwdVBDDatabase.GetColumnName(sTableName, idx, sColumnName)
 
-                If enErrorCode <> 0 Then
+                If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                     ecLastHWVDBDatabaseError = enErrorCode
                     Return enumErrorCode.ecHWDError
                 End If
@@ -312,7 +312,7 @@ Partial Public Class HWVDBConvert
                 ' ExecuteNonQuery is used because no new key is needed here; the value
                 ' returned in iDummy is ignored.
                 eDBError = hwdVBDDatabase.ExecuteNonQuery(sSQL, vValueArray, iDummy)
-                If eDBError <> 0 Then
+                If eDBError <> HWDatabase.enumErrorCode.ecSuccess Then
                     ecLastHWVDBDatabaseError = eDBError
                     Return enumErrorCode.ecHWDError
                 End If
@@ -383,7 +383,7 @@ Partial Public Class HWVDBConvert
                         vValueArray(12) = drButtons("StoreFile")
 
                         enErrorCode = hwdVBDDatabase.ExecuteNonQuery(sSQL, vValueArray, iDummy)
-                        If enErrorCode <> 0 Then
+                        If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                             ecLastHWVDBDatabaseError = enErrorCode
                             Return enumErrorCode.ecHWDError
                         End If
@@ -435,7 +435,7 @@ Partial Public Class HWVDBConvert
                 vValueArray(2) = drBoard("CCFile")
 
                 enErrorCode = hwdVBDDatabase.ExecuteNonQuery(sSQL, vValueArray, iDummy)
-                If enErrorCode <> 0 Then
+                If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                     ecLastHWVDBDatabaseError = enErrorCode
                     Return enumErrorCode.ecHWDError
                 End If
@@ -531,7 +531,7 @@ Partial Public Class HWVDBConvert
                 vValueArray(24) = drSeq("EnableTHP")
 
                 enErrorCode = hwdVBDDatabase.ExecuteNewScalarQuery(sSQL, vValueArray, dNewID)
-                If enErrorCode <> 0 Then
+                If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                     ecLastHWVDBDatabaseError = enErrorCode
                     Return enumErrorCode.ecHWDError
                 End If
@@ -595,7 +595,7 @@ Partial Public Class HWVDBConvert
 
                 enErrorCode = hwdVBDDatabase.ExecuteNonQuery(sSQL, vValueArray, iDummy)
 
-                If enErrorCode <> 0 Then
+                If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                     ecLastHWVDBDatabaseError = enErrorCode
                     Return enumErrorCode.ecHWDError
                 End If
@@ -659,7 +659,7 @@ Partial Public Class HWVDBConvert
                         vValueArray(12) = drButtons("StoreFile")
 
                         enErrorCode = hwdVBDDatabase.ExecuteNonQuery(sSQL, vValueArray, iDummy)
-                        If enErrorCode <> 0 Then
+                        If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                             ecLastHWVDBDatabaseError = enErrorCode
                             Return enumErrorCode.ecHWDError
                         End If
@@ -729,7 +729,7 @@ Partial Public Class HWVDBConvert
                             ' The scalar execute returns the stimulus identity, which that
                             ' stimulus's instructions and files need as their parent key.
                             enErrorCode = hwdVBDDatabase.ExecuteNewScalarQuery(sSQL, vValueArray, dNewID)
-                            If enErrorCode <> 0 Then
+                            If enErrorCode <> HWDatabase.enumErrorCode.ecSuccess Then
                                 ecLastHWVDBDatabaseError = enErrorCode
                                 Return enumErrorCode.ecHWDError
                             End If
