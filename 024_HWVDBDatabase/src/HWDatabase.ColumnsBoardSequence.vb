@@ -251,7 +251,7 @@ Partial Public Class HWDatabase
     ''' </summary>
     Private Function CreateBoardTable() As enumErrorCode
         Dim vdbCommand As VistaDBCommand = Nothing
-        Dim iErrorCode As Integer
+        Dim iRowsAffected As Integer
         Try
             If Not (vdbConnection Is Nothing) Then
                 ' init command
@@ -270,154 +270,154 @@ Partial Public Class HWDatabase
                 ' Every statement's return value is treated the same way: any result other than 0
                 ' stops the build with exVDB4Command. The statements already run are not undone,
                 ' so the table keeps the columns added so far.
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 ' Name becomes column position 1, right after BoardId. Moving or inserting an
                 ' ALTER shifts every later column's position.
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD Name NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD Revision NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD Unit NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD TopName NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD BottomName NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD GoldDisk NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD UnitOfMeasure NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD Manufacturer NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD DataSource NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD BoardSystem NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 ' The BIT columns start here. ShowInstructions, Z1Enable and Z2Enable follow the
                 ' text columns in this order.
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD ShowInstructions BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD Z1Enable BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD Z2Enable BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 ' Each axis gets an integer step count, a FLOAT accuracy and an integer
                 ' steps-per-second value, first for XY and then for Z.
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD XYCorrectionSteps INTEGER;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD XYAccuracy FLOAT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD XYStepsPerSecond INTEGER;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD ZCorrectionSteps INTEGER;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD ZAccuracy FLOAT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD ZStepsPerSecond INTEGER;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 ' Four Extra columns close the table, one each of BIT, FLOAT, INTEGER and
                 ' NVARCHAR(255).
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD ExtraBit Bit;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD ExtraFloat FLOAT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD ExtraInteger INTEGER;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Boards ADD ExtraString NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateBoardTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
@@ -448,7 +448,7 @@ Partial Public Class HWDatabase
     ''' </summary>
     Private Function CreateSequenceTable() As enumErrorCode
         Dim vdbCommand As VistaDBCommand = Nothing
-        Dim iErrorCode As Integer
+        Dim iRowsAffected As Integer
         Try
             If Not (vdbConnection Is Nothing) Then
                 ' init command
@@ -461,16 +461,16 @@ Partial Public Class HWDatabase
                 ' SeqId starts at 1 and rises by 1, and it is the value GetLastInsertedKey returns
                 ' after an insert here.
                 vdbCommand.CommandText = "CREATE TABLE Sequences(SeqId INTEGER NOT NULL IDENTITY(1,1) PRIMARY KEY);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 ' BoardId has to exist as a column before the constraint below can refer to it, so
                 ' these two statements cannot swap places.
                 vdbCommand.CommandText = "ALTER TABLE Sequences ADD BoardId INTEGER;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
@@ -478,77 +478,77 @@ Partial Public Class HWDatabase
                 ' board. ON UPDATE CASCADE carries a changed BoardId over to its sequences. If
                 ' Boards is missing, this statement fails and the build stops here.
                 vdbCommand.CommandText = "ALTER TABLE Sequences ADD CONSTRAINT SeqExtFK FOREIGN KEY (BoardId) REFERENCES Boards(BoardId) ON DELETE CASCADE ON UPDATE CASCADE;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 ' Name is column position 2, after SeqId and BoardId. Later columns follow in the
                 ' order of these statements.
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD Name NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD Type NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
 
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD Slot NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD Side NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD ZHomeComp BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD ComparePriority NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD StopOnFailedComp BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD AutoStoreASCII BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD AutoStoreFile NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD AutoStoreLevel NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD AutoStorePassed BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
@@ -556,102 +556,102 @@ Partial Public Class HWDatabase
                 ' Four FLOAT height values follow, Up then Down, for the top side and then the
                 ' bottom side.
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD TopZUp FLOAT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD TopZDown FLOAT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD BottomZUp FLOAT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD BottomZDown FLOAT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD ShowInstructions BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 ' OrderNumber is a plain INTEGER with no constraint, so nothing here stops two
                 ' sequences of one board from sharing a value.
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD OrderNumber INTEGER;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD EnableTracker BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD EnableExternal1 BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD EnableExternal2 BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD EnableExternal3 BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD EnableExternal4 BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences  ADD EnableDH BIT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 ' As in Boards, the table ends with four Extra columns of BIT, FLOAT, INTEGER and
                 ' NVARCHAR(255).
                 vdbCommand.CommandText = "ALTER TABLE Sequences ADD ExtraBit Bit;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences ADD ExtraFloat FLOAT;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences ADD ExtraInteger INTEGER;"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
                 vdbCommand.CommandText = "ALTER TABLE Sequences ADD ExtraString NVARCHAR(255);"
-                iErrorCode = vdbCommand.ExecuteNonQuery
-                If (iErrorCode <> 0) Then
+                iRowsAffected = vdbCommand.ExecuteNonQuery
+                If (iRowsAffected <> 0) Then
                     CreateSequenceTable = enumErrorCode.exVDB4Command
                     Exit Function
                 End If
