@@ -95,7 +95,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job3_MessageToFileAndBack()
-        Dim sFile As String = Path.Combine(Path.GetTempPath, "h2-job3.msg")
+        Dim sFile As String = Path.Combine(Path.GetTempPath, "job3.msg")
         Using d As New MainFormDriver
             d.Pick("0", "C", "SN")
             d.Click("btnQuery_Click")
@@ -114,8 +114,8 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job4_WriteReadDeleteSDFile()
-        Dim sPC As String = Path.Combine(Path.GetTempPath, "h2-job4.bin")
-        Dim sBack As String = Path.Combine(Path.GetTempPath, "h2-job4.back")
+        Dim sPC As String = Path.Combine(Path.GetTempPath, "job4.bin")
+        Dim sBack As String = Path.Combine(Path.GetTempPath, "job4.back")
         Dim baData(8000) As Byte
         For i As Integer = 0 To baData.Length - 1
             baData(i) = CByte(i Mod 256)
@@ -141,7 +141,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job4_SDFileOnAClosedController_ReportsNothingDeleted()
-        Dim sPC As String = Path.Combine(Path.GetTempPath, "h2-job4-closed.bin")
+        Dim sPC As String = Path.Combine(Path.GetTempPath, "job4-closed.bin")
         File.WriteAllBytes(sPC, New Byte() {1, 2, 3})
         Using d As New MainFormDriver
             d.SetText("txtFWFilename", "job4.bin")

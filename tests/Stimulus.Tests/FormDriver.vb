@@ -80,7 +80,7 @@ Friend Module FormDriver
     End Sub
 
     Public Function TempXml(ByVal sName As String) As String
-        Dim sDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "h6-stimulus-" & Guid.NewGuid().ToString("N"))
+        Dim sDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "stimulus-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(sDir)
         Return IO.Path.Combine(sDir, sName)
     End Function

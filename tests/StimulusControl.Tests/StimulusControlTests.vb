@@ -119,7 +119,7 @@ Public Class StimulusControlTests
     <Fact>
     Public Sub MissingOrUnreadableFile_ReturnsFileErrors()
         Dim sc As New StimulusControl.StimulusControl
-        Dim sMissing As String = Path.Combine(Path.GetTempPath(), "h6-no-such-stimulus.xml")
+        Dim sMissing As String = Path.Combine(Path.GetTempPath(), "no-such-stimulus.xml")
         Assert.Equal(StimulusControl.StimulusControl.ErrorCodes.FileNotFound, sc.ActivateFile(sMissing))
         Assert.Contains("not found", sc.ErrorMessage(StimulusControl.StimulusControl.ErrorCodes.FileNotFound))
 

@@ -239,7 +239,7 @@ Public Class DiagnosticsJobTests
     <Fact>
     Public Sub Firmware_CheckAgainstFolderThenUpdate()
         Connect("Open")
-        Dim sFolder As String = Path.Combine(Path.GetTempPath(), "h3-firmware-" & Guid.NewGuid.ToString("N"))
+        Dim sFolder As String = Path.Combine(Path.GetTempPath(), "firmware-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(Path.Combine(sFolder, "nxp-32-v1.05.hex"), ":00000001FF")
         Try

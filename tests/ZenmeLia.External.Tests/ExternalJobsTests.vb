@@ -250,7 +250,7 @@ Public Class ExternalJobsTests
         Dim iPin As Integer = AddRow(db, "Pins", "PinId", {"CompNetId", ScannedComponentId, "Name", "U11-3", "PinNumber", 3, "NetName", "NET3", "OrderNumber", 3})
         Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", iPin, "RangeNumber", 1, "Tester", ""})
         AddRow(db, "RangeExternals", "ExtId", {"RangeId", iRange, "ExternalNumber", 1, "PositiveTolerance", "0.1", "NegativeTolerance", "0.1"})
-        Dim iStored As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "ScanDateTime", New Date(2026, 11, 30, 9, 0, 0), "SerialNumber", "SN-4710", "Operator", "h2", "Passed", True, "Compare", False, "Merged", False})
+        Dim iStored As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "ScanDateTime", New Date(2026, 11, 30, 9, 0, 0), "SerialNumber", "SN-4710", "Operator", "Tester", "Passed", True, "Compare", False, "Merged", False})
         Dim ms As New IO.MemoryStream
         Using bmp As New Drawing.Bitmap(4, 4)
             bmp.Save(ms, Drawing.Imaging.ImageFormat.Bmp)
@@ -287,7 +287,7 @@ Public Class ExternalJobsTests
         Dim iPin As Integer = AddRow(db, "Pins", "PinId", {"CompNetId", ScannedComponentId, "Name", "U11-3", "PinNumber", 3, "OrderNumber", 3})
         Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", iPin, "RangeNumber", 1, "Enable", True, "Tester", External.GetName(3)})
         AddRow(db, "RangeExternals", "ExtId", {"RangeId", iRange, "ExternalNumber", 3, "PositiveTolerance", "0.1", "NegativeTolerance", "0.1"})
-        Dim iStoredScan As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "ScanDateTime", New Date(2026, 11, 1, 9, 0, 0), "SerialNumber", "SN-4700", "Operator", "h3", "Passed", True, "Compare", False, "Merged", False})
+        Dim iStoredScan As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "ScanDateTime", New Date(2026, 11, 1, 9, 0, 0), "SerialNumber", "SN-4700", "Operator", "Tester", "Passed", True, "Compare", False, "Merged", False})
         Dim iSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iRange, "Reading", 1.0})
         Dim iStoredSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", iStoredScan, "RangeId", iRange, "Reading", 1.0})
         db.Dispose()

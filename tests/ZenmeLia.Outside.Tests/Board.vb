@@ -5,14 +5,14 @@
 ''' </summary>
 Friend Module Board
 
-    Friend Const BoardName As String = "h10 Test Board"
+    Friend Const BoardName As String = "Outside Test Board"
     Friend Const SerialNumber As String = "SN-4711"
     Friend ScanId As Integer
     Friend ScannedComponentId As Integer
 
     Friend Function MakeBoard() As String
         Dim sFolder As String = IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location)
-        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "h10-outside-board.hwdb")
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "outside-board.hwdb")
         IO.File.Copy(IO.Path.Combine(sFolder, "Template.HWDB"), sBoard, True)
         Dim db As New HWVDBDatabase.HWDatabase
         db.Open(sBoard)
@@ -23,7 +23,7 @@ Friend Module Board
                 Dim iCompId As Integer = AddRow(db, "Components", "CompNetId", {"SeqId", iSeqId, "Name", "U" & iSeq & iComp, "Component", True, "PartNumber", "PN-" & iSeq & iComp, "NumberOfPins", 2, "OrderNumber", iComp})
                 If iSeq = 1 AndAlso iComp = 1 Then
                     ScannedComponentId = iCompId
-                    ScanId = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", iCompId, "ScanDateTime", New Date(2026, 12, 1, 10, 30, 0), "SerialNumber", SerialNumber, "Operator", "h10", "Passed", False, "Compare", False, "Merged", False})
+                    ScanId = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", iCompId, "ScanDateTime", New Date(2026, 12, 1, 10, 30, 0), "SerialNumber", SerialNumber, "Operator", "Tester", "Passed", False, "Compare", False, "Merged", False})
                 End If
                 For iPin As Integer = 1 To 2
                     AddRow(db, "Pins", "PinId", {"CompNetId", iCompId, "Name", "U" & iSeq & iComp & "-" & iPin, "PinNumber", iPin, "NetName", "NET" & iPin, "OrderNumber", iPin})

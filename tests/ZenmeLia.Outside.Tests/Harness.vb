@@ -59,7 +59,7 @@ Friend Module Harness
         For Each sName As String In {"General", "Hardware", "SwitchCard", "Color", "Scan", "Tree", "Signature", "Prober", "Image", "Sequence", "Component", "Net", "Pin", "Range", "Test", "External1", "External2", "External3", "External4"}
             SetGlobal("g_Opt" & sName, Split(CStr(CallByName(defaults, "Get" & sName & "Defaults", CallType.Method)), vbTab))
         Next
-        Dim sFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "h10-outside-boards")
+        Dim sFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "outside-boards")
         IO.Directory.CreateDirectory(sFolder)
         SetGlobal("g_BoardFilePath", sFolder)
         Dim log As New clsLogFile

@@ -37,7 +37,7 @@ Public Class ImagePaneTests
     ''' </summary>
     <Fact>
     Public Sub InstructionsLoadFileLeavesTheDialogsFilter()
-        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "h10-outside-note.rtf")
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "outside-note.rtf")
         IO.File.WriteAllText(sFile, "{\rtf1\ansi Note: check fuse F2\par}")
         Dim main As Form = StartWithOptions(MakeBoard())
         Try
@@ -65,7 +65,7 @@ Public Class ImagePaneTests
     ''' </summary>
     <Fact>
     Public Sub LiveCameraSavesTheShownFrame()
-        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "h10-outside-frame.bmp")
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "outside-frame.bmp")
         IO.File.Delete(sFile)
         Dim sCamera As String = ModRegistry.GetRegKey("LiveCamera", "", "")
         Dim main As Form = StartWithOptions(MakeBoard())
@@ -204,7 +204,7 @@ Public Class ImagePaneTests
     ''' </summary>
     <Fact>
     Public Sub LiveCameraCancelledSaveWritesNoFile()
-        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "h1-outside-frame.bmp")
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "outside-unsaved-frame.bmp")
         IO.File.Delete(sFile)
         Dim sCamera As String = ModRegistry.GetRegKey("LiveCamera", "", "")
         Dim main As Form = StartWithOptions(MakeBoard())
@@ -253,7 +253,7 @@ Public Class ImagePaneTests
     ''' <summary>The board's CAD files (the viewer's board file and its XML export) stored as the board dialog stores them.</summary>
     Friend Shared Sub AddCadFiles(ByVal sBoard As String, Optional ByVal sMorePins As String = "")
         Dim files As New Dictionary(Of Boolean, String) From {
-            {False, "BOARD h10" & vbLf & "COMPONENT U11" & vbLf & "COMPONENT U12" & vbLf & "NET NET1" & vbLf & "NET NET2" & vbLf},
+            {False, "BOARD OUTSIDE" & vbLf & "COMPONENT U11" & vbLf & "COMPONENT U12" & vbLf & "NET NET1" & vbLf & "NET NET2" & vbLf},
             {True, "<board><component name=""U11""/><component name=""U12""/><net name=""NET1""/><net name=""NET2""/>" &
                    "<pin name=""1"" component=""U11"" net=""NET1""/><pin name=""2"" component=""U11"" net=""NET2""/>" &
                    "<pin name=""1"" component=""U12"" net=""NET1""/><pin name=""2"" component=""U12"" net=""NET2""/>" & sMorePins & "</board>"}}

@@ -29,7 +29,7 @@ Public Class SignaturePaneTests
             Dim sBoard As String = MakeBoard()
             Dim db As New HWVDBDatabase.HWDatabase
             db.Open(sBoard)
-            Dim iScan As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "ScanDateTime", New Date(2026, 12, 2, 9, 0, 0), "SerialNumber", "SN-4712", "Operator", "h10", "Passed", True, "Compare", False, "Merged", False, "MinMax", False})
+            Dim iScan As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "ScanDateTime", New Date(2026, 12, 2, 9, 0, 0), "SerialNumber", "SN-4712", "Operator", "Tester", "Passed", True, "Compare", False, "Merged", False, "MinMax", False})
             db.Dispose()
             OpenBoard(main, sBoard)
             CType(Field(Field(main, "m_SignatureForm"), "TabControl"), TabControl).SelectedIndex = 2
@@ -173,7 +173,7 @@ Public Class SignaturePaneTests
     ''' </summary>
     <Fact>
     Public Sub ZoomDataCsvWritesTheStoredWaveform()
-        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "h4-zoom-data.csv")
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "zoom-data.csv")
         IO.File.Delete(sFile)
         Dim main As Form = StartMainWindow(True)
         Try

@@ -8,7 +8,7 @@ Public Class StartActivationTests
     ''' </summary>
     <Fact>
     Public Sub OptionsOpenAfterAPrototypeActivationAtStart()
-        Dim sFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "h10-outside-boards")
+        Dim sFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "outside-boards")
         IO.Directory.CreateDirectory(sFolder)
         Dim opts() As String = Split(New ClsDefaults().DefGeneral(), vbTab)
         opts(15) = sFolder

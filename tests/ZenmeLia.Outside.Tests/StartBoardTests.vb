@@ -7,12 +7,12 @@ Public Class StartBoardTests
     <Fact>
     Public Sub BoardWithoutSequencesOpensAtStart()
         Dim sBoard As String = EmptyBoard()
-        Dim sLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "h10-outside-boards", "WorkstationLog1.txt")
+        Dim sLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "outside-boards", "WorkstationLog1.txt")
         Dim iLogged As Integer = If(IO.File.Exists(sLog), IO.File.ReadAllText(sLog).Length, 0)
 
         Dim main As Form = StartMainWindow(False, sBoard)
         Try
-            Assert.Contains("h18 Empty Board", CStr(CallByName(Field(main, "m_TreeWnd"), "Title", CallType.Get)))
+            Assert.Contains("Empty Board", CStr(CallByName(Field(main, "m_TreeWnd"), "Title", CallType.Get)))
             Assert.DoesNotContain("SQL", IO.File.ReadAllText(sLog).Substring(iLogged))
         Finally
             CloseMainWindow(main)
@@ -26,7 +26,7 @@ Public Class StartBoardTests
     <Fact>
     Public Sub OptionsOkOnBoardWithoutSequences()
         Dim sBoard As String = EmptyBoard()
-        Dim sLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "h10-outside-boards", "WorkstationLog1.txt")
+        Dim sLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "outside-boards", "WorkstationLog1.txt")
         Dim main As Form = StartMainWindow(False, sBoard)
         Try
             Dim iLogged As Integer = IO.File.ReadAllText(sLog).Length
@@ -48,11 +48,11 @@ Public Class StartBoardTests
 
     ''' <summary>A board file as File > New leaves it: its Boards record and no sequence.</summary>
     Private Shared Function EmptyBoard() As String
-        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "h18-empty-board.hwdb")
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "empty-board.hwdb")
         IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location), "Template.HWDB"), sBoard, True)
         Dim db As New HWVDBDatabase.HWDatabase
         db.Open(sBoard)
-        AddRow(db, "Boards", "BoardId", {"Name", "h18 Empty Board", "UnitOfMeasure", "Mils"})
+        AddRow(db, "Boards", "BoardId", {"Name", "Empty Board", "UnitOfMeasure", "Mils"})
         db.Dispose()
         Return sBoard
     End Function

@@ -9,7 +9,7 @@ Public Class BoardTests
     Public Sub NewBoardCanBeOpenedAgain()
         ControlMode()
         Dim sFolder As String = IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location)
-        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "h11-test-board.hwdb")
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "test-board.hwdb")
         IO.File.Copy(IO.Path.Combine(sFolder, "Template.HWDB"), sBoard, True)
 
         Dim db As New HWVDBDatabase.HWDatabase
@@ -19,7 +19,7 @@ Public Class BoardTests
         Assert.True(board.GetColumnCount(iCols))
         Assert.True(board.GetColumnIndex("Name", iName))
         Dim values(iCols - 1) As Object
-        values(iName) = "h11 Board"
+        values(iName) = "Test Board"
         Assert.True(board.AddDataRow(values, iNewId))
         board.Dispose(False)
         db.Dispose()
@@ -29,7 +29,7 @@ Public Class BoardTests
         Dim board2 As New ClsBase(db2, "Boards", "BoardId")
         Dim row As DataRow = Nothing
         Assert.True(board2.GetDataRow(CStr(iNewId), row))
-        Assert.Equal("h11 Board", CStr(row.Item("Name")))
+        Assert.Equal("Test Board", CStr(row.Item("Name")))
         board2.Dispose(False)
         db2.Dispose()
     End Sub
@@ -42,7 +42,7 @@ Public Class BoardTests
     Public Sub GridEditIsSavedAfterAnotherRowIsDeleted()
         ControlMode()
         Dim sFolder As String = IO.Path.GetDirectoryName(GetType(ClsDefaults).Assembly.Location)
-        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "h013-grid-board.hwdb")
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "grid-board.hwdb")
         IO.File.Copy(IO.Path.Combine(sFolder, "Template.HWDB"), sBoard, True)
 
         Dim db As New HWVDBDatabase.HWDatabase

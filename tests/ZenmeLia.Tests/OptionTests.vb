@@ -7,14 +7,14 @@ Public Class OptionTests
     <Fact>
     Public Sub ShortOptionStringIsCompletedAndSaved()
         ControlMode()
-        ModRegistry.SetRegKey("General", "h11-path" & vbTab & "FAIL" & vbTab & "PASS", "Options")
+        ModRegistry.SetRegKey("General", "test-path" & vbTab & "FAIL" & vbTab & "PASS", "Options")
 
         Dim defaults As New ClsDefaults
         defaults.VerifyFixOptions()
 
         Dim fields() As String = Split(defaults.GetGeneralDefaults(), vbTab)
         Assert.Equal(ClsDefaults.GeneralCount, fields.Length)
-        Assert.Equal("h11-path", fields(0))
+        Assert.Equal("test-path", fields(0))
         Assert.Equal("PASS", fields(2))
         Assert.Equal(Split(defaults.DefGeneral(), vbTab)(3), fields(3))
         Assert.Equal(defaults.GetGeneralDefaults(), ModRegistry.GetRegKey("General", "", "Options"))

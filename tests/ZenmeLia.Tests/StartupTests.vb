@@ -10,7 +10,7 @@ Public Class StartupTests
     Public Sub SecondInstanceIsRefused()
         ControlMode()
         Dim opts() As String = Split(New ClsDefaults().DefGeneral(), vbTab)
-        opts(15) = IO.Path.Combine(IO.Path.GetTempPath(), "h11-no-such-folder")
+        opts(15) = IO.Path.Combine(IO.Path.GetTempPath(), "no-such-folder")
         ModRegistry.SetRegKey("General", Join(opts, vbTab), "Options")
         ModRegistry.SetRegKey("UserInstalled", "TRUE", "UserInstalled")
 
@@ -29,7 +29,7 @@ Public Class StartupTests
     ''' </summary>
     <Fact>
     Public Sub FullBoardPathOnCommandLineIsTheBoard()
-        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "h18-argument-board.hwdb")
+        Dim sBoard As String = IO.Path.Combine(IO.Path.GetTempPath(), "argument-board.hwdb")
         IO.File.WriteAllText(sBoard, "")
         CallGlobal("ParseCmdArgs", New Object() {New String() {"/Control", sBoard, "SEQ-1"}})
         Assert.Equal(sBoard, GetGlobal("g_ArgBoard"))
@@ -59,7 +59,7 @@ Public Class StartupTests
                                 End Sub
         answer.Start()
         Try
-            CallGlobal("DisplayException", New InvalidOperationException("h18 board folder is missing"))
+            CallGlobal("DisplayException", New InvalidOperationException("board folder is missing"))
         Finally
             answer.Stop()
             answer.Dispose()
@@ -67,7 +67,7 @@ Public Class StartupTests
         End Try
         Assert.Single(shown)
         Assert.Contains("ZenmeLia Exception Error", shown(0))
-        Assert.Contains("h18 board folder is missing", shown(0))
+        Assert.Contains("board folder is missing", shown(0))
     End Sub
 
     ''' <summary>
