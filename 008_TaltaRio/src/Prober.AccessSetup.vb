@@ -15,8 +15,6 @@ Partial Public Class Prober
 
     'Put Local Static X Y Z Rates
 
-    'Bug #5452
-
     'Global Object for error information and comments
 
     'Move Limit Constants
@@ -39,7 +37,7 @@ Partial Public Class Prober
         Dim sngStartX As Double
         Dim sngStartX2 As Double
         Dim sngStartY As Double
-        Dim sngStartY2 As Double 'Bug #5452
+        Dim sngStartY2 As Double
         Dim sngstartz, sngstartz2 As Double
         ' An ErrorCode compared with Nothing is compared with the enum's default value of zero.
         ' Any nonzero code is therefore treated as a failure.
@@ -96,7 +94,7 @@ Partial Public Class Prober
         eError = QueryXYXY(sngStartX, sngStartY, sngStartX2, sngStartY2, False, -1, False)
         If eError <> ProberError.None Then Return eError
 
-        eError = QueryZZ(sngstartz, sngstartz2, -1) 'Bug #5452
+        eError = QueryZZ(sngstartz, sngstartz2, -1)
         If eError <> ProberError.None Then Return eError
 
         ' Four motors are powered: X, Y, X2 and Y2. The Z motors are not powered in this setup.
@@ -662,7 +660,6 @@ Partial Public Class Prober
                 Return ProberError.Hardware
             End If
 
-            'Bug #4649: Combine NMC MotorLimitText functionality into MotorLimits
             lngError = pcProber.MotorLimits(miZMotor, -mdMaxZBottomTravelMicrons + miMoveLimitTolerance, miMoveLimitTolerance)
             ' The Z window lies mostly below zero. With mdMaxZBottomTravelMicrons = 30000, it runs
             ' from -25000 to 5000. The Z motor gets limits here although it is never powered in
@@ -678,7 +675,6 @@ Partial Public Class Prober
             If eError <> ProberError.None Then
                 ' A missing calibration is forgiven only when bGetCal is False.
                 If Not bGetCal And eError = ProberError.Calibration Then
-                    ''''''Bug #3563, Step two
                     Return ProberError.None
                 Else
                     Return eError
@@ -846,7 +842,7 @@ Partial Public Class Prober
         Dim sngStartX As Double
         Dim sngStartY As Double
         Dim sngStartX2 As Double
-        Dim sngStartY2 As Double 'Bug #5452
+        Dim sngStartY2 As Double
         Dim sngstartz, sngstartz2 As Double
         Dim lngError As ProberController.clsProberController.ErrorCode
         Dim eError As ProberError
@@ -895,7 +891,7 @@ Partial Public Class Prober
 
             ' Both Z positions are queried even though only miZMotor is powered and queried for
             ' rates.
-            eError = QueryZZ(sngstartz, sngstartz2, -1) 'Bug #5452
+            eError = QueryZZ(sngstartz, sngstartz2, -1)
             If eError <> ProberError.None Then Return eError
 
             lngError = pcProber.MotorPower(miXMotor, True)
@@ -925,7 +921,7 @@ Partial Public Class Prober
             End If
 
             ' Z is powered here, unlike in AccessDH2Setup, but no limit window is set for it.
-            lngError = pcProber.MotorPower(miZMotor, True) 'Bug #5552
+            lngError = pcProber.MotorPower(miZMotor, True)
             If lngError <> Nothing Then
                 HarwareErrorText(lngError)
 
