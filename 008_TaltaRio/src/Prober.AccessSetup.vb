@@ -354,7 +354,7 @@ Partial Public Class Prober
             ' The whole sequence requires an open serial port. Otherwise the function returns
             ' NotInit and sends nothing.
             If gSPort.SerialIsOpen = True Then
-                'Bug 2293 If Prober has been reset then do not clear state, the serial buffers or send back the reponse
+                'If Prober has been reset then do not clear state, the serial buffers or send back the reponse
                 'reset the prober, enable it, reset it, set return values, and set the return character to return to (^J^M) position.
                 eError = SendSerialCommand("FL ")
 
@@ -759,7 +759,6 @@ Partial Public Class Prober
 
             If eError <> ProberError.None Then
                 If Not bGetCal And eError = ProberError.Calibration Then
-                    'Bug 3513, step two
                     Return ProberError.None
                 Else
                     Return eError
