@@ -220,8 +220,7 @@ not_nxp2:
     ''' </summary>
     Public Function Reconnect(ByVal iDeviceNumber As Integer, ByVal iModel As Integer) As Integer
         Try
-            Reconnect = PXIInterface.Reconnect(iDeviceNumber, iModel)
-            Return Reconnect
+            Return PXIInterface.Reconnect(iDeviceNumber, iModel)
         Catch ex As Exception
             Return USBANY
         End Try
