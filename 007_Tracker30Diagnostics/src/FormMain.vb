@@ -749,7 +749,7 @@ Partial Public Class FormMain
 
         Dim cultureInfo As New System.Globalization.CultureInfo("en-US")
         Dim tdt As DateTime
-        DateTime.TryParse(sDate, CType(cultureInfo, IFormatProvider), Globalization.DateTimeStyles.None, tdt)
+        DateTime.TryParse(sDate, cultureInfo, Globalization.DateTimeStyles.None, tdt)
 
     End Function
 
