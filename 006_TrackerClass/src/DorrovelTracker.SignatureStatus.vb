@@ -404,13 +404,13 @@ Partial Public Class DorrovelTracker
                     ' negative before Abs. For example, test 140 against check 128 with
                     ' tolerance 5 gives 12, and an excess of 7 is added to iArea.
                     iTemp1 = Math.Abs(CType(baTestSignature(i), Short) - CType(baCheckSignature(i), Short))
-                    iTemp2 = CType(iTemp1 - iTolerance, Short)
+                    iTemp2 = iTemp1 - iTolerance
 
                     If iTemp2 > 0 Then
                         ' The running total is a Short. Two hundred points of up to 255 each
-                        ' can exceed its range, in which case the conversion throws and the
+                        ' can exceed its range, in which case the addition throws and the
                         ' catch returns SoftwareError.
-                        iArea = CType(iArea + iTemp2, Short)
+                        iArea = iArea + iTemp2
                     End If
                     If iTemp2 > iDeviation Then
                         iDeviation = iTemp2
@@ -427,7 +427,7 @@ Partial Public Class DorrovelTracker
                     iTemp2 = iTemp1 - iTolerance
 
                     If iTemp2 > 0 Then
-                        iArea = CType(iArea + iTemp2, Short)
+                        iArea = iArea + iTemp2
                     End If
                     If iTemp2 > iDeviation Then
                         iDeviation = iTemp2
