@@ -282,9 +282,9 @@ Partial Public Class DorrovelTracker
                 ' CInt(2925.7) = 2926, and 100 gives CInt(100/5/7*2048) = 5851. A non-numeric
                 ' string throws and ends as SoftwareError.
                 If Convert.ToDouble(sStatusString, System.Globalization.CultureInfo.InvariantCulture) > 20 Then
-                    iAlignValue = CInt(Convert.ToDouble(sStatusString, System.Globalization.CultureInfo.InvariantCulture) / 5 / vScale * iVScale / CDbl(1) * 2048)
+                    iAlignValue = CInt(Convert.ToDouble(sStatusString, System.Globalization.CultureInfo.InvariantCulture) / 5 / vScale * iVScale / 1 * 2048)
                 Else
-                    iAlignValue = CInt(Convert.ToDouble(sStatusString, System.Globalization.CultureInfo.InvariantCulture) / vScale * iVScale / CDbl(1) * 2048)
+                    iAlignValue = CInt(Convert.ToDouble(sStatusString, System.Globalization.CultureInfo.InvariantCulture) / vScale * iVScale / 1 * 2048)
                 End If
                 ' Loop state is reset so that each range starts its search with no crossing
                 ' recorded and the widest error.

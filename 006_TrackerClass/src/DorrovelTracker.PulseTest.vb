@@ -639,9 +639,9 @@ Partial Public Class DorrovelTracker
                                     ' Converted to percent of the 1000-sample group and rounded
                                     ' back into an Integer, e.g. 203 samples gives 20.3, stored as
                                     ' 20.
-                                    iPulseWidthG1 = iPulseWidthG1 / CDbl(1000) * 100
+                                    iPulseWidthG1 = iPulseWidthG1 / 1000 * 100
 
-                                    iPulseWidthG2 = iPulseWidthG2 / CDbl(1000) * 100
+                                    iPulseWidthG2 = iPulseWidthG2 / 1000 * 100
                                     ' The mean of the two percentages can end in .5, e.g. 20 and
                                     ' 21 give 20.5.
                                     fPercent = (iPulseWidthG1 + iPulseWidthG2) / 2

@@ -801,7 +801,7 @@ Module Tracker
         ' The tolerance is 1% of the meter reading plus a fixed 1/1024, about 0.000977. With a
         ' reading of 0.30 the limit is 0.003 + 0.000977 = 0.003977, so a computed 0.2998 (a
         ' difference of 0.0002) passes, while 0.295 would fail.
-        dTolerance = (dMeter * 0.01) + (CDbl(1) / CDbl(1024))
+        dTolerance = (dMeter * 0.01) + (1 / 1024)
         If (System.Math.Abs(dCheck - dMeter) > dTolerance) Then
             sResults = sResults & "Sine Meter Voltage " & CStr(System.Math.Round(dCheck, 4)) & "V Measured " & dMeter & "V Tolerance +/- " & CStr(System.Math.Round(dTolerance, 4)) & "V Dif " & CStr(System.Math.Round(dCheck - dMeter, 4)) & "V FAILED" & vbNewLine
             Return (False)
