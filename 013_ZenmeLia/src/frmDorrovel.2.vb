@@ -1,7 +1,0 @@
-Partial Public Class frmDorrovel
-    Inherits System.Windows.Forms.Form
-
-#Region " Windows Form Designer generated code "
-#End Region
-
-End Class
