@@ -675,7 +675,7 @@ Partial Public Class FormTree
         Dim l_CompScanId As String
         Dim l_SequenceScanId As String
 
-        '#7379 - Wrong error message while enabling a reference in Range Tab. The Reference was enabled in the Range tab but reflected in scan tab.
+        'Wrong error message while enabling a reference in Range Tab. The Reference was enabled in the Range tab but reflected in scan tab.
         g_Scan.GetCurrentDataRow(l_Data_Row)
         l_SequenceScanId = ConvertToString(l_Data_Row.Item("SequenceScanId"))
         l_CompScanId = ConvertToString(l_Data_Row.Item("CompScanId"))
@@ -700,7 +700,7 @@ Partial Public Class FormTree
         Dim l_CompScanId As String
         Dim l_SequenceScanId As String
 
-        '#7379 - Wrong error message while enabling a reference in Range Tab. The Reference was enabled in the Range tab but reflected in scan tab.
+        'Wrong error message while enabling a reference in Range Tab. The Reference was enabled in the Range tab but reflected in scan tab.
         g_Scan.GetCurrentDataRow(l_Data_Row)
         l_SequenceScanId = ConvertToString(l_Data_Row.Item("SequenceScanId"))
         l_CompScanId = ConvertToString(l_Data_Row.Item("CompScanId"))
