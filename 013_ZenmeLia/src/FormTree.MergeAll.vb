@@ -62,7 +62,7 @@ Partial Public Class FormTree
         Dim PinExternals As DataTable
         ' Return code of MergeScan; any value other than zero is turned into text by
         ' g_External.ErrorMessage and shown to the user.
-        Dim Nextc As Integer
+        Dim nMergeResult As Integer
 
         Try
             ' The wait cursor covers the whole merge; the Finally block puts back the default
@@ -405,12 +405,12 @@ Partial Public Class FormTree
                                                 ' The external system gets this stimulus's signature
                                                 ' rows and the three settings tables, all filtered
                                                 ' the same way.
-                                                Nextc = g_External.MergeScan(ExternalNumber, aDataTable, SeqExternals, CompExternals, PinExternals)
+                                                nMergeResult = g_External.MergeScan(ExternalNumber, aDataTable, SeqExternals, CompExternals, PinExternals)
                                                 ' A non-zero code is reported, but the method goes
                                                 ' on to MergeExternalScanSignatures and the refresh
                                                 ' anyway.
-                                                If Nextc <> 0 Then
-                                                    DisplayMessage(g_External.ErrorMessage(ExternalNumber, Nextc), MsgBoxStyle.OkOnly, "Merge Scan", True)
+                                                If nMergeResult <> 0 Then
+                                                    DisplayMessage(g_External.ErrorMessage(ExternalNumber, nMergeResult), MsgBoxStyle.OkOnly, "Merge Scan", True)
                                                 End If
 
                                                 ' Gets the same signature table that MergeScan just
@@ -729,11 +729,11 @@ Partial Public Class FormTree
                                     ' The three settings tables were filled in this iteration,
                                     ' because the outer condition already required g_External to
                                     ' be set.
-                                    Nextc = g_External.MergeScan(ExternalNumber, aDataTable, SeqExternals, CompExternals, PinExternals)
+                                    nMergeResult = g_External.MergeScan(ExternalNumber, aDataTable, SeqExternals, CompExternals, PinExternals)
                                     ' A failure code is only shown; the external scan signatures
                                     ' are still merged from the same rows afterwards.
-                                    If Nextc <> 0 Then
-                                        DisplayMessage(g_External.ErrorMessage(ExternalNumber, Nextc), MsgBoxStyle.OkOnly, "Merge Scan", True)
+                                    If nMergeResult <> 0 Then
+                                        DisplayMessage(g_External.ErrorMessage(ExternalNumber, nMergeResult), MsgBoxStyle.OkOnly, "Merge Scan", True)
                                     End If
 
 
