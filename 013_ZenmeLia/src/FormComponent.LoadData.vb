@@ -426,7 +426,7 @@ Partial Public Class FormComponent
                                     ' Math.Round uses banker's rounding. A maximum of 7 gives 8,
                                     ' 7.6 gives 9, and 2.5 rounds to 2 and so gives 3. A negative
                                     ' maximum is clamped to 0, which gives 1.
-                                    lCmpCount = System.Math.Round(CDbl(dCmpOrder))
+                                    lCmpCount = System.Math.Round(dCmpOrder)
                                     If lCmpCount < 0 Then
                                         lCmpCount = 0
                                     End If

@@ -430,7 +430,7 @@ Partial Module ModGlobal
                                 End If
                                 ' Adding one marks that a confirmed scanner is attached to this
                                 ' tracker type.
-                                g_HardwareUsed = CInt(g_HardwareUsed) + 1
+                                g_HardwareUsed = g_HardwareUsed + 1
 
                             ' Scanner(2) and Scanner(3) accept only TrackerType.TRACKER8500, which
                             ' only Tracker(3) produces.
@@ -474,7 +474,7 @@ Partial Module ModGlobal
                                 End If
                                 ' Tracker(3) with either scanner ends at
                                 ' HardwareUsedType.TRACKER8500 plus one.
-                                g_HardwareUsed = CInt(g_HardwareUsed) + 1
+                                g_HardwareUsed = g_HardwareUsed + 1
                             ' Both scanners accept only TRACKERACCESS_AND_OUTPUTMODULE, which only
                             ' Tracker(8) produces.
                             Case Scanner(4), Scanner(5) ' Scanner AB and C used to be Tracker Access, now changed to seperate Tracker option
@@ -520,7 +520,7 @@ Partial Module ModGlobal
                                 End If
                                 ' Tracker(8) with a confirmed scanner ends at
                                 ' HardwareUsedType.TRACKERACCESS plus one.
-                                g_HardwareUsed = CInt(g_HardwareUsed) + 1
+                                g_HardwareUsed = g_HardwareUsed + 1
                             ' This scanner needs TrackerType.TRACKER2800, so only Tracker(6)
                             ' passes. Tracker(5) records the same hardware type but is rejected
                             ' here.
@@ -566,7 +566,7 @@ Partial Module ModGlobal
                                 End If
                                 ' Tracker(6) with this scanner ends at
                                 ' HardwareUsedType.TRACKER2800 plus one.
-                                g_HardwareUsed = CInt(g_HardwareUsed) + 1
+                                g_HardwareUsed = g_HardwareUsed + 1
                             ' This scanner needs TrackerType.TRACKER29000, which only Tracker(7)
                             ' produces.
                             Case Scanner(7) ' USB Interposer
@@ -610,7 +610,7 @@ Partial Module ModGlobal
                                 End If
                                 ' Tracker(7) with this scanner ends at
                                 ' HardwareUsedType.TRACKER29000 plus one.
-                                g_HardwareUsed = CInt(g_HardwareUsed) + 1
+                                g_HardwareUsed = g_HardwareUsed + 1
 
                             ' An unrecognized scanner text is accepted without any check, and
                             ' g_HardwareUsed stays at the plain tracker value.
