@@ -446,7 +446,6 @@ Partial Module ModGlobal
     Public Function DoubleToString(ByVal dValue As Double) As String
         Dim dOriginalValue As Double
         Dim iWholeNumberLength As Integer
-        Dim sFinal As String
         Try
             dOriginalValue = dValue
             ' Values outside the Decimal range are clamped to ±99999999999 so that the Decimal
@@ -471,8 +470,7 @@ Partial Module ModGlobal
                     dValue = System.Math.Round(dValue)
                 End If
             End If
-            sFinal = Convert.ToString(Convert.ToDecimal(dValue), CultureInfo.InvariantCulture)
-            Return sFinal
+            Return Convert.ToString(Convert.ToDecimal(dValue), CultureInfo.InvariantCulture)
         Catch ex As Exception
             DisplayException(ex)
             Return "0"
@@ -665,10 +663,7 @@ Partial Module ModGlobal
     ''' Always returns 0.
     ''' </summary>
     Public Function GetHandleCount() As Long
-        Dim lHandles As Long
-
-        lHandles = 0
-        Return lHandles
+        Return 0
     End Function
     ''' <summary>
     ''' Shows the form modally, owned by the main form. Unless bException is True, the main form's

@@ -48,8 +48,7 @@ Partial Public Class frmDorrovel
             ' The signature form's progress boxes, result label and start/stop/continue buttons
             ' are handed over so the scan updates the visible form. iFailed is filled ByRef and
             ' reaches the remote caller unchanged.
-            Dim bResults As Boolean = DoSigScan(m_SignatureForm.txtStartSCAN, m_SignatureForm.txtEstimatedSCAN, m_SignatureForm.txtElapsedSCAN, m_SignatureForm.txtRemainingSCAN, m_SignatureForm.txtCountSCAN, m_SignatureForm.txtCounterSCAN, g_Sequence.GetId(), m_SignatureForm.txtSerialNumber, [Operator], m_SignatureForm.lblResults, m_SignatureForm.btnStartSCAN, m_SignatureForm.btnStopSCAN, m_SignatureForm.btnContinueSCAN, False, False, iFailed)
-            Return bResults
+            Return DoSigScan(m_SignatureForm.txtStartSCAN, m_SignatureForm.txtEstimatedSCAN, m_SignatureForm.txtElapsedSCAN, m_SignatureForm.txtRemainingSCAN, m_SignatureForm.txtCountSCAN, m_SignatureForm.txtCounterSCAN, g_Sequence.GetId(), m_SignatureForm.txtSerialNumber, [Operator], m_SignatureForm.lblResults, m_SignatureForm.btnStartSCAN, m_SignatureForm.btnStopSCAN, m_SignatureForm.btnContinueSCAN, False, False, iFailed)
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -110,8 +109,7 @@ Partial Public Class frmDorrovel
             m_SignatureForm.txtOperator.Text = [Operator]
             ' The two trailing flags are False, True here, against True, False plus ListPath in
             ' RemoteScanList. All other arguments match RemoteScanSequence.
-            Dim bResults As Boolean = DoSigScan(m_SignatureForm.txtStartSCAN, m_SignatureForm.txtEstimatedSCAN, m_SignatureForm.txtElapsedSCAN, m_SignatureForm.txtRemainingSCAN, m_SignatureForm.txtCountSCAN, m_SignatureForm.txtCounterSCAN, g_Sequence.GetId(), m_SignatureForm.txtSerialNumber, [Operator], m_SignatureForm.lblResults, m_SignatureForm.btnStartSCAN, m_SignatureForm.btnStopSCAN, m_SignatureForm.btnContinueSCAN, False, False, iFailed, False, True)
-            Return bResults
+            Return DoSigScan(m_SignatureForm.txtStartSCAN, m_SignatureForm.txtEstimatedSCAN, m_SignatureForm.txtElapsedSCAN, m_SignatureForm.txtRemainingSCAN, m_SignatureForm.txtCountSCAN, m_SignatureForm.txtCounterSCAN, g_Sequence.GetId(), m_SignatureForm.txtSerialNumber, [Operator], m_SignatureForm.lblResults, m_SignatureForm.btnStartSCAN, m_SignatureForm.btnStopSCAN, m_SignatureForm.btnContinueSCAN, False, False, iFailed, False, True)
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -160,9 +158,7 @@ Partial Public Class frmDorrovel
             m_SignatureForm.txtSerialNumber.Text = SerialNumber
             m_SignatureForm.txtOperator.Text = [Operator]
             ' The list path is passed as the last argument, after the two flags True, False.
-            Dim bResults As Boolean = DoSigScan(m_SignatureForm.txtStartSCAN, m_SignatureForm.txtEstimatedSCAN, m_SignatureForm.txtElapsedSCAN, m_SignatureForm.txtRemainingSCAN, m_SignatureForm.txtCountSCAN, m_SignatureForm.txtCounterSCAN, g_Sequence.GetId(), m_SignatureForm.txtSerialNumber, [Operator], m_SignatureForm.lblResults, m_SignatureForm.btnStartSCAN, m_SignatureForm.btnStopSCAN, m_SignatureForm.btnContinueSCAN, False, False, iFailed, True, False, ListPath)
-
-            Return bResults
+            Return DoSigScan(m_SignatureForm.txtStartSCAN, m_SignatureForm.txtEstimatedSCAN, m_SignatureForm.txtElapsedSCAN, m_SignatureForm.txtRemainingSCAN, m_SignatureForm.txtCountSCAN, m_SignatureForm.txtCounterSCAN, g_Sequence.GetId(), m_SignatureForm.txtSerialNumber, [Operator], m_SignatureForm.lblResults, m_SignatureForm.btnStartSCAN, m_SignatureForm.btnStopSCAN, m_SignatureForm.btnContinueSCAN, False, False, iFailed, True, False, ListPath)
         Catch ex As Exception
             DisplayException(ex)
         End Try

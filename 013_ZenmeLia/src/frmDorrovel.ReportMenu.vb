@@ -703,13 +703,10 @@ Partial Public Class frmDorrovel
 
 
             'If no scan was done - return false
-            Dim bDoSigScan As Boolean = m_SignatureForm.DoScan(StartTime, EstimatedTime, ElapsedTime, RemainingTime, NumOfComp, NumOfScanned, SeqId, SerialNum, sOperator, TestResult, StartScan, StopScan, ContinueScan, bTester, bPrompt, iFailed, bScanList, bScanComponent, sScanListPath)
-
-
             ' Returns the signature form's result, which is False when no scan was done. If an
             ' exception occurs, it is shown and the function ends without Return, so it yields
             ' False.
-            Return bDoSigScan
+            Return m_SignatureForm.DoScan(StartTime, EstimatedTime, ElapsedTime, RemainingTime, NumOfComp, NumOfScanned, SeqId, SerialNum, sOperator, TestResult, StartScan, StopScan, ContinueScan, bTester, bPrompt, iFailed, bScanList, bScanComponent, sScanListPath)
         Catch ex As Exception
             DisplayException(ex)
         End Try
@@ -721,8 +718,7 @@ Partial Public Class frmDorrovel
     ''' </summary>
     Public Function DoPinScan(ByVal sSerialNumber As String, ByVal bPrompt As Boolean, ByRef iFailed As Integer, ByRef iRanges As Integer, ByRef baSigData() As Byte, ByRef baRefSigData() As Byte) As Boolean
         Try
-            Dim bDoSigScan As Boolean = m_SignatureForm.DoScanPin(sSerialNumber, bPrompt, iFailed, iRanges, baSigData, baRefSigData)
-            Return bDoSigScan
+            Return m_SignatureForm.DoScanPin(sSerialNumber, bPrompt, iFailed, iRanges, baSigData, baRefSigData)
         Catch ex As Exception
             DisplayException(ex)
         End Try
