@@ -24,7 +24,7 @@ Partial Public Class FormTree
         Dim OtherDT, NewDT As DataTable
         Dim avPinInfo(,) As Integer
         Dim lNewCompNetId As Long 'new component net id
-        Dim Dummy As Double
+        Dim dMaxCompOrder As Double
         Dim lRecs As Integer
         Dim lRepeats As Long
         Dim vDefaults() As String 'default values
@@ -55,8 +55,8 @@ Partial Public Class FormTree
             SQL = "SELECT MAX(OrderNumber) FROM Components WHERE SeqId = " & g_Sequence.GetId()
             ' The highest existing order in the current sequence sets the new component's place at
             ' the end. For example, orders 1 to 4 give 4 here, and the new row gets OrderNumber 5.
-            g_Component.GetScalar(SQL, Dummy)
-            lMaxCompOrder = CLng(Dummy)
+            g_Component.GetScalar(SQL, dMaxCompOrder)
+            lMaxCompOrder = CLng(dMaxCompOrder)
             OtherDT = New DataTable
             ' Only row 0 of the copied Components table is repeated, even when several components
             ' were selected.
