@@ -20,7 +20,7 @@ Partial Public Class Prober
         ProberAccessHF = 10
 
         ' Names of the same models in the callers (the serial-number prefixes of each model are
-        ' in its settings routine: Prober.5, Prober.13, Prober.21).
+        ' in its settings routine, e.g. AccessDH2Settings or CustomProberSettings).
         PROBER_NONE = None
         Custom = ProberCustom
         PROBER_ORION = ProberCustom
