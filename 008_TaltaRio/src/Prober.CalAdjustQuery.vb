@@ -81,45 +81,43 @@ Partial Public Class Prober
                         dBaseZVerticalFactor = 0
                 End Select
             End If
-            ' Interpolation uses the diagonal neighbour (iX2, iY2) for both axes, not separate X
-            ' and Y neighbours.
+            ' X interpolates toward the next column in the same row (iX2, iY1) and Y toward the
+            ' next row in the same column (iX1, iY2).
             iX2 = iX1 + 1 : iY2 = iY1 + 1
             ' The fraction uses the unrounded coordinate and ignores the grid origin. Example: x =
             ' 2400 and spacing 1000 give 0.4. x = 2600 gives cell 3 and -0.4, which steps back
             ' toward the previous cell.
             dSeriesX = (dXCoordinate - iX1 * miaCalXGridSpacing) / miaCalXGridSpacing
             dSeriesY = (dYCoordinate - iY1 * miaCalYGridSpacing) / miaCalYGridSpacing
-            ' Interpolation happens only when the neighbour column exists. iY2 is not checked
-            ' here, so a last-row position with an interior column still reads past the Y edge and
-            ' throws.
+            ' Interpolation happens only when the neighbour column exists.
             If iX2 < iZCountX Then
                 If bZ1 Then
                     Select Case psSlot
                         Case ProberSlot.Top
                             'first calculate the top z position
-                            dXCoordinate = origX1 + CInt((miaCalZ1TopX(iX2, iY2) - miaCalZ1TopX(iX1, iY1)) * dSeriesX) + miaCalZ1TopX(iX1, iY1)
+                            dXCoordinate = origX1 + CInt((miaCalZ1TopX(iX2, iY1) - miaCalZ1TopX(iX1, iY1)) * dSeriesX) + miaCalZ1TopX(iX1, iY1)
                         Case ProberSlot.Middle, ProberSlot.Bottom
                             ' iTX1 is the top-corrected position and iTX2 adds the base correction
                             ' on top. The next lines therefore amount to the top correction plus
                             ' factor times the base correction.
-                            iTX1 = origX1 + CInt((miaCalZ1TopX(iX2, iY2) - miaCalZ1TopX(iX1, iY1)) * dSeriesX) + miaCalZ1TopX(iX1, iY1)
-                            iTX2 = iTX1 + CInt((miaCalZ1BaseX(iX2, iY2) - miaCalZ1BaseX(iX1, iY1)) * dSeriesX) + miaCalZ1BaseX(iX1, iY1)
+                            iTX1 = origX1 + CInt((miaCalZ1TopX(iX2, iY1) - miaCalZ1TopX(iX1, iY1)) * dSeriesX) + miaCalZ1TopX(iX1, iY1)
+                            iTX2 = iTX1 + CInt((miaCalZ1BaseX(iX2, iY1) - miaCalZ1BaseX(iX1, iY1)) * dSeriesX) + miaCalZ1BaseX(iX1, iY1)
                             ' Example: iTX1 = 2418, iTX2 = 2438 and factor 0.5 give 2428. The
                             ' result may be fractional because it is stored as a Double.
                             dXCoordinate = iTX1 + (iTX2 - iTX1) * dBaseZVerticalFactor
                         Case ProberSlot.Base
-                            dXCoordinate = origX1 + CInt((miaCalZ1BaseX(iX2, iY2) - miaCalZ1BaseX(iX1, iY1)) * dSeriesX) + miaCalZ1BaseX(iX1, iY1)
+                            dXCoordinate = origX1 + CInt((miaCalZ1BaseX(iX2, iY1) - miaCalZ1BaseX(iX1, iY1)) * dSeriesX) + miaCalZ1BaseX(iX1, iY1)
                     End Select
                 Else
                     Select Case psSlot
                         Case ProberSlot.Top
-                            dXCoordinate = origX1 + CInt((miaCalZ2TopX(iX2, iY2) - miaCalZ2TopX(iX1, iY1)) * dSeriesX) + miaCalZ2TopX(iX1, iY1)
+                            dXCoordinate = origX1 + CInt((miaCalZ2TopX(iX2, iY1) - miaCalZ2TopX(iX1, iY1)) * dSeriesX) + miaCalZ2TopX(iX1, iY1)
                         Case ProberSlot.Middle, ProberSlot.Bottom
-                            iTX1 = origX1 + CInt((miaCalZ2TopX(iX2, iY2) - miaCalZ2TopX(iX1, iY1)) * dSeriesX) + miaCalZ2TopX(iX1, iY1)
-                            iTX2 = iTX1 + CInt((miaCalZ2BaseX(iX2, iY2) - miaCalZ2BaseX(iX1, iY1)) * dSeriesX) + miaCalZ2BaseX(iX1, iY1)
+                            iTX1 = origX1 + CInt((miaCalZ2TopX(iX2, iY1) - miaCalZ2TopX(iX1, iY1)) * dSeriesX) + miaCalZ2TopX(iX1, iY1)
+                            iTX2 = iTX1 + CInt((miaCalZ2BaseX(iX2, iY1) - miaCalZ2BaseX(iX1, iY1)) * dSeriesX) + miaCalZ2BaseX(iX1, iY1)
                             dXCoordinate = iTX1 + (iTX2 - iTX1) * dBaseZVerticalFactor
                         Case ProberSlot.Base
-                            dXCoordinate = origX1 + CInt((miaCalZ2BaseX(iX2, iY2) - miaCalZ2BaseX(iX1, iY1)) * dSeriesX) + miaCalZ2BaseX(iX1, iY1)
+                            dXCoordinate = origX1 + CInt((miaCalZ2BaseX(iX2, iY1) - miaCalZ2BaseX(iX1, iY1)) * dSeriesX) + miaCalZ2BaseX(iX1, iY1)
                     End Select
                 End If
             Else
@@ -160,24 +158,24 @@ Partial Public Class Prober
                     Select Case psSlot
                         Case ProberSlot.Top
                             'first calculate the top z position
-                            dYCoordinate = origY1 + CInt((miaCalZ1TopY(iX2, iY2) - miaCalZ1TopY(iX1, iY1)) * dSeriesY) + miaCalZ1TopY(iX1, iY1)
+                            dYCoordinate = origY1 + CInt((miaCalZ1TopY(iX1, iY2) - miaCalZ1TopY(iX1, iY1)) * dSeriesY) + miaCalZ1TopY(iX1, iY1)
                         Case ProberSlot.Middle, ProberSlot.Bottom
-                            iTY1 = origY1 + CInt((miaCalZ1TopY(iX2, iY2) - miaCalZ1TopY(iX1, iY1)) * dSeriesY) + miaCalZ1TopY(iX1, iY1)
-                            iTY2 = iTY1 + CInt((miaCalZ1BaseY(iX2, iY2) - miaCalZ1BaseY(iX1, iY1)) * dSeriesY) + miaCalZ1BaseY(iX1, iY1)
+                            iTY1 = origY1 + CInt((miaCalZ1TopY(iX1, iY2) - miaCalZ1TopY(iX1, iY1)) * dSeriesY) + miaCalZ1TopY(iX1, iY1)
+                            iTY2 = iTY1 + CInt((miaCalZ1BaseY(iX1, iY2) - miaCalZ1BaseY(iX1, iY1)) * dSeriesY) + miaCalZ1BaseY(iX1, iY1)
                             dYCoordinate = iTY1 + (iTY2 - iTY1) * dBaseZVerticalFactor
                         Case ProberSlot.Base
-                            dYCoordinate = origY1 + CInt((miaCalZ1BaseY(iX2, iY2) - miaCalZ1BaseY(iX1, iY1)) * dSeriesY) + miaCalZ1BaseY(iX1, iY1)
+                            dYCoordinate = origY1 + CInt((miaCalZ1BaseY(iX1, iY2) - miaCalZ1BaseY(iX1, iY1)) * dSeriesY) + miaCalZ1BaseY(iX1, iY1)
                     End Select
                 Else
                     Select Case psSlot
                         Case ProberSlot.Top
-                            dYCoordinate = origY1 + CInt((miaCalZ2TopY(iX2, iY2) - miaCalZ2TopY(iX1, iY1)) * dSeriesY) + miaCalZ2TopY(iX1, iY1)
+                            dYCoordinate = origY1 + CInt((miaCalZ2TopY(iX1, iY2) - miaCalZ2TopY(iX1, iY1)) * dSeriesY) + miaCalZ2TopY(iX1, iY1)
                         Case ProberSlot.Middle, ProberSlot.Bottom
-                            iTY1 = origY1 + CInt((miaCalZ2TopY(iX2, iY2) - miaCalZ2TopY(iX1, iY1)) * dSeriesY) + miaCalZ2TopY(iX1, iY1)
-                            iTY2 = iTY1 + CInt((miaCalZ2BaseY(iX2, iY2) - miaCalZ2BaseY(iX1, iY1)) * dSeriesY) + miaCalZ2BaseY(iX1, iY1)
+                            iTY1 = origY1 + CInt((miaCalZ2TopY(iX1, iY2) - miaCalZ2TopY(iX1, iY1)) * dSeriesY) + miaCalZ2TopY(iX1, iY1)
+                            iTY2 = iTY1 + CInt((miaCalZ2BaseY(iX1, iY2) - miaCalZ2BaseY(iX1, iY1)) * dSeriesY) + miaCalZ2BaseY(iX1, iY1)
                             dYCoordinate = iTY1 + (iTY2 - iTY1) * dBaseZVerticalFactor
                         Case ProberSlot.Base
-                            dYCoordinate = origY1 + CInt((miaCalZ2BaseY(iX2, iY2) - miaCalZ2BaseY(iX1, iY1)) * dSeriesY) + miaCalZ2BaseY(iX1, iY1)
+                            dYCoordinate = origY1 + CInt((miaCalZ2BaseY(iX1, iY2) - miaCalZ2BaseY(iX1, iY1)) * dSeriesY) + miaCalZ2BaseY(iX1, iY1)
                     End Select
                 End If
             Else
