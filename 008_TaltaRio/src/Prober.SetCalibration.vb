@@ -888,7 +888,7 @@ Partial Public Class Prober
     ''' a trailing quote, and reads the reply into sInfo. Other types return None without sending
     ''' anything.
     ''' </summary>
-    Public Function GetCalibrationLocation(ByVal sSecure As String, ByVal iController As Integer, ByVal iLocation As Integer, ByVal sInfo As String) As ProberError
+    Public Function GetCalibrationLocation(ByVal sSecure As String, ByVal iController As Integer, ByVal iLocation As Integer, ByRef sInfo As String) As ProberError
 
         Dim s As String
         Dim eResults As ProberError
