@@ -1090,6 +1090,7 @@ Partial Public Class Prober
 
                 Case ProberType.ProberDH2
                     'missing...fell through to default case (avoid breaking something in the field, make risk free fix for new software changes)
+                    Return ProberError.NotSupported
 
                 Case ProberType.ProberAccessHF
 
