@@ -590,9 +590,10 @@ Partial Public Class clsProberController
             ' GetController picks the controller address from the motor numbers and returns it in
             ' sCommand. It also checks that all the given motors share one controller.
             ec = GetController(iMotor1, iMotor2, iMotor3, iMotor4, sCommand)
-            ' An empty address means iMotor1 was -1 or out of range. Nothing is sent in that case,
-            ' and GetController's code is returned as is while every distance stays unchanged.
-            If sCommand = "" Then Return ec
+            ' An empty address means iMotor1 was -1 or out of range, and any other code means a
+            ' later motor failed the check. Nothing is sent in either case, and GetController's
+            ' code is returned as is while every distance stays unchanged.
+            If sCommand = "" Or ec <> ErrorCode.MessageOk Then Return ec
             ' Sends command "HB" with "?" to the chosen controller. The second argument is "M",
             ' where every other method in this region passes "C". Each reply field is then read as
             ' the back-off distance of one motor on that controller.

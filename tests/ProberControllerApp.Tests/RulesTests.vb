@@ -160,4 +160,19 @@ Public Class RulesTests
             pc.Close()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub QueryHomeBack_MotorsOfBothControllers_IsRefusedAndReadsNothing()
+        Dim pc As New clsProberController
+        Dim bBoot As Boolean
+        Dim dMoveback1 As Double = -1, dMoveback2 As Double = -1
+        Assert.Equal(clsProberController.ErrorCode.MessageOk, pc.Open(0, bBoot))
+        Try
+            ' Motor 0 is on controller 1 and motor 5 on controller 2: one query can't answer both.
+            Assert.Equal(clsProberController.ErrorCode.CommandInvalid, pc.QueryHomeBack(0, dMoveback1, 5, dMoveback2))
+            Assert.Equal({-1.0, -1.0}, {dMoveback1, dMoveback2})
+        Finally
+            pc.Close()
+        End Try
+    End Sub
 End Class
