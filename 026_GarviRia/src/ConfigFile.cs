@@ -5,6 +5,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Runtime.InteropServices;
+using System.Runtime.Serialization;
 using System.Runtime.Serialization.Formatters.Binary;
 using System.Windows;
 using System.Windows.Controls;
@@ -27,6 +28,7 @@ namespace GarviRia
                 using (Stream fs = File.Open(fn, FileMode.Open))
                 {
                     BinaryFormatter bf = new BinaryFormatter();
+                    bf.Binder = new CameraDataBinder();
                     cd = (CameraData)bf.Deserialize(fs);
                 }
             }
@@ -84,6 +86,27 @@ namespace GarviRia
                 }
             }
             return true;
+        }
+
+        /// <summary>
+        /// Lets a settings file name only the types that Write stores, so reading a file creates
+        /// no object of any other type.
+        /// </summary>
+        private sealed class CameraDataBinder : SerializationBinder
+        {
+            private static readonly Type[] allowedTypes =
+            {
+                typeof(CameraData), typeof(featureData), typeof(FeatureFlags), typeof(List<featureData>),
+                typeof(List<float>), typeof(List<int>), typeof(List<Tuple<int, int>>), typeof(Tuple<int, int>)
+            };
+
+            public override Type BindToType(string assemblyName, string typeName)
+            {
+                Type t = Type.GetType(typeName + ", " + assemblyName);
+                if (Array.IndexOf(allowedTypes, t) < 0)
+                    throw new SerializationException("Unexpected type in settings file: " + typeName);
+                return t;
+            }
         }
 
         private static int GetObjectSize(object TestObject)
