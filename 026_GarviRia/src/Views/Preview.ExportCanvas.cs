@@ -1329,9 +1329,9 @@ namespace GarviRia.Views
                 measurement.ActiveCalibration = activeCalibration;
                 //area using https://en.wikipedia.org/wiki/Shoelace_formula
                 double ppu = activeCalibration.PixelsPerUnit;
-                // This is the measurement's own list, not a copy, so adding the closing point
-                // changes the stored measurement and each call adds another.
-                var lines = measurement.Points;
+                // A copy of the measurement's list, so the closing point added here stays out of
+                // the stored measurement.
+                var lines = new List<Point>(measurement.Points);
                 lines.Add(lines[0]); //close the polygon for area calcs
                 // Shoelace sum over each edge and its next point, in calibrated units; the
                 // absolute value makes the result independent of winding. Example: unit square at
@@ -1345,9 +1345,9 @@ namespace GarviRia.Views
                     double distance = 0;
                     // Because the closing point was added above, this sum includes the edge back
                     // to the start.
-                    for (int j = 1; j < measurement.Points.Count; j++)
+                    for (int j = 1; j < lines.Count; j++)
                     {
-                        var diff = Point.Subtract(measurement.Points[j], measurement.Points[j - 1]);
+                        var diff = Point.Subtract(lines[j], lines[j - 1]);
                         distance += diff.Length;
                     }
 
@@ -1362,7 +1362,7 @@ namespace GarviRia.Views
                 PointCollection pnts = new PointCollection();
                 // The drawn polygon also contains the repeated first point; a Polygon closes
                 // itself, so the outline looks the same.
-                foreach (Point o in measurement.Points)
+                foreach (Point o in lines)
                 {
                     pnts.Add(new Point((o.X - this.CurrentRoiRect[0]) / 1 * 1 * 1, (o.Y - this.CurrentRoiRect[1]) / 1 * 1 * 1));
                 }
