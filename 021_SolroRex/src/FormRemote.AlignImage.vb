@@ -72,18 +72,19 @@ Partial Public Class FormRemote
                 Next
             Else 'Linear waveform with voltage as X
                 ' dScale is the X-to-Y count ratio. The loop takes X values from an index scaled
-                ' by dScaleX * dScale, which VB rounds to a whole index, and takes Y values from
-                ' offset XSizes onward in the same array.
+                ' by dScale, which VB rounds to a whole index, and takes Y values from offset XSizes
+                ' onward in the same array. Y is placed as for a time trace, and X at (v - XMin) *
+                ' dScaleX right of the box's left edge.
                 dScale = iaPinWaveformXSizes(iRange) / iaPinWaveformYSizes(iRange)
                 dScaleY = iLastY / (Math.Abs(daPinWaveformYMaxs(iRange)) + Math.Abs(daPinWaveformYMins(iRange)))
-                dScaleX = iLastX / iaPinWaveformYSizes(iRange)
+                dScaleX = iLastX / (Math.Abs(daPinWaveformXMaxs(iRange)) + Math.Abs(daPinWaveformXMins(iRange)))
                 'Plot the points
                 For i = 0 To iaPinWaveformYSizes(iRange) - 2
                     'process each point and plot
-                    g.DrawLine(Pens.Red, CSng(daPinWaveforms(i * dScaleX * dScale)), CSng(daPinWaveforms(i + iaPinWaveformXSizes(iRange)) * dScaleY), CSng(daPinWaveforms((i + 1) * dScaleX * dScale)), CSng(daPinWaveforms(i + iaPinWaveformXSizes(iRange) + 1) * dScaleY))
+                    g.DrawLine(Pens.Red, CSng(iMidpointX - (daPinWaveformXMins(iRange) * dScaleX) + CSng(daPinWaveforms(i * dScale) * dScaleX) - (iLastX / 2)), CSng(iMidpointY + (daPinWaveformYMaxs(iRange) * dScaleY) - CSng(daPinWaveforms(i + iaPinWaveformXSizes(iRange)) * dScaleY) - (iLastY / 2)), CSng(iMidpointX - (daPinWaveformXMins(iRange) * dScaleX) + CSng(daPinWaveforms((i + 1) * dScale) * dScaleX) - (iLastX / 2)), CSng(iMidpointY + (daPinWaveformYMaxs(iRange) * dScaleY) - CSng(daPinWaveforms(i + iaPinWaveformXSizes(iRange) + 1) * dScaleY) - (iLastY / 2)))
                 Next
                 'Draw last line
-                g.DrawLine(Pens.Red, CSng(iMidpointX + daPinWaveforms((iaPinWaveformXSizes(iRange) - 1) * dScaleX * dScale) - (iLastX / 2)), CSng(daPinWaveforms(iaPinWaveformYSizes(iRange) - 1) * dScaleY), CSng(iMidpointX + daPinWaveforms(0 * dScaleX * dScale) - (iLastX / 2)), CSng(daPinWaveforms(0) * dScaleY))
+                g.DrawLine(Pens.Red, CSng(iMidpointX - (daPinWaveformXMins(iRange) * dScaleX) + CSng(daPinWaveforms((iaPinWaveformYSizes(iRange) - 1) * dScale) * dScaleX) - (iLastX / 2)), CSng(iMidpointY + (daPinWaveformYMaxs(iRange) * dScaleY) - CSng(daPinWaveforms(iaPinWaveformXSizes(iRange) + iaPinWaveformYSizes(iRange) - 1) * dScaleY) - (iLastY / 2)), CSng(iMidpointX - (daPinWaveformXMins(iRange) * dScaleX) + CSng(daPinWaveforms(0 * dScale) * dScaleX) - (iLastX / 2)), CSng(iMidpointY + (daPinWaveformYMaxs(iRange) * dScaleY) - CSng(daPinWaveforms(iaPinWaveformXSizes(iRange)) * dScaleY) - (iLastY / 2)))
             End If
             ' The caption shows the three readings rounded to two decimals and separated by two
             ' spaces, so 1.23456 appears as 1.23.
@@ -108,14 +109,14 @@ Partial Public Class FormRemote
             Else 'Linear waveform with voltage as X
                 dScale = iaPinRefWaveformXSizes(iRange) / iaPinRefWaveformYSizes(iRange)
                 dScaleY = iLastY / (Math.Abs(daPinRefWaveformYMaxs(iRange)) + Math.Abs(daPinRefWaveformYMins(iRange)))
-                dScaleX = iLastX / iaPinRefWaveformYSizes(iRange)
+                dScaleX = iLastX / (Math.Abs(daPinRefWaveformXMaxs(iRange)) + Math.Abs(daPinRefWaveformXMins(iRange)))
                 'Plot the points
                 For i = 0 To iaPinRefWaveformYSizes(iRange) - 2
                     'process each point and plot
-                    g.DrawLine(Pens.Green, CSng(daPinRefWaveforms(i * dScaleX * dScale)), CSng(daPinRefWaveforms(i + iaPinRefWaveformXSizes(iRange)) * dScaleY), CSng(daPinRefWaveforms((i + 1) * dScaleX * dScale)), CSng(daPinRefWaveforms(i + iaPinRefWaveformXSizes(iRange) + 1) * dScaleY))
+                    g.DrawLine(Pens.Green, CSng(iMidpointX - (daPinRefWaveformXMins(iRange) * dScaleX) + CSng(daPinRefWaveforms(i * dScale) * dScaleX) - (iLastX / 2)), CSng(iMidpointY + (daPinRefWaveformYMaxs(iRange) * dScaleY) - CSng(daPinRefWaveforms(i + iaPinRefWaveformXSizes(iRange)) * dScaleY) - (iLastY / 2)), CSng(iMidpointX - (daPinRefWaveformXMins(iRange) * dScaleX) + CSng(daPinRefWaveforms((i + 1) * dScale) * dScaleX) - (iLastX / 2)), CSng(iMidpointY + (daPinRefWaveformYMaxs(iRange) * dScaleY) - CSng(daPinRefWaveforms(i + iaPinRefWaveformXSizes(iRange) + 1) * dScaleY) - (iLastY / 2)))
                 Next
                 'Draw last line
-                g.DrawLine(Pens.Green, CSng(iMidpointX + daPinRefWaveforms((iaPinRefWaveformXSizes(iRange) - 1) * dScaleX * dScale) - (iLastX / 2)), CSng(daPinRefWaveforms(iaPinRefWaveformYSizes(iRange) - 1) * dScaleY), CSng(iMidpointX + daPinRefWaveforms(0 * dScaleX * dScale) - (iLastX / 2)), CSng(daPinRefWaveforms(0) * dScaleY))
+                g.DrawLine(Pens.Green, CSng(iMidpointX - (daPinRefWaveformXMins(iRange) * dScaleX) + CSng(daPinRefWaveforms((iaPinRefWaveformYSizes(iRange) - 1) * dScale) * dScaleX) - (iLastX / 2)), CSng(iMidpointY + (daPinRefWaveformYMaxs(iRange) * dScaleY) - CSng(daPinRefWaveforms(iaPinRefWaveformXSizes(iRange) + iaPinRefWaveformYSizes(iRange) - 1) * dScaleY) - (iLastY / 2)), CSng(iMidpointX - (daPinRefWaveformXMins(iRange) * dScaleX) + CSng(daPinRefWaveforms(0 * dScale) * dScaleX) - (iLastX / 2)), CSng(iMidpointY + (daPinRefWaveformYMaxs(iRange) * dScaleY) - CSng(daPinRefWaveforms(iaPinRefWaveformXSizes(iRange)) * dScaleY) - (iLastY / 2)))
             End If
             sLbl = Math.Round(daPinRefReadings(iRange), 2).ToString & "  " & Math.Round(daPinRefReadings2(iRange), 2).ToString & "  " & Math.Round(daPinRefReadings3(iRange), 2).ToString
             ptDrawPoint.X = 2

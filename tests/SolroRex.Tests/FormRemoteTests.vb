@@ -195,4 +195,37 @@ Public Class FormRemoteTests
             End Using
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A linear waveform (voltage as X) of five points, answered by a command loop of the test's own, is listed
+    ''' and drawn on the signature box.
+    ''' </summary>
+    <Fact>
+    Public Sub GetNFSASignatures_DrawsALinearWaveform()
+        Using ws As New Workstation(bPoll:=False)
+            Dim cRemote As New DorrovelAppDLL.clsRemote
+            Assert.True(cRemote.Connect(ws.Port.ToString))
+            Dim answer As New Threading.Thread(Sub()
+                                                   Try
+                                                       Dim s As String = "", l As Integer, d As Double, b As Boolean
+                                                       Do Until cRemote.AppGetSettings(s, s, s, s, s, s, s, s, s, s, l, d, d, b, b, l, b, b, b, l, l, b, b, b, b, b)
+                                                           Threading.Thread.Sleep(5)
+                                                       Loop
+                                                       ' X from -5 V to 5 V, then Y from -1 to 1, and the workstation's trailing 0.
+                                                       Dim da As Double() = {-5, -2.5, 0, 2.5, 5, -1, -0.5, 0, 0.5, 1, 0}, dv As Double() = {0, 0}
+                                                       cRemote.AppExternalPinSignatures(da, New Integer() {5, 0}, New Integer() {5, 0}, New Double() {-5, 0}, New Double() {5, 0}, New Double() {-1, 0},
+                                                                                        New Double() {1, 0}, New Boolean() {False, False}, dv, dv, dv, Nothing, 1)
+                                                       cRemote.AppCommandDone(True, 0)
+                                                   Catch ex As Exception
+                                                   End Try
+                                               End Sub)
+            answer.IsBackground = True
+            answer.Start()
+            Using frm = Connected(ws)
+                Click(frm, "btnGetNFSASignatures_Click")
+                Assert.True(Ctl(Of CheckBox)(frm, "chkGetNFSASignatures").Checked)
+                Assert.Equal(10, Ctl(Of ComboBox)(frm, "cboPinData").Items.Count)
+            End Using
+        End Using
+    End Sub
 End Class
