@@ -321,9 +321,10 @@ Partial Public Class clsProberController
             eBuffer = GetController(iMotor1, iMotor2, iMotor3, iMotor4, sController)
 
             ' build query encoder resolution command
-            If (sController <> "") Then
-                ' The query is sent only when GetController supplied a controller string. When it
-                ' did not, the GetController code in eBuffer is what gets returned. One "E" "R"
+            If (sController <> "") And eBuffer = ErrorCode.MessageOk Then
+                ' The query is sent only when GetController supplied a controller string and
+                ' passed every motor. When it did not, the GetController code in eBuffer is what
+                ' gets returned. One "E" "R"
                 ' "?" reply answers all four positions, so up to four motors cost a single round
                 ' trip. This call replaces the GetController code in eBuffer.
                 eBuffer = ProcessCommand(sController, "E", "R", "?", "", "", "", gWriteTimeout, gReadTimeout, lCmdList, eErr)
@@ -657,9 +658,10 @@ Partial Public Class clsProberController
             eBuffer = GetController(iMotor1, iMotor2, iMotor3, iMotor4, sController)
 
             ' build QueryStepSize command
-            If (sController <> "") Then
-                ' The query is sent only when GetController supplied a controller string.
-                ' Otherwise its result code, still in eBuffer, is returned unchanged.
+            If (sController <> "") And eBuffer = ErrorCode.MessageOk Then
+                ' The query is sent only when GetController supplied a controller string and
+                ' passed every motor. Otherwise its result code, still in eBuffer, is returned
+                ' unchanged.
                 eBuffer = ProcessCommand(sController, "M", "SS", "?", "", "", "", gWriteTimeout, gReadTimeout, lCmdList, eErr)
 
                 ' parse step size values

@@ -162,7 +162,7 @@ Public Class RulesTests
     End Sub
 
     <Fact>
-    Public Sub QueryHomeBack_MotorsOfBothControllers_IsRefusedAndReadsNothing()
+    Public Sub Queries_MotorsOfBothControllers_AreRefusedAndReadNothing()
         Dim pc As New clsProberController
         Dim bBoot As Boolean
         Dim dMoveback1 As Double = -1, dMoveback2 As Double = -1
@@ -170,6 +170,9 @@ Public Class RulesTests
         Try
             ' Motor 0 is on controller 1 and motor 5 on controller 2: one query can't answer both.
             Assert.Equal(clsProberController.ErrorCode.CommandInvalid, pc.QueryHomeBack(0, dMoveback1, 5, dMoveback2))
+            Assert.Equal({-1.0, -1.0}, {dMoveback1, dMoveback2})
+            Assert.Equal(clsProberController.ErrorCode.CommandInvalid, pc.EncoderQueryResolution(0, dMoveback1, 5, dMoveback2))
+            Assert.Equal(clsProberController.ErrorCode.CommandInvalid, pc.QueryStepSize(0, dMoveback1, 5, dMoveback2))
             Assert.Equal({-1.0, -1.0}, {dMoveback1, dMoveback2})
         Finally
             pc.Close()
