@@ -179,7 +179,7 @@ Partial Class EvreniaFile
                         End If
                     End If
 
-                ' The calls below run pins, then vias, then test points, then probes on each side.
+                ' The calls below run pins, then vias, then probes, then test points on each side.
                 Case 3 'Pins->Vias->Probes->Testpoints, component before probes
 
                     If ExportPins = True Then
@@ -194,14 +194,14 @@ Partial Class EvreniaFile
                         End If
                     End If
 
-                    If ExportTestPoints = True Then
-                        If Not CreateTestpointNets(iBoardNumber, btBoardType.TestPoints, sTopSide) Then
+                    If ExportProbes = True Then
+                        If Not CreateProbeNets(iBoardNumber, btBoardType.Probes, sTopSide) Then
                             Return False
                         End If
                     End If
 
-                    If ExportProbes = True Then
-                        If Not CreateProbeNets(iBoardNumber, btBoardType.Probes, sTopSide) Then
+                    If ExportTestPoints = True Then
+                        If Not CreateTestpointNets(iBoardNumber, btBoardType.TestPoints, sTopSide) Then
                             Return False
                         End If
                     End If
@@ -218,14 +218,14 @@ Partial Class EvreniaFile
                         End If
                     End If
 
-                    If ExportTestPoints = True Then
-                        If Not CreateTestpointNets(iBoardNumber, btBoardType.TestPoints, sBottomSide) Then
+                    If ExportProbes = True Then
+                        If Not CreateProbeNets(iBoardNumber, btBoardType.Probes, sBottomSide) Then
                             Return False
                         End If
                     End If
 
-                    If ExportProbes = True Then
-                        If Not CreateProbeNets(iBoardNumber, btBoardType.Probes, sBottomSide) Then
+                    If ExportTestPoints = True Then
+                        If Not CreateTestpointNets(iBoardNumber, btBoardType.TestPoints, sBottomSide) Then
                             Return False
                         End If
                     End If

@@ -287,4 +287,25 @@ Public Class LanmeRoTests
         Assert.Equal({"C1", "U1"}, dtComp.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString().Trim()).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub CreateNets_PinsViasProbesTestpoints_BuildsProbesBeforeTestpoints()
+        ' Priority 3 ("Pins->Vias->Probes->Testpoints") with a top probe and a top test point.
+        PreProcess()
+        Dim bt As Object = m_Evrenia.BoardTypes.Item(1)
+        bt.Probes.Add("1", "", "0", "TOP", "", "", "N1", "", "", "", "", "", "", "", "", "", "", "", "P1")
+        bt.TestPoints.Add("1", "", "0", "TOP", "", "", "N2", "", "", "", "", "", "", "", "", "", "", "", "TP1")
+        m_Evrenia.ExportNetPriority = 3
+        m_Evrenia.ExportSide = 0
+        m_Evrenia.ExportPins = False
+        m_Evrenia.ExportVias = False
+        m_Evrenia.ExportProbes = True
+        m_Evrenia.ExportTestPoints = True
+        Assert.True(m_Evrenia.CreateNets(1, bt))
+        Dim lstNames As New List(Of String)
+        For Each n As Object In m_Evrenia.TopNets
+            lstNames.Add(n.PinName)
+        Next
+        Assert.Equal({"PROBE:P1", "TP:TP1"}, lstNames.ToArray())
+    End Sub
+
 End Class
