@@ -819,7 +819,7 @@ Partial Public Class HWDatabase
 
                 ' Create FK constraints
                 vdbetCommand.CommandText = "ALTER TABLE PDFFiles ADD CONSTRAINT " & _
-                                           "CCFileBrdFK FOREIGN KEY (BoardId) REFERENCES Boards(BoardId) " & _
+                                           "PDFFileBrdFK FOREIGN KEY (BoardId) REFERENCES Boards(BoardId) " & _
                                            "ON DELETE CASCADE ON UPDATE CASCADE;"
                 ' Deleting a Boards row also removes its PDFFiles rows, and a changed BoardId is
                 ' carried into them.
