@@ -236,7 +236,7 @@ Partial Friend Class EvreniaFile
                         Case 1
                             sTargetType = sTargetType & "Probes->Testpoints->Vias->Pins "
                         Case 2
-                            sTargetType = sTargetType & "Testpoints->Probes->Pins->Vias "
+                            sTargetType = sTargetType & "Vias->Pins->Testpoints->Probes "
                         Case 3
                             sTargetType = sTargetType & "Pins->Vias->Probes->Testpoints "
                     End Select

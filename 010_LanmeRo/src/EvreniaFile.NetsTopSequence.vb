@@ -129,7 +129,7 @@ Partial Class EvreniaFile
 
                 ' The calls below run vias, then pins, then test points, then probes on each side,
                 ' and this call order decides which category is built first.
-                Case 2 'Testpoints->Probes->Pins->Vias, Testpoint before probes option
+                Case 2 'Vias->Pins->Testpoints->Probes, Testpoint before probes option
 
                     If ExportVias = True Then
                         If Not CreateViaNets(iBoardNumber, btBoardType.Vias, sTopSide) Then
@@ -488,8 +488,8 @@ Partial Class EvreniaFile
                             sDataBaseRtf = sDataBaseRtf & "Probes->Testpoints->" & _
                                 "Vias->Pins "
                         Case 2
-                            sDataBaseRtf = sDataBaseRtf & "Testpoints->Probes->" & _
-                                "Pins->Vias "
+                            sDataBaseRtf = sDataBaseRtf & "Vias->Pins->" & _
+                                "Testpoints->Probes "
                         Case 3
                             sDataBaseRtf = sDataBaseRtf & "Pins->Vias->" & _
                                 "Probes->Testpoints "

@@ -220,6 +220,15 @@ Public Class LanmeRoTests
     End Sub
 
     <Fact>
+    Public Sub Process_Nets_ViasPinsTestpointsOrder_RecordsTheChosenOrder()
+        PreProcess()
+        DirectCast(Ctl("cbOrder"), ComboBox).SelectedIndex = 2
+        Ctl("chkNetTopSequence").Checked = True
+        Handler("btnProcess_Click")
+        Assert.Contains("Net Priority: Vias->Pins->Testpoints", File.ReadAllText(Path.Combine(m_sDir, "EvreniaTopLog.txt")))
+    End Sub
+
+    <Fact>
     Public Sub Process_Nets_TwoHeaded_TakesTheCommonNodeOnTheChosenRefDesPrefix()
         ' A two-headed prober pairs each bottom node with a GND node; the ref des order names C,
         ' so the U1 pins are paired with C1's GND pin.
