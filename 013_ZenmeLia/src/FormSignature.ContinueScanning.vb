@@ -274,8 +274,9 @@ ScanComplete:
 
             If dtComps IsNot Nothing Then
                 If dtComps.Rows IsNot Nothing Then
-                    ' One pass per stimulus. The loop ends when iStim equals the combo's item
-                    ' count, iStimulusid is below 1, or scanning is cancelled or stopped.
+                    ' One pass per stimulus. The loop ends when iStim reaches the stimulus count
+                    ' saved with the stopped scan, iStimulusid is below 1, or scanning is
+                    ' cancelled or stopped.
                     Do
 
                         ' Fetches the loop count, name, file path, loop flag and failure image for
@@ -550,7 +551,7 @@ ScanComplete:
                             Return 1
                         End If
 
-                    Loop Until iStim = cboStimulus.Items.Count Or iStimulusid < 1 Or m_CancelScanning Or m_StopScanning
+                    Loop Until iStim >= iStimulusCount Or iStimulusid < 1 Or m_CancelScanning Or m_StopScanning
 
                 End If
 

@@ -261,4 +261,63 @@ Public Class SignaturePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Continue on a sequence scan that was stopped with one stimulus chosen scans the rest of the sequence once
+    ''' for that stimulus and returns, as the scan it resumes made one pass for it.
+    ''' </summary>
+    <Fact>
+    Public Sub ContinueWithAStimulusScansTheSequenceOnce()
+        Dim main As Form = StartMainWindow(True)
+        Dim sig As Object = Nothing
+        Try
+            Dim sBoard As String = MakeBoard()
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim dSeqId As Double
+            db.ExecuteScalarQuery("SELECT SeqId FROM Components WHERE CompNetId = @Data1", New Object() {ScannedComponentId}, dSeqId)
+            Dim iStim As Integer = AddRow(db, "SequenceStimuli", "StimulusId", {"SeqId", CInt(dSeqId), "StimulusNumber", 1, "StimulusName", "Stim 1"})
+            AddRow(db, "SequenceStimulusFiles", "FileId", {"StimulusId", iStim, "SourcePath", "", "Stored", False})
+            Dim iRows As Integer
+            db.ExecuteNonQuery("UPDATE Sequences SET Type = 'Components'", iRows)
+            db.Dispose()
+            OpenBoard(main, sBoard)
+            sig = Field(main, "m_SignatureForm")
+            sig.GetType().GetMethod("UpdateStimulusList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(sig, Nothing)
+            Assert.Equal(1, CType(Field(sig, "cboStimulus"), ComboBox).FindStringExact("Stim 1"))
+            ' The scan controls, as a scan that was stopped leaves them.
+            Dim fInfo As FieldInfo = sig.GetType().GetField("m_ScanInfo", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Dim info As ValueType = CType(fInfo.GetValue(sig), ValueType)
+            For Each pair As String() In {({"ScanResult", "lblResults"}), ({"ScanCounter", "txtCounterSCAN"}), ({"ScanCount", "txtCountSCAN"}), ({"StartScan", "btnStartSCAN"}), ({"StopScan", "btnStopSCAN"}), ({"ContinueScan", "btnContinueSCAN"})}
+                info.GetType().GetField(pair(0)).SetValue(info, Field(sig, pair(1)))
+            Next
+            fInfo.SetValue(sig, info)
+            sig.GetType().GetField("m_SeqScanId").SetValue(sig, "1")
+            ' Each dialog of the scan is answered with OK; the completion dialog ends each pass over the sequence.
+            Dim iPasses As Integer = 0
+            Dim iResult As Integer
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso TypeOf x Is FormConnectCompNetPin).ToList()
+                                           If f.Text = "Scan Complete" Then iPasses += 1
+                                           ' A scan that would go on is stopped after a third pass.
+                                           If iPasses >= 3 Then sig.GetType().GetField("m_StopScanning", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(sig, True)
+                                           f.DialogResult = DialogResult.OK
+                                       Next
+                                   End Sub
+            timer.Start()
+            Try
+                Dim args() As Object = {CLng(ScannedComponentId), 0.0, iStim, 1, 1L, 0}
+                iResult = CInt(sig.GetType().GetMethod("ContinueScanSequence", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(sig, args))
+            Finally
+                timer.Stop()
+                timer.Dispose()
+            End Try
+            Assert.Equal(1, iPasses)
+            Assert.Equal(0, iResult)
+        Finally
+            If sig IsNot Nothing Then sig.GetType().GetField("m_StopScanning", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(sig, False)
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
 End Class
