@@ -279,7 +279,7 @@ RetryRange:
                             ' With no probe ranges, no shorts and no key-wire reconnect, the
                             ' operator holds the probes, so each range is prompted. Retry steps
                             ' the index back one before jumping, so the row read at RetryRange is
-                            ' the one before the current index.
+                            ' the one before the current index; on the first row it stays there.
                             If bScanComponentHasRanges = False And bScanComponentHasShorts = False And gKeyWireReconnect = False Then
                                 Select Case PromptRange(drCompNet, drPin, drPinRange)
                                     Case Windows.Forms.DialogResult.Abort
@@ -289,7 +289,7 @@ RetryRange:
                                         m_CancelScanning = True
                                         Exit For
                                     Case Windows.Forms.DialogResult.Retry
-                                        SCurentRow = SCurentRow - 1
+                                        If SCurentRow > 0 Then SCurentRow = SCurentRow - 1
                                         GoTo RetryRange
                                 End Select
 

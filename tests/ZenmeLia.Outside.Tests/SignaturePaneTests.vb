@@ -320,4 +320,61 @@ Public Class SignaturePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Previous Pin on the range prompt of the first range of a component probed by hand (its first range on pin 2,
+    ''' where the prompt offers Previous Pin) prompts that range again and finishes the component's scan.
+    ''' </summary>
+    <Fact>
+    Public Sub PreviousPinOnTheFirstRangePromptsItAgain()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim sBoard As String = MakeBoard()
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim iRows As Integer
+            db.ExecuteNonQuery("UPDATE Sequences SET Type = 'Components'", iRows)
+            db.ExecuteNonQuery("UPDATE Pins SET ScanPin = 1 WHERE CompNetId = @Data1", New Object() {Nothing, ScannedComponentId}, iRows)
+            Dim dPinId As Double
+            db.ExecuteScalarQuery("SELECT PinId FROM Pins WHERE PinNumber = 2 AND CompNetId = @Data1", New Object() {ScannedComponentId}, dPinId)
+            AddRow(db, "Ranges", "RangeId", {"PinId", CInt(dPinId), "RangeNumber", 1, "Enable", True})
+            db.Dispose()
+            OpenBoard(main, sBoard)
+            Dim comps As New DataTable
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT * FROM Components WHERE CompNetId = " & ScannedComponentId, comps)
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            ' The first range prompt is answered with Previous Pin, every later prompt with OK.
+            Dim iRangePrompts As Integer = 0
+            Dim bPreviousOffered As Boolean
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso TypeOf x Is FormConnectCompNetPin).ToList()
+                                           If Field(f, "m_drRange") IsNot Nothing Then
+                                               iRangePrompts += 1
+                                               If iRangePrompts = 1 Then
+                                                   Dim previous As Button = CType(Field(f, "btnPrevious"), Button)
+                                                   bPreviousOffered = previous.Enabled
+                                                   previous.PerformClick()
+                                                   Continue For
+                                               End If
+                                           End If
+                                           f.DialogResult = DialogResult.OK
+                                       Next
+                                   End Sub
+            timer.Start()
+            Dim iResult As Integer
+            Try
+                Dim args() As Object = {comps.Rows(0), True, 0.0, True, 0, 0L, False, ""}
+                iResult = CInt(sig.GetType().GetMethod("ScanComponentPinsThenRange", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(sig, args))
+            Finally
+                timer.Stop()
+                timer.Dispose()
+            End Try
+            Assert.True(bPreviousOffered)
+            Assert.Equal(2, iRangePrompts)
+            Assert.Equal(0, iResult)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
 End Class
