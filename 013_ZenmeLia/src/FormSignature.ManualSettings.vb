@@ -434,6 +434,13 @@ Partial Public Class FormSignature
     Dim Command As String
     Dim dTolerance As Double
     Try
+      ' These checks run before either deletion prompt below, so leaving here deletes nothing and
+      ' does not change the range row.
+      If g_Range Is Nothing Then Exit Sub
+      ' Tolerance must parse as a floating-point number in invariant culture with
+      ' NumberStyles.Float. "0.05" and "5e-2" are accepted. "0,05" is rejected because thousands
+      ' separators are not allowed, and the handler then returns without saving.
+      If Not Double.TryParse(cboTolerance.Text, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, dTolerance) Then Exit Sub
       ' For GoldDisk: Yes deletes the scans and signatures, then saves; No saves without deleting;
       ' Cancel stops. If DeleteSignatures returns False, nothing is saved.
       If g_SoftwareType = SoftwareType.GoldDisk Then
@@ -456,13 +463,6 @@ Partial Public Class FormSignature
             Exit Sub
         End Select
       End If
-      ' These checks run after any deletion above. Leaving here keeps that deletion but does not
-      ' change the range row.
-      If g_Range Is Nothing Then Exit Sub
-      ' Tolerance must parse as a floating-point number in invariant culture with
-      ' NumberStyles.Float. "0.05" and "5e-2" are accepted. "0,05" is rejected because thousands
-      ' separators are not allowed, and the handler then returns without saving.
-      If Not Double.TryParse(cboTolerance.Text, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, dTolerance) Then Exit Sub
       ' The grid of tree 3 is disabled before the write and enabled again after the refresh. If an
       ' exception happens between these calls, control goes to the Catch and the grid stays
       ' disabled.

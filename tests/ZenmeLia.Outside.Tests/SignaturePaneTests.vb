@@ -377,4 +377,42 @@ Public Class SignaturePaneTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Set Range with no tolerance chosen, on a copy of the software that deletes the component's scans when its
+    ''' range changes (and the user agreeing to each prompt), saves nothing and so deletes no scan.
+    ''' </summary>
+    <Fact>
+    Public Sub SetRangeWithoutAToleranceKeepsTheScans()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            OpenBoard(main, MakeBoard())
+            Assert.Equal(CStr(ScannedComponentId), CStr(CType(GetGlobal("g_Component"), ClsBase).GetId()))
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            CType(Field(sig, "cboTolerance"), ComboBox).SelectedIndex = -1
+            ' Each message is answered as a user agreeing to it.
+            Dim answer As New Timer With {.Interval = 200}
+            AddHandler answer.Tick, Sub()
+                                        For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                                            AllControls(box).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK" OrElse b.Text.Replace("&", "") = "Yes").PerformClick()
+                                        Next
+                                    End Sub
+            SetGlobal("g_SoftwareType", 2)
+            SetGlobal("g_SoftwareMode", 4)
+            answer.Start()
+            Try
+                sig.GetType().GetMethod("btnSetRange_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(sig, New Object() {Nothing, EventArgs.Empty})
+            Finally
+                answer.Stop()
+                answer.Dispose()
+                SetGlobal("g_SoftwareMode", 6)
+                SetGlobal("g_SoftwareType", 0)
+            End Try
+            Dim dScans As Double
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteScalarQuery("SELECT COUNT(*) FROM ComponentScans WHERE CompScanId = @Data1", New Object() {ScanId}, dScans)
+            Assert.Equal(1.0, dScans)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
 End Class
