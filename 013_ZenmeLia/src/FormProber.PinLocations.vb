@@ -280,6 +280,12 @@ Partial Public Class FormProber
             End If
 
             g_Dorrovel.DoEvents(False)
+            ' The targets are cleared first, so a pin that GetPinLocations rejects leaves none of
+            ' the previous pin's to move to.
+            m_dAcquireZ1X = 0
+            m_dAcquireZ1Y = 0
+            m_dAcquireZ2X = 0
+            m_dAcquireZ2Y = 0
             Me.GetPinLocations()
 
             ' Requires all four XY targets to be non-zero and Z1 Down to sit below a non-positive
@@ -320,6 +326,12 @@ Partial Public Class FormProber
             End If
 
             g_Dorrovel.DoEvents(False)
+            ' The targets are cleared first, so a pin that GetPinLocations rejects leaves none of
+            ' the previous pin's to move to.
+            m_dAcquireZ1X = 0
+            m_dAcquireZ1Y = 0
+            m_dAcquireZ2X = 0
+            m_dAcquireZ2Y = 0
             Me.GetPinLocations()
 
             If Not m_dAcquireZ1X = 0 And Not m_dAcquireZ1Y = 0 And Not m_dAcquireZ2X = 0 And Not m_dAcquireZ2Y = 0 And m_dAcquireZ1Down < m_dAcquireZ1Up And m_dAcquireZ1Up <= 0 Then

@@ -185,4 +185,50 @@ Public Class TwoPinProberTests
         Assert.InRange(dAcquired(2), 5200 * 25.4 - 10, 5200 * 25.4 + 10)
         Assert.Equal(-46500 + 1200 + 100 * 25.4, dAcquired(3))
     End Sub
+
+    ''' <summary>
+    ''' The Acquire tab's Next from U22-1, taken with From Pin, to U22-2, whose probe points lie 20 mils apart, closer
+    ''' than the probes reach (the sequence's Up height, 200 mils, above the pins' Down height): U22-2's places fail the
+    ''' prober's check, so the probes are not driven anywhere, and not to U22-1's place.
+    ''' </summary>
+    <Fact>
+    Public Sub AcquireNext_ToAPinTheProbesCannotReach_LeavesTheProbesWhereTheyAre()
+        Dim sBoard As String = MakeTwoPinBoard()
+        Dim sPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), "two-pin-align.bmp")
+        Dim dBefore(3) As Double, dAfter(3) As Double
+        Dim dTarget As Double = -1
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iRows As Integer
+        db.ExecuteNonQuery("UPDATE Sequences SET TopZUp = 200 WHERE Name = 'SEQ-2'", New Object() {Nothing}, iRows)
+        db.ExecuteNonQuery("UPDATE Pins SET Z2X = Z1X + 20 WHERE Name = 'U22-2'", New Object() {Nothing}, iRows)
+        db.Dispose()
+        RunWithTwoPinProber(Sub(client)
+                                Assert.True(client.ProberInitHome())
+                                Assert.True(client.CurrentCameraPicture(sPicture, "BMP", 1))
+                                Dim dbAlign As New HWVDBDatabase.HWDatabase
+                                dbAlign.Open(sBoard)
+                                dbAlign.ExecuteNonQuery("UPDATE SequenceAlignments SET Picture = @Data1", New Object() {Nothing, IO.File.ReadAllBytes(sPicture)}, iRows)
+                                dbAlign.Dispose()
+                                Assert.True(client.OpenFile(sBoard))
+                                Assert.True(client.SelectSequence("SEQ-2"))
+                                Assert.True(AutoOffset())
+                                Assert.True(client.SelectComponentNet("U22"))
+                                Assert.True(client.SelectPin("1"))
+                                Assert.True(client.ProberAlign())
+                                Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+                                Dim f As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+                                Dim acquire As IAsyncResult = prober.BeginInvoke(Sub()
+                                                                                     CType(Field(prober, "TabControl"), TabControl).SelectedIndex = 4
+                                                                                     prober.GetType().GetMethod("btnAcquireFromPin_Click", f).Invoke(prober, New Object() {Nothing, EventArgs.Empty})
+                                                                                     CType(GetGlobal("g_Prober"), TaltaRio.Prober).QueryXYXY(dBefore(0), dBefore(1), dBefore(2), dBefore(3), True)
+                                                                                     prober.GetType().GetMethod("btnAcquireNext_Click", f).Invoke(prober, New Object() {Nothing, EventArgs.Empty})
+                                                                                     CType(GetGlobal("g_Prober"), TaltaRio.Prober).QueryXYXY(dAfter(0), dAfter(1), dAfter(2), dAfter(3), True)
+                                                                                     dTarget = CDbl(Field(prober, "m_dAcquireZ1X"))
+                                                                                 End Sub)
+                                Assert.True(acquire.AsyncWaitHandle.WaitOne(60000))
+                            End Sub)
+        Assert.Equal(dBefore, dAfter)
+        Assert.Equal(0.0, dTarget)
+    End Sub
 End Class
