@@ -18,8 +18,7 @@ Partial Public Class FormProber
     ''' the combo and text-box lists. It then applies the two-head, two-pin and lighting settings,
     ''' reattaches the handlers, reads the offset limits and shows the controls for the camera type.
     ''' Any exception is shown through DisplayException and is not rethrown. A failed LightControl
-    ''' call leaves with Exit Sub, which skips every later step, including reattaching the handlers
-    ''' and clearing the status message.
+    ''' call is shown to the user and setup goes on.
     ''' </summary>
     Public Sub InitProberPane()
         Dim strProberType As String
@@ -45,8 +44,8 @@ Partial Public Class FormProber
 
             ' These handlers are detached because the code below changes the tabs, the X/Y motor
             ' check boxes and cboMode.SelectedIndex, and those changes would otherwise fire the
-            ' handlers in the middle of setup. They are added back only after the two-head,
-            ' two-pin and lighting blocks, so any early Exit Sub leaves them detached.
+            ' handlers in the middle of setup. They are added back after the two-head, two-pin
+            ' and lighting blocks.
             RemoveHandler TabControl.SelectedIndexChanged, AddressOf TabControl_SelectedIndexChanged
             RemoveHandler chkXMotor.CheckedChanged, AddressOf chkXMotor_CheckedChanged
             RemoveHandler chkYMotor.CheckedChanged, AddressOf chkYMotor_CheckedChanged
@@ -209,14 +208,14 @@ Partial Public Class FormProber
                     If (IsDH2()) Then
                         If (rbCameraProbeRight.Checked) Then
                             status = g_Prober.LightControl(StringToLong(GetRegKey("Brightness", "0", strProberType)), -1)
-                            If status <> TaltaRio.Prober.ProberError.Success Then Exit Sub
+                            If status <> TaltaRio.Prober.ProberError.Success Then DisplayMessage(g_Prober.ErrorMessage(status), MsgBoxStyle.OkOnly, "Init Prober Pane", True)
                         Else
                             status = g_Prober.LightControl(-1, StringToLong(GetRegKey("Brightness2", "0", strProberType)))
-                            If status <> TaltaRio.Prober.ProberError.Success Then Exit Sub
+                            If status <> TaltaRio.Prober.ProberError.Success Then DisplayMessage(g_Prober.ErrorMessage(status), MsgBoxStyle.OkOnly, "Init Prober Pane", True)
                         End If
                     ElseIf (IsTwoPin()) Then
                         status = g_Prober.LightControl(StringToLong(GetRegKey("Brightness", "0", strProberType)), -1)
-                        If status <> TaltaRio.Prober.ProberError.Success Then Exit Sub
+                        If status <> TaltaRio.Prober.ProberError.Success Then DisplayMessage(g_Prober.ErrorMessage(status), MsgBoxStyle.OkOnly, "Init Prober Pane", True)
                     End If
                 End If
             End If
@@ -251,10 +250,9 @@ Partial Public Class FormProber
 
                 If g_Prober IsNot Nothing Then
                     ' Two-pin sets the lamp again even when the two-headed feature block above
-                    ' already did so; a failure here also exits before the handlers are
-                    ' reattached.
+                    ' already did so.
                     status = g_Prober.LightControl(StringToLong(GetRegKey("Brightness", "0", strProberType)), -1)
-                    If status <> TaltaRio.Prober.ProberError.Success Then Exit Sub
+                    If status <> TaltaRio.Prober.ProberError.Success Then DisplayMessage(g_Prober.ErrorMessage(status), MsgBoxStyle.OkOnly, "Init Prober Pane", True)
                 End If
             Else
                 ' Any prober that is not two-pin keeps its slot groups visible so a slot can be
@@ -419,8 +417,7 @@ Partial Public Class FormProber
             DisplayException(e)
         End Try
 
-        ' Runs after normal completion or a caught exception, but not after an Exit Sub from a
-        ' failed LightControl.
+        ' Runs after normal completion or a caught exception.
         g_Dorrovel.SetStatusMessage("", False)
 
     End Sub ' InitProberPane

@@ -231,4 +231,44 @@ Public Class TwoPinProberTests
         Assert.Equal(dBefore, dAfter)
         Assert.Equal(0.0, dTarget)
     End Sub
+
+    ''' <summary>
+    ''' Setting up the prober pane (InitProberPane) of the two-pin prober under a licence with the Two Headed Prober
+    ''' feature while its lamp refuses the light level (the controller that drives it not connected): the pane is set
+    ''' up to its end, its X motor box again switches the motor and the limit box with it, and the status is cleared.
+    ''' </summary>
+    <Fact>
+    Public Sub InitProberPane_WhenTheLampRefuses_FinishesTheSetup()
+        Dim activation As FieldInfo = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.Activation").GetField("bTwoHeadedProber", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim t As Type = Type.GetType("ProberControllerDevice, LibUsbDotNet")
+        Dim settings As Dictionary(Of String, String) = CType(t.GetField("msSettings", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(t.GetProperty("Attached", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)), Dictionary(Of String, String))
+        Dim sStatus As String = Nothing
+        Dim bLimit As Boolean = True
+        Try
+            activation.SetValue(Nothing, True)
+            RunWithTwoPinProber(Sub(client)
+                                    Assert.True(client.ProberInitHome())
+                                    Dim main As Form = CType(GetGlobal("g_Dorrovel"), Form)
+                                    Dim prober As Form = CType(Field(main, "m_ProberForm"), Form)
+                                    Dim init As IAsyncResult = prober.BeginInvoke(Sub()
+                                                                                      settings("MotorController2") = "N"
+                                                                                      Try
+                                                                                          CallByName(prober, "InitProberPane", CallType.Method)
+                                                                                      Finally
+                                                                                          settings("MotorController2") = "Y"
+                                                                                      End Try
+                                                                                      sStatus = CStr(CallByName(Field(main, "PanelMessage"), "Text", CallType.Get))
+                                                                                      CType(Field(prober, "chkXLimit"), CheckBox).Enabled = True
+                                                                                      CType(Field(prober, "chkXMotor"), CheckBox).Checked = False
+                                                                                      bLimit = CType(Field(prober, "chkXLimit"), CheckBox).Enabled
+                                                                                      CType(Field(prober, "chkXMotor"), CheckBox).Checked = True
+                                                                                  End Sub)
+                                    Assert.True(init.AsyncWaitHandle.WaitOne(30000))
+                                End Sub)
+        Finally
+            activation.SetValue(Nothing, False)
+        End Try
+        Assert.Equal("", sStatus)
+        Assert.False(bLimit)
+    End Sub
 End Class
