@@ -347,8 +347,8 @@ Partial Public Class FormProber
                     rbTeachProbeLeft.Checked = True
 
                     If IsDH2() Then 'in a DH2 we reduce movements with the high z and the carriage isn't moved on the optional axis.
-                        'the x move is a longer distance than the z move when going from the left to the right and vertical wand, do the x move first.
-                        ChangeProbeRight(Tabs.Teach, True, False)
+                        'the machine goes to the left probe that the radio shows.
+                        ChangeProbeLeft(Tabs.Teach, True, False)
                     End If
 
                 End If

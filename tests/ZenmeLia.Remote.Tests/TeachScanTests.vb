@@ -134,4 +134,41 @@ Public Class TeachScanTests
         Next
         Assert.Equal(dDown(0) - 2000, dDown(1))
     End Sub
+
+    ''' <summary>
+    ''' Opening the Teach tab (InitTeachTab) of the two-head DH2 with both heads enabled checks the Z2 (Left) radio, and
+    ''' the machine is switched to that head: its lamp is the one set, at its brightness (Brightness2), the other left as
+    ''' it is (-1).
+    ''' </summary>
+    <Fact>
+    Public Sub TeachTab_WithBothHeadsEnabled_SwitchesToTheLeftHeadItChecks()
+        Dim sBoard As String = ProberJobTests.MakeProberBoard()
+        Dim bLeft As Boolean
+        Dim saLamps() As String = Nothing
+        ProberJobTests.RunWithHardware(Sub(client)
+                                           Assert.True(client.OpenFile(sBoard))
+                                           Assert.True(client.SelectSequence("SEQ-2"))
+                                           Assert.True(client.SelectComponentNet("U22"))
+                                           CType(GetGlobal("g_OptHardware"), String())(20) = "True"
+                                           CType(GetGlobal("g_OptHardware"), String())(21) = "True"
+                                           Dim prober As Form = CType(Field(GetGlobal("g_Dorrovel"), "m_ProberForm"), Form)
+                                           Dim sType As String = CStr(CallByName(prober, "GetProberType", CallType.Method))
+                                           ModRegistry.SetRegKey("Brightness", "40", sType)
+                                           ModRegistry.SetRegKey("Brightness2", "60", sType)
+                                           Try
+                                               Dim init As IAsyncResult = prober.BeginInvoke(Sub() prober.GetType().GetMethod("InitTeachTab", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(prober, Nothing))
+                                               Assert.True(init.AsyncWaitHandle.WaitOne(30000))
+                                               prober.EndInvoke(init)
+                                           Finally
+                                               ModRegistry.SetRegKey("Brightness", "0", sType)
+                                               ModRegistry.SetRegKey("Brightness2", "0", sType)
+                                           End Try
+                                           bLeft = CType(Field(prober, "rbTeachProbeLeft"), RadioButton).Checked
+                                           Dim t As Type = Type.GetType("ProberControllerDevice, LibUsbDotNet")
+                                           Dim slots As Dictionary(Of String, String()) = CType(t.GetField("mdSlots", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(t.GetProperty("Attached", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)), Dictionary(Of String, String()))
+                                           saLamps = slots("2C PWM").Take(2).ToArray()
+                                       End Sub)
+        Assert.True(bLeft)
+        Assert.Equal({"-1", "60"}, saLamps)
+    End Sub
 End Class
