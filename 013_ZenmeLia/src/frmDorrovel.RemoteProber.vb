@@ -505,6 +505,7 @@ Partial Public Class frmDorrovel
                 remProperties("port") = "8000"
             End If
             remProperties("name") = "DorrovelInvoke"
+            remProperties("rejectRemoteRequests") = True
             remChan = New System.Runtime.Remoting.Channels.Tcp.TcpChannel(remProperties, remClient, remServer)
             If remChan Is Nothing Then
                 DisplayMessage("Service Channel Nothing", MsgBoxStyle.Information, "Remote Create Server", True)

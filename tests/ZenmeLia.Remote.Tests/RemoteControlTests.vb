@@ -165,4 +165,14 @@ Public Class RemoteControlTests
         Assert.True(bClosed)
         Assert.True(WindowClosed)
     End Sub
+
+    ''' <summary>The workstation's port answers on this machine only: a client at the machine's network address is not let in.</summary>
+    <Fact>
+    Public Sub RemotePort_TakesNoClientAtTheNetworkAddress()
+        Dim sAddress As String = Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces().SelectMany(Function(n) n.GetIPProperties().UnicastAddresses).Select(Function(a) a.Address).First(Function(a) a.AddressFamily = Net.Sockets.AddressFamily.InterNetwork AndAlso Not Net.IPAddress.IsLoopback(a)).ToString()
+        RunWorkstation(Sub(client)
+                           Assert.False(New DorrovelClientDLL.clsRemote().Connect(sAddress, CStr(GetGlobal("g_RemotePort"))))
+                           Assert.True(client.IsWorkstationActive())
+                       End Sub)
+    End Sub
 End Class
