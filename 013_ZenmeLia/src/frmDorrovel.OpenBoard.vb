@@ -15,8 +15,8 @@ Partial Public Class frmDorrovel
   ''' Showing the tester destroys the other four panes.
   ''' </summary>
   Private Sub DoWindowMenu(ByVal p As MenuItem, ByVal wnd As XtremeDockingPane.Pane)
+    Dim bResizeState As Boolean
     Try
-      Dim bResizeState As Boolean
       ' The check mark flips before the re-entry test, so a nested call still keeps the menu item
       ' in step with the pane it triggered.
       p.Checked = Not p.Checked
@@ -106,12 +106,14 @@ Partial Public Class frmDorrovel
         End Select
       End If
 
-      ' This restore is reached only when no exception was raised; the Catch branch only displays
-      ' the error.
+      ' When an exception is raised, the Catch branch restores the resize state and the flag as
+      ' well, without the AutoResize.
       m_AutoAdjust = bResizeState 'Restore Resize to original state
       AutoResize()
       m_WindowMenuUpdating = False
     Catch ex As Exception
+      m_AutoAdjust = bResizeState
+      m_WindowMenuUpdating = False
       DisplayException(ex)
     End Try
   End Sub

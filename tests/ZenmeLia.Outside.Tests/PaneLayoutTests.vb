@@ -81,6 +81,28 @@ Public Class PaneLayoutTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A pane toggle that fails part way (the tree pane checked again through DoWindowMenu while no
+    ''' tester pane exists) leaves the Window menu working: the prober pane still closes from it.
+    ''' </summary>
+    <Fact>
+    Public Sub WindowMenuStillWorksAfterAFailedPaneToggle()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Dorrovel\Workstation 4.3\Panes", False)
+
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim doWindowMenu As MethodInfo = main.GetType().GetMethod("DoWindowMenu", BindingFlags.Instance Or BindingFlags.NonPublic)
+            For i As Integer = 1 To 2
+                doWindowMenu.Invoke(main, New Object() {Field(main, "mnuTreePane"), Field(main, "m_TreeWnd")})
+            Next
+            CType(Field(main, "mnuProbePane"), MenuItem).PerformClick()
+            Assert.Null(Field(main, "m_ProberWnd"))
+            Assert.True(CBool(Field(main, "m_AutoAdjust")))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
     ''' <summary>Where a pane's form stands in the main window's client area; empty when it is not shown there.</summary>
     Private Shared Function DockedPlace(ByVal main As Form, ByVal sForm As String) As System.Drawing.Rectangle
         Dim frm As Form = CType(Field(main, sForm), Form)
