@@ -606,6 +606,7 @@ Partial Public Class frmDorrovel
 			m_bKeyPressed = False
 			
 		Catch ex As Exception
+			m_bKeyPressed = False
 			DisplayException(ex)
 		End Try
 	End Sub
