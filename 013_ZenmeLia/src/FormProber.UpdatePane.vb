@@ -36,7 +36,7 @@ Partial Public Class FormProber
         Try
 
             ' Holds the result of each prober call, where nonzero means failure; a failed lamp
-            ' call leaves the sub at once.
+            ' call is shown to the user and the update goes on.
             Dim perr As Prober.ProberError
 
             ' Each status message marks the step being run, so an exception or early Return shows
@@ -122,10 +122,9 @@ Partial Public Class FormProber
                     InitAcquireTab()
                     If g_Prober IsNot Nothing Then
                         perr = g_Prober.LightControl(StringToLong(ModRegistry.GetRegKey("Brightness", "0", sProberType, Nothing)), -1)
-                        ' A lamp failure ends the whole update here, skipping slot loading, common
-                        ' pins, EnableTabs and the final status clear.
+                        ' A lamp failure is shown to the user and the update goes on.
                         If perr <> 0 Then
-                            Return
+                            DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkOnly, "Update Prober Pane", True)
                         End If
                     End If ' If g_Prober
                 Else ' Don't have offset
@@ -182,12 +181,12 @@ Partial Public Class FormProber
                         If rbOffsetProbeRight.Checked = True Then
                             perr = g_Prober.LightControl(StringToLong(ModRegistry.GetRegKey("Brightness", "0", sProberType, Nothing)), -1)
                             If perr <> 0 Then
-                                Return
+                                DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkOnly, "Update Prober Pane", True)
                             End If
                         Else
                             perr = g_Prober.LightControl(-1, StringToLong(ModRegistry.GetRegKey("Brightness2", "0", sProberType, Nothing)))
                             If perr <> 0 Then
-                                Return
+                                DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkOnly, "Update Prober Pane", True)
                             End If
                         End If ' rbOffsetProbeRight
                     End If ' If g_Prober
@@ -279,7 +278,7 @@ Partial Public Class FormProber
                     If g_Prober IsNot Nothing Then
                         perr = g_Prober.LightControl(StringToLong(ModRegistry.GetRegKey("Brightness", "0", sProberType, Nothing)), -1)
                         If perr <> 0 Then
-                            Return
+                            DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkOnly, "Update Prober Pane", True)
                         End If
                     End If ' If g_Prober
                 Else
@@ -295,19 +294,19 @@ Partial Public Class FormProber
 
                     If g_Prober IsNot Nothing Then
                         g_Dorrovel.SetStatusMessage("Set Prober Offset", False)
-                        ' Lamp choice works as in the sequence branch, and a failure also ends the
-                        ' update.
+                        ' Lamp choice works as in the sequence branch, and a failure is also shown
+                        ' and the update goes on.
                         If rbOffsetProbeRight.Checked = True Then
                             g_Dorrovel.SetStatusMessage("No Offset Right", False)
                             perr = g_Prober.LightControl(StringToLong(ModRegistry.GetRegKey("Brightness", "0", sProberType, Nothing)), -1)
                             If perr <> 0 Then
-                                Return
+                                DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkOnly, "Update Prober Pane", True)
                             End If
                         Else
                             g_Dorrovel.SetStatusMessage("No Offset Not Right", False)
                             perr = g_Prober.LightControl(-1, StringToLong(ModRegistry.GetRegKey("Brightness2", "0", sProberType, Nothing)))
                             If perr <> 0 Then
-                                Return
+                                DisplayMessage(g_Prober.ErrorMessage(perr), MsgBoxStyle.OkOnly, "Update Prober Pane", True)
                             End If
                         End If 'rbOffsetProbeRight.Checked = True
                         g_Dorrovel.SetStatusMessage("Prober Offset Set", False)

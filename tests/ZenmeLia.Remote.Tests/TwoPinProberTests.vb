@@ -271,4 +271,38 @@ Public Class TwoPinProberTests
         Assert.Equal("", sStatus)
         Assert.False(bLimit)
     End Sub
+
+    ''' <summary>
+    ''' Updating the prober pane (UpdateProberPane) of the two-pin prober, with a board open and SEQ-2 selected, while
+    ''' its lamp refuses the light level (the controller that drives it not connected), both outside a sequence and from
+    ''' it: each update runs to its end and clears the status.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdateProberPane_WhenTheLampRefuses_FinishesTheUpdate()
+        Dim sBoard As String = MakeTwoPinBoard()
+        Dim t As Type = Type.GetType("ProberControllerDevice, LibUsbDotNet")
+        Dim settings As Dictionary(Of String, String) = CType(t.GetField("msSettings", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(t.GetProperty("Attached", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)), Dictionary(Of String, String))
+        Dim sStatus(1) As String
+        RunWithTwoPinProber(Sub(client)
+                                Assert.True(client.ProberInitHome())
+                                Assert.True(client.OpenFile(sBoard))
+                                Assert.True(client.SelectSequence("SEQ-2"))
+                                Dim main As Form = CType(GetGlobal("g_Dorrovel"), Form)
+                                Dim prober As Form = CType(Field(main, "m_ProberForm"), Form)
+                                Dim update As IAsyncResult = prober.BeginInvoke(Sub()
+                                                                                    settings("MotorController2") = "N"
+                                                                                    Try
+                                                                                        CallByName(prober, "UpdateProberPane", CallType.Method, False, False)
+                                                                                        sStatus(0) = CStr(CallByName(Field(main, "PanelMessage"), "Text", CallType.Get))
+                                                                                        CallByName(prober, "UpdateProberPane", CallType.Method, True, False)
+                                                                                        sStatus(1) = CStr(CallByName(Field(main, "PanelMessage"), "Text", CallType.Get))
+                                                                                    Finally
+                                                                                        settings("MotorController2") = "Y"
+                                                                                    End Try
+                                                                                End Sub)
+                                Assert.True(update.AsyncWaitHandle.WaitOne(30000))
+                            End Sub)
+        Assert.Equal("", sStatus(0))
+        Assert.Equal("", sStatus(1))
+    End Sub
 End Class
