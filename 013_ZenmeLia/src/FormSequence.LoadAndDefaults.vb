@@ -445,9 +445,10 @@ Partial Public Class FormSequence
             If IsOrderNumber() = False Then Exit Sub
             Cursor = Cursors.WaitCursor
 
-            ' The result of AddSequence is not checked here, unlike in btnOK_Click. The dialog is
-            ' reset even when the result is zero or negative.
+            ' As in btnOK_Click, only a positive result from AddSequence counts as success. A result
+            ' of zero or less raises no event and keeps the user's input in the dialog.
             Dim l_res As Long = AddSequence()
+            If l_res <= 0 Then Exit Sub
 
             ' The event fires only if the dialog was in add or insert mode. m_forEdit is read
             ' before it is cleared just below, so after an edit the dialog switches to add mode
