@@ -461,9 +461,11 @@ Partial Public Class FormSequence
             Me.Text = "Add New Sequence"
 
             g_Sequence.GetRowCount(l_nRows)
-            ' The next order number here is the row count plus one, so 5 rows give 6. This differs
-            ' from the MAX(OrderNumber)+1 rule used in Load, and it only matches when the order
-            ' numbers have no gaps.
+            ' The next order number is the largest existing OrderNumber plus one, the rule used in
+            ' Load, so gaps in the numbering don't produce a duplicate. The row count stays when
+            ' the maximum can't be read.
+            Dim l_Max As Double
+            If g_Sequence.GetScalar("SELECT MAX(OrderNumber) FROM Sequences", l_Max) Then l_nRows = Math.Max(CLng(l_Max), 0)
             txtOrderNumber.Text = ConvertToString(l_nRows + 1)
 
             'reset ID and defaults
