@@ -127,27 +127,27 @@ Public Class FormScanSequence
         ' The general defaults come back as one tab-separated string, indexed by field position.
         Dim DefaultRightClickString As String = g_Defaults.GetGeneralDefaults
         Dim DefaultRightClick() As String = Split(DefaultRightClickString, vbTab)
-        ' Field 25 must be "True" for any setup to happen; otherwise the instructions, path box
-        ' and focus are all left untouched.
+        ' Field 23 picks the renderer: "True" uses the DevExpress controls, anything else the
+        ' standard RichTextBoxes. Both pairs sit at the same positions, so hiding one pair
+        ' reveals the other.
+        If DefaultRightClick.Length >= 24 AndAlso DefaultRightClick(23) = "True" Then
+            rtbBoardInstructions.Visible = False
+            rtbSequenceInstructions.Visible = False
+            recBoardInstructions.Document.RtfText = BoardInstructions
+            recSequenceInstructions.Document.RtfText = SequenceInstructions
+        Else
+            recBoardInstructions.Visible = False
+            recSequenceInstructions.Visible = False
+            rtbBoardInstructions.Rtf = BoardInstructions
+            rtbSequenceInstructions.Rtf = SequenceInstructions
+        End If
+        ' Setting the text raises TextChanged, which enables the Scan List button when a path
+        ' is present.
+        txtScanList.Text = ScanListFilePath
+        btnScan.Select()
+        ' Field 25 (Scan Instructions) must be "True" for the sequence instructions to be shown
+        ' on the image pane as well.
         If DefaultRightClick.Length >= 26 AndAlso DefaultRightClick(25) = "True" Then
-            ' Field 23 picks the renderer: "True" uses the DevExpress controls, anything else the
-            ' standard RichTextBoxes. Both pairs sit at the same positions, so hiding one pair
-            ' reveals the other.
-            If DefaultRightClick.Length >= 24 And DefaultRightClick(23) = "True" Then
-                rtbBoardInstructions.Visible = False
-                rtbSequenceInstructions.Visible = False
-                recBoardInstructions.Document.RtfText = BoardInstructions
-                recSequenceInstructions.Document.RtfText = SequenceInstructions
-            Else
-                recBoardInstructions.Visible = False
-                recSequenceInstructions.Visible = False
-                rtbBoardInstructions.Rtf = BoardInstructions
-                rtbSequenceInstructions.Rtf = SequenceInstructions
-            End If
-            ' Setting the text raises TextChanged, which enables the Scan List button when a path
-            ' is present.
-            txtScanList.Text = ScanListFilePath
-            btnScan.Select()
             g_Dorrovel.ImageUpdateSequenceInstructions(SequenceInstructions, True)
         End If
     End Sub

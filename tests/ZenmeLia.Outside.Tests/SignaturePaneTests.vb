@@ -91,6 +91,26 @@ Public Class SignaturePaneTests
     End Sub
 
     ''' <summary>
+    ''' The scan dialog with the Scan Instructions option off, as the options start, still shows one pair of
+    ''' instruction boxes, fills in the last scan list and enables Scan List.
+    ''' </summary>
+    <Fact>
+    Public Sub ScanDialogFillsTheScanListWithScanInstructionsOff()
+        Dim main As Form = StartMainWindow(True)
+        Dim dialog As New FormScanSequence With {.BoardInstructions = "{\rtf1 Board}", .SequenceInstructions = "{\rtf1 Sequence}", .ScanListFilePath = "last.lst"}
+        Try
+            dialog.Show()
+            Pump(300)
+            Assert.Equal("last.lst", CType(Field(dialog, "txtScanList"), TextBox).Text)
+            Assert.True(CType(Field(dialog, "btnScanList"), Button).Enabled)
+            Assert.False(CType(Field(dialog, "recBoardInstructions"), Control).Visible)
+        Finally
+            dialog.Dispose()
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Start pressed again while a scan runs (its g_ScanInProcess raised) starts nothing and leaves the running
     ''' scan's flag set, so the scan keeps Start blocked until it ends.
     ''' </summary>
