@@ -301,6 +301,39 @@ Public Class ExternalJobsTests
         CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT CompareMinSigId FROM Signatures WHERE SigId = " & iSig, dt)
         Assert.Equal(iStoredSig, CInt(dt.Rows(0)("CompareMinSigId")))
     End Sub
+
+    ''' <summary>
+    ''' The signature report draws a range's stored waveform of an external system that gives no limits of its
+    ''' own (slot 2's LCR meter) with the limits and size stored with the signature: its trace is drawn.
+    ''' </summary>
+    <Fact>
+    Public Sub SignatureReport_DrawsAnExternalWaveformWithinItsStoredLimits()
+        Dim sBoard As String = MakeBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iPin As Integer = AddRow(db, "Pins", "PinId", {"CompNetId", ScannedComponentId, "Name", "U11-3", "PinNumber", 3, "OrderNumber", 3})
+        Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", iPin, "RangeNumber", 1, "Tester", External.GetName(2)})
+        Dim daWave(99) As Double
+        For i As Integer = 0 To 99
+            daWave(i) = Math.Sin(i * Math.PI / 25)
+        Next
+        Dim baWave(799) As Byte
+        Buffer.BlockCopy(daWave, 0, baWave, 0, 800)
+        AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iRange, "Reading", 1.0, "Waveform", baWave, "WaveformSizeX", 0.0, "WaveformSizeY", 100.0,
+               "WaveformXMin", 0.0, "WaveformXMax", 99.0, "WaveformYMin", -1.0, "WaveformYMax", 1.0, "WaveformOverTime", True})
+        db.Dispose()
+        OpenBoard(m_Main, sBoard)
+        Dim screen As New FormRptSignature
+        screen.Show()
+        CType(Field(screen, "cboScan"), ComboBox).Text = "All"
+        CType(Field(screen, "btnPreview"), Button).PerformClick()
+        Pump(1000)
+        Dim bmp As Drawing.Bitmap = CType(CallByName(Field(Field(screen, "m_RptSignature"), "xrPicture"), "Image", CallType.Get), Drawing.Bitmap)
+        CType(Field(screen, "btnCancel"), Button).PerformClick()
+        Dim iTrace As Integer = Drawing.Color.FromArgb(CInt(CType(GetGlobal("g_OptColor"), String())(0))).ToArgb()
+        Dim iColumns As Integer = Enumerable.Range(0, bmp.Width).Count(Function(x) Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(x, y).ToArgb() = iTrace))
+        Assert.True(iColumns > 10, iColumns & " of " & bmp.Width & " columns show the trace")
+    End Sub
 End Class
 
 ''' <summary>The main window, started once for the tests, behind the activation dialog.</summary>
