@@ -241,6 +241,10 @@ Public Class ReportSignature
                 ' Tracker XrTable
                 ' **************************************
                 Me.XrTableRow3.Visible = False
+                ' The rows an earlier external range hid are shown again.
+                Me.XrTableRow2.Visible = True
+                Me.XrTableRow14.Visible = True
+                Me.XrTableRow6.Visible = True
                 baH = Nothing : baV = Nothing
                 ' The trace colour comes from g_OptColor(0), converted to an ARGB integer.
                 Dim pTrackerPen As New System.Drawing.Pen(System.Drawing.Color.FromArgb(ConvertToInteger(g_OptColor(0))))
@@ -298,6 +302,8 @@ Public Class ReportSignature
                 Me.XrTableRow2.Visible = False
                 Me.XrTableRow14.Visible = False
                 Me.XrTableRow6.Visible = False
+                ' The reading row that an earlier Tracker range hid is shown again.
+                Me.XrTableRow3.Visible = True
                 Dim iTester As Integer
                 ' Turns the tester name into a 1-based index among the four external system names;
                 ' for example, a match with g_ExternalSystemNames(2) gives 3. An empty configured

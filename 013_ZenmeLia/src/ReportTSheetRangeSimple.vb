@@ -923,8 +923,11 @@ Public Class ReportTSheetRangeSimple
             If SubModel Then
 
                 ' Built-in tester rows hide the Reading and Ref. Reading row of the signature
-                ' table.
+                ' table and show again what an earlier external row hid.
                 XrTableRow7.Visible = False
+                clTolerancelbl.Visible = True
+                clTolerance.Visible = True
+                XrTableRow2.Visible = True
                 ' Index chooses the slot for the stored signature. When g_OptSignature(1) is
                 ' Current, the stored trace goes to slot 1 and the current trace to slot 0.
                 ' Otherwise Index keeps its default of 0, the stored trace takes slot 0 and the
@@ -1018,9 +1021,11 @@ Public Class ReportTSheetRangeSimple
 
             Else ' external system
                 ' External rows hide the Tolerance label and value. Instead, the +Tol and -Tol
-                ' cells are filled from the range's external settings further down.
+                ' cells are filled from the range's external settings further down. The reading
+                ' row that an earlier built-in row hid is shown again.
                 clTolerancelbl.Visible = False
                 clTolerance.Visible = False
+                XrTableRow7.Visible = True
 
                 ' get the system external name           
                 Select Case ConvertToString(GetCurrentColumnValue("Tester")).Trim

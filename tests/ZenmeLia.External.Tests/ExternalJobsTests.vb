@@ -334,6 +334,35 @@ Public Class ExternalJobsTests
         Dim iColumns As Integer = Enumerable.Range(0, bmp.Width).Count(Function(x) Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(x, y).ToArgb() = iTrace))
         Assert.True(iColumns > 10, iColumns & " of " & bmp.Width & " columns show the trace")
     End Sub
+
+    ''' <summary>
+    ''' The compact troublesheet of a pin whose first range is measured by an external system and whose second by
+    ''' the built-in tester: the second range shows its tolerance and its voltage, resistance and frequency again.
+    ''' </summary>
+    <Fact>
+    Public Sub CompactTroublesheet_ShowsTheBuiltInRangeFieldsAfterAnExternalRange()
+        Dim sBoard As String = MakeBoard()
+        Dim db As New HWVDBDatabase.HWDatabase
+        db.Open(sBoard)
+        Dim iPin As Integer = AddRow(db, "Pins", "PinId", {"CompNetId", ScannedComponentId, "Name", "U11-3", "PinNumber", 3, "OrderNumber", 3})
+        Dim iExternal As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", iPin, "RangeNumber", 1, "Tester", External.GetName(2)})
+        Dim iBuiltIn As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", iPin, "RangeNumber", 2, "Tester", "Tracker", "Frequency", "2000Hz", "Tolerance", 87})
+        AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iExternal, "Area", 2.0})
+        AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iBuiltIn, "Area", 1.0})
+        db.Dispose()
+        OpenBoard(m_Main, sBoard)
+        Dim report As New ReportTSheetRangeSimple
+        report.GetDataset(iPin, ScanId)
+        Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+        report.ShowPreview()
+        Pump(500)
+        Dim preview As Form = Application.OpenForms.Cast(Of Form).First(Function(f) Not before.Contains(f) AndAlso f.Text = "Preview")
+        Dim text As String = String.Join(" ", AllControls(preview).OfType(Of PictureBox)().Select(Function(pic) pic.AccessibleDescription))
+        report.ClosePreview()
+        Assert.Contains("Tolerance:", text)
+        Assert.Contains("87", text)
+        Assert.Contains("2000Hz", text)
+    End Sub
 End Class
 
 ''' <summary>The main window, started once for the tests, behind the activation dialog.</summary>
