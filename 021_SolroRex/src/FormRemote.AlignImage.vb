@@ -384,6 +384,7 @@ Partial Public Class FormRemote
             ' on first use.
             If Not bmpImage Is Nothing Then bmpImage.Dispose() : bmpImage = Nothing
             picImage.Image.Dispose()
+            picImage.Image = Nothing
         Catch
         End Try
         If System.IO.File.Exists(sFilePath) Then
@@ -401,7 +402,7 @@ Partial Public Class FormRemote
     Private Sub ClearImage(ByVal sFilePath As String)
         Try
             If Not bmpImage Is Nothing Then bmpImage.Dispose() : bmpImage = Nothing
-            picImage.Image.Dispose()
+            If Not picImage.Image Is Nothing Then picImage.Image.Dispose() : picImage.Image = Nothing
             If System.IO.File.Exists(sFilePath) Then
                 System.IO.File.Delete(sFilePath)
             End If

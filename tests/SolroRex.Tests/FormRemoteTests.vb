@@ -138,6 +138,27 @@ Public Class FormRemoteTests
     End Sub
 
     ''' <summary>
+    ''' A capture that writes no file (the workstation has closed) leaves no image in the box, not the bitmap
+    ''' that ClearImage disposed, which throws on the next repaint.
+    ''' </summary>
+    <Fact>
+    Public Sub AlignUpdateImage_AfterAFailedCapture_ShowsNoImage()
+        Dim sBoards As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Dorrovel", "Boards")
+        IO.Directory.CreateDirectory(sBoards)
+        IO.File.Delete(IO.Path.Combine(sBoards, "RemoteAlignCurrentImage.bmp"))
+        Using ws As New Workstation
+            Using frm = Connected(ws)
+                Click(frm, "FormRemote_Load")
+                Click(frm, "btnAlignUpdateImage_Click")
+                Assert.Equal(8, Ctl(Of PictureBox)(frm, "picImage").Image.Width)
+                Click(frm, "btnStopWorkstation_Click")
+                Click(frm, "btnAlignUpdateImage_Click")
+                Assert.Null(Ctl(Of PictureBox)(frm, "picImage").Image)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Start Workstation runs the program in the install folder (here this sample itself, in ZenmeLia.exe's place
     ''' beside its libraries, named in a machine registry of the test's own); started from a wrong path it ends at
     ''' once, not finding its libraries.
