@@ -321,14 +321,17 @@ Partial Public Class FormRemote
             Call Shell(sFile.Replace("\"c, IO.Path.DirectorySeparatorChar), AppWinStyle.MinimizedFocus)
             Cursor = Cursors.WaitCursor
             bWSRunning = False
-            ' This polls IsWorkstationActive over and over on the UI thread with no delay or
-            ' limit. The form stays busy under the wait cursor until the call returns True.
-            Do Until bWSRunning
+            ' This polls IsWorkstationActive every 50 ms on the UI thread, for at most the client's
+            ' command timeout. The form stays busy under the wait cursor until the call returns
+            ' True or the time is up.
+            Dim dtEnd As Date = Now.AddMilliseconds(ClientDLL.Timeout)
+            Do Until bWSRunning Or Now > dtEnd
                 bWSRunning = ClientDLL.IsWorkstationActive()
+                If Not bWSRunning Then Threading.Thread.Sleep(50)
             Loop
             ' Activate brings this form back to the front after the workstation window has opened.
             Activate()
-            Me.chkStartWorkstation.Checked = True
+            Me.chkStartWorkstation.Checked = bWSRunning
         End If
 
         ' The cursor is reset on both paths, including when the executable was not found.

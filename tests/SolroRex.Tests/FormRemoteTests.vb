@@ -196,6 +196,39 @@ Public Class FormRemoteTests
         Assert.NotEmpty(started)
     End Sub
 
+    ''' <summary>
+    ''' A workstation program that ends at once (here this sample alone in a folder, without its libraries) never
+    ''' becomes active: Start Workstation gives up after the client's timeout and leaves its box cleared.
+    ''' </summary>
+    <Fact>
+    Public Sub StartWorkstation_ThatNeverBecomesActive_GivesUp()
+        Dim sDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "remote-install-" & Workstation.FreePort())
+        IO.Directory.CreateDirectory(sDir)
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SolroRex.exe"), IO.Path.Combine(sDir, "ZenmeLia.exe"), True)
+        Dim sRegistry As String = Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH")
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", IO.Path.Combine(IO.Path.GetTempPath(), "remote-registry-" & Workstation.FreePort()))
+        Try
+            Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Dorrovel, Inc.\Dorrovel Workstation 4.3\").SetValue("InstallDir", sDir)
+            Dim bChecked As Boolean = True
+            Dim start As New Threading.Thread(Sub()
+                                                  Using frm As New SolroRex.FormRemote
+                                                      Ctl(Of TextBox)(frm, "txtIPAddress").Text = "localhost"
+                                                      Ctl(Of TextBox)(frm, "txtPort").Text = Workstation.FreePort().ToString
+                                                      Click(frm, "btnConnect_Click")
+                                                      CType(frm.GetType().GetField("ClientDLL", Flags).GetValue(frm), DorrovelClientDLL.clsRemote).Timeout = 300
+                                                      Click(frm, "btnStartWorkstation_Click")
+                                                      bChecked = Ctl(Of CheckBox)(frm, "chkStartWorkstation").Checked
+                                                  End Using
+                                              End Sub)
+            start.IsBackground = True
+            start.Start()
+            Assert.True(start.Join(20000))
+            Assert.False(bChecked)
+        Finally
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", sRegistry)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub NoWorkstation_CommandsFailAtOnce()
         Dim client As New DorrovelClientDLL.clsRemote
