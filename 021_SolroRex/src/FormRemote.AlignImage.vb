@@ -496,10 +496,10 @@ Module ModRegistry
     End Function
 
     ''' <summary>
-    ''' With a subKey this opens &lt;base&gt;\subKey and needs a non-empty value named regKey there
-    ''' before it returns the value named subKey. Without one it returns the value regKey from
-    ''' &lt;base&gt;. A missing key gives defaultVal, and a missing value in the no-subKey case
-    ''' comes back as Nothing.
+    ''' This reads where SetRegKey writes: with a subKey the value named subKey in
+    ''' &lt;base&gt;\subKey\regKey, which must be non-empty; without one the value regKey from
+    ''' &lt;base&gt;\regKey. A missing key gives defaultVal, and a missing value in the no-subKey
+    ''' case comes back as Nothing.
     ''' </summary>
     Public Function GetRegKey(ByVal regKey As String, ByVal defaultVal As String, ByVal subKey As String) As String
         Try
@@ -509,14 +509,14 @@ Module ModRegistry
                 regKEY4 = .OpenSubKey("Software", True)
                 key4Path = "Dorrovel\Workstation 4.0\"
                 If subKey <> "" Then
-                    key4Path += subKey
+                    key4Path += subKey + "\" + regKey
                 Else
-                    key4Path = key4Path
+                    key4Path += regKey
                 End If
                 key4 = regKEY4.OpenSubKey(key4Path)
                 If key4 Is Nothing Then Return defaultVal
                 If subKey <> "" Then
-                    keyVal = key4.GetValue(regKey)
+                    keyVal = key4.GetValue(subKey)
                     ' In VB a missing value (Nothing) compares equal to "", so it also yields
                     ' defaultVal.
                     If keyVal = "" Then Return defaultVal

@@ -282,4 +282,18 @@ Public Class FormRemoteTests
             End Using
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A setting stored with and without a subkey reads back with the same arguments.
+    ''' </summary>
+    <Fact>
+    Public Sub RegistrySetting_ReadsBackWhatWasStored()
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software").Close()
+        Dim modRegistry As Type = GetType(SolroRex.FormRemote).Assembly.GetType("SolroRex.ModRegistry")
+        Dim sName As String = "Port" & Workstation.FreePort()
+        Assert.Equal(0, modRegistry.GetMethod("SetRegKey").Invoke(Nothing, New Object() {sName, "5000", "Net"}))
+        Assert.Equal("5000", modRegistry.GetMethod("GetRegKey").Invoke(Nothing, New Object() {sName, "1", "Net"}))
+        Assert.Equal(0, modRegistry.GetMethod("SetRegKey").Invoke(Nothing, New Object() {sName, "6000", ""}))
+        Assert.Equal("6000", modRegistry.GetMethod("GetRegKey").Invoke(Nothing, New Object() {sName, "1", ""}))
+    End Sub
 End Class
