@@ -482,7 +482,7 @@ Partial Public Class DorrovelTracker
 				Case TrackerType.None
 					Return TrackerError.FunctionNotSupported
 				Case TrackerType.ProTrack, TrackerType.PXITracker, TrackerType.Tracker30, TrackerType.TrackerAccess, TrackerType.Tracker2800, TrackerType.Tracker32, TrackerType.Tracker3200S, TrackerType.Tracker3200SHV
-					' No UCase here, so "1k" matches no case and takes the default.
+					' No UCase here, so "1k" matches no case and gives -1.
 					Select Case sFrequency
 						Case "20"
 							iFrequencyNumber = 0
@@ -564,10 +564,10 @@ Partial Public Class DorrovelTracker
 							iFrequencyNumber = 38
 						Case "5K"
 							iFrequencyNumber = 39
-						' An unmatched string gets 0, the same number as "20", and the function
-						' still returns None.
+						' An unmatched string gives -1 while the function still returns None, so
+						' callers must check the number as well as the return code.
 						Case Else
-							iFrequencyNumber = 0 'Default
+							iFrequencyNumber = -1
 					End Select
 
 				' Tracker5100DS accepts only "200", numbered 0; anything else gives -1, and None

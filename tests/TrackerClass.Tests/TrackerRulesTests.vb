@@ -30,8 +30,9 @@ Public Class TrackerRulesTests
         Assert.Equal(28S, iNumber)
         oUnit.ConvertToFrequencyString(iNumber, sText)
         Assert.Equal("1.2K", sText)
+        ' A string the table doesn't hold is out of range (-1), not 20 Hz's 0.
         oUnit.ConvertToFrequencyNumber("1k", iNumber)
-        Assert.Equal(0S, iNumber)
+        Assert.Equal(-1S, iNumber)
     End Sub
 
     <Fact>
