@@ -117,9 +117,6 @@ Public Class PInterface
 
             ' Only this second read, taken after the strobe, is returned.
             iStatus = Inp32(giStatusPort)
-            ' Only a status of exactly &H8 is replaced by 113; any other value, including &H8
-            ' combined with other bits, is returned unmasked.
-            If (iStatus = PI_IF_OWNED) Then iStatus = 113
             Return iStatus
         Catch bad As Exception
             gException = bad
@@ -315,7 +312,7 @@ Public Class PInterface
             Dim iStatus As Integer
             iStatus = HPIExecuteCommand(CMD_SETADDRESS)
             If (iStatus = PI_IF_OWNED) Then
-                HPISetAddress(ERR_PIAPI_NOTOPEN)
+                Return ERR_PIAPI_NOTOPEN
             End If
             ' The first strobe carries the low byte of the address; for &H1234 that is
             ' &H34.
