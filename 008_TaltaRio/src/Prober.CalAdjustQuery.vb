@@ -28,13 +28,13 @@ Partial Public Class Prober
             ' correction is added to this rounded value, not to the raw coordinate.
             Dim origX1 As Integer = Round(dXCoordinate)
             Dim origY1 As Integer = Round(dYCoordinate)
-            ' CInt rounds to the nearest cell rather than flooring. With origin 0 and spacing
-            ' 1000, x = 2400 gives cell 2, while x = 2600 gives cell 3.
-            iX1 = CInt((origX1 - miaCalZ1TopX(0, 0)) / miaCalXGridSpacing)
+            ' Int floors to the cell that holds the position. With origin 0 and spacing 1000,
+            ' x = 2400 and x = 2600 both give cell 2.
+            iX1 = Int((origX1 - miaCalZ1TopX(0, 0)) / miaCalXGridSpacing)
             ' Only negative indices are clamped. A position past the far edge keeps an index
             ' beyond the grid, which throws when it is read and is caught below.
             If iX1 < 0 Then iX1 = 0
-            iY1 = CInt((origY1 - miaCalZ1TopY(0, 0)) / miaCalYGridSpacing)
+            iY1 = Int((origY1 - miaCalZ1TopY(0, 0)) / miaCalYGridSpacing)
             If iY1 < 0 Then iY1 = 0 'be careful when x or y are on the last grid
             If bZ1 Then
                 Select Case psSlot
@@ -84,11 +84,11 @@ Partial Public Class Prober
             ' X interpolates toward the next column in the same row (iX2, iY1) and Y toward the
             ' next row in the same column (iX1, iY2).
             iX2 = iX1 + 1 : iY2 = iY1 + 1
-            ' The fraction uses the unrounded coordinate and ignores the grid origin. Example: x =
-            ' 2400 and spacing 1000 give 0.4. x = 2600 gives cell 3 and -0.4, which steps back
-            ' toward the previous cell.
-            dSeriesX = (dXCoordinate - iX1 * miaCalXGridSpacing) / miaCalXGridSpacing
-            dSeriesY = (dYCoordinate - iY1 * miaCalYGridSpacing) / miaCalYGridSpacing
+            ' The fraction uses the unrounded coordinate, measured from the same origin as the
+            ' cell index. Example: origin 0 and spacing 1000 give 0.4 for x = 2400 and 0.6 for
+            ' x = 2600.
+            dSeriesX = (dXCoordinate - miaCalZ1TopX(0, 0) - iX1 * miaCalXGridSpacing) / miaCalXGridSpacing
+            dSeriesY = (dYCoordinate - miaCalZ1TopY(0, 0) - iY1 * miaCalYGridSpacing) / miaCalYGridSpacing
             ' Interpolation happens only when the neighbour column exists.
             If iX2 < iZCountX Then
                 If bZ1 Then
