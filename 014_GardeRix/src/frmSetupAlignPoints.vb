@@ -332,6 +332,10 @@ Friend Class frmSetupAlignPoints
                                             Return ""
                                     End Select
 
+                                    ' The point moves to the new feature, so the feature that held
+                                    ' it before loses its tag.
+                                    ClearAlignmentTag(sAlignName)
+
                                     ' Pins are tagged through the net data. Other features are
                                     ' tagged directly on the selected insert.
                                     If iSubSelectLevel = 1 Then
@@ -438,6 +442,55 @@ Friend Class frmSetupAlignPoints
         End Try
 
     End Function
+
+    ''' <summary>
+    ''' Takes the SOLRAZO_COMMENT value sAlignName off every comp pin of the active file and every
+    ''' via, fiducial, tooling hole and test point of its board that holds it.
+    ''' </summary>
+    Private Sub ClearAlignmentTag(ByVal sAlignName As String)
+
+        Dim lActiveFile As Integer
+        Dim lKeyword As Integer
+        Dim iNetArray() As Integer = Nothing
+        Dim iPinArray() As Integer = Nothing
+        Dim vDataArray() As Integer = Nothing
+        Dim sComp As String = ""
+        Dim sPinRef As String = ""
+        Dim sValue As String = ""
+        Dim sName As String = ""
+        Dim iSourceFormat, iMirror, iShow, iBlock As Integer
+        Dim sngX, sngY, sngScale, sngRotation As Single
+
+        If objCAMCAD.GetActiveFile(lActiveFile) <> 0 OrElse objCAMCAD.GetKeywordIndex("SOLRAZO_COMMENT", lKeyword) <> 0 Then Exit Sub
+
+        If objCAMCAD.GetNetArray(lActiveFile, iNetArray) = 0 Then
+            For iNet As Integer = 0 To iNetArray.GetUpperBound(0)
+                If objCAMCAD.GetCompPinArray(lActiveFile, iNetArray(iNet), iPinArray) = 0 Then
+                    For iPin As Integer = 0 To iPinArray.GetUpperBound(0)
+                        If objCAMCAD.SetCompPinCurrentAttrib(lActiveFile, iNetArray(iNet), iPinArray(iPin)) = 0 AndAlso objCAMCAD.GetAttribValue(lKeyword, sValue) = 0 AndAlso sValue = sAlignName Then
+                            objCAMCAD.RemoveAttrib(lKeyword)
+                        End If
+                    Next
+                End If
+                iPinArray = Nothing
+            Next
+        End If
+
+        If objCAMCAD.GetFile(lActiveFile, sName, iSourceFormat, sngX, sngY, sngScale, sngRotation, iMirror, iShow, iBlock) = 0 Then
+            ' The insert types SetAlignmentPoint accepts as points.
+            For Each iInsertType As Integer In {1, 7, 8, 9}
+                If objCAMCAD.GetDataArrayByInsertType(iBlock, iInsertType, vDataArray) = 0 Then
+                    For Each iIndex As Integer In vDataArray
+                        If objCAMCAD.SetDataCurrentAttrib(iBlock, iIndex) = 0 AndAlso objCAMCAD.GetAttribValue(lKeyword, sValue) = 0 AndAlso sValue = sAlignName Then
+                            objCAMCAD.RemoveAttrib(lKeyword)
+                        End If
+                    Next
+                End If
+                vDataArray = Nothing
+            Next
+        End If
+
+    End Sub
 
     ''' <summary>
     ''' Hides rather than closes the form, so DefInstance keeps it alive. Tag tells the caller

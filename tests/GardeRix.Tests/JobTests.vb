@@ -115,6 +115,24 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub AlignPointPickedAgainMovesItsTagToTheNewFeature()
+        StartWithBoard()
+        Dim f = Shown(New frmSetupAlignPoints)
+        Using d As New Dialogs
+            Pick("FID1") : f.cmdSetTopAlign1.PerformClick()
+            Pick("FID2") : f.cmdSetTopAlign1.PerformClick()
+            Pick("    U1.1") : f.cmdSetTopAlign2.PerformClick()
+            Pick("    U1.2") : f.cmdSetTopAlign2.PerformClick()
+            Assert.Empty(d.Messages)
+        End Using
+        Assert.Equal({"FID2", "U1.2"}, {gsAlignTop1, gsAlignTop2})
+        Assert.False(AttribsOf("FID1").ContainsKey("SOLRAZO_COMMENT"))
+        Assert.Equal("TopAlign1", AttribsOf("FID2")("SOLRAZO_COMMENT"))
+        Assert.False(AttribsOf("U1", "1").ContainsKey("SOLRAZO_COMMENT"))
+        Assert.Equal("TopAlign2", AttribsOf("U1", "2")("SOLRAZO_COMMENT"))
+    End Sub
+
+    <Fact>
     Public Sub SetLayersSendsBothLayerCommands()
         StartWithBoard()
         Dim f = Shown(New frmSetLayers)
