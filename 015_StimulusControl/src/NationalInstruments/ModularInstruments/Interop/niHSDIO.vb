@@ -167,18 +167,18 @@ Namespace NationalInstruments.ModularInstruments.Interop
             ''' <summary>
             ''' Reads a range of records chosen by Starting_Record and Number_of_Records, with
             ''' Samples_To_Read samples per record. With 3 records of 500 samples, Data needs room
-            ''' for 1500 elements. Waveform_Info is the nihsdio_wfminfo structure defined at the end
-            ''' of this class.
+            ''' for 1500 elements. Waveform_Info takes one nihsdio_wfminfo structure, defined at the
+            ''' end of this class, for each record, and the driver fills them.
             ''' </summary>
             <DllImport("niHSDIO.dll", EntryPoint:="niHSDIO_ReadMultiRecordU32", CallingConvention:=CallingConvention.StdCall)> _
-            Public Shared Function ReadMultiRecordU32(ByVal Instrument_Handle As System.IntPtr, ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.UInt32, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+            Public Shared Function ReadMultiRecordU32(ByVal Instrument_Handle As System.IntPtr, ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.UInt32, <[In](), Out()> ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
             End Function
             ''' <summary>
             ''' Fetch form of the multi-record read, taking the same record range and sample count.
             ''' It works on an acquisition already started with Initiate.
             ''' </summary>
             <DllImport("niHSDIO.dll", EntryPoint:="niHSDIO_FetchMultiRecordU32", CallingConvention:=CallingConvention.StdCall)> _
-            Public Shared Function FetchMultiRecordU32(ByVal Instrument_Handle As System.IntPtr, ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.UInt32, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+            Public Shared Function FetchMultiRecordU32(ByVal Instrument_Handle As System.IntPtr, ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.UInt32, <[In](), Out()> ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
             End Function
             ''' <summary>
             ''' In both 16-bit multi-record declarations the timeout comes before the sample count,
@@ -186,20 +186,20 @@ Namespace NationalInstruments.ModularInstruments.Interop
             ''' still compiles, so arguments must follow the order declared here.
             ''' </summary>
             <DllImport("niHSDIO.dll", EntryPoint:="niHSDIO_ReadMultiRecordU16", CallingConvention:=CallingConvention.StdCall)> _
-            Public Shared Function ReadMultiRecordU16(ByVal Instrument_Handle As System.IntPtr, ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Int16, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+            Public Shared Function ReadMultiRecordU16(ByVal Instrument_Handle As System.IntPtr, ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Int16, <[In](), Out()> ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
             End Function
             <DllImport("niHSDIO.dll", EntryPoint:="niHSDIO_FetchMultiRecordU16", CallingConvention:=CallingConvention.StdCall)> _
-            Public Shared Function FetchMultiRecordU16(ByVal Instrument_Handle As System.IntPtr, ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Int16, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+            Public Shared Function FetchMultiRecordU16(ByVal Instrument_Handle As System.IntPtr, ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Int16, <[In](), Out()> ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
             End Function
             ''' <summary>
             ''' Byte-wide multi-record read. Data holds one byte per sample for every record
             ''' requested, so 2 records of 100 samples need 200 elements.
             ''' </summary>
             <DllImport("niHSDIO.dll", EntryPoint:="niHSDIO_ReadMultiRecordU8", CallingConvention:=CallingConvention.StdCall)> _
-            Public Shared Function ReadMultiRecordU8(ByVal Instrument_Handle As System.IntPtr, ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Byte, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+            Public Shared Function ReadMultiRecordU8(ByVal Instrument_Handle As System.IntPtr, ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Byte, <[In](), Out()> ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
             End Function
             <DllImport("niHSDIO.dll", EntryPoint:="niHSDIO_FetchMultiRecordU8", CallingConvention:=CallingConvention.StdCall)> _
-            Public Shared Function FetchMultiRecordU8(ByVal Instrument_Handle As System.IntPtr, ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Byte, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+            Public Shared Function FetchMultiRecordU8(ByVal Instrument_Handle As System.IntPtr, ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Byte, <[In](), Out()> ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
             End Function
             ''' <summary>
             ''' Buffer_Address is a raw unmanaged address that the caller allocates and owns;
@@ -207,7 +207,7 @@ Namespace NationalInstruments.ModularInstruments.Interop
             ''' least Buffer_Size large for the whole call.
             ''' </summary>
             <DllImport("niHSDIO.dll", EntryPoint:="niHSDIO_FetchWaveformDirectDMA", CallingConvention:=CallingConvention.StdCall)> _
-            Public Shared Function FetchWaveformDirectDMA(ByVal Instrument_Handle As System.IntPtr, ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Buffer_Size As System.UInt32, ByVal Buffer_Address As IntPtr, ByVal Waveform_Info As nihsdio_wfminfo, ByVal Offset_to_First_Sample As System.UInt32) As Integer
+            Public Shared Function FetchWaveformDirectDMA(ByVal Instrument_Handle As System.IntPtr, ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Buffer_Size As System.UInt32, ByVal Buffer_Address As IntPtr, ByRef Waveform_Info As nihsdio_wfminfo, ByVal Offset_to_First_Sample As System.UInt32) As Integer
             End Function
             ''' <summary>
             ''' Sample_Number, Error_Bits and Error_Repeat_Counts are parallel In/Out arrays: index
@@ -1063,14 +1063,14 @@ Namespace NationalInstruments.ModularInstruments.Interop
             Return status
 
         End Function
-        Public Function ReadMultiRecordU32(ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.UInt32, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+        Public Function ReadMultiRecordU32(ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.UInt32, ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
 
             Dim status As Integer = PInvoke.ReadMultiRecordU32(_handle, Samples_To_Read, Max_Time_Milliseconds, Starting_Record, Number_of_Records, Data, Waveform_Info)
             PInvoke.TestForError(_handle, status)
             Return status
 
         End Function
-        Public Function FetchMultiRecordU32(ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.UInt32, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+        Public Function FetchMultiRecordU32(ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.UInt32, ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
 
             Dim status As Integer = PInvoke.FetchMultiRecordU32(_handle, Samples_To_Read, Max_Time_Milliseconds, Starting_Record, Number_of_Records, Data, Waveform_Info)
             PInvoke.TestForError(_handle, status)
@@ -1081,7 +1081,7 @@ Namespace NationalInstruments.ModularInstruments.Interop
         ''' Argument order here matches the underlying declaration, with Max_Time_Milliseconds first
         ''' and Samples_To_Read second, unlike ReadMultiRecordU32 and ReadMultiRecordU8.
         ''' </summary>
-        Public Function ReadMultiRecordU16(ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Int16, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+        Public Function ReadMultiRecordU16(ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Int16, ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
 
             Dim status As Integer = PInvoke.ReadMultiRecordU16(_handle, Max_Time_Milliseconds, Samples_To_Read, Starting_Record, Number_of_Records, Data, Waveform_Info)
             PInvoke.TestForError(_handle, status)
@@ -1091,21 +1091,21 @@ Namespace NationalInstruments.ModularInstruments.Interop
         ''' <summary>
         ''' The 16-bit Fetch keeps the same timeout-first order as the 16-bit Read.
         ''' </summary>
-        Public Function FetchMultiRecordU16(ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Int16, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+        Public Function FetchMultiRecordU16(ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Int16, ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
 
             Dim status As Integer = PInvoke.FetchMultiRecordU16(_handle, Max_Time_Milliseconds, Samples_To_Read, Starting_Record, Number_of_Records, Data, Waveform_Info)
             PInvoke.TestForError(_handle, status)
             Return status
 
         End Function
-        Public Function ReadMultiRecordU8(ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Byte, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+        Public Function ReadMultiRecordU8(ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Byte, ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
 
             Dim status As Integer = PInvoke.ReadMultiRecordU8(_handle, Samples_To_Read, Max_Time_Milliseconds, Starting_Record, Number_of_Records, Data, Waveform_Info)
             PInvoke.TestForError(_handle, status)
             Return status
 
         End Function
-        Public Function FetchMultiRecordU8(ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Byte, ByVal Waveform_Info As nihsdio_wfminfo) As Integer
+        Public Function FetchMultiRecordU8(ByVal Samples_To_Read As Int32, ByVal Max_Time_Milliseconds As Int32, ByVal Starting_Record As Int32, ByVal Number_of_Records As Int32, ByVal Data() As System.Byte, ByVal Waveform_Info() As nihsdio_wfminfo) As Integer
 
             Dim status As Integer = PInvoke.FetchMultiRecordU8(_handle, Samples_To_Read, Max_Time_Milliseconds, Starting_Record, Number_of_Records, Data, Waveform_Info)
             PInvoke.TestForError(_handle, status)
@@ -1116,7 +1116,7 @@ Namespace NationalInstruments.ModularInstruments.Interop
         ''' Buffer_Address goes to the driver untouched. The caller is responsible for memory that
         ''' is at least Buffer_Size large and stays allocated until the call returns.
         ''' </summary>
-        Public Function FetchWaveformDirectDMA(ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Buffer_Size As System.UInt32, ByVal Buffer_Address As IntPtr, ByVal Waveform_Info As nihsdio_wfminfo, ByVal Offset_to_First_Sample As System.UInt32) As Integer
+        Public Function FetchWaveformDirectDMA(ByVal Max_Time_Milliseconds As Int32, ByVal Samples_To_Read As Int32, ByVal Buffer_Size As System.UInt32, ByVal Buffer_Address As IntPtr, ByRef Waveform_Info As nihsdio_wfminfo, ByVal Offset_to_First_Sample As System.UInt32) As Integer
 
             Dim status As Integer = PInvoke.FetchWaveformDirectDMA(_handle, Max_Time_Milliseconds, Samples_To_Read, Buffer_Size, Buffer_Address, Waveform_Info, Offset_to_First_Sample)
             PInvoke.TestForError(_handle, status)
