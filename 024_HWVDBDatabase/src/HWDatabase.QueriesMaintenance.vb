@@ -388,9 +388,10 @@ Partial Public Class HWDatabase
 
             sSQL = sSQL & ") VALUES ("
 
-            For idx = 1 To iEndColumn
+            ' One placeholder per column named above, numbered from @Data1 as in UpdateQuery.
+            For idx = 1 To iEndColumn - iStartColumn + 1
                 sSQL = sSQL & "@Data" & idx.ToString()
-                If idx < iEndColumn Then
+                If idx < iEndColumn - iStartColumn + 1 Then
                     sSQL = sSQL & ","
                 End If
             Next

@@ -118,6 +118,13 @@ Public Class HWDatabaseTests
     End Sub
 
     <Fact>
+    Public Sub InsertQuery_FromALaterColumn_GivesOnePlaceholderPerColumn()
+        Dim sSQL As String = ""
+        Ok(m_Database.InsertQuery("Boards", 2, 3, sSQL))
+        Assert.Equal("INSERT INTO [Boards](Revision,Unit) VALUES (@Data1,@Data2); SELECT @@IDENTITY", sSQL)
+    End Sub
+
+    <Fact>
     Public Sub DeleteBoard_CascadesToEveryChildTable()
         Dim iBoard As Integer = AddBoard("Cascade")
         Dim iOther As Integer = AddBoard("Kept")
