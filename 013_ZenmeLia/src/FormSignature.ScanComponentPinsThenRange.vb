@@ -299,6 +299,7 @@ RetryRange:
                                 ' Instructions bytes are decoded as UTF-16 (Encoding.Unicode), and
                                 ' a Cancel there cancels the whole scan.
                                 If ConvertToBoolean(drPin("Pause")) = True Then
+                                    byteInst = Nothing
                                     ClsRangeInstructions = New ClsBase(gDatabaseObject, "PinInstructions", "InstId")
                                     If ClsRangeInstructions IsNot Nothing Then
                                         If ClsRangeInstructions.SetDataTable("SELECT * FROM PinInstructions WHERE PinId = " & ConvertToString(drPin("PinId"))) Then
@@ -314,7 +315,7 @@ RetryRange:
 
                                     frmInstructs = New FormInstructions
                                     With frmInstructs
-                                        .Tag = System.Text.Encoding.Unicode.GetString(byteInst)
+                                        If byteInst IsNot Nothing Then .Tag = System.Text.Encoding.Unicode.GetString(byteInst)
                                         .Text = "Pin Instructions"
                                         If ShowModalDialog(frmInstructs, False) = Windows.Forms.DialogResult.Cancel Then
                                             m_CancelScanning = True

@@ -398,6 +398,56 @@ Public Class SignaturePaneTests
     End Sub
 
     ''' <summary>
+    ''' A paused pin with no stored instructions, on a component reached through the scanner, shows an empty
+    ''' instructions dialog and, answered with OK, the component's scan finishes.
+    ''' </summary>
+    <Fact>
+    Public Sub PausedPinWithoutInstructionsFinishesTheScan()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim sBoard As String = MakeBoard()
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim iRows As Integer
+            db.ExecuteNonQuery("UPDATE Sequences SET Type = 'Components'", iRows)
+            db.ExecuteNonQuery("UPDATE Components SET ConnectionType = 'Scanner', Package = 'DIP', ShortCheck = 'None' WHERE CompNetId = @Data1", New Object() {Nothing, ScannedComponentId}, iRows)
+            db.ExecuteNonQuery("UPDATE Pins SET ScanPin = 1, Pause = 1 WHERE CompNetId = @Data1", New Object() {Nothing, ScannedComponentId}, iRows)
+            Dim dPinId As Double
+            db.ExecuteScalarQuery("SELECT PinId FROM Pins WHERE PinNumber = 1 AND CompNetId = @Data1", New Object() {ScannedComponentId}, dPinId)
+            AddRow(db, "Ranges", "RangeId", {"PinId", CInt(dPinId), "RangeNumber", 1, "Enable", True})
+            db.Dispose()
+            OpenBoard(main, sBoard)
+            Dim comps As New DataTable
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteQuery("SELECT * FROM Components WHERE CompNetId = " & ScannedComponentId, comps)
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            ' Setup_PTS500: a DIP component with the Scanner connection is switched by the scanner.
+            SetGlobal("g_HardwareUsed", 80)
+            Dim iShown As Integer = 0
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso (TypeOf x Is FormInstructions OrElse TypeOf x Is FormConnectCompNetPin)).ToList()
+                                           If TypeOf f Is FormInstructions Then iShown += 1
+                                           f.DialogResult = DialogResult.OK
+                                       Next
+                                   End Sub
+            timer.Start()
+            Dim iResult As Integer
+            Try
+                Dim args() As Object = {comps.Rows(0), True, 0.0, True, 0, 0L, False, ""}
+                iResult = CInt(sig.GetType().GetMethod("ScanComponentPinsThenRange", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(sig, args))
+            Finally
+                timer.Stop()
+                timer.Dispose()
+                SetGlobal("g_HardwareUsed", -1)
+            End Try
+            Assert.Equal(1, iShown)
+            Assert.Equal(0, iResult)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Set Range with no tolerance chosen, on a copy of the software that deletes the component's scans when its
     ''' range changes (and the user agreeing to each prompt), saves nothing and so deletes no scan.
     ''' </summary>
