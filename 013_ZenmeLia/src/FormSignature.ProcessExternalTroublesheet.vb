@@ -127,6 +127,11 @@ Partial Public Class FormSignature
                         ' function returns -1 through the Else branch further down.
                         If (StimulusCount > 0) Then
 
+                            ' TotalErrors starts at -1, the lowest total UpdateExternalTroublesheet
+                            ' returns, so the update totals of all stimuli are compared with each
+                            ' other, and a stimulus that reaches no result leaves -1.
+                            TotalErrors = -1
+
                             ' StimulusListCount is reused as the loop index, so the count it held
                             ' during list building is no longer kept. The loop runs once per
                             ' stored id, in the order the query returned them.
@@ -449,19 +454,11 @@ Partial Public Class FormSignature
                                                         ' troublesheet table and scan identifiers.
                                                         Case 0
 
-                                                            ' TotalErrors is first set to a very large negative
-                                                            ' value, so the comparison below always takes
-                                                            ' whatever TestErrors is returned. For example, a
-                                                            ' TestErrors of 3 gives 3 > -99999900000, so
-                                                            ' TotalErrors becomes 3. A TestErrors of -1 is taken
-                                                            ' the same way.
-                                                            TotalErrors = -99999900000.0
-
                                                             ' Update the Troublesheet Errors.
                                                             TestErrors = UpdateExternalTroublesheet(CurExternalNumber, TroublesheetInfoDataTable, dtScanDateTime, SeqScanId, CompScanId)
-                                                            ' Because TotalErrors was just reset, this
-                                                            ' comparison looks only at the current stimulus's
-                                                            ' total, not at totals from earlier stimuli.
+                                                            ' TotalErrors keeps the largest total of the
+                                                            ' stimuli so far, so a later stimulus with 0 or -1
+                                                            ' does not discard an earlier stimulus's 3.
                                                             If (TestErrors > TotalErrors) Then
                                                                 TotalErrors = TestErrors
                                                             End If
@@ -547,8 +544,9 @@ Partial Public Class FormSignature
                 TotalErrors = -1
             End If
 
-            ' The status message is cleared on the normal exit. TotalErrors then holds the value
-            ' set by the last stimulus processed, or -1 from an early branch.
+            ' The status message is cleared on the normal exit. TotalErrors then holds the largest
+            ' update total of the stimuli so far, or the value that a later stimulus's other result
+            ' or failed stage set, or -1 from an early branch.
             g_Dorrovel.SetStatusMessage("", False)
 
             ' A normal return gives -1 for skipped or failed stages, 0 when the external function
