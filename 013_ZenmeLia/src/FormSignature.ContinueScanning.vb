@@ -362,9 +362,8 @@ ScanComplete:
                                 ' For a testable row, any earlier scan of this component within
                                 ' the same sequence scan is removed, its signatures first and then
                                 ' its ComponentScans row, so a rescan does not leave two records.
-                                ' Only the first matching row is deleted. Unlike the list scan,
-                                ' the Test flag here gates only this deletion; the scan below runs
-                                ' for every row from the resume point on.
+                                ' Only the first matching row is deleted. As in the list scan, a
+                                ' row whose Test flag is off is not scanned below either.
                                 If IsDBNull(dr.Item("Test")) Or ConvertToBoolean(dr.Item("Test")) Then
                                     bRedo = False
 
@@ -426,6 +425,9 @@ ScanComplete:
 
                                 ' Shows the 1-based position of the current component.
                                 Me.txtCountSCAN.Text = ConvertToString(iNdx)
+                                ' A row whose Test flag is off is skipped here, and a redo that
+                                ' stepped back onto it goes on with the next row.
+                                If Not (IsDBNull(dr.Item("Test")) Or ConvertToBoolean(dr.Item("Test"))) Then bRedo = False : GoTo NextComponent
                                 'Check if the grid clear is enabled
                                 If g_OptScan(12) = "True" AndAlso ConvertToBoolean(dr.Item("Grid")) Then
                                     'clear the grid 
@@ -517,7 +519,8 @@ ScanComplete:
                                 ' Without a prober, Retry after the last component sets iNdx back
                                 ' one and sets bRedoComp. For example, with 5 rows iNdx goes to 4
                                 ' and Next raises it to 5, so row 5's earlier scan is deleted and
-                                ' it is scanned again.
+                                ' it is scanned again. A skipped last row still gets this dialog.
+NextComponent:
                                 If g_Prober Is Nothing And iNdx = dtComps.Rows.Count Then
                                     g_Dorrovel.GetSequenceInstructions(sSequenceInstructions)
                                     Dim frm As New FormConnectCompNetPin("Continue Sequence Scan Complete", sSequenceInstructions, "", "", "ComponentNet", 0, 0, True, False)

@@ -341,6 +341,51 @@ Public Class SignaturePaneTests
     End Sub
 
     ''' <summary>
+    ''' Continue on a sequence scan whose components are all set not to test scans none of them, as the list scan
+    ''' skips them, so no component counts as failed.
+    ''' </summary>
+    <Fact>
+    Public Sub ContinueSkipsComponentsSetNotToTest()
+        Dim main As Form = StartMainWindow(True)
+        Try
+            Dim sBoard As String = MakeBoard()
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim iRows As Integer
+            db.ExecuteNonQuery("UPDATE Sequences SET Type = 'Components'", iRows)
+            db.ExecuteNonQuery("UPDATE Components SET Test = 0", iRows)
+            db.Dispose()
+            OpenBoard(main, sBoard)
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            Dim fInfo As FieldInfo = sig.GetType().GetField("m_ScanInfo", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Dim info As ValueType = CType(fInfo.GetValue(sig), ValueType)
+            For Each pair As String() In {({"ScanResult", "lblResults"}), ({"ScanCounter", "txtCounterSCAN"}), ({"ScanCount", "txtCountSCAN"}), ({"StartScan", "btnStartSCAN"}), ({"StopScan", "btnStopSCAN"}), ({"ContinueScan", "btnContinueSCAN"})}
+                info.GetType().GetField(pair(0)).SetValue(info, Field(sig, pair(1)))
+            Next
+            fInfo.SetValue(sig, info)
+            sig.GetType().GetField("m_SeqScanId").SetValue(sig, "1")
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso TypeOf x Is FormConnectCompNetPin).ToList()
+                                           f.DialogResult = DialogResult.OK
+                                       Next
+                                   End Sub
+            timer.Start()
+            Dim args() As Object = {CLng(ScannedComponentId), 0.0, 0, 1, 1L, 0}
+            Try
+                Assert.Equal(0, CInt(sig.GetType().GetMethod("ContinueScanSequence", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(sig, args)))
+            Finally
+                timer.Stop()
+                timer.Dispose()
+            End Try
+            Assert.Equal(0, CInt(args(5)))
+            Assert.Equal(0.0, CDbl(args(1)))
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Previous Pin on the range prompt of the first range of a component probed by hand (its first range on pin 2,
     ''' where the prompt offers Previous Pin) prompts that range again and finishes the component's scan.
     ''' </summary>
