@@ -359,10 +359,14 @@ Partial Public Class FormSignature
                                                             If GetNFSAFeature() = True Or GetAccessRFFeature() = True Or GetL3ScopeFeature() = True Or GetEMEFeature() = True Or GetNIScopeFeature() = True Or GetWorkstationSDKFeature() = True Or GetPrototypeFeature() = True Then
                                                                 ' Signatures from the "Tracker" tester, or with no
                                                                 ' tester recorded, are compared as Horizontal byte
-                                                                ' arrays using the signature's Tolerance. dMin and
-                                                                ' dMax are passed in converted to integers.
+                                                                ' arrays using the signature's Tolerance. The integer
+                                                                ' results are copied into dMin and dMax; a compare
+                                                                ' that sets nothing leaves them at Double.MaxValue.
                                                                 If ConvertToString(drChipSig.Item("Tester")).Trim = "Tracker" Or ConvertToString(drChipSig.Item("Tester")).Trim = "" Then
-                                                                    CompareSignature(ConvertToByteArray(drChipSig.Item("Horizontal")), ConvertToByteArray(drMin.Item("Horizontal")), ConvertToInteger(drChipSig.Item("Tolerance")), ConvertToInteger(dMin), ConvertToInteger(dMax))
+                                                                    Dim iMin As Integer = Integer.MaxValue
+                                                                    Dim iMax As Integer = Integer.MaxValue
+                                                                    CompareSignature(ConvertToByteArray(drChipSig.Item("Horizontal")), ConvertToByteArray(drMin.Item("Horizontal")), ConvertToInteger(drChipSig.Item("Tolerance")), iMin, iMax)
+                                                                    If iMin < Integer.MaxValue Then dMin = iMin : dMax = iMax
                                                                 Else
                                                                     'get the range associated with the signature
                                                                     sQuery = "SELECT *FROM Ranges WHERE RangeId = " & ConvertToString(drChipSig.Item("RangeId"))

@@ -282,6 +282,50 @@ Public Class SignaturePaneTests
     End Sub
 
     ''' <summary>
+    ''' A built-in tracker signature compared in the external range mode against a min reference alone (an identical
+    ''' trace) records that reference and a deviation of 0, not the no-match value of a comparison that set nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub ExternalRangeComparisonWithOnlyAMinReferenceStoresItsResult()
+        Dim main As Form = StartMainWindow(True)
+        Dim external As Object = GetGlobal("g_External")
+        Dim prototype As FieldInfo = GetType(ClsDefaults).Assembly.GetType("ZenmeLia.Activation").GetField("bPrototype", BindingFlags.NonPublic Or BindingFlags.Static)
+        Try
+            Dim sBoard As String = MakeBoard()
+            Dim db As New HWVDBDatabase.HWDatabase
+            db.Open(sBoard)
+            Dim iRows As Integer
+            db.ExecuteNonQuery("UPDATE Sequences SET Type = 'Components'", iRows)
+            Dim dPinId As Double
+            db.ExecuteScalarQuery("SELECT PinId FROM Pins WHERE PinNumber = 1 AND CompNetId = @Data1", New Object() {ScannedComponentId}, dPinId)
+            Dim iRange As Integer = AddRow(db, "Ranges", "RangeId", {"PinId", CInt(dPinId), "RangeNumber", 1, "Enable", True})
+            AddRow(db, "RangeExternals", "ExtId", {"RangeId", iRange, "ExternalNumber", 1})
+            Dim trace() As Byte = Enumerable.Repeat(CByte(100), 100).ToArray()
+            Dim iSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", ScanId, "RangeId", iRange, "Horizontal", trace, "Tolerance", 5, "SigMin", False, "SigMax", False})
+            Dim iRef As Integer = AddRow(db, "ComponentScans", "CompScanId", {"CompNetId", ScannedComponentId, "StimulusId", 0, "MinMax", True, "Passed", True, "Compare", False, "Merged", False})
+            Dim iRefSig As Integer = AddRow(db, "Signatures", "SigId", {"ScanId", iRef, "RangeId", iRange, "Horizontal", trace, "Tolerance", 5, "SigMin", True, "SigMax", False})
+            ' The traces are written as a parameter of their full length.
+            db.ExecuteNonQuery("UPDATE Signatures SET Horizontal = @Data1", New Object() {Nothing, trace}, iRows)
+            db.Dispose()
+            OpenBoard(main, sBoard)
+            SetGlobal("g_External", Activator.CreateInstance(m_ModGlobal.GetField("g_External").FieldType))
+            prototype.SetValue(Nothing, True)
+            Dim sig As Object = Field(main, "m_SignatureForm")
+            Dim log As String = LoggedWhile(Sub() sig.GetType().GetMethod("DoExternalRangeComparison", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(sig, New Object() {CLng(ScannedComponentId), True, CLng(ScanId)}))
+            Assert.False(log.Contains("Exception"), log)
+            Dim dDeviation, dMinSigId As Double
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteScalarQuery("SELECT Deviation FROM Signatures WHERE SigId = " & iSig, dDeviation)
+            CType(GetGlobal("gDatabase"), HWVDBDatabase.HWDatabase).ExecuteScalarQuery("SELECT CompareMinSigId FROM Signatures WHERE SigId = " & iSig, dMinSigId)
+            Assert.Equal(CDbl(iRefSig), dMinSigId)
+            Assert.Equal(0.0, dDeviation)
+        Finally
+            prototype.SetValue(Nothing, False)
+            SetGlobal("g_External", external)
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Continue on a sequence scan that was stopped with one stimulus chosen scans the rest of the sequence once
     ''' for that stimulus and returns, as the scan it resumes made one pass for it.
     ''' </summary>
