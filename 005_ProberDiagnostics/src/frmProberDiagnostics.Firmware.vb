@@ -238,8 +238,9 @@ Partial Public Class frmProberDiagnostics
     ''' <summary>
     ''' Queries the versions reported by the prober, splits them into tokens and compares them by
     ''' position with the file versions from GetFirmwareFileVersions, writing one result line per
-    ''' token. Returns True only when every compared token matches; for NMC_DTX and NMCDL, exactly
-    ''' ten tokens must also come back. Any mismatch or exception gives False.
+    ''' token. Returns True only when every compared token matches; for NMC, NMC_HPx and NMC_M1000
+    ''' the query must also succeed, and for NMC_DTX and NMCDL exactly ten tokens must come back.
+    ''' Any mismatch or exception gives False.
     ''' </summary>
     Public Function FirmwareCheck() As Boolean
         Dim siError As clsProberController.ErrorCode
@@ -263,10 +264,11 @@ Partial Public Class frmProberDiagnostics
                     bUpdateNeeded = False
                     ' In this branch, only NMC_M1000 passes True for the third argument.
                     siError = gProberController.QueryVersion(sFirmwareVersions, True, gptProber = TaltaRio.Prober.ProberType.NMC_M1000)
-                    ' A failed query is shown but does not stop the check. If the reply string
-                    ' stays empty, the split yields no tokens, nothing is compared and this branch
-                    ' reports no update needed.
+                    ' A failed query is shown and marks an update as needed, as the count check of
+                    ' NMC_DTX and NMCDL does for an empty reply, so a prober that did not answer is
+                    ' never reported as up to date. Any tokens that came back are still compared.
                     If siError <> clsProberController.ErrorCode.NoError Then
+                        bUpdateNeeded = True
                         DisplayStatusString("Query Version: " + gProberController.ErrorMessage(siError))
                     End If
 

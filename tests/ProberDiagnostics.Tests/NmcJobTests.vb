@@ -34,6 +34,15 @@ Public Class NmcJobTests
     End Sub
 
     <Fact>
+    Public Sub CheckVersion_ControllerNoLongerAnswering_IsNotUpToDate()
+        Using d As FormDriver = Connected("522-00001")
+            CallByName(d.Field("gProberController"), "Close", CallType.Method)
+            d.Click("btnCheckVerNMC")
+            Assert.Contains("Firmware Out Off Date. Click Update Firmware to use the latest versions.", d.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Alignment_UploadThenSaveGivesTheSameFile()
         Dim sUpload As String = Path.Combine(Path.GetTempPath(), "prober-test-align.HPA")
         Dim sSaved As String = Path.Combine(Path.GetTempPath(), "prober-test-saved.HPA")
