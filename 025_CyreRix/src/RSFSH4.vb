@@ -65,8 +65,8 @@ Module RSFSH4
     ''' Opens the TCP/IP session, checks the identity, then applies a fixed start-up configuration.
     ''' It stops at the first step that does not return ErrorCode.None and returns that step's code.
     ''' Thrown exceptions, including the ApplicationException raised by CheckStatus on a negative
-    ''' VISA status, are stored in m_Exception and reported as ErrorCode.Exception. Every other
-    ''' function writes to m_RSFSH4vi, so this must succeed first.
+    ''' VISA status or a queued instrument error, are stored in m_Exception and reported as
+    ''' ErrorCode.Exception. Every other function writes to m_RSFSH4vi, so this must succeed first.
     ''' </summary>
     Public Function Init(ByVal sIPAddress As String) As ErrorCode
         Dim iReturnCode As ErrorCode
@@ -85,12 +85,12 @@ Module RSFSH4
             iStatus = visa32.viOpen(m_RSFSH4defrm, "TCPIP::" & sIPAddress & "::INSTR", 0, 0, m_RSFSH4vi)
             ' Passes the resource manager session, so viStatusDesc can describe an open failure
             ' using the resource manager.
-            CheckStatus(m_RSFSH4defrm, iStatus)
+            CheckStatus(m_RSFSH4defrm, iStatus, False)
 
             ' Sets attribute &H3FFF001A to 25000 on the instrument session. The GetData overloads
             ' set the same attribute after their read when the average count is above 5.
             iStatus = visa32.viSetAttribute(m_RSFSH4vi, &H3FFF001A, 25000)
-            CheckStatus(m_RSFSH4vi, iStatus)
+            CheckStatus(m_RSFSH4vi, iStatus, False)
 
             ' Identity is checked before anything is configured, so a non-matching instrument
             ' returns ErrorCode.Instrument with no settings sent.
@@ -100,7 +100,8 @@ Module RSFSH4
             End If
 
             ' Clearing status first means the SYST:ERR? queries that CheckStatus makes after later
-            ' commands read only errors raised from here on.
+            ' commands read only errors raised from here on. The checks before it pass False, so an
+            ' error left queued from earlier does not fail Init.
             iReturnCode = SendCommand("*CLS", "", "", "", "", "", "", "")
             If (iReturnCode <> ErrorCode.None) Then
                 Return iReturnCode
@@ -190,8 +191,9 @@ Module RSFSH4
     ''' gets the VISA description and, when bCheckStatus is True, appends the STAT:QUES? and
     ''' SYST:ERR? replies. It then sends *CLS and throws an ApplicationException carrying that text,
     ''' for the caller's Catch to store. A non-negative status with bCheckStatus True still sends
-    ''' both queries and reads their replies. The vi argument only selects the session for
-    ''' viStatusDesc; all queries go to m_RSFSH4vi.
+    ''' both queries, and a SYST:ERR? reply with an error number other than 0 is thrown the same
+    ''' way, after *CLS. The vi argument only selects the session for viStatusDesc; all queries go
+    ''' to m_RSFSH4vi.
     ''' </summary>
     Private Sub CheckStatus(ByVal vi As Integer, ByVal status As Integer, Optional ByVal bCheckStatus As Boolean = True)
         ' An upper bound of 100 gives 101 bytes, and each viScanf is limited to 100 bytes by
@@ -243,9 +245,8 @@ Module RSFSH4
             Throw New ApplicationException(viStatusDesc.ToString())
         End If
 
-        ' Reading both replies here also takes one entry off the instrument's error queue. It
-        ' leaves no reply waiting that a later viScanf or viRead would pick up in place of its own
-        ' data.
+        ' Reading both replies here takes one entry off the instrument's error queue and leaves no
+        ' reply waiting that a later viScanf or viRead would pick up in place of its own data.
         If bCheckStatus Then
             Command = "STAT:QUES?" & vbLf
             status = visa32.viPrintf(m_RSFSH4vi, Command)
@@ -266,6 +267,15 @@ Module RSFSH4
 
             Value = System.Text.Encoding.Default.GetString(buf)
             Value = Value.Substring(0, NumberRead - 1)
+
+            ' The reply starts with the error number, 0 for none: any other is the error the
+            ' instrument queued for a command, cleared and thrown as for a negative status.
+            If Val(Value) <> 0 Then
+                Command = "*CLS" & vbLf
+                status = visa32.viPrintf(m_RSFSH4vi, Command)
+
+                Throw New ApplicationException(Value)
+            End If
         End If
     End Sub
 
@@ -345,14 +355,15 @@ Module RSFSH4
             Command = "*IDN?" & vbLf
             iStatus = visa32.viPrintf(m_RSFSH4vi, Command)
             ' bCheckStatus is False, so no status query is sent while the identity reply is still
-            ' waiting to be read. The check after the read below runs normally.
+            ' waiting to be read. The check after the read is False too, as Init has not yet cleared
+            ' errors queued before it.
             CheckStatus(m_RSFSH4vi, iStatus, False)
 
             iNumberRead = 100
             ' %#y reads raw bytes, at most 100, into buf, and iNumberRead comes back as the count
             ' received.
             iStatus = visa32.viScanf(m_RSFSH4vi, "%#y", iNumberRead, buf)
-            CheckStatus(m_RSFSH4vi, iStatus)
+            CheckStatus(m_RSFSH4vi, iStatus, False)
 
             szTemp = System.Text.Encoding.Default.GetString(buf)
 
