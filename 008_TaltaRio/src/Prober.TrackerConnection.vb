@@ -581,7 +581,7 @@ Partial Public Class Prober
                                 End If
 
                                 str2 = "NNXXXXNX"
-                                str3 = "YNYYNYXX"
+                                str3 = "YYNNYYXX"
                                 str4 = "NNNXXXXX"
                             End If
                         End If
