@@ -58,8 +58,7 @@ Module ModRegistry
     ''' <summary>
     ''' Builds the same path and value name as SetRegistryKey, so a write and a read with equal
     ''' arguments address the same value. A missing key gives defaultVal, and with a subKey so does
-    ''' an empty value. A missing value makes ToString throw, so the text Exception Error comes back
-    ''' instead of defaultVal.
+    ''' an empty value. A missing value, or any failure to read, gives defaultVal as well.
     ''' </summary>
     Public Function ReadRegistryKey(ByVal regKey As String, ByVal defaultVal As String, ByVal subKey As String, Optional ByVal rkTopLevel As RegistryKey = Nothing) As String
         Dim myTopLevel As RegistryKey
@@ -90,7 +89,7 @@ Module ModRegistry
             End If
             Return value.GetValue(regKey).ToString()
         Catch exp As Exception
-            Return "Exception Error"
+            Return defaultVal
         End Try
     End Function
     ''' <summary>
