@@ -1189,7 +1189,7 @@ Public Class niFgen
         PInvoke.TestForError(_handle, errStatus)
         Return errStatus
     End Function
-    Public Function GetCalUserDefinedInfo(ByVal Info As String) As Integer
+    Public Function GetCalUserDefinedInfo(ByVal Info As System.Text.StringBuilder) As Integer
         Dim errStatus As Integer
         errStatus = PInvoke.GetCalUserDefinedInfo(_handle, Info)
         PInvoke.TestForError(_handle, errStatus)
@@ -1830,7 +1830,7 @@ Public Class niFgen
         Public Shared Function SetCalUserDefinedInfo(ByVal vi As IntPtr, ByVal Info As String) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_GetCalUserDefinedInfo", CallingConvention:=CallingConvention.StdCall)>
-        Public Shared Function GetCalUserDefinedInfo(ByVal vi As IntPtr, ByVal Info As String) As Integer
+        Public Shared Function GetCalUserDefinedInfo(ByVal vi As IntPtr, ByVal Info As System.Text.StringBuilder) As Integer
         End Function
         <DllImport("niFgen_32.dll", EntryPoint:="niFgen_GetCalUserDefinedInfoMaxSize", CallingConvention:=CallingConvention.StdCall)>
         Public Shared Function GetCalUserDefinedInfoMaxSize(ByVal vi As IntPtr, ByRef Info_Size As Integer) As Integer
