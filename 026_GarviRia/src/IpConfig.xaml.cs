@@ -381,14 +381,15 @@ namespace GarviRia
             {
                 cam.Initialize();
 
-                // Busy-waits on the UI thread until each camera reports it is initialized. If a
-                // camera never does, the close never finishes.
-                while (!cam.camInitialized)
+                // Initialize has run to its end here: a camera it could not open (e.g. one moved to
+                // another address) stays closed, as the main window leaves it out, and is not restarted.
+                if (!cam.camInitialized)
                 {
-                    System.Threading.Thread.Sleep(1);
+                    camsToStartStream.Remove(cam);
+                    camsToStartHistogram.Remove(cam);
                 }
             }
-            // Streams restart only after all cameras are initialized.
+            // Streams restart only after all cameras are initialized, and only on those that opened.
             foreach (CameraContainer cam in camsToStartStream)
             {
                 cam.preview.PlayClick();
