@@ -245,8 +245,9 @@ Module RSFSH4
             Throw New ApplicationException(viStatusDesc.ToString())
         End If
 
-        ' Reading both replies here takes one entry off the instrument's error queue and leaves no
-        ' reply waiting that a later viScanf or viRead would pick up in place of its own data.
+        ' Reading both replies here also takes one entry off the instrument's error queue. It
+        ' leaves no reply waiting that a later viScanf or viRead would pick up in place of its own
+        ' data.
         If bCheckStatus Then
             Command = "STAT:QUES?" & vbLf
             status = visa32.viPrintf(m_RSFSH4vi, Command)
